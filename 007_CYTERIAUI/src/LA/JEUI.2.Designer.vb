@@ -1,0 +1,80 @@
+Namespace LA
+Partial Public Class JEUI
+    Inherits velvatix.UI.UIPart
+
+    Friend WithEvents WP As ComponentFactory.Krypton.Toolkit.KryptonPanel
+    Friend WithEvents ConfirmPanel As ComponentFactory.Krypton.Toolkit.KryptonPanel
+    Friend WithEvents btnOK As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnCancel As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents JrnalTypeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents JBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents LinesBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents DebitTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CreditTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents UnBalanceTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents JrnalSrceTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents JrnalType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents JrnalSrce As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents Debit As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents Credit As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents UnBalance As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents TransDateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PeriodTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents TreferenceTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents DueDateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents JrnalLineTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents DescriptnTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Treference As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents JrnalLine As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents Period As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents TransDate As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents Descriptn As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents DueDate As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents AccntCodeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AssetIndTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AssetSubTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AssetCodeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AssetSub As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents AssetInd As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents ConvCodeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ConvRateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AmountTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents OtherAmtTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents OtherAmt As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents Amount As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents ConvRate As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents AnalT4TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT3TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT2TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT1TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT0TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT9TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT8TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT7TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT6TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AnalT5TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents KryptonBorderEdge2 As ComponentFactory.Krypton.Toolkit.KryptonBorderEdge
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents OCreditTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ODebitTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents D_C As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lbPostingTarget As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents JrnalTypeLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents BindingSourceRefresh1 As Csla.Windows.BindingSourceRefresh
+    Friend WithEvents OUnBalanceTextBox As System.Windows.Forms.TextBox
+
+    Friend WithEvents CALink As QueryLink
+    Friend WithEvents ARLink As QueryLink
+    Friend WithEvents CNLink As QueryLink
+    Friend WithEvents T0Link As QueryLink
+    Friend WithEvents T1Link As QueryLink
+    Friend WithEvents T2Link As QueryLink
+    Friend WithEvents T3Link As QueryLink
+    Friend WithEvents T4Link As QueryLink
+    Friend WithEvents T5Link As QueryLink
+    Friend WithEvents T6Link As QueryLink
+    Friend WithEvents T7Link As QueryLink
+    Friend WithEvents T8Link As QueryLink
+End Class
+End Namespace

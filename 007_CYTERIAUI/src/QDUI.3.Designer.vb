@@ -1,0 +1,4 @@
+Partial Class QDUI
+    Inherits UIGenPart
+
+End Class
