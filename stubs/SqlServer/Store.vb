@@ -1,0 +1,373 @@
+' Stand-in for SQL Server: the SQLite file that holds the data, the catalog views that answer
+' sysobjects and INFORMATION_SCHEMA, and the T-SQL functions that SQLite lacks.
+Imports System.Globalization
+Imports System.Text.RegularExpressions
+
+''' <summary>Rows with their column names and T-SQL types, as one result set goes to the client.</summary>
+Public Class ResultSet
+    Public Names As New List(Of String)
+    Public Types As New List(Of SqlType)
+    Public Rows As New List(Of Object())
+End Class
+
+Public Class Store
+    ''' <summary>One connection serves every session; a batch holds this lock while it runs.</summary>
+    Public ReadOnly Connection As SqliteConnection
+    Public ReadOnly Lock As New Object
+
+    ' Stored procedures and key constraints; their names start with "__" and stay out of the catalog.
+    Private Const Schema As String = "
+CREATE TABLE IF NOT EXISTS __procs (name TEXT PRIMARY KEY COLLATE NOCASE, params TEXT, body TEXT, created TEXT);
+CREATE TABLE IF NOT EXISTS __keys (CONSTRAINT_NAME TEXT PRIMARY KEY COLLATE NOCASE, TABLE_NAME TEXT COLLATE NOCASE, CONSTRAINT_TYPE TEXT);
+CREATE TEMP VIEW sysobjects AS
+  SELECT name, rowid AS id, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS type, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS xtype,
+         1 AS uid, strftime('%Y-%m-%d %H:%M:%f', 'now') AS crdate
+  FROM main.sqlite_master WHERE type IN ('table', 'view') AND name NOT GLOB '__*' AND name NOT GLOB 'sqlite_*'
+  UNION ALL SELECT name, 1000000 + rowid, 'P', 'P', 1, created FROM main.__procs;
+CREATE TEMP VIEW INFORMATION_SCHEMA_TABLES AS
+  SELECT 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, CASE type WHEN 'U' THEN 'BASE TABLE' ELSE 'VIEW' END AS TABLE_TYPE
+  FROM sysobjects WHERE type IN ('U', 'V');
+CREATE TEMP VIEW INFORMATION_SCHEMA_VIEWS AS
+  SELECT 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, sql AS VIEW_DEFINITION FROM main.sqlite_master WHERE type = 'view';
+CREATE TEMP VIEW INFORMATION_SCHEMA_ROUTINES AS
+  SELECT 'Lanletec' AS SPECIFIC_CATALOG, 'dbo' AS SPECIFIC_SCHEMA, name AS SPECIFIC_NAME, 'Lanletec' AS ROUTINE_CATALOG, 'dbo' AS ROUTINE_SCHEMA,
+         name AS ROUTINE_NAME, 'PROCEDURE' AS ROUTINE_TYPE, body AS ROUTINE_DEFINITION FROM main.__procs;
+CREATE TEMP VIEW INFORMATION_SCHEMA_COLUMNS AS
+  SELECT 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, o.name AS TABLE_NAME, c.name AS COLUMN_NAME, c.cid + 1 AS ORDINAL_POSITION,
+         c.dflt_value AS COLUMN_DEFAULT, CASE c.""notnull"" WHEN 1 THEN 'NO' ELSE 'YES' END AS IS_NULLABLE,
+         tsql('TYPENAME', c.type) AS DATA_TYPE, tsql('TYPELENGTH', c.type) AS CHARACTER_MAXIMUM_LENGTH
+  FROM sysobjects o JOIN pragma_table_info(o.name) c WHERE o.type IN ('U', 'V');
+CREATE TEMP VIEW INFORMATION_SCHEMA_TABLE_CONSTRAINTS AS
+  SELECT 'Lanletec' AS CONSTRAINT_CATALOG, 'dbo' AS CONSTRAINT_SCHEMA, CONSTRAINT_NAME, 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA,
+         TABLE_NAME, CONSTRAINT_TYPE FROM main.__keys;
+CREATE TEMP VIEW INFORMATION_SCHEMA_KEY_COLUMN_USAGE AS
+  SELECT 'Lanletec' AS CONSTRAINT_CATALOG, 'dbo' AS CONSTRAINT_SCHEMA, k.CONSTRAINT_NAME, 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA,
+         k.TABLE_NAME, i.name AS COLUMN_NAME, i.seqno + 1 AS ORDINAL_POSITION
+  FROM main.__keys k JOIN pragma_index_info(k.CONSTRAINT_NAME) i;
+"
+
+    Public Sub New(ByVal file As String)
+        SqliteFunction.RegisterFunction(GetType(TsqlFunction))
+        SqliteFunction.RegisterFunction(GetType(LikeFunction))
+        SqliteFunction.RegisterFunction(GetType(LikeEscapeFunction))
+        SqliteFunction.RegisterFunction(GetType(TsqlCollation))
+        Connection = New SqliteConnection("Data Source=" & file)
+        Connection.Open()
+        Execute(Schema, Nothing)
+    End Sub
+
+    ''' <summary>Runs SQLite text with its parameters bound; returns the rows it changed.</summary>
+    Public Function Execute(ByVal sql As String, ByVal params As IDictionary(Of String, Object)) As Long
+        Using cmd As SqliteCommand = Command(sql, params)
+            Return cmd.ExecuteNonQuery()
+        End Using
+    End Function
+
+    ''' <summary>Runs a SQLite query; a column's type is the one its table declares, else its values'.</summary>
+    Public Function Query(ByVal sql As String, ByVal params As IDictionary(Of String, Object)) As ResultSet
+        Dim rs As New ResultSet
+        Using cmd As SqliteCommand = Command(sql, params), reader As SqliteDataReader = cmd.ExecuteReader()
+            Dim declared As New List(Of String)
+            For i As Integer = 0 To reader.FieldCount - 1
+                rs.Names.Add(reader.GetName(i))
+                declared.Add(reader.GetDataTypeName(i))
+            Next
+            While reader.Read()
+                Dim row(reader.FieldCount - 1) As Object
+                For i As Integer = 0 To row.Length - 1
+                    Try
+                        row(i) = reader.GetValue(i)
+                    Catch ex As FormatException
+                        row(i) = DBNull.Value
+                    End Try
+                Next
+                rs.Rows.Add(row)
+            End While
+            For i As Integer = 0 To declared.Count - 1
+                If declared(i) <> String.Empty Then
+                    rs.Types.Add(SqlType.Parse(declared(i)))
+                Else
+                    rs.Types.Add(ValueType(rs.Rows, i))
+                End If
+            Next
+        End Using
+        Return rs
+    End Function
+
+    ''' <summary>The widest type the column's values need: bigint over int, text over numbers.</summary>
+    Private Shared Function ValueType(ByVal rows As List(Of Object()), ByVal i As Integer) As SqlType
+        Dim chosen As SqlType = Nothing
+        For Each row As Object() In rows
+            If IsDBNull(row(i)) OrElse row(i) Is Nothing Then Continue For
+            Dim t As SqlType = SqlType.OfValue(row(i))
+            If chosen Is Nothing OrElse t.IsText OrElse (t.Name = "bigint" AndAlso chosen.Name = "int") OrElse (t.Name = "float" AndAlso chosen.Name.EndsWith("int")) Then
+                If chosen Is Nothing OrElse Not chosen.IsText OrElse t.Size < 0 Then chosen = t
+            End If
+        Next
+        Return If(chosen, SqlType.Parse("int"))
+    End Function
+
+    Private Function Command(ByVal sql As String, ByVal params As IDictionary(Of String, Object)) As SqliteCommand
+        Dim cmd As New SqliteCommand(sql, Connection)
+        If params IsNot Nothing Then
+            For Each p As KeyValuePair(Of String, Object) In params
+                cmd.Parameters.AddWithValue(p.Key, Values.ToStore(p.Value))
+            Next
+        End If
+        Return cmd
+    End Function
+End Class
+
+''' <summary>Conversions between client values, SQLite values and T-SQL's own rules.</summary>
+Public Module Values
+    Public ReadOnly Invariant As CultureInfo = CultureInfo.InvariantCulture
+    Public Const DateFormat As String = "yyyy-MM-dd HH:mm:ss.fff"
+
+    ''' <summary>SQLite keeps integers, reals, text and blobs; dates go as sortable text.</summary>
+    Public Function ToStore(ByVal v As Object) As Object
+        If v Is Nothing OrElse IsDBNull(v) Then Return DBNull.Value
+        If TypeOf v Is DateTime Then Return CDate(v).ToString(DateFormat, Invariant)
+        If TypeOf v Is Boolean Then Return If(CBool(v), 1L, 0L)
+        If TypeOf v Is Guid Then Return v.ToString.ToUpperInvariant
+        If TypeOf v Is Decimal Then Return If(Decimal.Truncate(CDec(v)) = CDec(v) AndAlso Math.Abs(CDec(v)) < 1.0E+18D, CObj(CLng(v)), CObj(CDbl(v)))
+        Return v
+    End Function
+
+    Public Function Text(ByVal v As Object) As String
+        If v Is Nothing OrElse IsDBNull(v) Then Return Nothing
+        If TypeOf v Is DateTime Then Return CDate(v).ToString(DateFormat, Invariant)
+        If TypeOf v Is Double Then Return CDbl(v).ToString("0.###############", Invariant)
+        If TypeOf v Is IFormattable Then Return CType(v, IFormattable).ToString(Nothing, Invariant)
+        Return v.ToString
+    End Function
+
+    ''' <summary>Reads a date from a DateTime, or from text as T-SQL takes it (yyyyMMdd, ISO, or month first).</summary>
+    Public Function TryDate(ByVal v As Object, ByRef d As DateTime) As Boolean
+        If TypeOf v Is DateTime Then d = CDate(v) : Return True
+        Dim s As String = Text(v)
+        If String.IsNullOrWhiteSpace(s) Then Return False
+        Return DateTime.TryParseExact(s.Trim, {DateFormat, "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm", "yyyy-MM-dd", "yyyyMMdd", "yyyyMMdd HH:mm:ss", "yyyy-MM-ddTHH:mm:ss", "yyyy-MM-ddTHH:mm:ss.fff"},
+                                      Invariant, DateTimeStyles.None, d) OrElse DateTime.TryParse(s, Invariant, DateTimeStyles.None, d)
+    End Function
+
+    ''' <summary>A number from a number or numeric text; Nothing when it is neither.</summary>
+    Public Function Number(ByVal v As Object) As Double?
+        If v Is Nothing OrElse IsDBNull(v) Then Return Nothing
+        If TypeOf v Is Boolean Then Return If(CBool(v), 1, 0)
+        Dim d As Double
+        If TypeOf v Is String Then
+            If Double.TryParse(CStr(v).Trim, NumberStyles.Float, Invariant, d) Then Return d
+            Return Nothing
+        End If
+        Try
+            Return Convert.ToDouble(v, Invariant)
+        Catch ex As InvalidCastException
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>A value converted to a T-SQL type, as CONVERT, CAST and typed variables do.</summary>
+    Public Function ConvertTo(ByVal v As Object, ByVal t As SqlType, Optional ByVal style As Integer = 0) As Object
+        If v Is Nothing OrElse IsDBNull(v) Then Return DBNull.Value
+        Select Case t.Name
+            Case "int", "bigint", "smallint", "tinyint", "bit", "decimal", "numeric", "money", "smallmoney", "float", "real"
+                Dim n As Double? = Number(v)
+                If Not n.HasValue Then
+                    If TypeOf v Is DateTime Then Return (CDate(v) - New DateTime(1900, 1, 1)).TotalDays
+                    Throw New TsqlException("Conversion failed when converting the value '" & Text(v) & "' to data type " & t.Name & ".")
+                End If
+                Select Case t.Name
+                    Case "bit" : Return If(n.Value <> 0, 1L, 0L)
+                    Case "decimal", "numeric", "money", "smallmoney"
+                        Return CDbl(Math.Round(CDec(n.Value), If(t.Name.EndsWith("money"), 4, CInt(t.Scale)), MidpointRounding.AwayFromZero))
+                    Case "float", "real" : Return n.Value
+                End Select
+                Return CLng(Math.Truncate(n.Value))
+            Case "datetime", "smalldatetime", "date", "datetime2"
+                Dim d As DateTime
+                Dim s As String = Text(v)
+                If style = 103 AndAlso DateTime.TryParseExact(s, {"dd/MM/yyyy", "d/M/yyyy", "dd/MM/yyyy HH:mm:ss"}, Invariant, DateTimeStyles.None, d) Then Return ToStore(d)
+                If TryDate(v, d) Then Return ToStore(If(t.Name = "date", d.Date, d))
+                Dim n As Double? = Number(v)
+                If n.HasValue Then Return ToStore(New DateTime(1900, 1, 1).AddDays(n.Value))
+                Throw New TsqlException("Conversion failed when converting date and/or time from character string.")
+            Case "uniqueidentifier" : Return Text(v).ToUpperInvariant
+        End Select
+        If t.IsBinary Then Return v
+        Dim str As String = Text(v)
+        Dim d2 As DateTime
+        If style > 0 AndAlso TryDate(v, d2) Then
+            str = d2.ToString(If(style = 103, "dd/MM/yyyy", If(style = 101, "MM/dd/yyyy", If(style = 112, "yyyyMMdd", If(style = 108, "HH:mm:ss", "yyyy-MM-dd HH:mm:ss")))), Invariant)
+        End If
+        If t.Size > 0 AndAlso str.Length > t.Size Then str = str.Substring(0, t.Size)
+        Return str
+    End Function
+
+    ''' <summary>T-SQL LIKE: % and _ wildcards, [abc] and [^abc] sets, ignoring case.</summary>
+    Public Function Like_(ByVal value As Object, ByVal pattern As Object, ByVal escape As String) As Object
+        If value Is Nothing OrElse IsDBNull(value) OrElse pattern Is Nothing OrElse IsDBNull(pattern) Then Return DBNull.Value
+        Dim p As String = Text(pattern)
+        Dim sb As New StringBuilder("^")
+        Dim i As Integer = 0
+        While i < p.Length
+            Dim c As Char = p(i)
+            If escape IsNot Nothing AndAlso c.ToString = escape AndAlso i + 1 < p.Length Then
+                sb.Append(Regex.Escape(p(i + 1).ToString)) : i += 2 : Continue While
+            End If
+            If c = "%"c Then
+                sb.Append(".*")
+            ElseIf c = "_"c Then
+                sb.Append(".")
+            ElseIf c = "["c AndAlso p.IndexOf("]"c, i + 1) > i Then
+                Dim e As Integer = p.IndexOf("]"c, i + 1)
+                Dim inner As String = p.Substring(i + 1, e - i - 1)
+                Dim negate As Boolean = inner.StartsWith("^")
+                If negate Then inner = inner.Substring(1)
+                sb.Append("[").Append(If(negate, "^", "")).Append(inner.Replace("\", "\\").Replace("[", "\[")).Append("]")
+                i = e
+            Else
+                sb.Append(Regex.Escape(c.ToString))
+            End If
+            i += 1
+        End While
+        Return If(Regex.IsMatch(Text(value), sb.Append("$").ToString, RegexOptions.IgnoreCase Or RegexOptions.Singleline), 1L, 0L)
+    End Function
+End Module
+
+''' <summary>tsql('NAME', args...): the T-SQL functions SQLite has not, by name.</summary>
+<SqliteFunction(Name:="tsql", Arguments:=-1, FuncType:=FunctionType.Scalar)>
+Public Class TsqlFunction
+    Inherits SqliteFunction
+
+    Public Overrides Function Invoke(ByVal args As Object()) As Object
+        Dim name As String = CStr(args(0))
+        Dim a As Object() = args.Skip(1).ToArray
+        Dim nul As Boolean = a.Length > 0 AndAlso (a(0) Is Nothing OrElse IsDBNull(a(0)))
+        Select Case name
+            Case "NEWID" : Return Guid.NewGuid.ToString.ToUpperInvariant
+            Case "CONVERT"
+                Return ConvertTo(a(1), SqlType.Parse(CStr(a(0))), If(a.Length > 2, CInt(Number(a(2)).GetValueOrDefault), 0))
+            Case "TYPENAME" : Return SqlType.Parse(CStr(a(0))).Name
+            Case "TYPELENGTH"
+                Dim t As SqlType = SqlType.Parse(CStr(a(0)))
+                If Not t.IsText AndAlso Not t.IsBinary Then Return DBNull.Value
+                Return If(t.Size < 0, -1L, CLng(t.Size))
+            Case "OBJNAME"
+                Dim parts As String() = Text(a(0)).Split("."c)
+                Return parts(parts.Length - 1).Trim("["c, "]"c, """"c)
+        End Select
+        If nul Then Return DBNull.Value
+        Dim s As String = Text(a(0))
+        Select Case name
+            Case "LEN" : Return CLng(s.TrimEnd(" "c).Length)
+            Case "LEFT" : Return s.Substring(0, Math.Max(0, Math.Min(s.Length, CInt(Number(a(1))))))
+            Case "RIGHT" : Dim n As Integer = Math.Max(0, Math.Min(s.Length, CInt(Number(a(1))))) : Return s.Substring(s.Length - n)
+            Case "CHARINDEX"
+                Dim start As Integer = If(a.Length > 2, Math.Max(1, CInt(Number(a(2)))), 1)
+                If a(1) Is Nothing OrElse IsDBNull(a(1)) OrElse start > Text(a(1)).Length + 1 Then Return 0L
+                Return CLng(Text(a(1)).IndexOf(s, start - 1, StringComparison.OrdinalIgnoreCase) + 1)
+            Case "SPACE" : Return New String(" "c, CInt(Number(a(0))))
+            Case "REPLICATE" : Return String.Concat(Enumerable.Repeat(s, CInt(Number(a(1)))))
+            Case "ISNUMERIC" : Return If(Number(a(0)).HasValue, 1L, 0L)
+            Case "FLOOR" : Return Math.Floor(Number(a(0)).Value)
+            Case "CEILING" : Return Math.Ceiling(Number(a(0)).Value)
+            Case "STR"
+                Dim len As Integer = If(a.Length > 1, CInt(Number(a(1))), 10)
+                Return Number(a(0)).Value.ToString("F" & If(a.Length > 2, CInt(Number(a(2))), 0), Invariant).PadLeft(len)
+        End Select
+        ' Date functions: YEAR, MONTH, DAY, DATEPART, DATEADD, DATEDIFF.
+        Dim d As DateTime
+        Select Case name
+            Case "YEAR", "MONTH", "DAY"
+                If Not TryDate(a(0), d) Then Return DBNull.Value
+                Return CLng(If(name = "YEAR", d.Year, If(name = "MONTH", d.Month, d.Day)))
+            Case "DATEPART"
+                If Not TryDate(a(1), d) Then Return DBNull.Value
+                Select Case Part(s)
+                    Case "year" : Return CLng(d.Year)
+                    Case "quarter" : Return CLng((d.Month + 2) \ 3)
+                    Case "month" : Return CLng(d.Month)
+                    Case "dayofyear" : Return CLng(d.DayOfYear)
+                    Case "day" : Return CLng(d.Day)
+                    Case "week" : Return CLng(Globalization.CultureInfo.InvariantCulture.Calendar.GetWeekOfYear(d, CalendarWeekRule.FirstDay, DayOfWeek.Sunday))
+                    Case "weekday" : Return CLng(d.DayOfWeek) + 1
+                    Case "hour" : Return CLng(d.Hour)
+                    Case "minute" : Return CLng(d.Minute)
+                    Case "second" : Return CLng(d.Second)
+                End Select
+            Case "DATEADD"
+                If Not TryDate(a(2), d) Then Return DBNull.Value
+                Dim n As Integer = CInt(Number(a(1)))
+                Select Case Part(s)
+                    Case "year" : d = d.AddYears(n)
+                    Case "quarter" : d = d.AddMonths(3 * n)
+                    Case "month" : d = d.AddMonths(n)
+                    Case "week" : d = d.AddDays(7 * n)
+                    Case "hour" : d = d.AddHours(n)
+                    Case "minute" : d = d.AddMinutes(n)
+                    Case "second" : d = d.AddSeconds(n)
+                    Case Else : d = d.AddDays(n)
+                End Select
+                Return ToStore(d)
+            Case "DATEDIFF"
+                Dim d2 As DateTime
+                If Not TryDate(a(1), d) OrElse Not TryDate(a(2), d2) Then Return DBNull.Value
+                Select Case Part(s)
+                    Case "year" : Return CLng(d2.Year - d.Year)
+                    Case "quarter" : Return CLng((d2.Year - d.Year) * 4 + (d2.Month - 1) \ 3 - (d.Month - 1) \ 3)
+                    Case "month" : Return CLng((d2.Year - d.Year) * 12 + d2.Month - d.Month)
+                    Case "week" : Return CLng(Math.Floor((d2.Date - d.Date).TotalDays / 7))
+                    Case "hour" : Return CLng(Math.Floor((d2 - d).TotalHours))
+                    Case "minute" : Return CLng(Math.Floor((d2 - d).TotalMinutes))
+                    Case "second" : Return CLng(Math.Floor((d2 - d).TotalSeconds))
+                End Select
+                Return CLng((d2.Date - d.Date).TotalDays)
+        End Select
+        Throw New TsqlException("'" & name & "' is not a recognized built-in function name.")
+    End Function
+
+    ''' <summary>The date part's full name from its abbreviations (yy, mm, dd ...).</summary>
+    Private Shared Function Part(ByVal s As String) As String
+        Select Case s.ToLowerInvariant
+            Case "yy", "yyyy", "year" : Return "year"
+            Case "qq", "q", "quarter" : Return "quarter"
+            Case "mm", "m", "month" : Return "month"
+            Case "dy", "y", "dayofyear" : Return "dayofyear"
+            Case "wk", "ww", "week" : Return "week"
+            Case "dw", "weekday" : Return "weekday"
+            Case "hh", "hour" : Return "hour"
+            Case "mi", "n", "minute" : Return "minute"
+            Case "ss", "s", "second" : Return "second"
+        End Select
+        Return "day"
+    End Function
+End Class
+
+''' <summary>LIKE in T-SQL's sense; SQLite calls like(pattern, value) for "value LIKE pattern".</summary>
+<SqliteFunction(Name:="like", Arguments:=2, FuncType:=FunctionType.Scalar)>
+Public Class LikeFunction
+    Inherits SqliteFunction
+
+    Public Overrides Function Invoke(ByVal args As Object()) As Object
+        Return Like_(args(1), args(0), Nothing)
+    End Function
+End Class
+
+<SqliteFunction(Name:="like", Arguments:=3, FuncType:=FunctionType.Scalar)>
+Public Class LikeEscapeFunction
+    Inherits SqliteFunction
+
+    Public Overrides Function Invoke(ByVal args As Object()) As Object
+        Return Like_(args(1), args(0), Text(args(2)))
+    End Function
+End Class
+
+''' <summary>The default collation of text columns: case-insensitive, trailing spaces ignored.</summary>
+<SqliteFunction(Name:="TSQL", FuncType:=FunctionType.Collation)>
+Public Class TsqlCollation
+    Inherits SqliteFunction
+
+    Public Overrides Function Compare(ByVal x As String, ByVal y As String) As Integer
+        Return String.Compare(x.TrimEnd(" "c), y.TrimEnd(" "c), StringComparison.OrdinalIgnoreCase)
+    End Function
+End Class

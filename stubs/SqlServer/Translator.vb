@@ -1,0 +1,297 @@
+' Stand-in for SQL Server: turns one T-SQL statement or expression into SQLite text. Only what
+' the program and its database scripts use is translated: bracketed names, dbo. prefixes, N'',
+' TOP n, string +, the T-SQL functions, catalog names, DELETE/INSERT without FROM/INTO and
+' UPDATE ... FROM.
+
+Public Class Translator
+    ''' <summary>Variables (lower case, with @) that the text binds as parameters.</summary>
+    Public ReadOnly Used As New HashSet(Of String)
+    Private ReadOnly _isTextVar As Func(Of String, Boolean)
+
+    ' Words that end an operand chain, so that "+" is looked at between them only.
+    Private Shared ReadOnly ChainEnds As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
+        "AND", "OR", "NOT", "WHERE", "SELECT", "FROM", "ON", "AS", "IN", "LIKE", "WHEN", "THEN", "ELSE", "END", "CASE", "BETWEEN",
+        "IS", "SET", "ORDER", "GROUP", "BY", "HAVING", "VALUES", "JOIN", "LEFT", "RIGHT", "INNER", "OUTER", "UNION", "ALL", "DISTINCT",
+        "EXISTS", "INTO", "UPDATE", "DELETE", "INSERT", ",", "=", "<>", "<", ">", "<=", ">=", "!=", ";", "ASC", "DESC", "TOP"}
+
+    ' Functions whose result is text, so that "+" next to them joins strings.
+    Private Shared ReadOnly TextFunctions As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
+        "LEFT", "RIGHT", "SUBSTRING", "UPPER", "LOWER", "LTRIM", "RTRIM", "REPLACE", "STR", "SPACE", "REPLICATE", "CHAR", "NCHAR", "NEWID"}
+
+    ' T-SQL functions handed to tsql('NAME', ...).
+    Private Shared ReadOnly OwnFunctions As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
+        "LEN", "LEFT", "RIGHT", "CHARINDEX", "NEWID", "YEAR", "MONTH", "DAY", "ISNUMERIC", "STR", "FLOOR", "CEILING", "SPACE",
+        "REPLICATE", "DATEADD", "DATEDIFF", "DATEPART"}
+
+    Public Sub New(ByVal isTextVar As Func(Of String, Boolean))
+        _isTextVar = isTextVar
+    End Sub
+
+    Public Function Translate(ByVal tokens As List(Of Token)) As String
+        Dim t As List(Of Token) = Statement(tokens)
+        Return String.Join(" ", Range(t, 0, t.Count))
+    End Function
+
+    ''' <summary>Statement-level changes: DELETE t → DELETE FROM t, INSERT t → INSERT INTO t,
+    ''' TRUNCATE TABLE t → DELETE FROM t, and UPDATE ... FROM joined to the target by rowid.</summary>
+    Private Function Statement(ByVal tokens As List(Of Token)) As List(Of Token)
+        Dim t As New List(Of Token)(tokens)
+        If t.Count = 0 Then Return t
+        If t(0).Is_("TRUNCATE") AndAlso t.Count > 2 Then
+            t.RemoveRange(0, 2)
+            t.InsertRange(0, {New Token(TokenKind.Word, "DELETE"), New Token(TokenKind.Word, "FROM")})
+        ElseIf t(0).Is_("DELETE") AndAlso t.Count > 1 AndAlso Not t(1).Is_("FROM") Then
+            t.Insert(1, New Token(TokenKind.Word, "FROM"))
+        ElseIf t(0).Is_("INSERT") AndAlso t.Count > 1 AndAlso Not t(1).Is_("INTO") Then
+            t.Insert(1, New Token(TokenKind.Word, "INTO"))
+        ElseIf t(0).Is_("UPDATE") Then
+            UpdateFrom(t)
+        End If
+        Return t
+    End Function
+
+    ''' <summary>T-SQL's UPDATE target SET ... FROM src JOIN target alias ... names the target again
+    ''' in FROM; SQLite's UPDATE ... FROM takes it as another copy, so the copy is tied to the
+    ''' target row by rowid. An UPDATE of an alias updates the aliased table.</summary>
+    Private Sub UpdateFrom(ByVal t As List(Of Token))
+        Dim from As Integer = TopLevelIndex(t, 2, "FROM")
+        If from < 0 Then Return
+        Dim where As Integer = TopLevelIndex(t, from, "WHERE")
+        Dim stop_ As Integer = If(where < 0, t.Count, where)
+        Dim target As String = TableName(t, 1)
+        Dim alias_ As String = Nothing
+        For i As Integer = from + 1 To stop_ - 2
+            Dim name As String = TableName(t, i)
+            If name Is Nothing Then Continue For
+            Dim j As Integer = i + If(t(i + 1).Is_("."), 3, 1)
+            If j < stop_ AndAlso t(j).Is_("AS") Then j += 1
+            If j >= stop_ OrElse (t(j).Kind <> TokenKind.Word AndAlso t(j).Kind <> TokenKind.Name) OrElse ChainEnds.Contains(t(j).Text) Then Continue For
+            If String.Equals(name, target, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(t(j).Text, target, StringComparison.OrdinalIgnoreCase) Then
+                If Not String.Equals(name, target, StringComparison.OrdinalIgnoreCase) Then
+                    ' UPDATE alias SET ... : the target is the aliased table.
+                    t(1) = New Token(TokenKind.Name, name)
+                    If t(2).Is_(".") Then t.RemoveRange(2, 2) : from -= 2 : stop_ -= 2 : j -= 2
+                    target = name
+                End If
+                alias_ = t(j).Text
+                Exit For
+            End If
+        Next
+        If alias_ Is Nothing Then Return
+        Dim tie As List(Of Token) = Lexer.Tokenize("[" & alias_ & "].rowid = [" & target & "].rowid")
+        If where < 0 Then
+            t.Add(New Token(TokenKind.Word, "WHERE"))
+            t.AddRange(tie)
+        Else
+            t.Insert(where + 1, New Token(TokenKind.Sym, "("))
+            t.Add(New Token(TokenKind.Sym, ")"))
+            t.Add(New Token(TokenKind.Word, "AND"))
+            t.AddRange(tie)
+        End If
+    End Sub
+
+    ''' <summary>The table named at i (with or without its dbo. prefix), or Nothing.</summary>
+    Private Shared Function TableName(ByVal t As List(Of Token), ByVal i As Integer) As String
+        If i >= t.Count OrElse (t(i).Kind <> TokenKind.Word AndAlso t(i).Kind <> TokenKind.Name) OrElse ChainEnds.Contains(t(i).Text) Then Return Nothing
+        If i + 2 < t.Count AndAlso t(i + 1).Is_(".") AndAlso t(i).Text.Equals("dbo", StringComparison.OrdinalIgnoreCase) Then Return t(i + 2).Text
+        If i > 0 AndAlso t(i - 1).Is_(".") Then Return Nothing
+        Return t(i).Text
+    End Function
+
+    ''' <summary>Index of a keyword outside parentheses, from a start, or -1.</summary>
+    Public Shared Function TopLevelIndex(ByVal t As List(Of Token), ByVal start As Integer, ByVal word As String) As Integer
+        Dim depth As Integer = 0
+        For i As Integer = start To t.Count - 1
+            If t(i).Is_("(") Then depth += 1
+            If t(i).Is_(")") Then depth -= 1
+            If depth = 0 AndAlso t(i).Is_(word) Then Return i
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>Index of the parenthesis that closes the one at i.</summary>
+    Public Shared Function Closing(ByVal t As List(Of Token), ByVal i As Integer) As Integer
+        Dim depth As Integer = 0
+        For j As Integer = i To t.Count - 1
+            If t(j).Is_("(") Then depth += 1
+            If t(j).Is_(")") Then
+                depth -= 1
+                If depth = 0 Then Return j
+            End If
+        Next
+        Throw New TsqlException("Incorrect syntax: missing ')'.")
+    End Function
+
+    ''' <summary>Translates tokens [from, to) with parentheses translated as their own ranges.</summary>
+    Private Function Range(ByVal t As List(Of Token), ByVal from As Integer, ByVal [to] As Integer) As List(Of String)
+        Dim out As New List(Of String)
+        Dim concat As HashSet(Of Integer) = ConcatPlus(t, from, [to])
+        Dim limit As String = Nothing
+        Dim i As Integer = from
+        While i < [to]
+            Dim k As Token = t(i)
+            Dim nextIsParen As Boolean = i + 1 < [to] AndAlso t(i + 1).Is_("(")
+            If k.Kind = TokenKind.Word OrElse k.Kind = TokenKind.Name Then
+                ' dbo.name → name; INFORMATION_SCHEMA.X → INFORMATION_SCHEMA_X; sys.objects → sysobjects
+                If i + 2 < [to] AndAlso t(i + 1).Is_(".") Then
+                    Dim prefix As String = k.Text.ToUpperInvariant
+                    If prefix = "DBO" Then i += 2 : Continue While
+                    If prefix = "INFORMATION_SCHEMA" Then out.Add("INFORMATION_SCHEMA_" & t(i + 2).Text.ToUpperInvariant) : i += 3 : Continue While
+                    If prefix = "SYS" AndAlso t(i + 2).Text.Equals("objects", StringComparison.OrdinalIgnoreCase) Then out.Add("sysobjects") : i += 3 : Continue While
+                End If
+            End If
+            If k.Kind = TokenKind.Word AndAlso nextIsParen Then
+                Dim close As Integer = Closing(t, i + 1)
+                Dim handled As String = FunctionCall(t, i, close)
+                If handled IsNot Nothing Then
+                    out.Add(handled)
+                    i = close + 1
+                    Continue While
+                End If
+            End If
+            If k.Is_("TOP") AndAlso i > from AndAlso (t(i - 1).Is_("SELECT", "DISTINCT", "ALL")) Then
+                If t(i + 1).Is_("(") Then
+                    Dim close As Integer = Closing(t, i + 1)
+                    limit = String.Join(" ", Range(t, i + 2, close))
+                    i = close + 1
+                Else
+                    limit = t(i + 1).Text
+                    i += 2
+                End If
+                If i < [to] AndAlso t(i).Is_("PERCENT") Then i += 1
+                Continue While
+            End If
+            Select Case k.Kind
+                Case TokenKind.Name
+                    out.Add("""" & k.Text.Replace("""", """""") & """")
+                Case TokenKind.Str
+                    out.Add("'" & k.Text.Replace("'", "''") & "'")
+                Case TokenKind.Var
+                    Dim name As String = k.Text.ToLowerInvariant
+                    Used.Add(name)
+                    out.Add(name)
+                Case TokenKind.SysVar
+                    Select Case k.Text.ToUpperInvariant
+                        Case "@@IDENTITY" : out.Add("last_insert_rowid()")
+                        Case Else
+                            Dim name As String = "@__" & k.Text.Substring(2).ToLowerInvariant
+                            Used.Add(name)
+                            out.Add(name)
+                    End Select
+                Case TokenKind.Sym
+                    If k.Is_("(") Then
+                        Dim close As Integer = Closing(t, i)
+                        out.Add("(" & String.Join(" ", Range(t, i + 1, close)) & ")")
+                        i = close + 1
+                        Continue While
+                    End If
+                    If k.Is_("+") AndAlso concat.Contains(i) Then
+                        out.Add("||")
+                    ElseIf k.Is_("!<") Then
+                        out.Add(">=")
+                    ElseIf k.Is_("!>") Then
+                        out.Add("<=")
+                    Else
+                        out.Add(k.Text)
+                    End If
+                Case Else
+                    out.Add(k.Text)
+            End Select
+            i += 1
+        End While
+        If limit IsNot Nothing Then out.Add("LIMIT " & limit)
+        Return out
+    End Function
+
+    ''' <summary>A call of a T-SQL function that SQLite spells otherwise or lacks; Nothing leaves it as written.</summary>
+    Private Function FunctionCall(ByVal t As List(Of Token), ByVal i As Integer, ByVal close As Integer) As String
+        Dim name As String = t(i).Text.ToUpperInvariant
+        Dim args As List(Of Tuple(Of Integer, Integer)) = Arguments(t, i + 1, close)
+        Dim arg As Func(Of Integer, String) = Function(n) String.Join(" ", Range(t, args(n).Item1, args(n).Item2))
+        Select Case name
+            Case "GETDATE", "CURRENT_TIMESTAMP", "SYSDATETIME" : Return "strftime('%Y-%m-%d %H:%M:%f', 'now', 'localtime')"
+            Case "GETUTCDATE" : Return "strftime('%Y-%m-%d %H:%M:%f', 'now')"
+            Case "SCOPE_IDENTITY" : Return "last_insert_rowid()"
+            Case "ISNULL" : Return "IFNULL(" & arg(0) & ", " & arg(1) & ")"
+            Case "SUBSTRING" : Return "substr(" & arg(0) & ", " & arg(1) & ", " & arg(2) & ")"
+            Case "CONVERT"
+                Dim type As String = Lexer.Join(t.GetRange(args(0).Item1, args(0).Item2 - args(0).Item1))
+                Return "tsql('CONVERT', '" & type & "', " & arg(1) & If(args.Count > 2, ", " & arg(2), "") & ")"
+            Case "CAST"
+                Dim asAt As Integer = TopLevelIndex(t, i + 2, "AS")
+                Dim type As String = Lexer.Join(t.GetRange(asAt + 1, close - asAt - 1))
+                Return "tsql('CONVERT', '" & type & "', " & String.Join(" ", Range(t, i + 2, asAt)) & ")"
+            Case "OBJECT_ID"
+                Return "(SELECT id FROM sysobjects WHERE name = tsql('OBJNAME', " & arg(0) & "))"
+            Case "OBJECTPROPERTY"
+                Dim prop As String = t(args(1).Item1).Text.ToUpperInvariant
+                Dim type As String = If(prop = "ISPROCEDURE", "P", If(prop = "ISVIEW", "V", "U"))
+                Return "(SELECT count(*) FROM sysobjects WHERE id = " & arg(0) & " AND type = '" & type & "')"
+            Case "DATEADD", "DATEDIFF", "DATEPART"
+                Return "tsql('" & name & "', '" & t(args(0).Item1).Text & "'" & String.Concat(Enumerable.Range(1, args.Count - 1).Select(Function(n) ", " & arg(n))) & ")"
+        End Select
+        If OwnFunctions.Contains(name) Then
+            Return "tsql('" & name & "'" & String.Concat(Enumerable.Range(0, args.Count).Select(Function(n) ", " & arg(n))) & ")"
+        End If
+        Return Nothing
+    End Function
+
+    ''' <summary>The argument ranges between the parentheses at open and close, split at top-level commas.</summary>
+    Private Shared Function Arguments(ByVal t As List(Of Token), ByVal open As Integer, ByVal close As Integer) As List(Of Tuple(Of Integer, Integer))
+        Dim list As New List(Of Tuple(Of Integer, Integer))
+        If close = open + 1 Then Return list
+        Dim start As Integer = open + 1
+        Dim depth As Integer = 0
+        For j As Integer = open + 1 To close - 1
+            If t(j).Is_("(") Then depth += 1
+            If t(j).Is_(")") Then depth -= 1
+            If depth = 0 AndAlso t(j).Is_(",") Then
+                list.Add(Tuple.Create(start, j))
+                start = j + 1
+            End If
+        Next
+        list.Add(Tuple.Create(start, close))
+        Return list
+    End Function
+
+    ''' <summary>The "+" signs in [from, to) that join strings: those in an operand chain that holds
+    ''' a string literal, a text variable, a text function or a parenthesis of such a chain.</summary>
+    Private Function ConcatPlus(ByVal t As List(Of Token), ByVal from As Integer, ByVal [to] As Integer) As HashSet(Of Integer)
+        Dim result As New HashSet(Of Integer)
+        Dim pluses As New List(Of Integer)
+        Dim isText As Boolean = False
+        Dim i As Integer = from
+        While i <= [to]
+            If i = [to] OrElse ((t(i).Kind = TokenKind.Word OrElse t(i).Kind = TokenKind.Sym) AndAlso ChainEnds.Contains(t(i).Text) AndAlso
+                                Not (t(i).Is_("LEFT", "RIGHT") AndAlso i + 1 < [to] AndAlso t(i + 1).Is_("("))) Then
+                If isText Then result.UnionWith(pluses)
+                pluses.Clear()
+                isText = False
+                i += 1
+                Continue While
+            End If
+            Dim k As Token = t(i)
+            If k.Is_("+") Then pluses.Add(i)
+            If k.Kind = TokenKind.Str Then isText = True
+            If k.Kind = TokenKind.Var AndAlso _isTextVar(k.Text) Then isText = True
+            If k.Is_("(") Then
+                Dim close As Integer = Closing(t, i)
+                If i > from AndAlso t(i - 1).Kind = TokenKind.Word Then
+                    Dim f As String = t(i - 1).Text
+                    If TextFunctions.Contains(f) Then isText = True
+                    If f.Equals("CONVERT", StringComparison.OrdinalIgnoreCase) AndAlso t(i + 1).Text.ToLowerInvariant.Contains("char") Then isText = True
+                    If f.Equals("CAST", StringComparison.OrdinalIgnoreCase) AndAlso t(close - 1).Text.ToLowerInvariant.Contains("char") Then isText = True
+                    If f.Equals("CAST", StringComparison.OrdinalIgnoreCase) AndAlso close > 3 AndAlso t(close - 1).Is_(")") AndAlso Lexer.Join(t.GetRange(i, close - i)).ToLowerInvariant.Contains("char (") Then isText = True
+                    If f.Equals("ISNULL", StringComparison.OrdinalIgnoreCase) AndAlso ConcatPlus(t, i + 1, close).Count > 0 Then isText = True
+                ElseIf ConcatPlus(t, i + 1, close).Count > 0 OrElse (close = i + 2 AndAlso t(i + 1).Kind = TokenKind.Str) Then
+                    isText = True
+                End If
+                If t(i + 1).Kind = TokenKind.Str AndAlso close = i + 2 Then isText = True
+                i = close + 1
+                Continue While
+            End If
+            i += 1
+        End While
+        Return result
+    End Function
+End Class
