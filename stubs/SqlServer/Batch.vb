@@ -170,7 +170,7 @@ Public Class Batch
                     If k.Is_("SELECT") AndAlso first IsNot Nothing AndAlso first.Is_("INSERT") AndAlso Not seenSelect Then goesOn = True
                     If k.Is_("SELECT") AndAlso list.Count > 0 AndAlso list(list.Count - 1).Is_("UNION", "ALL", "EXCEPT", "INTERSECT") Then goesOn = True
                     If k.Is_("SET") AndAlso first IsNot Nothing AndAlso first.Is_("UPDATE") AndAlso Not seenSet Then goesOn = True
-                    If k.Is_("BEGIN", "COMMIT", "ROLLBACK") AndAlso first Is Nothing Then goesOn = False
+                    If k.Is_("DROP") AndAlso first IsNot Nothing AndAlso first.Is_("ALTER") Then goesOn = True
                     If Not goesOn Then Exit While
                     If k.Is_("SELECT") Then seenSelect = True
                     If k.Is_("SET") Then seenSet = True
@@ -325,7 +325,33 @@ Public Class Batch
         End If
         Dim result As ResultSet = _store.Query(Sql(tokens, scope), Bind(scope))
         _rowCount = result.Rows.Count
+        InferTypes(tokens, start, result)
         scope.Outcome.Items.Add(result)
+    End Sub
+
+    ''' <summary>An expression column (SUM(AMOUNT), A * B ...) takes the type of the table columns it
+    ''' names, decimal over integer, as T-SQL types it; COUNT gives int.</summary>
+    Private Sub InferTypes(ByVal tokens As List(Of Token), ByVal start As Integer, ByVal result As ResultSet)
+        If tokens(start).Is_("TOP") Then start += If(tokens(start + 1).Is_("("), Translator.Closing(tokens, start + 1) - start + 1, 2)
+        Dim fromAt As Integer = Translator.TopLevelIndex(tokens, start, "FROM")
+        Dim items As List(Of List(Of Token)) = SplitTopLevel(tokens, start, If(fromAt < 0, tokens.Count, fromAt))
+        If items.Count <> result.Types.Count OrElse items.Any(Function(x) x.Any(Function(k) k.Is_("*") AndAlso Not x(0).Is_("COUNT"))) Then Return
+        Dim known As Dictionary(Of String, SqlType) = _store.ColumnTypes
+        For i As Integer = 0 To items.Count - 1
+            If result.Declared(i) OrElse result.Rows.Any(Function(r) TypeOf r(i) Is String) Then Continue For
+            Dim item As List(Of Token) = items(i)
+            If item(0).Is_("COUNT") Then result.Types(i) = SqlType.Parse("int") : Continue For
+            Dim asAt As Integer = item.FindIndex(Function(k) k.Is_("AS"))
+            Dim names As IEnumerable(Of SqlType) = item.Where(Function(k, n) (asAt < 0 OrElse n < asAt) AndAlso (k.Kind = TokenKind.Word OrElse k.Kind = TokenKind.Name) AndAlso
+                                                                  (n + 1 >= item.Count OrElse Not item(n + 1).Is_("(", ".")) AndAlso known.ContainsKey(k.Text)).Select(Function(k) known(k.Text)).ToList
+            Dim numeric As List(Of SqlType) = names.Where(Function(t) Not t.IsText AndAlso Not t.IsDate AndAlso t.Name <> "uniqueidentifier").ToList
+            If numeric.Count = 0 Then Continue For
+            If numeric.All(Function(t) t.Name.EndsWith("int") OrElse t.Name = "bit") Then
+                result.Types(i) = SqlType.Parse(If(numeric.Any(Function(t) t.Name = "bigint"), "bigint", "int"))
+            Else
+                result.Types(i) = SqlType.Parse("decimal(38," & numeric.Max(Function(t) If(t.Name.EndsWith("money"), 4, If(t.Name = "float" OrElse t.Name = "real", 10, CInt(t.Scale)))) & ")")
+            End If
+        Next
     End Sub
 
     Private Sub Assign(ByVal scope As Scope, ByVal name As String, ByVal value As Object)

@@ -7,6 +7,7 @@ Public Module Ddl
 
     Public Sub Run(ByVal t As List(Of Token), ByVal batch As Batch, ByVal outcome As Batch.Outcome)
         Dim store As Store = batch.Store
+        store.SchemaChanged()
         Dim verb As String = t(0).Text.ToUpperInvariant
         Dim what As String = t(1).Text.ToUpperInvariant
         Dim at As Integer = 2

@@ -70,8 +70,12 @@ Public Class SqlType
             Return Parse(If(l >= Integer.MinValue AndAlso l <= Integer.MaxValue, "int", "bigint"))
         End If
         If TypeOf v Is Integer OrElse TypeOf v Is Short OrElse TypeOf v Is Byte Then Return Parse("int")
-        If TypeOf v Is Double OrElse TypeOf v Is Single Then Return Parse("float")
-        If TypeOf v Is Decimal Then Return Parse("decimal(38,10)")
+        If TypeOf v Is Double OrElse TypeOf v Is Single OrElse TypeOf v Is Decimal Then
+            ' Reals without a declared type go as decimal, as T-SQL's sums of decimal columns do;
+            ' the scale is the value's own.
+            Dim text As String = Values.Text(v)
+            Return Parse("decimal(38," & If(text.Contains("."), Math.Min(10, text.Length - text.IndexOf("."c) - 1), 0) & ")")
+        End If
         If TypeOf v Is Boolean Then Return Parse("bit")
         If TypeOf v Is DateTime Then Return Parse("datetime")
         If TypeOf v Is Guid Then Return Parse("uniqueidentifier")
@@ -103,20 +107,25 @@ Public Class SqlType
     ''' <summary>Writes one value in this type; Nothing or DBNull writes NULL.</summary>
     Public Sub WriteValue(ByVal w As TdsWriter, ByVal v As Object)
         Dim isNull As Boolean = v Is Nothing OrElse IsDBNull(v)
+        Dim g As Guid
+        ' A value that the type can't hold (text in a number column, say) goes as NULL.
+        If Not isNull AndAlso Not IsText AndAlso Not IsBinary AndAlso Not IsDate Then
+            isNull = If(Name = "uniqueidentifier", Not TypeOf v Is Guid AndAlso Not Guid.TryParse(Values.Text(v), g), Not Values.Number(v).HasValue)
+        End If
         Select Case Name
             Case "int", "bigint", "smallint", "tinyint"
                 If isNull Then w.Byte1(0) : Return
                 w.Byte1(CByte(Size))
-                Dim l As Long = CLng(Convert.ToDecimal(v, Globalization.CultureInfo.InvariantCulture))
+                Dim l As Long = CLng(Values.Dec(v))
                 For i As Integer = 0 To Size - 1
                     w.Byte1(CByte((l >> (8 * i)) And &HFF))
                 Next
             Case "bit"
                 If isNull Then w.Byte1(0) : Return
-                w.Byte1(1) : w.Byte1(If(Convert.ToDecimal(v) <> 0, CByte(1), CByte(0)))
+                w.Byte1(1) : w.Byte1(If(Values.Dec(v) <> 0, CByte(1), CByte(0)))
             Case "decimal", "numeric"
                 If isNull Then w.Byte1(0) : Return
-                Dim d As Decimal = Decimal.Round(Convert.ToDecimal(v, Globalization.CultureInfo.InvariantCulture), Scale, MidpointRounding.AwayFromZero)
+                Dim d As Decimal = Decimal.Round(Values.Dec(v), Scale, MidpointRounding.AwayFromZero)
                 Dim bits As Integer() = Decimal.GetBits(d)
                 Dim mantissa As New BigInteger(CUInt(bits(0)) Or (CULng(CUInt(bits(1))) << 32))
                 mantissa += New BigInteger(CUInt(bits(2))) << 64
@@ -128,11 +137,11 @@ Public Class SqlType
                 Next
             Case "money", "smallmoney"
                 If isNull Then w.Byte1(0) : Return
-                Dim m As Long = CLng(Decimal.Round(Convert.ToDecimal(v, Globalization.CultureInfo.InvariantCulture) * 10000D))
+                Dim m As Long = CLng(Decimal.Round(Values.Dec(v) * 10000D))
                 w.Byte1(8) : w.Int4(CInt(m >> 32)) : w.Int4(CInt(m And &HFFFFFFFFL))
             Case "float", "real"
                 If isNull Then w.Byte1(0) : Return
-                Dim d As Double = Convert.ToDouble(v, Globalization.CultureInfo.InvariantCulture)
+                Dim d As Double = Values.Number(v).Value
                 If Name = "real" Then w.Byte1(4) : w.Bytes(BitConverter.GetBytes(CSng(d))) Else w.Byte1(8) : w.Bytes(BitConverter.GetBytes(d))
             Case "datetime", "smalldatetime", "date", "datetime2"
                 Dim d As DateTime
@@ -140,7 +149,7 @@ Public Class SqlType
                 w.Byte1(8) : w.Int4((d.Date - Epoch1900).Days) : w.Int4(CInt(Math.Round(d.TimeOfDay.TotalMilliseconds * 0.3)))
             Case "uniqueidentifier"
                 If isNull Then w.Byte1(0) : Return
-                w.Byte1(16) : w.Bytes(If(TypeOf v Is Guid, CType(v, Guid), New Guid(CStr(v))).ToByteArray)
+                w.Byte1(16) : w.Bytes(If(TypeOf v Is Guid, CType(v, Guid), g).ToByteArray)
             Case Else
                 Dim data As Byte() = Nothing
                 If Not isNull Then data = If(IsBinary, If(TryCast(v, Byte()), Encoding.UTF8.GetBytes(Values.Text(v))), Encoding.Unicode.GetBytes(Values.Text(v)))

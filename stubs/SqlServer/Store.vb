@@ -7,6 +7,8 @@ Imports System.Text.RegularExpressions
 Public Class ResultSet
     Public Names As New List(Of String)
     Public Types As New List(Of SqlType)
+    ''' <summary>Whether a column's type is its table's declared one rather than read from its values.</summary>
+    Public Declared As New List(Of Boolean)
     Public Rows As New List(Of Object())
 End Class
 
@@ -69,7 +71,9 @@ CREATE TEMP VIEW INFORMATION_SCHEMA_KEY_COLUMN_USAGE AS
         Using cmd As SqliteCommand = Command(sql, params), reader As SqliteDataReader = cmd.ExecuteReader()
             Dim declared As New List(Of String)
             For i As Integer = 0 To reader.FieldCount - 1
-                rs.Names.Add(reader.GetName(i))
+                ' An expression without an alias has no name in T-SQL.
+                Dim name As String = reader.GetName(i)
+                rs.Names.Add(If(name = String.Empty OrElse name.Contains("(") OrElse name.Contains("'") OrElse Char.IsDigit(name(0)), String.Empty, name))
                 declared.Add(reader.GetDataTypeName(i))
             Next
             While reader.Read()
@@ -84,6 +88,7 @@ CREATE TEMP VIEW INFORMATION_SCHEMA_KEY_COLUMN_USAGE AS
                 rs.Rows.Add(row)
             End While
             For i As Integer = 0 To declared.Count - 1
+                rs.Declared.Add(declared(i) <> String.Empty)
                 If declared(i) <> String.Empty Then
                     rs.Types.Add(SqlType.Parse(declared(i)))
                 Else
@@ -100,12 +105,30 @@ CREATE TEMP VIEW INFORMATION_SCHEMA_KEY_COLUMN_USAGE AS
         For Each row As Object() In rows
             If IsDBNull(row(i)) OrElse row(i) Is Nothing Then Continue For
             Dim t As SqlType = SqlType.OfValue(row(i))
-            If chosen Is Nothing OrElse t.IsText OrElse (t.Name = "bigint" AndAlso chosen.Name = "int") OrElse (t.Name = "float" AndAlso chosen.Name.EndsWith("int")) Then
+            If chosen Is Nothing OrElse t.IsText OrElse (t.Name = "bigint" AndAlso chosen.Name = "int") OrElse (t.Name = "decimal" AndAlso chosen.Name.EndsWith("int")) Then
                 If chosen Is Nothing OrElse Not chosen.IsText OrElse t.Size < 0 Then chosen = t
             End If
+            If t.Name = "decimal" AndAlso chosen.Name = "decimal" Then chosen.Scale = Math.Max(chosen.Scale, t.Scale)
         Next
         Return If(chosen, SqlType.Parse("int"))
     End Function
+
+    Private _columnTypes As Dictionary(Of String, SqlType)
+
+    ''' <summary>The declared type of each column name in any table, the first table's where names repeat.</summary>
+    Public Function ColumnTypes() As Dictionary(Of String, SqlType)
+        If _columnTypes Is Nothing Then
+            _columnTypes = New Dictionary(Of String, SqlType)(StringComparer.OrdinalIgnoreCase)
+            For Each row As Object() In Query("SELECT c.name, c.type FROM main.sqlite_master m JOIN pragma_table_info(m.name) c WHERE m.type = 'table' AND m.name NOT GLOB '__*'", Nothing).Rows
+                If Not _columnTypes.ContainsKey(CStr(row(0))) Then _columnTypes(CStr(row(0))) = SqlType.Parse(CStr(row(1)))
+            Next
+        End If
+        Return _columnTypes
+    End Function
+
+    Public Sub SchemaChanged()
+        _columnTypes = Nothing
+    End Sub
 
     Private Function Command(ByVal sql As String, ByVal params As IDictionary(Of String, Object)) As SqliteCommand
         Dim cmd As New SqliteCommand(sql, Connection)
@@ -164,6 +187,10 @@ Public Module Values
         Catch ex As InvalidCastException
             Return Nothing
         End Try
+    End Function
+
+    Public Function Dec(ByVal v As Object) As Decimal
+        Return If(TypeOf v Is Decimal, CDec(v), CDec(Number(v).Value))
     End Function
 
     ''' <summary>A value converted to a T-SQL type, as CONVERT, CAST and typed variables do.</summary>
@@ -246,7 +273,10 @@ Public Class TsqlFunction
         Select Case name
             Case "NEWID" : Return Guid.NewGuid.ToString.ToUpperInvariant
             Case "CONVERT"
-                Return ConvertTo(a(1), SqlType.Parse(CStr(a(0))), If(a.Length > 2, CInt(Number(a(2)).GetValueOrDefault), 0))
+                ' A text type without a length converts to 30 characters.
+                Dim t As SqlType = SqlType.Parse(CStr(a(0)))
+                If t.IsText AndAlso Not CStr(a(0)).Contains("(") Then t.Size = 30
+                Return ConvertTo(a(1), t, If(a.Length > 2, CInt(Number(a(2)).GetValueOrDefault), 0))
             Case "TYPENAME" : Return SqlType.Parse(CStr(a(0))).Name
             Case "TYPELENGTH"
                 Dim t As SqlType = SqlType.Parse(CStr(a(0)))

@@ -50,44 +50,50 @@ Public Class Translator
         Return t
     End Function
 
-    ''' <summary>T-SQL's UPDATE target SET ... FROM src JOIN target alias ... names the target again
-    ''' in FROM; SQLite's UPDATE ... FROM takes it as another copy, so the copy is tied to the
-    ''' target row by rowid. An UPDATE of an alias updates the aliased table.</summary>
+    ''' <summary>T-SQL's UPDATE target SET ... FROM src JOIN target alias ON cond WHERE w names the target
+    ''' again in FROM; SQLite takes UPDATE target AS alias SET ... FROM src WHERE (cond) AND (w).
+    ''' An UPDATE of an alias updates the aliased table the same way.</summary>
     Private Sub UpdateFrom(ByVal t As List(Of Token))
         Dim from As Integer = TopLevelIndex(t, 2, "FROM")
         If from < 0 Then Return
         Dim where As Integer = TopLevelIndex(t, from, "WHERE")
         Dim stop_ As Integer = If(where < 0, t.Count, where)
         Dim target As String = TableName(t, 1)
-        Dim alias_ As String = Nothing
-        For i As Integer = from + 1 To stop_ - 2
-            Dim name As String = TableName(t, i)
-            If name Is Nothing Then Continue For
-            Dim j As Integer = i + If(t(i + 1).Is_("."), 3, 1)
-            If j < stop_ AndAlso t(j).Is_("AS") Then j += 1
-            If j >= stop_ OrElse (t(j).Kind <> TokenKind.Word AndAlso t(j).Kind <> TokenKind.Name) OrElse ChainEnds.Contains(t(j).Text) Then Continue For
-            If String.Equals(name, target, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(t(j).Text, target, StringComparison.OrdinalIgnoreCase) Then
-                If Not String.Equals(name, target, StringComparison.OrdinalIgnoreCase) Then
-                    ' UPDATE alias SET ... : the target is the aliased table.
-                    t(1) = New Token(TokenKind.Name, name)
-                    If t(2).Is_(".") Then t.RemoveRange(2, 2) : from -= 2 : stop_ -= 2 : j -= 2
-                    target = name
-                End If
-                alias_ = t(j).Text
-                Exit For
+        For i As Integer = from + 1 To stop_ - 1
+            If Not t(i).Is_("JOIN") Then Continue For
+            Dim name As String = TableName(t, i + 1)
+            Dim j As Integer = i + If(t(i + 2).Is_("."), 4, 2)
+            If t(j).Is_("AS") Then j += 1
+            Dim alias_ As String = t(j).Text
+            If Not (String.Equals(name, target, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(alias_, target, StringComparison.OrdinalIgnoreCase)) OrElse Not t(j + 1).Is_("ON") Then Continue For
+            ' The join starts at its LEFT/INNER/OUTER words and its condition runs to the next join.
+            Dim joinStart As Integer = i
+            While t(joinStart - 1).Is_("LEFT", "RIGHT", "INNER", "OUTER", "FULL")
+                joinStart -= 1
+            End While
+            Dim condEnd As Integer = j + 2
+            Dim depth As Integer = 0
+            While condEnd < stop_ AndAlso Not (depth = 0 AndAlso t(condEnd).Is_("JOIN", "LEFT", "RIGHT", "INNER", "FULL", "CROSS"))
+                If t(condEnd).Is_("(") Then depth += 1
+                If t(condEnd).Is_(")") Then depth -= 1
+                condEnd += 1
+            End While
+            Dim condition As New List(Of Token) From {New Token(TokenKind.Sym, "(")}
+            condition.AddRange(t.GetRange(j + 2, condEnd - j - 2))
+            condition.Add(New Token(TokenKind.Sym, ")"))
+            If where < 0 Then
+                t.Add(New Token(TokenKind.Word, "WHERE"))
+                t.AddRange(condition)
+            Else
+                condition.Add(New Token(TokenKind.Word, "AND"))
+                t.InsertRange(where + 1, condition)
             End If
+            t.RemoveRange(joinStart, condEnd - joinStart)
+            Dim targetEnd As Integer = If(t(2).Is_("."), 4, 2)
+            t.RemoveRange(1, targetEnd - 1)
+            t.InsertRange(1, {New Token(TokenKind.Name, name), New Token(TokenKind.Word, "AS"), New Token(TokenKind.Name, alias_)})
+            Return
         Next
-        If alias_ Is Nothing Then Return
-        Dim tie As List(Of Token) = Lexer.Tokenize("[" & alias_ & "].rowid = [" & target & "].rowid")
-        If where < 0 Then
-            t.Add(New Token(TokenKind.Word, "WHERE"))
-            t.AddRange(tie)
-        Else
-            t.Insert(where + 1, New Token(TokenKind.Sym, "("))
-            t.Add(New Token(TokenKind.Sym, ")"))
-            t.Add(New Token(TokenKind.Word, "AND"))
-            t.AddRange(tie)
-        End If
     End Sub
 
     ''' <summary>The table named at i (with or without its dbo. prefix), or Nothing.</summary>
