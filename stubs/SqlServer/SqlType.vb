@@ -152,7 +152,7 @@ Public Class SqlType
                 w.Byte1(16) : w.Bytes(If(TypeOf v Is Guid, CType(v, Guid), g).ToByteArray)
             Case Else
                 Dim data As Byte() = Nothing
-                If Not isNull Then data = If(IsBinary, If(TryCast(v, Byte()), Encoding.UTF8.GetBytes(Values.Text(v))), Encoding.Unicode.GetBytes(Values.Text(v)))
+                If Not isNull Then data = If(IsBinary, If(TryCast(v, Byte()), Encoding.UTF8.GetBytes(Values.Text(v))), Encoding.Unicode.GetBytes(Padded(Values.Text(v))))
                 If IsPlp Then
                     If data Is Nothing Then w.Int4(-1) : w.Int4(-1) : Return
                     w.Int4(data.Length) : w.Int4(0)
@@ -164,6 +164,12 @@ Public Class SqlType
                 End If
         End Select
     End Sub
+
+    ''' <summary>char(n) and nchar(n) values are padded with spaces to n, as T-SQL keeps them.</summary>
+    Public Function Padded(ByVal text As String) As String
+        If (Name = "char" OrElse Name = "nchar") AndAlso Size > 0 Then Return text.PadRight(Size)
+        Return text
+    End Function
 
     ''' <summary>Reads a parameter's TYPE_INFO from an RPC request.</summary>
     Public Shared Function ReadInfo(ByVal r As TdsReader) As SqlType

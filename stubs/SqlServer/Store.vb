@@ -227,7 +227,7 @@ Public Module Values
             str = d2.ToString(If(style = 103, "dd/MM/yyyy", If(style = 101, "MM/dd/yyyy", If(style = 112, "yyyyMMdd", If(style = 108, "HH:mm:ss", "yyyy-MM-dd HH:mm:ss")))), Invariant)
         End If
         If t.Size > 0 AndAlso str.Length > t.Size Then str = str.Substring(0, t.Size)
-        Return str
+        Return t.Padded(str)
     End Function
 
     ''' <summary>T-SQL LIKE: % and _ wildcards, [abc] and [^abc] sets, ignoring case.</summary>
