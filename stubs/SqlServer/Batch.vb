@@ -155,7 +155,7 @@ Public Class Batch
     Private Function Collect(ByVal t As List(Of Token), ByRef pos As Integer, ByVal first As Token) As List(Of Token)
         Dim list As New List(Of Token)
         Dim depth As Integer = 0, caseDepth As Integer = 0
-        Dim seenSelect As Boolean = False, seenSet As Boolean = False
+        Dim seenSelect As Boolean = False, seenSet As Boolean = False, seenValues As Boolean = False
         If first IsNot Nothing Then
             list.Add(first)
             pos += 1
@@ -167,7 +167,7 @@ Public Class Batch
                 If k.Is_(";") Then pos += 1 : Exit While
                 If k.Kind = TokenKind.Word AndAlso StatementWords.Contains(k.Text) Then
                     Dim goesOn As Boolean = False
-                    If k.Is_("SELECT") AndAlso first IsNot Nothing AndAlso first.Is_("INSERT") AndAlso Not seenSelect Then goesOn = True
+                    If k.Is_("SELECT") AndAlso first IsNot Nothing AndAlso first.Is_("INSERT") AndAlso Not seenSelect AndAlso Not seenValues Then goesOn = True
                     If k.Is_("SELECT") AndAlso list.Count > 0 AndAlso list(list.Count - 1).Is_("UNION", "ALL", "EXCEPT", "INTERSECT") Then goesOn = True
                     If k.Is_("SET") AndAlso first IsNot Nothing AndAlso first.Is_("UPDATE") AndAlso Not seenSet Then goesOn = True
                     If k.Is_("DROP") AndAlso first IsNot Nothing AndAlso first.Is_("ALTER") Then goesOn = True
@@ -176,6 +176,7 @@ Public Class Batch
                     If k.Is_("SET") Then seenSet = True
                 End If
             End If
+            If depth = 0 AndAlso k.Is_("VALUES") Then seenValues = True
             If k.Is_("(") Then depth += 1
             If k.Is_(")") Then depth -= 1
             If k.Is_("CASE") Then caseDepth += 1

@@ -18,14 +18,16 @@ Public Class Store
     Public ReadOnly Lock As New Object
 
     ' Stored procedures and key constraints; their names start with "__" and stay out of the catalog.
+    ' Object ids tell the kind: tables below 1000000, procedures from 1000000, views from 2000000.
     Private Const Schema As String = "
+PRAGMA synchronous = OFF;
 CREATE TABLE IF NOT EXISTS __procs (name TEXT PRIMARY KEY COLLATE NOCASE, params TEXT, body TEXT, created TEXT);
 CREATE TABLE IF NOT EXISTS __keys (CONSTRAINT_NAME TEXT PRIMARY KEY COLLATE NOCASE, TABLE_NAME TEXT COLLATE NOCASE, CONSTRAINT_TYPE TEXT);
 CREATE TEMP VIEW sysobjects AS
-  SELECT name, rowid AS id, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS type, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS xtype,
+  SELECT name, CASE type WHEN 'table' THEN rowid ELSE 2000000 + rowid END AS id, CASE type WHEN 'table' THEN rowid ELSE 2000000 + rowid END AS object_id, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS type, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS xtype,
          1 AS uid, strftime('%Y-%m-%d %H:%M:%f', 'now') AS crdate
   FROM main.sqlite_master WHERE type IN ('table', 'view') AND name NOT GLOB '__*' AND name NOT GLOB 'sqlite_*'
-  UNION ALL SELECT name, 1000000 + rowid, 'P', 'P', 1, created FROM main.__procs;
+  UNION ALL SELECT name, 1000000 + rowid, 1000000 + rowid, 'P', 'P', 1, created FROM main.__procs;
 CREATE TEMP VIEW INFORMATION_SCHEMA_TABLES AS
   SELECT 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, CASE type WHEN 'U' THEN 'BASE TABLE' ELSE 'VIEW' END AS TABLE_TYPE
   FROM sysobjects WHERE type IN ('U', 'V');

@@ -230,9 +230,10 @@ Public Class Translator
             Case "OBJECT_ID"
                 Return "(SELECT id FROM sysobjects WHERE name = tsql('OBJNAME', " & arg(0) & "))"
             Case "OBJECTPROPERTY"
+                ' Object ids tell the kind (see Store): tables below 1000000, procedures, then views.
                 Dim prop As String = t(args(1).Item1).Text.ToUpperInvariant
-                Dim type As String = If(prop = "ISPROCEDURE", "P", If(prop = "ISVIEW", "V", "U"))
-                Return "(SELECT count(*) FROM sysobjects WHERE id = " & arg(0) & " AND type = '" & type & "')"
+                Dim range As String = If(prop = "ISPROCEDURE", "BETWEEN 1000000 AND 1999999", If(prop = "ISVIEW", ">= 2000000", "< 1000000"))
+                Return "(CASE WHEN (" & arg(0) & ") " & range & " THEN 1 ELSE 0 END)"
             Case "DATEADD", "DATEDIFF", "DATEPART"
                 Return "tsql('" & name & "', '" & t(args(0).Item1).Text & "'" & String.Concat(Enumerable.Range(1, args.Count - 1).Select(Function(n) ", " & arg(n))) & ")"
         End Select
