@@ -141,9 +141,11 @@ Public Class Batch
             Return s
         End If
         If first.Is_("CREATE", "ALTER") AndAlso pos + 1 < t.Count AndAlso t(pos + 1).Is_("PROC", "PROCEDURE", "VIEW", "FUNCTION", "TRIGGER") Then
-            ' The rest of the batch is the body.
-            s.Tokens = t.GetRange(pos, t.Count - pos)
-            pos = t.Count
+            ' The rest of the batch, up to GO, is the body.
+            Dim go As Integer = t.FindIndex(pos, Function(k) k.Kind = TokenKind.Word AndAlso k.Is_("GO"))
+            If go < 0 Then go = t.Count
+            s.Tokens = t.GetRange(pos, go - pos)
+            pos = go
             Return s
         End If
         s.Tokens = Collect(t, pos, first)
