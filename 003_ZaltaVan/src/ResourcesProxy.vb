@@ -3,12 +3,14 @@ Imports System.Drawing
 Imports System.IO
 Imports System.Globalization
 Imports System.Text.RegularExpressions
+Imports ZaltaVan
 
 ''' <summary>
 ''' Lookups try several spellings of a key in My.Resources.ResourceManager, and the first hit
 ''' wins, so the order of the attempts decides which resource is used.
 ''' </summary>
-Public Module ResourcesProxy
+Namespace Global.velvatix.Helper
+Public Module SatResourceProxy
 
     ''' <summary>
     ''' This is one case-sensitive pass over the key: underscores, commas and dots are removed
@@ -185,3 +187,4 @@ Public Module ResourcesProxy
         Return key
     End Function
 End Module
+End Namespace
