@@ -62,7 +62,7 @@ Public Class HelpRepository
 
         If _help Is Nothing Then ReadHelp()
         Dim Node = From hi In _help.Descendants() Where hi.@key.Equals(key)
-        If Node.Count = 0 Then Node = From hi In _help.Descendants() Where hi.@key.Equals(spcExtensions.Family(key))
+        If Node.Count = 0 Then Node = From hi In _help.Descendants() Where hi.@key.Equals(jalratoExtensions.Family(key))
 
         If Node.Count > 0 Then
             Return Compressor.Decompress(Node(0).Value)
@@ -77,7 +77,7 @@ Public Class HelpRepository
     Public Function GetRelatedKeys(ByVal key As String) As List(Of String)
         key = CleanKeySuffix(key).ToUpper.Trim
 
-        If spcExtensions.hasFamily(key) Then key = spcExtensions.Family(key)
+        If jalratoExtensions.hasFamily(key) Then key = jalratoExtensions.Family(key)
 
         If _help Is Nothing Then ReadHelp()
         Dim Nodes As List(Of XElement) = (From hi In _help.Descendants() Where hi.@key.StartsWith(key)).ToList

@@ -29,7 +29,7 @@ Public Class RegRepository
         Try
             Dim reg = My.Computer.Registry.CurrentUser.OpenSubKey(_regHive & ProductCode, False)
             If Decrypt Then
-                sXmlReader = Crypto.DecryptBytes(reg.GetValue(key))
+                sXmlReader = StrUtilities.DecryptBytes(reg.GetValue(key))
             Else
                 sXmlReader = reg.GetValue(key).ToString
             End If
@@ -41,13 +41,13 @@ Public Class RegRepository
 
     ''' <summary>
     ''' CreateSubKey opens the subkey or creates it. A value saved with encrypt=True is stored as
-    ''' Crypto.EncryptStr output rather than plain text, so load it with Decrypt=True.
+    ''' StrUtilities.EncryptStr output rather than plain text, so load it with Decrypt=True.
     ''' </summary>
     Public Sub SaveToRepository(ByVal Key As String, ByVal value As String, Optional ByVal encrypt As Boolean = False) Implements IRepository.SaveToRepository
         Try
             Dim reg = My.Computer.Registry.CurrentUser.CreateSubKey(_regHive & ProductCode, Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
             If encrypt Then
-                reg.SetValue(Key, Crypto.EncryptStr(value))
+                reg.SetValue(Key, StrUtilities.EncryptStr(value))
             Else
                 reg.SetValue(Key, value.ToString)
             End If

@@ -308,7 +308,7 @@ Public Structure SmartInt32
         Return returned
       Else
         Dim t As String = value.Trim().ToLower()
-        Throw New ArgumentException(ZaltaVan.SatResourceProxy.ResStr("ERRORCOMPARE"))
+        Throw New ArgumentException(SatResourceProxy.ResStr("ERRORCOMPARE"))
       End If
     End If
   End Function
@@ -378,7 +378,7 @@ Public Structure SmartInt32
     If TypeOf value Is SmartInt32 Then
       Return Me.CompareTo(CType(value, SmartInt32))
     Else
-      Throw New ArgumentException(ZaltaVan.SatResourceProxy.ResStr("ERRORCOMPARE"))
+      Throw New ArgumentException(SatResourceProxy.ResStr("ERRORCOMPARE"))
     End If
   End Function
 

@@ -179,7 +179,7 @@ Public Class SmartPeriod
         fs = fs.Replace("YY", "0" + _year.ToString())
         Exit Select
       Case Else
-        Throw New Exception(ZaltaVan.SatResourceProxy.ResStr("ERRORPERIOD"))
+        Throw New Exception(SatResourceProxy.ResStr("ERRORPERIOD"))
     End Select
     ' Periods are zero-padded, e.g. 2 gives "002" and "02". A three-digit period keeps its last
     ' two digits for "pp", and four or more digits throw.
@@ -203,7 +203,7 @@ Public Class SmartPeriod
         fs = fs.Replace("PP", _period.ToString().Substring(1, 2))
         Exit Select
       Case Else
-        Throw New Exception(ZaltaVan.SatResourceProxy.ResStr("ERRORPERIOD"))
+        Throw New Exception(SatResourceProxy.ResStr("ERRORPERIOD"))
     End Select
     Return fs
   End Function
@@ -334,10 +334,10 @@ Public Class SmartPeriod
     Catch ex As Exception
       ' Any failure inside, including a number too large for CInt, is replaced by one exception
       ' carrying the ERRORPERIOD message.
-      Throw New Exception(ZaltaVan.SatResourceProxy.ResStr("ERRORPERIOD"))
+      Throw New Exception(SatResourceProxy.ResStr("ERRORPERIOD"))
     End Try
     ' Text that matches none of the accepted forms also ends here.
-    Throw New Exception(ZaltaVan.SatResourceProxy.ResStr("ERRORPERIOD"))
+    Throw New Exception(SatResourceProxy.ResStr("ERRORPERIOD"))
   End Function
 #End Region
 
@@ -467,7 +467,7 @@ Public Class SmartPeriod
       End If
     Else
       ' Nothing and all other types throw.
-      Throw New Exception(ZaltaVan.SatResourceProxy.ResStr("ERRORCOMPARE"))
+      Throw New Exception(SatResourceProxy.ResStr("ERRORCOMPARE"))
     End If
 
   End Function

@@ -4,4 +4,5 @@ Public Enum eParserSyntax
     ''' </summary>
     cSharp       ' .... (cSharp Syntaxt)
     Vb           ' .... (VB Syntaxt)
+    MathParser
 End Enum

@@ -71,6 +71,7 @@ Public Module jalratoExtensions
     End Function
 #End Region
 
+    <Runtime.CompilerServices.Extension()> _
     Public Function MatchesRegExp(ByVal the_string As String, ByVal regular_expression As String, Optional ByVal ignoreCase As Boolean = False) As Boolean
         Try
             Dim pattern As Regex

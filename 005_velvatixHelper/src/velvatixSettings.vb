@@ -18,7 +18,7 @@ Friend Class velvatixSettings
             Dim obConStr = reg.GetValue("C1PSM")
             If obConStr Is Nothing Then obConStr = reg.GetValue("C1")
 
-            _ConStr = Crypto.DecryptBytes(obConStr)
+            _ConStr = StrUtilities.DecryptBytes(obConStr)
             _server = Regex.Match(_ConStr, "(?<=Data Source=|Server=)[^;,^\s]+", RegexOptions.IgnoreCase).Value
             ' Drops everything from the first backslash on, so a named instance such as "HOST\SQL"
             ' leaves "HOST".

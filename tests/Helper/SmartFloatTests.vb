@@ -1,0 +1,21 @@
+Imports Xunit
+Imports velvatix.Helper
+
+Namespace Helper
+
+    Public Class SmartFloatTests
+
+        <Fact>
+        Public Sub AnAmountMayBeTypedAsAFormula()
+            Assert.Equal(1.5D, SmartFloat.StringToFloat("1.5"))
+            Assert.Equal(7D, SmartFloat.StringToFloat("2*3+1"))
+            Assert.Equal(20D, SmartFloat.StringToFloat("(2+3)*4"))
+        End Sub
+
+        <Fact>
+        Public Sub TextThatIsNoNumberIsRefused()
+            Assert.Throws(Of ArgumentException)(Function() SmartFloat.StringToFloat("abc"))
+        End Sub
+    End Class
+
+End Namespace
