@@ -5,8 +5,8 @@ Imports System.Text
 ''' <summary>
 ''' Compresses text with GZip and carries it as Base64 text, the form Compressor hands on.
 ''' </summary>
-Public Module GZip
-    Public Function Compress(ByVal Str As String) As String
+Public NotInheritable Class GZip
+    Public Shared Function Compress(ByVal Str As String) As String
         Using mem As New MemoryStream
             Using zip As New GZipStream(mem, CompressionMode.Compress)
                 Dim bytes As Byte() = Encoding.UTF8.GetBytes(StrUtilities.Nz(Str, String.Empty))
@@ -16,7 +16,7 @@ Public Module GZip
         End Using
     End Function
 
-    Public Function DeCompress(ByVal Base64Str As String) As String
+    Public Shared Function DeCompress(ByVal Base64Str As String) As String
         If String.IsNullOrEmpty(Base64Str) Then Return String.Empty
         Using zip As New GZipStream(New MemoryStream(Convert.FromBase64String(Base64Str)), CompressionMode.Decompress)
             Using reader As New StreamReader(zip, Encoding.UTF8)
@@ -24,4 +24,4 @@ Public Module GZip
             End Using
         End Using
     End Function
-End Module
+End Class
