@@ -1,5 +1,4 @@
 Imports System.Security.Principal
-Imports System.Windows.Forms
 Imports Csla
 Imports System
 

@@ -163,7 +163,7 @@ Public Class OP
 
     '  <summary>Add the function for authorization using the Permission Framewrok</summary>
     Public Shared Function CanGetObject() As Boolean
-        Return velvatix.Helper.Permission.isPermited(GetType(OD).ToString)
+        Return Permission.isPermited(GetType(OD).ToString)
     End Function
 
     ''' <summary>
@@ -173,13 +173,13 @@ Public Class OP
     Public Shared Function CanAddObject() As Boolean
         ' Permission key is the full type name plus an upper-case verb, for example
         ' "velvatix.Security.PS.OP.CREATE".
-        Return Helper.Permission.isPermited(String.Format("{0}.{1}", GetType(OP).ToString, "Create".ToUpper))
+        Return Permission.isPermited(String.Format("{0}.{1}", GetType(OP).ToString, "Create".ToUpper))
     End Function
     Public Shared Function CanEditObject() As Boolean
-        Return Helper.Permission.isPermited(String.Format("{0}.{1}", GetType(OP).ToString, "Amend".ToUpper))
+        Return Permission.isPermited(String.Format("{0}.{1}", GetType(OP).ToString, "Amend".ToUpper))
     End Function
     Public Shared Function CanDeleteObject() As Boolean
-        Return Helper.Permission.isPermited(String.Format("{0}.{1}", GetType(OP).ToString, "Delete".ToUpper))
+        Return Permission.isPermited(String.Format("{0}.{1}", GetType(OP).ToString, "Delete".ToUpper))
     End Function
 
 #End Region
