@@ -9,6 +9,8 @@ Namespace Csla.Core
 
   ''' <summary>An object whose state can be copied and restored (BeginEdit, CancelEdit, ApplyEdit).</summary>
   Friend Interface IUndoableObject
+    ''' <summary>A child follows its parent's edits; references to other roots are left alone.</summary>
+    ReadOnly Property IsChildObject() As Boolean
     Sub CopyState()
     Sub UndoChanges()
     Sub AcceptChanges()
@@ -131,6 +133,17 @@ Namespace Csla.Core
       End Get
     End Property
 
+    Private ReadOnly Property IsChildObject() As Boolean Implements IUndoableObject.IsChildObject
+      Get
+        Return _isChild
+      End Get
+    End Property
+
+    Private Shared Function ChildOf(ByVal value As Object) As IUndoableObject
+      Dim child = TryCast(value, IUndoableObject)
+      Return If(child IsNot Nothing AndAlso child.IsChildObject, child, Nothing)
+    End Function
+
     Friend Sub SetParent(ByVal parent As Object)
       _parent = parent
     End Sub
@@ -138,7 +151,7 @@ Namespace Csla.Core
     Protected Friend Sub MarkNew()
       _isNew = True
       _isDeleted = False
-      MarkDirty()
+      MarkDirty(True)
     End Sub
 
     Protected Friend Sub MarkOld()
@@ -148,11 +161,17 @@ Namespace Csla.Core
 
     Protected Sub MarkDeleted()
       _isDeleted = True
-      MarkDirty()
+      MarkDirty(True)
     End Sub
 
+    ''' <summary>Marks the object changed and has the bound controls refresh every value.</summary>
     Protected Sub MarkDirty()
+      MarkDirty(False)
+    End Sub
+
+    Protected Sub MarkDirty(ByVal suppressEvent As Boolean)
       _isDirty = True
+      If Not suppressEvent Then OnPropertyChanged(String.Empty)
     End Sub
 
     Protected Sub MarkClean()
@@ -216,7 +235,7 @@ Namespace Csla.Core
     ''' <summary>Checks the property's rules, marks the object dirty and tells the bound controls.</summary>
     Protected Sub PropertyHasChanged(ByVal propertyName As String)
       _validationRules.CheckRules(propertyName)
-      MarkDirty()
+      MarkDirty(True)
       OnPropertyChanged(propertyName)
     End Sub
 
@@ -296,7 +315,7 @@ Namespace Csla.Core
       Dim state(fields.Count + 2) As Object
       For i As Integer = 0 To fields.Count - 1
         state(i) = fields(i).GetValue(Me)
-        If TypeOf state(i) Is IUndoableObject Then DirectCast(state(i), IUndoableObject).CopyState()
+        If ChildOf(state(i)) IsNot Nothing Then ChildOf(state(i)).CopyState()
       Next
       state(fields.Count) = _isNew
       state(fields.Count + 1) = _isDeleted
@@ -310,7 +329,7 @@ Namespace Csla.Core
       Dim fields = UndoableFields()
       For i As Integer = 0 To fields.Count - 1
         fields(i).SetValue(Me, state(i))
-        If TypeOf state(i) Is IUndoableObject Then DirectCast(state(i), IUndoableObject).UndoChanges()
+        If ChildOf(state(i)) IsNot Nothing Then ChildOf(state(i)).UndoChanges()
       Next
       _isNew = CBool(state(fields.Count))
       _isDeleted = CBool(state(fields.Count + 1))
@@ -323,8 +342,8 @@ Namespace Csla.Core
       If _stateStack.Count = 0 Then Return
       _stateStack.Pop()
       For Each f In UndoableFields()
-        Dim value = f.GetValue(Me)
-        If TypeOf value Is IUndoableObject Then DirectCast(value, IUndoableObject).AcceptChanges()
+        Dim child = ChildOf(f.GetValue(Me))
+        If child IsNot Nothing Then child.AcceptChanges()
       Next
     End Sub
 

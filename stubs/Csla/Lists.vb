@@ -7,7 +7,7 @@ Namespace Csla
   <Serializable()> _
   Public MustInherit Class BusinessListBase(Of T As BusinessListBase(Of T, C), C As Core.BusinessBase)
     Inherits BindingList(Of C)
-    Implements Core.IEditableBusinessObject, Core.IUndoableObject
+    Implements Core.IUndoableObject
 
     Private ReadOnly _deletedList As New List(Of C)
     Private _isChild As Boolean
@@ -89,6 +89,12 @@ Namespace Csla
     End Sub
 
 #Region " Undo "
+
+    Private ReadOnly Property IsChildObject() As Boolean Implements Core.IUndoableObject.IsChildObject
+      Get
+        Return _isChild
+      End Get
+    End Property
 
     Private Sub CopyState() Implements Core.IUndoableObject.CopyState
       _stateStack.Push(New C()() {Me.ToArray(), _deletedList.ToArray()})

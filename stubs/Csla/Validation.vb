@@ -150,6 +150,10 @@ Namespace Csla.Validation
       MyBase.New(message)
     End Sub
 
+    Public Sub New(ByVal message As String, ByVal innerException As Exception)
+      MyBase.New(message, innerException)
+    End Sub
+
     Protected Sub New(ByVal info As Runtime.Serialization.SerializationInfo, ByVal context As Runtime.Serialization.StreamingContext)
       MyBase.New(info, context)
     End Sub
@@ -222,6 +226,11 @@ Namespace Csla.Validation
 
     Public Sub AddRule(Of T, R As RuleArgs)(ByVal handler As RuleHandler(Of T, R), ByVal args As R, ByVal priority As Integer)
       Add(Function(target, e) handler(DirectCast(target, T), DirectCast(e, R)), args, priority, handler.Method.Name)
+    End Sub
+
+    ''' <summary>A rule of this object alone; every object here keeps its own rules anyway.</summary>
+    Public Sub AddInstanceRule(ByVal handler As RuleHandler, ByVal propertyName As String)
+      AddRule(handler, propertyName)
     End Sub
 
     Private Sub Add(ByVal handler As Func(Of Object, RuleArgs, Boolean), ByVal args As RuleArgs, ByVal priority As Integer, ByVal methodName As String)
