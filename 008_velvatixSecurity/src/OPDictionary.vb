@@ -22,13 +22,4 @@ Friend Class OPDictionary
         Return TableSchema.FieldStart(PS.OP.RES_SchemaOP, "_data") - 1 + i
     End Function
 
-    ''' <summary>A key's family is the key less its last part: the type of an action, the namespace of a type.</summary>
-    Friend Shared Function hasFamily(ByVal action As String) As Boolean
-        Return action.Contains(".")
-    End Function
-
-    Friend Shared Function GetFamily(ByVal action As String) As String
-        Return action.Substring(0, action.LastIndexOf("."))
-    End Function
-
 End Class

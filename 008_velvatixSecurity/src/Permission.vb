@@ -49,8 +49,8 @@ Public Class Permission
                             Return False
                         End If
                     End If
-                    If OPDictionary.hasFamily(action) Then
-                        Return isPermited(OPDictionary.GetFamily(action))
+                    If Helper.jalratoExtensions.hasFamily(action) Then
+                        Return isPermited(Helper.jalratoExtensions.Family(action))
                     End If
                 End If
             End If

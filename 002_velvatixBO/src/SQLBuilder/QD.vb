@@ -151,7 +151,7 @@ Namespace SQLBuilder
       End Function
 
 #Region "Save to xml"
-      Public Function ToXElement() As XElement Implements Helper.IGenPartObject.ToXElement
+      Public Function ToXElement() As XElement
          Dim XFilters As XElement = <QD Code=<%= Me.QdId %>
                                        Descriptn=<%= Me.Descriptn %>
                                        AnalQ0=<%= Me.AnalQ0 %>
@@ -188,7 +188,7 @@ Namespace SQLBuilder
       End Function
 #End Region
 #Region "Validate"
-      Public Function GetBrokenRuleMessage() As String Implements Helper.IGenPartObject.GetBrokenRuleMessage
+      Public Function GetBrokenRuleMessage() As String
          Dim MyRuleMessage As String = String.Empty
          If Selected Is Nothing OrElse Selected.Count = 0 Then
             MyRuleMessage &= ResStr("Selection for output is not defined") & Environment.NewLine
@@ -588,8 +588,7 @@ Namespace SQLBuilder
          If LayoutStream.Length = 0 Then
             Exit Sub
          End If
-         Using LayoutReader As IO.StreamReader = Nothing
-            LayoutReader = New IO.StreamReader(LayoutStream)
+         Using LayoutReader As New IO.StreamReader(LayoutStream)
             LayoutReader.BaseStream.Position = 0
             _layout = LayoutReader.ReadToEnd
          End Using
@@ -1230,13 +1229,13 @@ Namespace SQLBuilder
 
 
 #Region "Implement IObject"
-      Public Function CommandOf(shortcut As String) As String Implements Helper.IContextObject.CommandOf
+      Public Function CommandOf(shortcut As String) As String Implements Helper.IGenPartObject.CommandOf
          Return Helper.Action.CommandOf(shortcut)
       End Function
-      Private Function IContextObject_getBO(id As String) As Object Implements Helper.IContextObject.getBO
+      Private Function IContextObject_getBO(id As String) As Object Implements Helper.IGenPartObject.getBO
          Return GetQD(id)
       End Function
-      Public Function myCommands() As String() Implements Helper.IContextObject.myCommands
+      Public Function myCommands() As String() Implements Helper.IGenPartObject.myCommands
          Dim commandCollection = Helper.Action.StandardReferenceCommands.ToList
          commandCollection.Add("|")
          commandCollection.Add("Extract")
@@ -1246,15 +1245,15 @@ Namespace SQLBuilder
          commandCollection.Add("Design")
          Return commandCollection.ToArray
       End Function
-      Public Function myFullName() As String Implements Helper.IContextObject.myFullName
+      Public Function myFullName() As String Implements Helper.IGenPartObject.myFullName
          Return Me.GetType.ToString
       End Function
 
-      Public Function myName() As String Implements Helper.IContextObject.myName
+      Public Function myName() As String Implements Helper.IGenPartObject.myName
          Return STR_QD
       End Function
 
-      Public Function myQueryList() As System.Collections.IList Implements Helper.IContextObject.myQueryList
+      Public Function myQueryList() As System.Collections.IList Implements Helper.IGenPartObject.myQueryList
          Return QDInfoList.GetQDInfoList()
       End Function
 #End Region

@@ -4,6 +4,7 @@ Imports Csla
 Imports Csla.Validation
 Imports Csla.Data
 Imports System.Data.SqlClient
+Imports CYTERIA.BO
 
 Namespace SQLBuilder
 <Serializable()> _

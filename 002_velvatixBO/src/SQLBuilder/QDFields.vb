@@ -87,6 +87,18 @@ Namespace SQLBuilder
             Return New QDFields(dr)
         End Function
 
+        Private Sub New(ByVal FieldID_Start_No As Integer)
+            _FieldID_Start_No = FieldID_Start_No
+            MarkAsChild()
+            AddHandler RemovingItem, AddressOf QDFields_RemovingItem
+        End Sub
+
+        Private Sub New(ByVal dr As SafeDataReader)
+            MarkAsChild()
+            AddHandler RemovingItem, AddressOf QDFields_RemovingItem
+            Fetch(dr)
+        End Sub
+
         ''' <summary>
         ''' Matches on MyCode, unlike ContainsCode, which matches on Code.
         ''' </summary>

@@ -188,7 +188,7 @@ Namespace SQLBuilder
         ''' <summary>So sánh giá trị định danh này với giá trị đã nhập vào
         ''' </summary>
         ''' <param name="ID">Giá trị đã nhập đã nhập vào để so sánh</param>
-        Public Function CompareTo(ByVal ID As Object) As Integer Implements IInfo.CompareTo
+        Public Function CompareTo(ByVal ID As Object) As Integer
             ' ID must not be Nothing; it is compared through its ToString against QdId.
             If mQdId < ID.ToString Then Return -1
             If mQdId > ID.ToString Then Return 1

@@ -232,7 +232,7 @@ Public Class XLF2QD
 
             If SelectionList.ContainsField(_AnalQ0, _K, _f) Then
                 _field = _f.CloneFilter()
-                _field.FilterFrom = _F
+                _field.FilterFrom = Me._F
                 _field.FilterTo = _T
             Else
                 Throw New InvalidConstraintException(String.Format("Dictionary of {0} doesnot contains field {1}", _AnalQ0, _K))
