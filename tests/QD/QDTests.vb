@@ -1,0 +1,54 @@
+Imports Xunit
+Imports velvatix.Helper
+Imports velvatix.BO
+Imports velvatix.BO.SQLBuilder
+
+Namespace BO
+
+    ''' <summary>
+    ''' The query designer on the SQL Server stand-in, over an add-in table (a QDA schema row as the
+    ''' QDA screen stores it); the schema table is made here when nothing has made it yet.
+    ''' </summary>
+    <Collection("SqlServer")>
+    Public Class QDTests
+
+        Public Sub New(ByVal server As SqlServerFixture)
+            Call New RegRepository().SaveToRepository("C1PSM", server.ConnectionString, True)
+            Csla.ApplicationContext.GlobalContext("DTB") = "T1"
+        End Sub
+
+        <Fact>
+        Public Sub RunInsertUpdateRunsEachBatchOfAScript()
+            SQLCommander.RunInsertUpdate("CREATE TABLE T_GO (A int)" & vbCrLf & "GO_Splitter" & vbCrLf &
+                                         "CREATE PROCEDURE T_GO_ADD AS INSERT INTO T_GO VALUES (1)" & vbCrLf & "GO_Splitter" & vbCrLf &
+                                         "EXEC T_GO_ADD", "")
+            Assert.Equal(1, SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM T_GO", ""))
+        End Sub
+
+        <Fact>
+        Public Sub AQueryWithCriteriaAndASumGroupsTheMatchingRows()
+            If SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM sys.objects WHERE name = 'velvatix_QD_SCHEMA'", "") = 0 Then
+                SQLCommander.RunInsertUpdate("CREATE TABLE [dbo].[velvatix_QD_SCHEMA] ([DTB] varchar(3) NOT NULL, [SCHEMA_ID] varchar(30) NOT NULL, [LOOK_UP] nvarchar(50) NOT NULL, [DESCRIPTN] nvarchar(100) NOT NULL, [FIELD_TEXT] nvarchar(max) NOT NULL, [FROM_TEXT] nvarchar(max) NOT NULL, [DAG] varchar(5) NOT NULL, [SCHEMA_STATUS] varchar(1) NOT NULL, [UPDATED] int NOT NULL, [ENTER_BY] varchar(5) NOT NULL, [DEFAULT_CONN] nvarchar(255) NOT NULL)", "")
+            End If
+            SQLCommander.RunInsertUpdate("CREATE TABLE T_SALE (REGION varchar(10), AMOUNT decimal(18,2))" & vbCrLf & "GO_Splitter" & vbCrLf &
+                                         "INSERT INTO T_SALE VALUES ('N', 1), ('N', 2), ('S', 4), ('W', 8)" & vbCrLf & "GO_Splitter" & vbCrLf &
+                                         "INSERT INTO velvatix_QD_SCHEMA VALUES ('T1', 'SALE', '', 'Sales', '<Schema table=""T_SALE""><row table=""SALE"" node=""REGION"" name=""Region"" type="""" /><row table=""SALE"" node=""AMOUNT"" name=""Amount"" type=""N"" /></Schema>', '<Source><row fromcode=""SALE"" lookup=""[T_SALE]"" /></Source>', '', 'Y', 0, '', '')", "")
+            QDAInfoList.InvalidateCache()
+
+            Dim q As QD = QD.NewQD("Q1")
+            q.Descriptn = "Sales by region"
+            q.AnalQ0 = "SALE"
+            q.AddSelectedField("SALE\REGION")
+            q.AddSelectedAgregatedField("SUM", "SALE\AMOUNT")
+            q.AddFilter("SALE\REGION", "", "N", "S")
+
+            Dim sql As String = q.BuildSQL()
+            Assert.Contains("[T_SALE] [SALE]", sql)
+            Assert.Contains("([SALE].[REGION] BETWEEN 'N' AND 'S')", sql)
+            Assert.Contains("GROUP BY", sql)
+            Dim sums = q.Extract().Rows.Cast(Of DataRow).ToDictionary(Function(r) CStr(r("REGION")), Function(r) CDec(r("AMOUNT")))
+            Assert.Equal(New Dictionary(Of String, Decimal) From {{"N", 3D}, {"S", 4D}}, sums)
+        End Sub
+    End Class
+
+End Namespace
