@@ -4,8 +4,9 @@ Imports velvatix.Helper.Context
 Partial Public Class DBO
     Private Shared _list As List(Of DBOInfo)
 
-    Private Shared _required_Reference_DBO As XElement
-    Private Shared _required_Entity_DBO As XElement
+    Private Shared ReadOnly _DBOs As XElement = XElement.Load(GetType(DBO).Assembly.GetManifestResourceStream("DBO.xml"))
+    Private Shared _required_Reference_DBO As XElement = _DBOs.<Reference>(0)
+    Private Shared _required_Entity_DBO As XElement = _DBOs.<Entity>(0)
     ''' <summary>
     ''' if new DBO is required, this sub is to check wheather DBO is missing on not. Missing DBO right away is got new once
     ''' </summary>
@@ -42,7 +43,7 @@ ALTER TABLE [dbo].[velvatix_DOCLINK] ADD CONSTRAINT [PK_velvatix_DOCLINK] PRIMAR
     Private Shared Sub Get_All_Missing_DBOs(ByRef missingDBO As List(Of String))
         Dim lSpecifìDBO As IEnumerable(Of String) = _
               From a In _required_Reference_DBO.Descendants(XName.Get("DBO", ""))
-              Select a.Value Distinct
+              Select a.@name Distinct
         Get_Missing_Specific_DBOs(lSpecifìDBO, missingDBO)
     End Sub
     Private Shared Sub Get_Missing_Specific_DBOs(ByVal requiredDBOs As IEnumerable(Of String), ByRef missingDBO As List(Of String))
@@ -61,8 +62,8 @@ ALTER TABLE [dbo].[velvatix_DOCLINK] ADD CONSTRAINT [PK_velvatix_DOCLINK] PRIMAR
 
         For Each dboname As String In pDBONames
             Dim lchildDBO As IEnumerable(Of DBOInfo) = From M In _required_Reference_DBO.Descendants(XName.Get("DBO", ""))
-                Where M.Value.Trim = dboname
-                Select New DBOInfo With {.DBOName = M.Value.Trim, .Type = If(M.Attribute(An.type) Is Nothing, Nothing, M.Attribute(An.type).Value), .InstallScript = M.<Install>(0).Value}
+                Where M.@name = dboname
+                Select New DBOInfo With {.DBOName = M.@name, .Type = If(M.Attribute("type") Is Nothing, Nothing, M.Attribute("type").Value), .InstallScript = M.<Install>(0).Value}
             For Each dbo As DBOInfo In lchildDBO
                 lBatchDBO.Add(dbo)
             Next

@@ -5,7 +5,7 @@ Imports System.Xml.Linq
 Public Class SettingsProvider
     Public Shared _debugMode As Boolean = False
     Public Shared _isolatedStorageMode As Boolean = False
-    Public Shared _Check_Integrity_On_Start As Boolean = False
+    Public Shared _Check_Integrity_On_Start As Boolean = True
     Public Shared _Set_Highest_Post_Number_On_Start As Boolean = False
     Public Shared _SQLDebugMode As Boolean = False
     Private Shared _Null2EmptyText As Boolean = False
