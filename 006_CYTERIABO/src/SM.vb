@@ -732,7 +732,7 @@ Public Class SM
         Dim cnt_value As Integer = Math.Abs(_qty)
         cm.Parameters.AddWithValue("@QTY", IIf(_mvmntType.Trim = "O", -1 * cnt_value, 1 * cnt_value))
         cm.Parameters.AddWithValue("@NEW_ST", False)
-        cm.Parameters.AddWithValue("LINE_NO", _lineNo)
+        cm.Parameters.AddWithValue("@LINE_NO", _lineNo)
         cm.Parameters.AddWithValue("@STATUS", _status)
         cm.Parameters.AddWithValue("@MVMNT_REF", _mvmntRef)
     End Sub

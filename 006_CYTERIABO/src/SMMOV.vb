@@ -541,7 +541,7 @@ Public Class SMMOV
         cm.Parameters.AddWithValue("@START_DATE", _startDate.DBValue)
         cm.Parameters.AddWithValue("@QTY", IIf(_mvmntType.Trim.ToUpper = "O", -1, 1))
         cm.Parameters.AddWithValue("@NEW_ST", _newSt)
-        cm.Parameters.AddWithValue("LINE_NO", _lineNo)
+        cm.Parameters.AddWithValue("@LINE_NO", _lineNo)
         cm.Parameters.AddWithValue("@STATUS", _status)
         cm.Parameters.AddWithValue("@MVMNT_REF", _mvmntRef)
     End Sub

@@ -1,7 +1,7 @@
 ' Stand-in for SQL Server: turns one T-SQL statement or expression into SQLite text. Only what
 ' the program and its database scripts use is translated: bracketed names, dbo. prefixes, N'',
-' TOP n, string +, the T-SQL functions, catalog names, DELETE/INSERT without FROM/INTO and
-' UPDATE ... FROM.
+' TOP n, string +, the T-SQL functions (a SUBSTRING compares as T-SQL text does, trailing blanks
+' aside), catalog names, DELETE/INSERT without FROM/INTO and UPDATE ... FROM.
 
 Public Class Translator
     ''' <summary>Variables (lower case, with @) that the text binds as parameters.</summary>
@@ -219,7 +219,7 @@ Public Class Translator
             Case "GETUTCDATE" : Return "strftime('%Y-%m-%d %H:%M:%f', 'now')"
             Case "SCOPE_IDENTITY" : Return "last_insert_rowid()"
             Case "ISNULL" : Return "IFNULL(" & arg(0) & ", " & arg(1) & ")"
-            Case "SUBSTRING" : Return "substr(" & arg(0) & ", " & arg(1) & ", " & arg(2) & ")"
+            Case "SUBSTRING" : Return "(substr(" & arg(0) & ", " & arg(1) & ", " & arg(2) & ") COLLATE TSQL)"
             Case "CONVERT"
                 Dim type As String = Lexer.Join(t.GetRange(args(0).Item1, args(0).Item2 - args(0).Item1))
                 Return "tsql('CONVERT', '" & type & "', " & arg(1) & If(args.Count > 2, ", " & arg(2), "") & ")"
