@@ -19,8 +19,11 @@ Public Class Store
 
     ' Stored procedures and key constraints; their names start with "__" and stay out of the catalog.
     ' Object ids tell the kind: tables below 1000000, procedures from 1000000, views from 2000000.
+    ' Automatic indexes stay off: SQLite's partial ones compare a constant without the column's
+    ' TSQL collation, so a join would miss padded char values.
     Private Const Schema As String = "
 PRAGMA synchronous = OFF;
+PRAGMA automatic_index = OFF;
 CREATE TABLE IF NOT EXISTS __procs (name TEXT PRIMARY KEY COLLATE NOCASE, params TEXT, body TEXT, created TEXT);
 CREATE TABLE IF NOT EXISTS __keys (CONSTRAINT_NAME TEXT PRIMARY KEY COLLATE NOCASE, TABLE_NAME TEXT COLLATE NOCASE, CONSTRAINT_TYPE TEXT);
 CREATE TEMP VIEW sysobjects AS
