@@ -249,6 +249,8 @@ Namespace FlexCel.Report
             If n > 1 AndAlso bottom < _sheet.LastRowNum Then _sheet.ShiftRows(bottom + 1, _sheet.LastRowNum, (n - 1) * height)
             For k As Integer = 1 To n - 1
                 For r As Integer = top To bottom
+                    ' An xls keeps the emptied rows, and NPOI would shift rows onto a row that exists.
+                    If _sheet.GetRow(r + k * height) IsNot Nothing Then _sheet.RemoveRow(_sheet.GetRow(r + k * height))
                     If _sheet.GetRow(r) IsNot Nothing Then _sheet.CopyRow(r, r + k * height)
                 Next
             Next

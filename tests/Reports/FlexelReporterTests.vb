@@ -1,0 +1,45 @@
+Imports System.IO
+Imports NPOI.SS.UserModel
+Imports Xunit
+
+Namespace Reports
+
+    Public Class FlexelReporterTests
+
+        ''' <summary>
+        ''' With no template on disk, FlexelReporter writes one (a header row of captions and a
+        ''' repeated row of fields a table), runs it and saves the report as xlsx.
+        ''' </summary>
+        <Fact>
+        Public Sub CreateReport_FromDataTable_ReadBackHoldsRowsAndValues()
+            Dim sales As New DataTable("SalesCheck")
+            sales.Columns.Add("Code", GetType(String))
+            sales.Columns.Add("Amount", GetType(Decimal))
+            sales.Rows.Add("A1", 10.5D)
+            sales.Rows.Add("B2", 20D)
+            Dim templateId As String = "FlexelReporterTest_" & Guid.NewGuid().ToString("N")
+            Dim reportFile As String = CYTERIA.BO.FlexelReporter.GetReportFileName(templateId)
+            Try
+                CYTERIA.BO.FlexelReporter.CreateReport(New List(Of DataTable) From {sales}, templateId)
+
+                Dim wb As IWorkbook
+                Using fs As FileStream = File.OpenRead(reportFile)
+                    wb = WorkbookFactory.Create(fs)
+                End Using
+                Dim sheet As ISheet = wb.GetSheet("SalesCheck")
+                Assert.Equal("Code", sheet.GetRow(2).GetCell(0).StringCellValue)
+                Assert.Equal("Amount", sheet.GetRow(2).GetCell(1).StringCellValue)
+                Assert.Equal("A1", sheet.GetRow(3).GetCell(0).StringCellValue)
+                Assert.Equal(10.5, sheet.GetRow(3).GetCell(1).NumericCellValue)
+                Assert.Equal("B2", sheet.GetRow(4).GetCell(0).StringCellValue)
+                Assert.Equal(20.0, sheet.GetRow(4).GetCell(1).NumericCellValue)
+                Assert.Equal(-1, wb.GetSheetIndex("<#Config>"))
+            Finally
+                File.Delete(reportFile)
+                File.Delete(CYTERIA.BO.FlexelReporter.GetTemplateName(templateId))
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
