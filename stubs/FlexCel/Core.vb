@@ -23,7 +23,6 @@ Namespace FlexCel.Core
 
     Public Enum TUserDefinedFunctionScope
         [Global]
-        Local
     End Enum
 
     Public Enum TUserDefinedFunctionLocation
@@ -33,18 +32,12 @@ Namespace FlexCel.Core
     ''' <summary>Excel's own error codes.</summary>
     Public Enum TFlxFormulaErrorValue
         ErrNull = 0
-        ErrDiv0 = 7
         ErrValue = 15
-        ErrRef = 23
-        ErrName = 29
-        ErrNum = 36
-        ErrNA = 42
     End Enum
 
     Public Enum TFlxBorderStyle
         None
         Thin
-        Medium
     End Enum
 
     Public Enum TFlxPatternStyle
@@ -129,10 +122,8 @@ Namespace FlexCel.Core
         Public ReadOnly Property Sheet1 As Integer
         Public ReadOnly Property Top As Integer
         Public ReadOnly Property Left As Integer
-        Public ReadOnly Property Bottom As Integer
-        Public ReadOnly Property Right As Integer
-        Friend Sub New(ByVal sheet As Integer, ByVal top As Integer, ByVal left As Integer, ByVal bottom As Integer, ByVal right As Integer)
-            Sheet1 = sheet : Me.Top = top : Me.Left = left : Me.Bottom = bottom : Me.Right = right
+        Friend Sub New(ByVal sheet As Integer, ByVal top As Integer, ByVal left As Integer)
+            Sheet1 = sheet : Me.Top = top : Me.Left = left
         End Sub
     End Class
 
@@ -245,7 +236,6 @@ Namespace FlexCel.Core
     Public MustInherit Class ExcelFile
         Friend Workbook As SS.IWorkbook
         Private _active As Integer = 1
-        Private ReadOnly _udfs As New Dictionary(Of String, TUserDefinedFunction)(StringComparer.OrdinalIgnoreCase)
         Private Shared ReadOnly _globalUdfs As New Dictionary(Of String, TUserDefinedFunction)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly _dateStyles As New Dictionary(Of Short, SS.ICellStyle)
         Public Property AllowOverwritingFiles As Boolean
@@ -366,9 +356,10 @@ Namespace FlexCel.Core
                     dst.AddMergedRegion(m)
                 Next
             Next
-            For Each n As SS.IName In Workbook.GetAllNames()
+            For Each n As SS.IName In Workbook.GetAllNames().Where(Function(x) Not x.NameName.StartsWith("_xlnm.", StringComparison.OrdinalIgnoreCase))
                 Dim copy As SS.IName = wb.CreateName()
                 copy.NameName = n.NameName
+                copy.SheetIndex = n.SheetIndex
                 copy.RefersToFormula = n.RefersToFormula
             Next
             Return wb
@@ -468,13 +459,9 @@ Namespace FlexCel.Core
         End Sub
 
         Public Sub AddUserDefinedFunction(ByVal scope As TUserDefinedFunctionScope, ByVal location As TUserDefinedFunctionLocation, ByVal udf As TUserDefinedFunction)
-            If scope = TUserDefinedFunctionScope.Global Then
-                SyncLock _globalUdfs
-                    _globalUdfs(udf.Name) = udf
-                End SyncLock
-            Else
-                _udfs(udf.Name) = udf
-            End If
+            SyncLock _globalUdfs
+                _globalUdfs(udf.Name) = udf
+            End SyncLock
         End Sub
 #End Region
 
@@ -689,7 +676,7 @@ Namespace FlexCel.Core
             End Sub
             Public Overrides Function FindFunction(ByVal name As String) As FreeRefFunction
                 Dim f As TUserDefinedFunction = Nothing
-                If _xls._udfs.TryGetValue(name, f) OrElse _globalUdfs.TryGetValue(name, f) Then Return New UdfCall(_xls, f)
+                If _globalUdfs.TryGetValue(name, f) Then Return New UdfCall(_xls, f)
                 Return Nothing
             End Function
         End Class
@@ -721,10 +708,10 @@ Namespace FlexCel.Core
             Private Shared Function FromEval(ByVal v As ValueEval, ByVal sheetIndex As Integer) As Object
                 If TypeOf v Is RefEval Then
                     Dim r As RefEval = DirectCast(v, RefEval)
-                    Return New TXls3DRange(r.FirstSheetIndex + 1, r.Row + 1, r.Column + 1, r.Row + 1, r.Column + 1)
+                    Return New TXls3DRange(r.FirstSheetIndex + 1, r.Row + 1, r.Column + 1)
                 ElseIf TypeOf v Is AreaEval Then
                     Dim a As AreaEval = DirectCast(v, AreaEval)
-                    Return New TXls3DRange(sheetIndex + 1, a.FirstRow + 1, a.FirstColumn + 1, a.LastRow + 1, a.LastColumn + 1)
+                    Return New TXls3DRange(sheetIndex + 1, a.FirstRow + 1, a.FirstColumn + 1)
                 ElseIf TypeOf v Is NumberEval Then
                     Return DirectCast(v, NumberEval).NumberValue
                 ElseIf TypeOf v Is StringEval Then
