@@ -379,8 +379,8 @@ Namespace ComponentFactory.Krypton.Navigator
             If Outlook AndAlso Not mini AndAlso _selected IsNot Nothing Then
                 heading = If(Header.HeaderValuesPrimary.MapHeading = MapKryptonPageText.Text, _selected.Text, _selected.TextTitle)
             End If
-            _strip.Values.Heading = heading
-            _strip.Values.Image = If(heading <> "", _selected.ImageSmall, Nothing)
+            _strip.Painter.Values.Heading = heading
+            _strip.Painter.Values.Image = If(heading <> "", _selected.ImageSmall, Nothing)
             _strip.Dock = If(Not Outlook AndAlso Bar.BarOrientation = VisualOrientation.Bottom, DockStyle.Bottom, DockStyle.Top)
 
             Dim tabs As New List(Of ButtonSpec)
@@ -391,11 +391,11 @@ Namespace ComponentFactory.Krypton.Navigator
                 If Not Outlook AndAlso page.Visible Then tabs.Add(page.Tab)
                 CType(page, Control).Visible = page Is _selected AndAlso page.Visible
             Next
-            _strip.Near = tabs
+            _strip.Painter.Near = tabs
             Dim far As New List(Of ButtonSpec)(Button.ButtonSpecs)
             If Not Outlook AndAlso Button.ButtonDisplayLogic = ButtonDisplayLogic.Context Then far.Add(Button.ContextButton)
             If Button.CloseButtonDisplay = ButtonDisplay.ShowEnabled Then far.Add(Button.CloseButton)
-            _strip.Far = far
+            _strip.Painter.Far = far
             _strip.Invalidate()
 
             For Each c In _stack.Controls.Cast(Of Control).ToList()
@@ -408,13 +408,15 @@ Namespace ComponentFactory.Krypton.Navigator
                 For Each page In Pages.Where(Function(p) p.Visible).Reverse()
                     Dim p = page
                     Dim values As New HeaderValues With {.Heading = page.Text, .Image = page.ImageSmall}
-                    Dim strip As New HeaderStrip(values) With {.Checked = page Is _selected, .ImageOnly = mini}
+                    Dim strip As New HeaderStrip(values)
+                    strip.Painter.Checked = page Is _selected
+                    strip.Painter.ImageOnly = mini
                     strip.BodyClick = Sub() PageButtonClick(p, strip)
                     _stack.Controls.Add(strip)
                 Next
                 If Not mini Then _stack.Height = _stack.Controls.Cast(Of Control).Sum(Function(c) c.Height)
             End If
-            Panel.BringToFront()
+            If mini Then _stack.BringToFront() Else Panel.BringToFront()
             ResumeLayout()
         End Sub
 

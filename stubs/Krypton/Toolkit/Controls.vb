@@ -383,8 +383,11 @@ Namespace ComponentFactory.Krypton.Toolkit
         Friend Sub ApplyPalette() Implements IPaletteUser.ApplyPalette
             Dim palette = KryptonManager.CurrentGlobalPalette
             BackgroundColor = palette.GetBackColor1(PaletteBackStyle.GridBackgroundSheet, PaletteState.Normal)
-            ColumnHeadersDefaultCellStyle.BackColor = palette.GetBackColor1(PaletteBackStyle.GridHeadingSheet, PaletteState.Normal)
-            RowHeadersDefaultCellStyle.BackColor = ColumnHeadersDefaultCellStyle.BackColor
+            Dim heading = palette.GetBackColor1(PaletteBackStyle.GridHeadingSheet, PaletteState.Normal)
+            For Each style In {ColumnHeadersDefaultCellStyle, RowHeadersDefaultCellStyle}
+                style.BackColor = heading
+                style.ForeColor = If(heading.GetBrightness() < 0.5F, Color.White, Color.Black)
+            Next
         End Sub
     End Class
 
@@ -425,20 +428,21 @@ Namespace ComponentFactory.Krypton.Toolkit
     End Class
 
     ''' <summary>
-    ''' A form in the palette's colours. Its extra text and button specs are shown on a strip at the
-    ''' top of the form, which appears once either is set.
+    ''' A form in the palette's colours. Its extra text and button specs are drawn on a strip along
+    ''' the top of the form, which appears once either is set.
     ''' </summary>
     Public Class KryptonForm
         Inherits Form
         Implements IPaletteUser
 
-        Private ReadOnly _caption As HeaderStrip
+        Private ReadOnly _caption As HeaderPainter
+        Private _captionShown As Boolean
 
         Public Sub New()
-            _caption = New HeaderStrip(New HeaderValues()) With {.Visible = False}
-            ButtonSpecs = New ButtonSpecCollection(Of ButtonSpecAny)(_caption)
+            SetStyle(ControlStyles.ResizeRedraw, True)
+            _caption = New HeaderPainter(Me, New HeaderValues())
+            ButtonSpecs = New ButtonSpecCollection(Of ButtonSpecAny)(Me)
             _caption.Far = ButtonSpecs
-            Controls.Add(_caption)
             ApplyPalette()
         End Sub
 
@@ -456,15 +460,32 @@ Namespace ComponentFactory.Krypton.Toolkit
         End Property
 
         Private Sub ShowCaption()
-            If Not _caption.Visible AndAlso (TextExtra <> "" OrElse ButtonSpecs.Count > 0) Then
-                _caption.Visible = True
-                _caption.SendToBack()
+            If Not _captionShown AndAlso (TextExtra <> "" OrElse ButtonSpecs.Count > 0) Then
+                _captionShown = True
+                Padding = New Padding(Padding.Left, Padding.Top + _caption.Height, Padding.Right, Padding.Bottom)
             End If
         End Sub
 
         Protected Overrides Sub OnLoad(e As EventArgs)
             ShowCaption()
             MyBase.OnLoad(e)
+        End Sub
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If Not _captionShown Then Return
+            _caption.Bounds = New Rectangle(0, 0, ClientSize.Width, _caption.Height)
+            _caption.Paint(e.Graphics)
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            If _captionShown Then _caption.MouseMove(e.Location)
+        End Sub
+
+        Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
+            MyBase.OnMouseClick(e)
+            If _captionShown AndAlso e.Button = MouseButtons.Left Then _caption.Click(e.Location)
         End Sub
 
         Friend Sub ApplyPalette() Implements IPaletteUser.ApplyPalette

@@ -142,91 +142,92 @@ Namespace ComponentFactory.Krypton.Toolkit
     End Class
 
     ''' <summary>
-    ''' A strip with an image, a heading and a description at the left, button specs after them
-    ''' (Near) and at the right (Far). Checked specs and a checked strip are drawn highlighted.
+    ''' Draws a heading strip inside its host control: an image, a heading and a description at
+    ''' the left, button specs after them (Near) and at the right (Far); checked specs and a
+    ''' checked strip are highlighted. The host passes its paint and mouse events on. Hosts draw
+    ''' their strips themselves, so that code walking their child controls meets none.
     ''' </summary>
-    <ToolboxItem(False)>
-    Friend Class HeaderStrip
-        Inherits Control
-
+    Friend Class HeaderPainter
         Friend ReadOnly Values As HeaderValues
         Friend Near As IEnumerable(Of ButtonSpec) = New List(Of ButtonSpec)
         Friend Far As IEnumerable(Of ButtonSpec) = New List(Of ButtonSpec)
         Friend Checked As Boolean
         Friend ImageOnly As Boolean
-        Friend BodyClick As Action
+        Friend Bounds As Rectangle
+        Private ReadOnly _host As Control
         Private _hot As ButtonSpec
         Private _bold As Font
+        Private _boldOf As Font
 
-        Friend Sub New(values As HeaderValues)
-            SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
-            SetStyle(ControlStyles.Selectable, False)
-            TabStop = False
+        Friend Sub New(host As Control, values As HeaderValues)
+            _host = host
             Me.Values = values
-            values.Changed = AddressOf Invalidate
-            Dock = DockStyle.Top
-            Height = Math.Max(26, Font.Height + 12)
+            values.Changed = Sub() host.Invalidate()
         End Sub
 
-        Protected Overrides Sub OnFontChanged(e As EventArgs)
-            MyBase.OnFontChanged(e)
-            _bold = Nothing
-        End Sub
+        Friend ReadOnly Property Height As Integer
+            Get
+                Return Math.Max(26, _host.Font.Height + 12)
+            End Get
+        End Property
 
         Private Function SpecWidth(spec As ButtonSpec) As Integer
             Dim w = 8
             If spec.Image IsNot Nothing Then w += 16
-            If spec.Caption <> "" Then w += TextRenderer.MeasureText(spec.Caption, Font).Width + If(spec.Image IsNot Nothing, 2, 0)
+            If spec.Caption <> "" Then w += TextRenderer.MeasureText(spec.Caption, _host.Font).Width + If(spec.Image IsNot Nothing, 2, 0)
             Return w
         End Function
 
-        Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            If Width <= 0 OrElse Height <= 0 Then Return
+        Friend Sub Paint(g As Graphics)
+            Dim r = Bounds
+            If r.Width <= 0 OrElse r.Height <= 0 Then Return
+            Dim font = _host.Font
             Dim palette = KryptonManager.CurrentGlobalPalette
             Dim back = palette.GetBackColor1(PaletteBackStyle.HeaderForm, PaletteState.Normal)
             If Checked Then back = palette.ColorTable.ButtonSelectedHighlight
             Dim fore = If(back.GetBrightness() < 0.5F, Color.White, Color.Black)
-            Dim g = e.Graphics
-            Using b As New LinearGradientBrush(ClientRectangle, ControlPaint.Light(back), back, LinearGradientMode.Vertical)
-                g.FillRectangle(b, ClientRectangle)
+            Using b As New LinearGradientBrush(r, ControlPaint.Light(back), back, LinearGradientMode.Vertical)
+                g.FillRectangle(b, r)
             End Using
             Using pen As New Pen(palette.GetBorderColor1(PaletteBorderStyle.GroupToolItemRibbonNC, PaletteState.Normal))
-                g.DrawLine(pen, 0, Height - 1, Width, Height - 1)
+                g.DrawLine(pen, r.Left, r.Bottom - 1, r.Right, r.Bottom - 1)
             End Using
-            If _bold Is Nothing Then _bold = New Font(Font, FontStyle.Bold)
+            If _boldOf IsNot font Then
+                _bold = New Font(font, FontStyle.Bold)
+                _boldOf = font
+            End If
 
-            Dim right = Width - 2
+            Dim right = r.Right - 2
             For Each spec In Far.Reverse()
                 If Not spec.Visible Then Continue For
                 Dim w = SpecWidth(spec)
-                spec.Bounds = New Rectangle(right - w, 2, w, Height - 5)
+                spec.Bounds = New Rectangle(right - w, r.Y + 2, w, r.Height - 5)
                 right -= w + 2
             Next
 
-            Dim x = 4
+            Dim x = r.X + 4
             If Values.Image IsNot Nothing Then
-                Dim side = Math.Min(Height - 6, Math.Max(Values.Image.Height, 16))
+                Dim side = Math.Min(r.Height - 6, Math.Max(Values.Image.Height, 16))
                 Dim w = Values.Image.Width * side \ Math.Max(1, Values.Image.Height)
-                If ImageOnly Then x = Math.Max(2, (Width - w) \ 2)
-                g.DrawImage(Values.Image, New Rectangle(x, (Height - side) \ 2, w, side))
+                If ImageOnly Then x = r.X + Math.Max(2, (r.Width - w) \ 2)
+                g.DrawImage(Values.Image, New Rectangle(x, r.Y + (r.Height - side) \ 2, w, side))
                 x += w + 4
             End If
-            If Not ImageOnly Then
+            If Not ImageOnly OrElse Values.Image Is Nothing Then
                 Dim flags = TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix
                 If Values.Heading <> "" Then
-                    Dim r As New Rectangle(x, 0, Math.Max(0, right - x), Height)
-                    TextRenderer.DrawText(g, Values.Heading, _bold, r, fore, flags)
+                    TextRenderer.DrawText(g, Values.Heading, _bold, New Rectangle(x, r.Y, Math.Max(0, right - x), r.Height), fore, flags)
                     x += TextRenderer.MeasureText(Values.Heading, _bold).Width + 4
                 End If
                 If Values.Description <> "" AndAlso x < right Then
-                    TextRenderer.DrawText(g, Values.Description, Font, New Rectangle(x, 0, right - x, Height), fore, flags)
-                    x += TextRenderer.MeasureText(Values.Description, Font).Width + 4
+                    TextRenderer.DrawText(g, Values.Description, font, New Rectangle(x, r.Y, right - x, r.Height), fore, flags)
+                    x += TextRenderer.MeasureText(Values.Description, font).Width + 4
                 End If
             End If
             For Each spec In Near
                 If Not spec.Visible Then Continue For
                 Dim w = SpecWidth(spec)
-                spec.Bounds = New Rectangle(x, 2, w, Height - 5)
+                spec.Bounds = New Rectangle(x, r.Y + 2, w, r.Height - 5)
                 x += w + 2
             Next
 
@@ -255,38 +256,66 @@ Namespace ComponentFactory.Krypton.Toolkit
                 x += 18
             End If
             Dim textColor = If(spec.Enabled, If(spec.Checked, Color.Black, fore), SystemColors.GrayText)
-            TextRenderer.DrawText(g, spec.Caption, Font, New Rectangle(x, r.Y, r.Right - x, r.Height), textColor,
+            TextRenderer.DrawText(g, spec.Caption, _host.Font, New Rectangle(x, r.Y, r.Right - x, r.Height), textColor,
                                   TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
         End Sub
 
-        Private Function HitTest(p As Point) As ButtonSpec
+        Friend Function HitTest(p As Point) As ButtonSpec
             Return Near.Concat(Far).FirstOrDefault(Function(s) s.Visible AndAlso s.Bounds.Contains(p))
         End Function
 
-        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
-            MyBase.OnMouseMove(e)
-            Dim hot = HitTest(e.Location)
+        Friend Sub MouseMove(p As Point)
+            Dim hot = If(Bounds.Contains(p), HitTest(p), Nothing)
             If hot IsNot _hot Then
                 _hot = hot
-                Invalidate()
+                _host.Invalidate(Bounds)
             End If
+        End Sub
+
+        ''' <summary>Clicks the enabled button at the point; True when the point is on a button.</summary>
+        Friend Function Click(p As Point) As Boolean
+            If Not Bounds.Contains(p) Then Return False
+            Dim spec = HitTest(p)
+            If spec IsNot Nothing AndAlso spec.Enabled Then spec.PerformClick()
+            Return spec IsNot Nothing
+        End Function
+    End Class
+
+    ''' <summary>A control that is one heading strip; BodyClick runs on a click beside its buttons.</summary>
+    <ToolboxItem(False)>
+    Friend Class HeaderStrip
+        Inherits Control
+
+        Friend ReadOnly Painter As HeaderPainter
+        Friend BodyClick As Action
+
+        Friend Sub New(values As HeaderValues)
+            SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
+            SetStyle(ControlStyles.Selectable Or ControlStyles.StandardDoubleClick, False)
+            TabStop = False
+            Painter = New HeaderPainter(Me, values)
+            Dock = DockStyle.Top
+            Height = Painter.Height
+        End Sub
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Painter.Bounds = ClientRectangle
+            Painter.Paint(e.Graphics)
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            Painter.MouseMove(e.Location)
         End Sub
 
         Protected Overrides Sub OnMouseLeave(e As EventArgs)
             MyBase.OnMouseLeave(e)
-            _hot = Nothing
-            Invalidate()
+            Painter.MouseMove(New Point(-1, -1))
         End Sub
 
         Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
             MyBase.OnMouseClick(e)
-            If e.Button <> MouseButtons.Left Then Return
-            Dim spec = HitTest(e.Location)
-            If spec Is Nothing Then
-                BodyClick?.Invoke()
-            ElseIf spec.Enabled Then
-                spec.PerformClick()
-            End If
+            If e.Button = MouseButtons.Left AndAlso Not Painter.Click(e.Location) Then BodyClick?.Invoke()
         End Sub
     End Class
 
@@ -294,41 +323,41 @@ Namespace ComponentFactory.Krypton.Toolkit
     Public Class KryptonHeader
         Inherits Control
 
-        Private ReadOnly _strip As HeaderStrip
-
         Public Sub New()
             Values = New HeaderValues()
-            _strip = New HeaderStrip(Values) With {.Dock = DockStyle.Fill}
-            ButtonSpecs = New ButtonSpecCollection(Of ButtonSpecAny)(_strip)
-            _strip.Far = ButtonSpecs
-            Controls.Add(_strip)
-            Size = New Size(200, _strip.Height)
+            Dim strip As New HeaderStrip(Values) With {.Dock = DockStyle.Fill}
+            ButtonSpecs = New ButtonSpecCollection(Of ButtonSpecAny)(strip)
+            strip.Painter.Far = ButtonSpecs
+            Controls.Add(strip)
+            Size = New Size(200, strip.Height)
         End Sub
 
         Public ReadOnly Property Values As HeaderValues
         Public ReadOnly Property ButtonSpecs As ButtonSpecCollection(Of ButtonSpecAny)
     End Class
 
-    ''' <summary>A group with a heading strip above its Panel and a second one below it.</summary>
+    ''' <summary>
+    ''' A group with a heading strip above its Panel and a second one below it, both drawn by the
+    ''' group, whose only child control is the Panel.
+    ''' </summary>
     Public Class KryptonHeaderGroup
         Inherits VisualControlContainment
 
-        Private ReadOnly _primary As HeaderStrip
-        Private ReadOnly _secondary As HeaderStrip
+        Private ReadOnly _primary As HeaderPainter
+        Private ReadOnly _secondary As HeaderPainter
+        Private _headerVisibleSecondary As Boolean = True
 
         Public Sub New()
-            Padding = New Padding(1)
+            SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
             Panel = New KryptonPanel() With {.Dock = DockStyle.Fill}
             ValuesPrimary = New HeaderValues()
             ValuesSecondary = New HeaderValues()
-            _primary = New HeaderStrip(ValuesPrimary)
-            _secondary = New HeaderStrip(ValuesSecondary) With {.Dock = DockStyle.Bottom}
-            ButtonSpecs = New ButtonSpecCollection(Of ButtonSpecHeaderGroup)(_primary)
+            _primary = New HeaderPainter(Me, ValuesPrimary)
+            _secondary = New HeaderPainter(Me, ValuesSecondary)
+            ButtonSpecs = New ButtonSpecCollection(Of ButtonSpecHeaderGroup)(Me)
             _primary.Far = ButtonSpecs
-            AddHandler _primary.MouseDoubleClick, Sub(sender, e) OnMouseDoubleClick(e)
+            SetPadding()
             Controls.Add(Panel)
-            Controls.Add(_primary)
-            Controls.Add(_secondary)
         End Sub
 
         Public ReadOnly Property Panel As KryptonPanel
@@ -343,23 +372,62 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public Property AutoCollapseArrow As Boolean
         Public Property AllowButtonSpecToolTips As Boolean
         Public Property PaletteMode As PaletteMode
-        Public Property CollapseTarget As HeaderGroupCollapsedTarget
 
         <DefaultValue(True)>
         Public Property HeaderVisibleSecondary As Boolean
             Get
-                Return _secondary.Visible
+                Return _headerVisibleSecondary
             End Get
             Set(value As Boolean)
-                _secondary.Visible = value
+                _headerVisibleSecondary = value
+                SetPadding()
             End Set
         End Property
 
+        Public Property CollapseTarget As HeaderGroupCollapsedTarget
+
+        Private Sub SetPadding()
+            Padding = New Padding(1, _primary.Height + 1, 1, If(_headerVisibleSecondary, _secondary.Height, 0) + 1)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            MyBase.OnFontChanged(e)
+            SetPadding()
+        End Sub
+
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
+            _primary.Bounds = New Rectangle(1, 1, Width - 2, _primary.Height)
+            _primary.Paint(e.Graphics)
+            If _headerVisibleSecondary Then
+                _secondary.Bounds = New Rectangle(1, Height - 1 - _secondary.Height, Width - 2, _secondary.Height)
+                _secondary.Paint(e.Graphics)
+            End If
             Using pen As New Pen(KryptonManager.CurrentGlobalPalette.GetBorderColor1(GroupBorderStyle, PaletteState.Normal))
                 e.Graphics.DrawRectangle(pen, 0, 0, Width - 1, Height - 1)
             End Using
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            _primary.MouseMove(e.Location)
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            _primary.MouseMove(New Point(-1, -1))
+        End Sub
+
+        Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
+            MyBase.OnMouseClick(e)
+            If e.Button = MouseButtons.Left Then _primary.Click(e.Location)
+        End Sub
+
+        ''' <summary>A second quick click on a button is a click; elsewhere it is a double click.</summary>
+        Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
+            If e.Button = MouseButtons.Left AndAlso _primary.Click(e.Location) Then Return
+            MyBase.OnMouseDoubleClick(e)
         End Sub
     End Class
 
