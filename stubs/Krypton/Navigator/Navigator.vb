@@ -398,38 +398,45 @@ Namespace ComponentFactory.Krypton.Navigator
             _strip.Painter.Far = far
             _strip.Invalidate()
 
-            For Each c In _stack.Controls.Cast(Of Control).ToList()
-                c.Dispose()
-            Next
             Panel.Visible = Not mini
             _stack.Visible = Outlook
             _stack.Dock = If(mini, DockStyle.Fill, DockStyle.Bottom)
-            If Outlook Then
-                For Each page In Pages.Where(Function(p) p.Visible).Reverse()
+            Dim offered = If(Outlook, Pages.Where(Function(p) p.Visible).ToList(), New List(Of KryptonPage))
+            Dim shown = _stack.Controls.Cast(Of Control).Reverse().Select(Function(c) DirectCast(c.Tag, KryptonPage)).ToList()
+            If Not offered.SequenceEqual(shown) Then
+                For Each c In _stack.Controls.Cast(Of Control).ToList()
+                    c.Dispose()
+                Next
+                For Each page In offered.AsEnumerable().Reverse()
                     Dim p = page
-                    Dim values As New HeaderValues With {.Heading = page.Text, .Image = page.ImageSmall}
-                    Dim strip As New HeaderStrip(values)
-                    strip.Painter.Checked = page Is _selected
-                    strip.Painter.ImageOnly = mini
+                    Dim strip As New HeaderStrip(New HeaderValues) With {.Tag = page}
                     strip.BodyClick = Sub() PageButtonClick(p, strip)
                     _stack.Controls.Add(strip)
                 Next
-                If Not mini Then _stack.Height = _stack.Controls.Cast(Of Control).Sum(Function(c) c.Height)
             End If
+            For Each strip In _stack.Controls.Cast(Of HeaderStrip)
+                Dim page = DirectCast(strip.Tag, KryptonPage)
+                strip.Painter.Values.Heading = page.Text
+                strip.Painter.Values.Image = page.ImageSmall
+                strip.Painter.Checked = page Is _selected
+                strip.Painter.ImageOnly = mini
+            Next
+            If Outlook AndAlso Not mini Then _stack.Height = _stack.Controls.Cast(Of Control).Sum(Function(c) c.Height)
             If mini Then _stack.BringToFront() Else Panel.BringToFront()
             ResumeLayout()
         End Sub
 
         Private Sub PageButtonClick(page As KryptonPage, strip As Control)
+            Dim beside = strip.PointToScreen(New Point(strip.Width, 0))
             SelectedPage = page
-            If _mode = NavigatorMode.OutlookMini Then ShowPopup(page, strip)
+            If _mode = NavigatorMode.OutlookMini Then ShowPopup(page, beside)
         End Sub
 
         ''' <summary>Shows a page beside its button until the popup loses the focus.</summary>
-        Private Sub ShowPopup(page As KryptonPage, strip As Control)
+        Private Sub ShowPopup(page As KryptonPage, location As Point)
             Dim popup As New Form With {.FormBorderStyle = FormBorderStyle.None, .ShowInTaskbar = False,
                 .StartPosition = FormStartPosition.Manual, .Size = New Size(Math.Max(page.MinimumSize.Width, 200), Math.Max(page.MinimumSize.Height, 200)),
-                .Location = strip.PointToScreen(New Point(strip.Width, 0))}
+                .Location = location}
             popup.Controls.Add(page)
             CType(page, Control).Visible = True
             AddHandler popup.Deactivate, Sub() popup.Close()
