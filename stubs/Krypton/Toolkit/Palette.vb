@@ -3,7 +3,6 @@
 ' repaints every open form.
 Imports System.ComponentModel
 Imports System.Reflection
-Imports System.Xml.Linq
 
 Namespace ComponentFactory.Krypton.Toolkit
 

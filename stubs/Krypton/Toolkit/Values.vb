@@ -1,12 +1,10 @@
 ' Stand-in for the Krypton Toolkit: the value and state objects that the controls expose
 ' (Values, ValuesPrimary, StateCommon ...). Each keeps what is set; the controls draw from the
 ' few that change what is seen (texts, images, fonts).
-Imports System.ComponentModel
 
 Namespace ComponentFactory.Krypton.Toolkit
 
     ''' <summary>Text, extra text and image of a label, check box, radio button or button.</summary>
-    <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class ContentValues
         Private ReadOnly _owner As Control
         Private _extraText As String = ""
@@ -65,7 +63,6 @@ Namespace ComponentFactory.Krypton.Toolkit
     End Class
 
     ''' <summary>Heading, description and image of a header.</summary>
-    <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class HeaderValues
         Private _heading As String = ""
         Private _description As String = ""
