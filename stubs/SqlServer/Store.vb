@@ -201,6 +201,8 @@ Public Module Values
         Select Case t.Name
             Case "int", "bigint", "smallint", "tinyint", "bit", "decimal", "numeric", "money", "smallmoney", "float", "real"
                 Dim n As Double? = Number(v)
+                ' T-SQL reads a blank string as 0 for the integer types.
+                If Not n.HasValue AndAlso t.Name.EndsWith("int") AndAlso TypeOf v Is String AndAlso CStr(v).Trim = "" Then n = 0
                 If Not n.HasValue Then
                     If TypeOf v Is DateTime Then Return (CDate(v) - New DateTime(1900, 1, 1)).TotalDays
                     Throw New TsqlException("Conversion failed when converting the value '" & Text(v) & "' to data type " & t.Name & ".")
