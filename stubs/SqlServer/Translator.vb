@@ -200,6 +200,14 @@ Public Class Translator
                     Else
                         out.Add(k.Text)
                     End If
+                Case TokenKind.Num
+                    ' T-SQL compares a number with text as numbers ('00001' = 1); SQLite would
+                    ' compare the number as text unless it has numeric affinity.
+                    If i > from AndAlso t(i - 1).Is_("=", "<>", "!=", "<", ">", "<=", ">=") Then
+                        out.Add("CAST(" & k.Text & " AS NUMERIC)")
+                    Else
+                        out.Add(k.Text)
+                    End If
                 Case Else
                     out.Add(k.Text)
             End Select
