@@ -48,7 +48,7 @@ Namespace Janus.Windows.GridEX
         Public Event CellUpdated As EventHandler(Of ColumnActionEventArgs)
         Public Event EditingCell As EventHandler(Of EditingCellEventArgs)
         Public Event RowCheckStateChanged As EventHandler(Of RowCheckStateChangeEventArgs)
-        Public Shadows Event [Error] As EventHandler(Of ErrorEventArgs)
+        Public Event [Error] As EventHandler(Of ErrorEventArgs)
 
         Public Sub New()
             VirtualMode = True
@@ -92,6 +92,15 @@ Namespace Janus.Windows.GridEX
 
         Private Sub Bind()
             If _listChanges IsNot Nothing Then RemoveHandler _listChanges.ListChanged, AddressOf List_Changed
+            ReadList()
+            _listChanges = TryCast(_list, IBindingList)
+            If _listChanges IsNot Nothing Then AddHandler _listChanges.ListChanged, AddressOf List_Changed
+            HookManager()
+            Restructure()
+        End Sub
+
+        ''' <summary>The bound list; a source that is only enumerable is read into a list of its items.</summary>
+        Private Sub ReadList()
             Dim l As Object = If(_dataSource Is Nothing, Nothing, ListBindingHelper.GetList(_dataSource))
             If TypeOf l Is IList Then
                 _list = CType(l, IList)
@@ -100,16 +109,15 @@ Namespace Janus.Windows.GridEX
             Else
                 _list = Nothing
             End If
-            _listChanges = TryCast(_list, IBindingList)
-            If _listChanges IsNot Nothing Then AddHandler _listChanges.ListChanged, AddressOf List_Changed
-            HookManager()
-            Restructure()
         End Sub
 
-        ''' <summary>Reads the item properties again; builds the columns if there are none yet, else shows the rows again.</summary>
+        ''' <summary>
+        ''' Reads the item properties again. The columns are built anew when none of them is bound to
+        ''' one of these properties (a first binding, or items of another kind); otherwise they stay.
+        ''' </summary>
         Private Sub Restructure()
             _props = If(_list Is Nothing, Nothing, ListBindingHelper.GetListItemProperties(_list))
-            If _root Is Nothing OrElse _root.Columns.Count = 0 Then
+            If _root Is Nothing OrElse Not _root.Columns.Any(Function(c) FindProperty(c) IsNot Nothing) Then
                 RetrieveStructure()
                 Return
             End If
@@ -209,6 +217,7 @@ Namespace Janus.Windows.GridEX
         Public Sub Refetch()
             Dim keep As GridEXRow = CurrentRow
             Dim keepItem As Object = If(keep Is Nothing, Nothing, keep.DataRow)
+            If TypeOf _list Is ArrayList AndAlso _list IsNot _dataSource Then ReadList()
             _rows.Clear()
             If _root IsNot Nothing AndAlso _list IsNot Nothing Then
                 Dim filters As New List(Of GridEXFilterCondition)
@@ -526,7 +535,7 @@ Namespace Janus.Windows.GridEX
             Return Convert.ToString(value, CultureInfo.CurrentCulture)
         End Function
 
-        Private Shared Function ToBoolean(ByVal value As Object) As Boolean
+        Friend Shared Function ToBoolean(ByVal value As Object) As Boolean
             If value Is Nothing OrElse IsDBNull(value) Then Return False
             Try
                 Return Convert.ToBoolean(value, CultureInfo.CurrentCulture)
@@ -588,7 +597,7 @@ Namespace Janus.Windows.GridEX
 
 #Region " Columns shown "
 
-        Private Shared Function IsCheckColumn(ByVal c As GridEXColumn) As Boolean
+        Friend Shared Function IsCheckColumn(ByVal c As GridEXColumn) As Boolean
             Return c.ActAsSelector OrElse c.EditType = EditType.CheckBox OrElse c.DataTypeCode = TypeCode.Boolean
         End Function
 
@@ -808,6 +817,12 @@ Namespace Janus.Windows.GridEX
             If e.Exception IsNot Nothing Then OnError(e.Exception)
         End Sub
 
+        ' A right click makes the clicked cell current, so the context menu acts on it.
+        Protected Overrides Sub OnCellMouseDown(ByVal e As DataGridViewCellMouseEventArgs)
+            MyBase.OnCellMouseDown(e)
+            If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso Not IsCurrentCellInEditMode Then MoveTo(e.RowIndex, e.ColumnIndex)
+        End Sub
+
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
             Dim r As GridEXRow = DisplayRow(e.RowIndex)
@@ -823,10 +838,18 @@ Namespace Janus.Windows.GridEX
                 If IsCurrentCellInEditMode Then EndEdit()
                 Dim e As New KeyEventArgs(keyData)
                 OnKeyDown(e)
-                If Not e.Handled AndAlso EnterKeyBehavior <> EnterKeyBehavior.None AndAlso Not IsDisposed Then ProcessTabKey(Keys.Tab)
+                If Not e.Handled AndAlso Not IsDisposed Then ProcessDataGridViewKey(e)
                 Return True
             End If
             Return MyBase.ProcessDialogKey(keyData)
+        End Function
+
+        Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+            If e.KeyCode = Keys.Enter AndAlso e.Modifiers = Keys.None Then
+                If EnterKeyBehavior <> EnterKeyBehavior.None Then ProcessTabKey(Keys.Tab)
+                Return True
+            End If
+            Return MyBase.ProcessDataGridViewKey(e)
         End Function
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)

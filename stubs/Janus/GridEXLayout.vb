@@ -99,13 +99,19 @@ Namespace Janus.Windows.GridEX
                 y += h
                 While _next < _rows.Count AndAlso y + h <= area.Bottom
                     Dim r As GridEXRow = _rows(_next)
-                    PrintLine(e.Graphics, cols, scale, area.Left, y, h, If(r.RowType = RowType.TotalRow, bold, font), Function(c) r.Cells(c).Text)
+                    PrintLine(e.Graphics, cols, scale, area.Left, y, h, If(r.RowType = RowType.TotalRow, bold, font), Function(c) CellText(r, c))
                     y += h
                     _next += 1
                 End While
             End Using
             e.HasMorePages = _next < _rows.Count
         End Sub
+
+        ''' <summary>A cell as printed; check boxes print as X when checked.</summary>
+        Private Shared Function CellText(ByVal r As GridEXRow, ByVal c As GridEXColumn) As String
+            If Not GridEX.IsCheckColumn(c) Then Return r.Cells(c).Text
+            Return If(r.RowType = RowType.Record AndAlso GridEX.ToBoolean(r.Cells(c).Value), "X", String.Empty)
+        End Function
 
         Private Shared Sub PrintLine(ByVal g As Graphics, ByVal cols As List(Of GridEXColumn), ByVal scale As Single, ByVal x As Single, ByVal y As Single, ByVal h As Single, ByVal font As Font, ByVal text As Func(Of GridEXColumn, String))
             For Each c As GridEXColumn In cols
