@@ -626,6 +626,8 @@ Namespace Janus.Windows.GridEX
                 For Each c As GridEXColumn In _root.Columns.Order.Where(Function(x) x.Visible)
                     Dim dc As DataGridViewColumn = If(IsCheckColumn(c), CType(New DataGridViewCheckBoxColumn(), DataGridViewColumn), New DataGridViewTextBoxColumn())
                     dc.Tag = c
+                    ' The selector is toggled by a click (see OnCellMouseClick), not edited.
+                    dc.ReadOnly = c.ActAsSelector
                     dc.Name = c.Key
                     dc.HeaderText = c.Caption
                     dc.ToolTipText = c.HeaderToolTip
@@ -744,9 +746,7 @@ Namespace Janus.Windows.GridEX
                 Case RowType.FilterRow
                     Return True
                 Case RowType.Record
-                    ' Checking rows is not editing data, so the selector works on read-only grids too.
-                    If c.ActAsSelector Then Return True
-                    Return AllowEdit <> InheritableBoolean.False AndAlso Writable(c)
+                    Return Not c.ActAsSelector AndAlso AllowEdit <> InheritableBoolean.False AndAlso Writable(c)
                 Case RowType.NewRecord
                     Return Not c.ActAsSelector AndAlso Writable(c)
             End Select
@@ -815,6 +815,13 @@ Namespace Janus.Windows.GridEX
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             e.ThrowException = False
             If e.Exception IsNot Nothing Then OnError(e.Exception)
+        End Sub
+
+        ' Checking rows is not editing data, so the selector works on read-only grids too.
+        Protected Overrides Sub OnCellMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+            MyBase.OnCellMouseClick(e)
+            Dim r As GridEXRow = DisplayRow(e.RowIndex), c As GridEXColumn = ColumnAt(e.ColumnIndex)
+            If e.Button = MouseButtons.Left AndAlso r IsNot Nothing AndAlso c IsNot Nothing AndAlso c.ActAsSelector AndAlso r.RowType = RowType.Record Then r.IsChecked = Not r.IsChecked
         End Sub
 
         ' A right click makes the clicked cell current, so the context menu acts on it.

@@ -6,6 +6,7 @@ Imports System.Globalization
 Namespace Janus.Windows.GridEX
 
     ''' <summary>Colours and font settings laid over a cell; empty values leave the cell as it is.</summary>
+    <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class GridEXFormatStyle
         Public Property Key As String = String.Empty
         Public Property BackColor As Color = Color.Empty
