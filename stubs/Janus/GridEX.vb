@@ -216,7 +216,11 @@ Namespace Janus.Windows.GridEX
         ''' <summary>Reads the bound list again and shows its items through the filters and the sort.</summary>
         Public Sub Refetch()
             Dim keep As GridEXRow = CurrentRow
-            Dim keepItem As Object = If(keep Is Nothing, Nothing, keep.DataRow)
+            Refetch(If(keep Is Nothing, Nothing, keep.DataRow), keep Is Nothing)
+        End Sub
+
+        ''' <summary>Shows the rows again; the item that was current stays current, else a fresh grid starts on its first record.</summary>
+        Private Sub Refetch(ByVal keepItem As Object, ByVal fresh As Boolean)
             If TypeOf _list Is ArrayList AndAlso _list IsNot _dataSource Then ReadList()
             _rows.Clear()
             If _root IsNot Nothing AndAlso _list IsNot Nothing Then
@@ -248,6 +252,8 @@ Namespace Janus.Windows.GridEX
             If keepItem IsNot Nothing Then
                 Dim r As GridEXRow = _rows.FirstOrDefault(Function(x) x.DataRow Is keepItem)
                 If r IsNot Nothing Then MoveTo(DisplayIndex(r), CurrentCellAddress.X)
+            ElseIf fresh AndAlso _rows.Count > 0 Then
+                MoveTo(DisplayIndex(_rows(0)), 0)
             End If
         End Sub
 
@@ -613,6 +619,10 @@ Namespace Janus.Windows.GridEX
         Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
             MyBase.OnHandleCreated(e)
             EnsureColumns()
+            ' Once shown, the grid starts on its first record rather than on the filter row.
+            BeginInvoke(New MethodInvoker(Sub()
+                                              If FilterRowShown AndAlso CurrentCellAddress.Y <= 0 AndAlso _rows.Count > 0 AndAlso Not IsCurrentCellInEditMode Then MoveTo(1, Math.Max(0, CurrentCellAddress.X))
+                                          End Sub))
         End Sub
 
         ''' <summary>One DataGridView column for each visible column, in Position order.</summary>
@@ -968,9 +978,10 @@ Namespace Janus.Windows.GridEX
             End Get
             Set(ByVal value As FilterMode)
                 If value = _filterMode Then Return
+                Dim keep As GridEXRow = CurrentRow
                 _filterMode = value
                 _filterTexts.Clear()
-                Refetch()
+                Refetch(If(keep Is Nothing, Nothing, keep.DataRow), keep Is Nothing)
             End Set
         End Property
 
