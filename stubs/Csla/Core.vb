@@ -120,7 +120,7 @@ Namespace Csla.Core
       End Get
     End Property
 
-    Protected ReadOnly Property IsChild() As Boolean
+    Friend ReadOnly Property IsChild() As Boolean
       Get
         Return _isChild
       End Get
@@ -159,11 +159,6 @@ Namespace Csla.Core
       MarkClean()
     End Sub
 
-    Protected Sub MarkDeleted()
-      _isDeleted = True
-      MarkDirty(True)
-    End Sub
-
     ''' <summary>Marks the object changed and has the bound controls refresh every value.</summary>
     Protected Sub MarkDirty()
       MarkDirty(False)
@@ -184,13 +179,8 @@ Namespace Csla.Core
 
     ''' <summary>Marks a child as deleted when its list lets it go.</summary>
     Friend Sub DeleteChild()
-      MarkDeleted()
-    End Sub
-
-    ''' <summary>Marks a root object for deletion; the next Save deletes it.</summary>
-    Public Sub Delete()
-      If _isChild Then Throw New NotSupportedException("A child object is deleted through its parent list.")
-      MarkDeleted()
+      _isDeleted = True
+      MarkDirty(True)
     End Sub
 
 #End Region

@@ -64,10 +64,6 @@ Namespace Csla.Data
       Return New SmartDate(Convert.ToDateTime(value), minIsEmpty)
     End Function
 
-    Public Sub Close()
-      _reader.Close()
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
       _reader.Dispose()
     End Sub

@@ -14,6 +14,12 @@ Namespace Csla
     Private ReadOnly _stateStack As New Stack(Of C()())
     <NonSerialized()> Private _removingItem As EventHandler(Of Core.RemovingItemEventArgs)
 
+    ''' <summary>A list that makes its own new children (overrides AddNewCore) lets bound grids add rows.</summary>
+    Protected Sub New()
+      Dim addNew As MethodInfo = Me.GetType().GetMethod("AddNewCore", BindingFlags.Instance Or BindingFlags.NonPublic)
+      If addNew.DeclaringType IsNot GetType(BindingList(Of C)) Then AllowNew = True
+    End Sub
+
     ''' <summary>The removed children that were already stored, waiting for their delete.</summary>
     Protected ReadOnly Property DeletedList() As List(Of C)
       Get
@@ -30,12 +36,6 @@ Namespace Csla
     Public Overridable ReadOnly Property IsValid() As Boolean
       Get
         Return Me.All(Function(child) child.IsValid)
-      End Get
-    End Property
-
-    Protected ReadOnly Property IsChild() As Boolean
-      Get
-        Return _isChild
       End Get
     End Property
 

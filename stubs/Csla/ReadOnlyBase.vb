@@ -18,9 +18,6 @@ Namespace Csla
       Return CanReadProperty(propertyName)
     End Function
 
-    Protected Overridable Sub AddAuthorizationRules()
-    End Sub
-
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
       If obj Is Nothing OrElse obj.GetType() IsNot Me.GetType() Then Return False
       Dim id As Object = GetIdValue()
