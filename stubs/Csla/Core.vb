@@ -343,13 +343,13 @@ Namespace Csla.Core
     End Sub
 
     ''' <summary>Returns to the state of the last BeginEdit; without one nothing changes.</summary>
-    Public Overridable Sub CancelEdit()
+    Public Sub CancelEdit()
       _bindingEdit = False
       UndoChanges()
     End Sub
 
     ''' <summary>Keeps the edits made since the last BeginEdit; without one nothing changes.</summary>
-    Public Overridable Sub ApplyEdit()
+    Public Sub ApplyEdit()
       _bindingEdit = False
       AcceptChanges()
     End Sub
@@ -384,10 +384,8 @@ Namespace Csla.Core
       Throw New NotSupportedException(Me.GetType().Name & " does not delete itself.")
     End Sub
 
-    Protected Friend Overridable Sub DataPortal_OnDataPortalInvoke(ByVal e As DataPortalEventArgs)
-    End Sub
-
-    Protected Friend Overridable Sub DataPortal_OnDataPortalInvokeComplete(ByVal e As DataPortalEventArgs)
+    ''' <summary>Called by the data portal when the object's data access has finished.</summary>
+    Protected Overridable Sub DataPortal_OnDataPortalInvokeComplete(ByVal e As DataPortalEventArgs)
     End Sub
 
     ''' <summary>Runs the insert, update or delete that the object's state calls for.</summary>

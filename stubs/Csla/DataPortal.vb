@@ -7,7 +7,7 @@ Namespace Csla
     Inherits Attribute
   End Class
 
-  ''' <summary>Passed to DataPortal_OnDataPortalInvoke and DataPortal_OnDataPortalInvokeComplete.</summary>
+  ''' <summary>Passed to DataPortal_OnDataPortalInvokeComplete.</summary>
   Public Class DataPortalEventArgs
     Inherits EventArgs
   End Class
@@ -82,15 +82,13 @@ Namespace Csla
       Return obj
     End Function
 
-    ''' <summary>Runs the work between the object's invoke hooks, as the server would.</summary>
+    ''' <summary>Runs the work as the server would, then the object's invoke-complete hook.</summary>
     Private Shared Function Run(ByVal obj As Object, ByVal operation As String, ByVal work As Action) As Object
       Dim location = ApplicationContext.ExecutionLocation
       ApplicationContext.SetExecutionLocation(ApplicationContext.ExecutionLocations.Server)
       Try
-        Dim e As New DataPortalEventArgs
-        CallHook(obj, "DataPortal_OnDataPortalInvoke", e)
         work()
-        CallHook(obj, "DataPortal_OnDataPortalInvokeComplete", e)
+        CallHook(obj, "DataPortal_OnDataPortalInvokeComplete", New DataPortalEventArgs)
         Return obj
       Catch ex As Exception
         Dim cause As Exception = ex
