@@ -9,6 +9,8 @@ Namespace Csla.Core
 
   ''' <summary>An object whose state can be copied and restored (BeginEdit, CancelEdit, ApplyEdit).</summary>
   Friend Interface IUndoableObject
+    ''' <summary>A child follows its parent's edits; references to other roots are left alone.</summary>
+    ReadOnly Property IsChildObject() As Boolean
     Sub CopyState()
     Sub UndoChanges()
     Sub AcceptChanges()
@@ -118,7 +120,7 @@ Namespace Csla.Core
       End Get
     End Property
 
-    Protected ReadOnly Property IsChild() As Boolean
+    Friend ReadOnly Property IsChild() As Boolean
       Get
         Return _isChild
       End Get
@@ -131,6 +133,17 @@ Namespace Csla.Core
       End Get
     End Property
 
+    Private ReadOnly Property IsChildObject() As Boolean Implements IUndoableObject.IsChildObject
+      Get
+        Return _isChild
+      End Get
+    End Property
+
+    Private Shared Function ChildOf(ByVal value As Object) As IUndoableObject
+      Dim child = TryCast(value, IUndoableObject)
+      Return If(child IsNot Nothing AndAlso child.IsChildObject, child, Nothing)
+    End Function
+
     Friend Sub SetParent(ByVal parent As Object)
       _parent = parent
     End Sub
@@ -138,7 +151,7 @@ Namespace Csla.Core
     Protected Friend Sub MarkNew()
       _isNew = True
       _isDeleted = False
-      MarkDirty()
+      MarkDirty(True)
     End Sub
 
     Protected Friend Sub MarkOld()
@@ -146,13 +159,14 @@ Namespace Csla.Core
       MarkClean()
     End Sub
 
-    Protected Sub MarkDeleted()
-      _isDeleted = True
-      MarkDirty()
+    ''' <summary>Marks the object changed and has the bound controls refresh every value.</summary>
+    Protected Sub MarkDirty()
+      MarkDirty(False)
     End Sub
 
-    Protected Sub MarkDirty()
+    Protected Sub MarkDirty(ByVal suppressEvent As Boolean)
       _isDirty = True
+      If Not suppressEvent Then OnPropertyChanged(String.Empty)
     End Sub
 
     Protected Sub MarkClean()
@@ -165,13 +179,8 @@ Namespace Csla.Core
 
     ''' <summary>Marks a child as deleted when its list lets it go.</summary>
     Friend Sub DeleteChild()
-      MarkDeleted()
-    End Sub
-
-    ''' <summary>Marks a root object for deletion; the next Save deletes it.</summary>
-    Public Sub Delete()
-      If _isChild Then Throw New NotSupportedException("A child object is deleted through its parent list.")
-      MarkDeleted()
+      _isDeleted = True
+      MarkDirty(True)
     End Sub
 
 #End Region
@@ -216,7 +225,7 @@ Namespace Csla.Core
     ''' <summary>Checks the property's rules, marks the object dirty and tells the bound controls.</summary>
     Protected Sub PropertyHasChanged(ByVal propertyName As String)
       _validationRules.CheckRules(propertyName)
-      MarkDirty()
+      MarkDirty(True)
       OnPropertyChanged(propertyName)
     End Sub
 
@@ -296,7 +305,7 @@ Namespace Csla.Core
       Dim state(fields.Count + 2) As Object
       For i As Integer = 0 To fields.Count - 1
         state(i) = fields(i).GetValue(Me)
-        If TypeOf state(i) Is IUndoableObject Then DirectCast(state(i), IUndoableObject).CopyState()
+        If ChildOf(state(i)) IsNot Nothing Then ChildOf(state(i)).CopyState()
       Next
       state(fields.Count) = _isNew
       state(fields.Count + 1) = _isDeleted
@@ -310,7 +319,7 @@ Namespace Csla.Core
       Dim fields = UndoableFields()
       For i As Integer = 0 To fields.Count - 1
         fields(i).SetValue(Me, state(i))
-        If TypeOf state(i) Is IUndoableObject Then DirectCast(state(i), IUndoableObject).UndoChanges()
+        If ChildOf(state(i)) IsNot Nothing Then ChildOf(state(i)).UndoChanges()
       Next
       _isNew = CBool(state(fields.Count))
       _isDeleted = CBool(state(fields.Count + 1))
@@ -323,8 +332,8 @@ Namespace Csla.Core
       If _stateStack.Count = 0 Then Return
       _stateStack.Pop()
       For Each f In UndoableFields()
-        Dim value = f.GetValue(Me)
-        If TypeOf value Is IUndoableObject Then DirectCast(value, IUndoableObject).AcceptChanges()
+        Dim child = ChildOf(f.GetValue(Me))
+        If child IsNot Nothing Then child.AcceptChanges()
       Next
     End Sub
 
@@ -334,13 +343,13 @@ Namespace Csla.Core
     End Sub
 
     ''' <summary>Returns to the state of the last BeginEdit; without one nothing changes.</summary>
-    Public Overridable Sub CancelEdit()
+    Public Sub CancelEdit()
       _bindingEdit = False
       UndoChanges()
     End Sub
 
     ''' <summary>Keeps the edits made since the last BeginEdit; without one nothing changes.</summary>
-    Public Overridable Sub ApplyEdit()
+    Public Sub ApplyEdit()
       _bindingEdit = False
       AcceptChanges()
     End Sub
@@ -375,10 +384,8 @@ Namespace Csla.Core
       Throw New NotSupportedException(Me.GetType().Name & " does not delete itself.")
     End Sub
 
-    Protected Friend Overridable Sub DataPortal_OnDataPortalInvoke(ByVal e As DataPortalEventArgs)
-    End Sub
-
-    Protected Friend Overridable Sub DataPortal_OnDataPortalInvokeComplete(ByVal e As DataPortalEventArgs)
+    ''' <summary>Called by the data portal when the object's data access has finished.</summary>
+    Protected Overridable Sub DataPortal_OnDataPortalInvokeComplete(ByVal e As DataPortalEventArgs)
     End Sub
 
     ''' <summary>Runs the insert, update or delete that the object's state calls for.</summary>
