@@ -120,7 +120,7 @@ Namespace Csla.Core
       End Get
     End Property
 
-    Protected ReadOnly Property IsChild() As Boolean
+    Friend ReadOnly Property IsChild() As Boolean
       Get
         Return _isChild
       End Get
@@ -159,11 +159,6 @@ Namespace Csla.Core
       MarkClean()
     End Sub
 
-    Protected Sub MarkDeleted()
-      _isDeleted = True
-      MarkDirty(True)
-    End Sub
-
     ''' <summary>Marks the object changed and has the bound controls refresh every value.</summary>
     Protected Sub MarkDirty()
       MarkDirty(False)
@@ -184,13 +179,8 @@ Namespace Csla.Core
 
     ''' <summary>Marks a child as deleted when its list lets it go.</summary>
     Friend Sub DeleteChild()
-      MarkDeleted()
-    End Sub
-
-    ''' <summary>Marks a root object for deletion; the next Save deletes it.</summary>
-    Public Sub Delete()
-      If _isChild Then Throw New NotSupportedException("A child object is deleted through its parent list.")
-      MarkDeleted()
+      _isDeleted = True
+      MarkDirty(True)
     End Sub
 
 #End Region
@@ -353,13 +343,13 @@ Namespace Csla.Core
     End Sub
 
     ''' <summary>Returns to the state of the last BeginEdit; without one nothing changes.</summary>
-    Public Overridable Sub CancelEdit()
+    Public Sub CancelEdit()
       _bindingEdit = False
       UndoChanges()
     End Sub
 
     ''' <summary>Keeps the edits made since the last BeginEdit; without one nothing changes.</summary>
-    Public Overridable Sub ApplyEdit()
+    Public Sub ApplyEdit()
       _bindingEdit = False
       AcceptChanges()
     End Sub
@@ -394,10 +384,8 @@ Namespace Csla.Core
       Throw New NotSupportedException(Me.GetType().Name & " does not delete itself.")
     End Sub
 
-    Protected Friend Overridable Sub DataPortal_OnDataPortalInvoke(ByVal e As DataPortalEventArgs)
-    End Sub
-
-    Protected Friend Overridable Sub DataPortal_OnDataPortalInvokeComplete(ByVal e As DataPortalEventArgs)
+    ''' <summary>Called by the data portal when the object's data access has finished.</summary>
+    Protected Overridable Sub DataPortal_OnDataPortalInvokeComplete(ByVal e As DataPortalEventArgs)
     End Sub
 
     ''' <summary>Runs the insert, update or delete that the object's state calls for.</summary>
