@@ -17,7 +17,7 @@ Namespace Security
         Public Sub New(ByVal server As SqlServerFixture)
             Call New RegRepository().SaveToRepository("C1PSM", server.ConnectionString, True)
             If SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM sys.objects WHERE name = 'SSINSTAL'", "") = 0 Then
-                SQLCommander.RunInsertUpdate("CREATE TABLE [dbo].[SSINSTAL] ([INS_TB] char(3) NOT NULL, [INS_KEY] char(61) NOT NULL, [SUN_DATA] char(960) NOT NULL, PRIMARY KEY ([INS_TB], [INS_KEY]))", "")
+                SQLCommander.RunInsertUpdate("CREATE TABLE [dbo].[SSINSTAL] ([INS_TB] char(3) NOT NULL, [INS_KEY] char(61) NOT NULL, [SUN_DATA] nchar(960) NOT NULL, PRIMARY KEY ([INS_TB], [INS_KEY]))", "")
             End If
             velvatixPrincipal.Logout()
         End Sub
