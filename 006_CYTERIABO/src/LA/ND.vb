@@ -533,14 +533,14 @@ Public Class ND
         myQueryList = NDInfoList.GetNDInfoList
     End Function
 
-    Public ReadOnly Property Code() As String Implements IGenPartObject.Code
+    Public ReadOnly Property Code() As String Implements IInfo.Code
         Get
             ' Code exposes the category only, not the sub-category.
             Return (_category)
         End Get
     End Property
 
-    Public Sub InvalidateCache() Implements IGenPartObject.InvalidateCache
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
         NDInfoList.InvalidateCache()
     End Sub
 
