@@ -7,7 +7,7 @@ Imports Csla.Validation
 Imports velvatix.Helper
 Imports velvatix.Helper.Parameter
 Imports velvatix.Helper.SatResourceProxy
-Imports CYTERIA.BO.TableSchema
+Imports velvatix.Security.TableSchema
 <Serializable()> _
 Public Class GP
     Inherits BusinessBase(Of GP)

@@ -118,6 +118,14 @@ Public Interface IQueryWorkSheet
     Function myCommands() As String()
     Function CommandOf(ByVal shortcut As String) As String
 End Interface
+''' <summary>
+''' Rule priorities: a rule runs before those of a higher number, and when it breaks they are
+''' skipped, so a Critical1 rule stops the rules of the default priority 0.
+''' </summary>
+Public Enum RulePriority
+    Critical1 = -1
+    Low = 1
+End Enum
 Public Enum velvatixPaymentType
     Payment = 1
     Debit = 2

@@ -9,7 +9,7 @@ Imports velvatix.Helper
 <Serializable()> _
    Public Class SMList
        Inherits Csla.BusinessListBase(Of SMList, SM)
-       Implements Interfaces.IQueryWorkSheet
+       Implements IQueryWorkSheet
 
 #Region " Authorization Rules "
        Private _DTB As String = String.Empty
@@ -246,7 +246,7 @@ WHERE (MOV.SchoolID = '<%= psmContext.SchoolID %>') AND MOV.[REG_DATE] &lt;= '<%
 #End Region
 
 #Region "IQueryWR"
-       Public Function CommandOf(ByVal shortcut As String) As String Implements Interfaces.IQueryWorkSheet.CommandOf
+       Public Function CommandOf(ByVal shortcut As String) As String Implements IQueryWorkSheet.CommandOf
            Select Case shortcut
                Case "I"
                    Return "StudentIn"
@@ -267,28 +267,28 @@ WHERE (MOV.SchoolID = '<%= psmContext.SchoolID %>') AND MOV.[REG_DATE] &lt;= '<%
            End Select
        End Function
 
-       Public Function ExtendedDescriptn() As String Implements Interfaces.IQueryWorkSheet.ExtendedDescriptn
+       Public Function ExtendedDescriptn() As String Implements IQueryWorkSheet.ExtendedDescriptn
            Return String.Empty
        End Function
 
-       Public Function IconName() As String Implements Interfaces.IQueryWorkSheet.IconName
+       Public Function IconName() As String Implements IQueryWorkSheet.IconName
            Return "ST"
        End Function
 
-       Public Function IsolatedFileName() As String Implements Interfaces.IQueryWorkSheet.IsolatedFileName
+       Public Function IsolatedFileName() As String Implements IQueryWorkSheet.IsolatedFileName
            Return "STMOV"
        End Function
 
-       Public Function myCommands() As String() Implements Interfaces.IQueryWorkSheet.myCommands
+       Public Function myCommands() As String() Implements IQueryWorkSheet.myCommands
            Return New String() {"StudentIn", "StudentOut", "StudentMove", "Amend", "PostRevision", _
                                 "|", "Select", "GenerateRevenue"}
        End Function
 
-       Public Function myFullName() As String Implements Interfaces.IQueryWorkSheet.myFullName
+       Public Function myFullName() As String Implements IQueryWorkSheet.myFullName
            Return Me.GetType.ToString
        End Function
 
-       Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements Interfaces.IQueryWorkSheet.PostRevision
+       Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements IQueryWorkSheet.PostRevision
            Dim RevisedList As SMList = New SMList()
            For Each child As SM In Me
                If child.IsDirty Then
@@ -300,7 +300,7 @@ WHERE (MOV.SchoolID = '<%= psmContext.SchoolID %>') AND MOV.[REG_DATE] &lt;= '<%
            Return RevisedList.Count
        End Function
 
-       Public Sub UnlockAll() Implements Interfaces.IQueryWorkSheet.UnlockAll
+       Public Sub UnlockAll() Implements IQueryWorkSheet.UnlockAll
 
        End Sub
 

@@ -8,7 +8,7 @@ Imports Csla
 <Serializable()> _
 Public Class STInfoList
     Inherits ReadOnlyListBase(Of STInfoList, STInfo)
-    Implements velvatix.BO.IQueryWorkSheet
+    Implements IQueryWorkSheet
 #Region " Shared Methods "
     Private Shared _list As STInfoList
     Private Shared _DTB As String = String.Empty
@@ -226,7 +226,7 @@ Public Class STInfoList
     ''' <summary>
     ''' "G" and "P" map to command names. Any other shortcut is returned unchanged.
     ''' </summary>
-    Public Function CommandOf(ByVal shortcut As String) As String Implements velvatix.BO.IQueryWorkSheet.CommandOf
+    Public Function CommandOf(ByVal shortcut As String) As String Implements IQueryWorkSheet.CommandOf
         Select Case shortcut
             Case "G"
                 Return "GenerateRevenue"
@@ -237,31 +237,31 @@ Public Class STInfoList
         End Select
     End Function
 
-    Public Function ExtendedDescriptn() As String Implements velvatix.BO.IQueryWorkSheet.ExtendedDescriptn
+    Public Function ExtendedDescriptn() As String Implements IQueryWorkSheet.ExtendedDescriptn
         Return String.Empty
     End Function
 
-    Public Function IconName() As String Implements velvatix.BO.IQueryWorkSheet.IconName
+    Public Function IconName() As String Implements IQueryWorkSheet.IconName
         Return "ST"
     End Function
 
-    Public Function IsolatedFileName() As String Implements velvatix.BO.IQueryWorkSheet.IsolatedFileName
+    Public Function IsolatedFileName() As String Implements IQueryWorkSheet.IsolatedFileName
         Return "STInfoSelector"
     End Function
 
-    Public Function myCommands() As String() Implements velvatix.BO.IQueryWorkSheet.myCommands
+    Public Function myCommands() As String() Implements IQueryWorkSheet.myCommands
         Return New String() {"GenerateRevenue", "Post"}
     End Function
 
-    Public Function myFullName() As String Implements velvatix.BO.IQueryWorkSheet.myFullName
+    Public Function myFullName() As String Implements IQueryWorkSheet.myFullName
         Return GetType(STInfoList).ToString
     End Function
 
-    Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements velvatix.BO.IQueryWorkSheet.PostRevision
+    Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements IQueryWorkSheet.PostRevision
         Return Nothing
     End Function
 
-    Public Sub UnlockAll() Implements velvatix.BO.IQueryWorkSheet.UnlockAll
+    Public Sub UnlockAll() Implements IQueryWorkSheet.UnlockAll
 
     End Sub
 

@@ -9,7 +9,7 @@ Imports Csla
 <Serializable()> _
 Public Class STList
     Inherits BusinessListBase(Of STList, ST)
-    Implements velvatix.BO.IQueryWorkSheet
+    Implements IQueryWorkSheet
 
 #Region " Business Methods "
     ''' <summary>
@@ -162,7 +162,7 @@ Public Class STList
     ''' <summary>
     ''' "EC" maps to EnrollToClass and "S" to Save. Any other shortcut is returned unchanged.
     ''' </summary>
-    Public Function CommandOf(ByVal shortcut As String) As String Implements velvatix.BO.IQueryWorkSheet.CommandOf
+    Public Function CommandOf(ByVal shortcut As String) As String Implements IQueryWorkSheet.CommandOf
         Select Case shortcut
             Case "EC"
                 Return "EnrollToClass"
@@ -173,23 +173,23 @@ Public Class STList
         End Select
     End Function
 
-    Public Function ExtendedDescriptn() As String Implements velvatix.BO.IQueryWorkSheet.ExtendedDescriptn
+    Public Function ExtendedDescriptn() As String Implements IQueryWorkSheet.ExtendedDescriptn
         Return String.Empty
     End Function
 
-    Public Function IconName() As String Implements velvatix.BO.IQueryWorkSheet.IconName
+    Public Function IconName() As String Implements IQueryWorkSheet.IconName
         Return "ST"
     End Function
 
-    Public Function IsolatedFileName() As String Implements velvatix.BO.IQueryWorkSheet.IsolatedFileName
+    Public Function IsolatedFileName() As String Implements IQueryWorkSheet.IsolatedFileName
         Return "STSelector"
     End Function
 
-    Public Function myCommands() As String() Implements velvatix.BO.IQueryWorkSheet.myCommands
+    Public Function myCommands() As String() Implements IQueryWorkSheet.myCommands
         Return New String() {"Amend", "PostRevision", "|", "Subscription", "EnrollToClass", "EnrollToSchool"}
     End Function
 
-    Public Function myFullName() As String Implements velvatix.BO.IQueryWorkSheet.myFullName
+    Public Function myFullName() As String Implements IQueryWorkSheet.myFullName
         Return "PSM.BO.ER"
     End Function
 
@@ -197,7 +197,7 @@ Public Class STList
     ''' NewSTList checks create permission, so posting also needs it. The list returned by Save is
     ''' what callers get back.
     ''' </summary>
-    Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements velvatix.BO.IQueryWorkSheet.PostRevision
+    Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements IQueryWorkSheet.PostRevision
         Dim postedList As STList = NewSTList()
         postedList = Save()
         Return postedList
@@ -205,7 +205,7 @@ Public Class STList
 
     End Function
 
-    Public Sub UnlockAll() Implements velvatix.BO.IQueryWorkSheet.UnlockAll
+    Public Sub UnlockAll() Implements IQueryWorkSheet.UnlockAll
 
     End Sub
 

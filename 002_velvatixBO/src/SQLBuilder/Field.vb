@@ -500,8 +500,8 @@ Public Class Field
         _Code = ParentCode & "\" & _Code
         _TreeCode = ParentCode & "\" & _TreeCode
     End Sub
-    Public Sub New(ByVal agregate As String, ByVal Code As String, ByVal name As String, _
-                       ByVal FType As String, Optional ByVal isAddin As Boolean = False)
+    Public Sub New(Optional ByVal agregate As String = "", Optional ByVal Code As String = "", Optional ByVal name As String = "", _
+                       Optional ByVal FType As String = "", Optional ByVal isAddin As Boolean = False)
         _Code = Code
         _TreeCode = Code
         _descriptn = name
