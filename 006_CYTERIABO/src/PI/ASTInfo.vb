@@ -5,6 +5,7 @@ Imports System.Data.SqlClient
 Imports velvatix.Helper
 Imports velvatix.Helper.SatResourceProxy
 Imports System.Text.RegularExpressions
+Imports CYTERIA.BO.PB
 
 Namespace PI
 <Serializable()> _
@@ -273,7 +274,7 @@ Public Class ASTInfo
         End If
     End Function
 
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements velvatix.Helper.IInfo.InvalidateCache
         ASTInfoList.InvalidateCache()
     End Sub
 

@@ -105,7 +105,7 @@ Namespace PI
         ''' This clears the shared IRInfoList and ASTInfoList caches for all callers, not only for
         ''' this item.
         ''' </summary>
-        Public Sub InvalidateCache()
+        Public Sub InvalidateCache() Implements velvatix.Helper.IInfo.InvalidateCache
             CYTERIA.BO.PB.IRInfoList.InvalidateCache()
             ASTInfoList.InvalidateCache()
         End Sub

@@ -1,7 +1,6 @@
 Imports Csla
 Imports velvatix.BO
 Imports velvatix.Helper
-Imports velvatix.Helper.iVariableBag
 Imports System.Text
 Imports velvatix.BO.XMLTransRouter
 Imports System.Xml
@@ -773,6 +772,11 @@ Namespace PI
             Return New IA(dr)
         End Function
 
+        Private Sub New(ByVal dr As Csla.Data.SafeDataReader)
+            MarkAsChild()
+            Fetch(dr)
+        End Sub
+
         Private Sub Fetch(ByVal dr As Csla.Data.SafeDataReader)
             FetchObject(dr)
             ' A loaded line counts as existing and clean, so saving it unchanged does nothing.
@@ -828,7 +832,7 @@ Namespace PI
             _poValue = dr.GetDecimal("PO_VALUE")
         End Sub
 
-        Friend Sub Insert(ByVal cn As Data.SqlClient.SqlConnection, ByVal parent As IAList)
+        Friend Sub Insert(ByVal cn As System.Data.SqlClient.SqlConnection, ByVal parent As IAList)
             If Not IsDirty Then Return
 
             ' If we're not dirty then don't update the database.
@@ -836,9 +840,9 @@ Namespace PI
             ' Marked old after the insert, so the next save runs an update instead.
             MarkOld()
         End Sub
-        Private Sub ExecuteInsert(ByVal cn As Data.SqlClient.SqlConnection, ByVal parent As IAList)
+        Private Sub ExecuteInsert(ByVal cn As System.Data.SqlClient.SqlConnection, ByVal parent As IAList)
             'Create DBOs object
-            Using cmdO As Data.SqlClient.SqlCommand = cn.CreateCommand
+            Using cmdO As System.Data.SqlClient.SqlCommand = cn.CreateCommand
                 cmdO.CommandType = CommandType.StoredProcedure
                 ' The procedure name comes from the parent's _DTB. For example, "ABC" gives
                 ' "velvatix_ABCMOV_Insert".
@@ -855,7 +859,7 @@ Namespace PI
         ''' is always "M" and MM_KEY_ID is always "D", whatever was fetched. Quantity and values go
         ''' out signed by RiInd.
         ''' </summary>
-        Private Sub AddInsertParameters(ByVal cm As Data.SqlClient.SqlCommand, ByVal parent As IAList)
+        Private Sub AddInsertParameters(ByVal cm As System.Data.SqlClient.SqlCommand, ByVal parent As IAList)
             cm.Parameters.AddWithValue("@REC_TYPE", "M")
             cm.Parameters.AddWithValue("@MVMNT_REF", _mvmntRef)
             cm.Parameters.AddWithValue("@MVMNT_LINE", _mvmntLine)
@@ -901,7 +905,7 @@ Namespace PI
             cm.Parameters.AddWithValue("@PO_VALUE", _poValue)
         End Sub
 
-        Friend Sub Update(ByVal cn As Data.SqlClient.SqlConnection, ByVal parent As IAList)
+        Friend Sub Update(ByVal cn As System.Data.SqlClient.SqlConnection, ByVal parent As IAList)
             If Not Me.IsDirty Then Return
 
             ' If we're not dirty then don't update the database
@@ -912,8 +916,8 @@ Namespace PI
 
         End Sub
 
-        Private Sub ExecuteUpdate(ByVal cn As Data.SqlClient.SqlConnection, ByVal parent As IAList)
-            Using cmdO As Data.SqlClient.SqlCommand = cn.CreateCommand
+        Private Sub ExecuteUpdate(ByVal cn As System.Data.SqlClient.SqlConnection, ByVal parent As IAList)
+            Using cmdO As System.Data.SqlClient.SqlCommand = cn.CreateCommand
                 cmdO.CommandType = CommandType.StoredProcedure
                 cmdO.CommandText = String.Format("velvatix_{0}MOV_Update", parent._DTB)
                 AddInsertParameters(cmdO, parent)
@@ -927,7 +931,7 @@ Namespace PI
         ''' A new line has no row yet, so only saved dirty lines reach the delete. Afterwards the
         ''' line is marked new, so saving it again would insert.
         ''' </summary>
-        Friend Sub DeleteSelf(ByVal cn As Data.SqlClient.SqlConnection, ByVal parent As IAList)
+        Friend Sub DeleteSelf(ByVal cn As System.Data.SqlClient.SqlConnection, ByVal parent As IAList)
             ' if we're not dirty then don't update the database
             If Not Me.IsDirty Then Return
 
@@ -937,7 +941,7 @@ Namespace PI
             MarkNew()
         End Sub
 
-        Private Sub ExecuteDelete(ByVal cn As Data.SqlClient.SqlConnection, ByVal parent As IAList)
+        Private Sub ExecuteDelete(ByVal cn As System.Data.SqlClient.SqlConnection, ByVal parent As IAList)
         End Sub
 
 #End Region
@@ -984,12 +988,12 @@ Namespace PI
             ' The configured rule sets the order in which receipts are consumed. Any other rule
             ' keeps the order the pickable list was returned in.
             Select Case ICContext.IARule(Me)
-                Case IARule.First_In_First_Out
+                Case IARule.FIFO
                     'Using LINQ, sort them by MvmntDay (FIFO)
                     sortedList = (From _IA In ReceiptIALines Order By _IA._mvmntDate.Date Ascending Select _IA)
-                Case IARule.Last_In_First_Out
+                Case IARule.LIFO
                     sortedList = (From _IA In ReceiptIALines Order By _IA._mvmntDate.Date Descending Select _IA)
-                Case IARule.Auditdate_order
+                Case IARule.FEFO
                     sortedList = (From _IA In ReceiptIALines Order By _IA._auditDate.Date Ascending Select _IA)
                 Case Else
                     sortedList = (From _IA In ReceiptIALines Select _IA)

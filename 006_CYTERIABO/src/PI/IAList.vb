@@ -355,7 +355,7 @@ Namespace PI
             For Each A As IA In Me
                 If A.SQuantity = 0 Then remList.Add(A)
             Next
-            For Each item In remList
+            For Each item As IA In remList
                 RemoveItem(Me.IndexOf(item))
             Next
 
@@ -418,7 +418,7 @@ Namespace PI
             If Not IsValid Then Throw New Exception(SatResourceProxy.ResStr(STR_NotValid))
             If Not IsDirty Then Throw New Exception(SatResourceProxy.ResStr(STR_NotDirty))
             Dim kkList As New IAList
-            For Each item In Me
+            For Each item As IA In Me
                 If item.IsNew OrElse item.IsDirty Then kkList.AddNewLine(item)
             Next
             kkList.ApplyEdit()
@@ -529,8 +529,8 @@ Namespace PI
                                              , Function(ItemCode, b) New With {ItemCode, .IALines = b}) _
                                     .ToList
 
-            For Each Item In GroupByItemList
-                For Each line In Item.IALines
+            For Each itemGroup In GroupByItemList
+                For Each line In itemGroup.IALines
                     If line.RiInd = "R" AndAlso line.MvmntTypeInfo.PurchMvmnt Then
                         line.LatCost = line.ItemInfo.DefPurchPrice
                         iCount += 1

@@ -644,7 +644,7 @@ Public Class M
         newMv.MvmntType = pMvmntType
 
         Dim sqType As String = newMv.MvmntTypeInfo.SequenceCode
-        If Not String.IsNullOrEmpty(sqType) AndAlso SQNInfoList.ContainsCode(sqType, Nothing) Then
+        If Not String.IsNullOrEmpty(sqType) AndAlso SQNInfoList.ContainsCode(sqType) Then
             ' The placeholder stays on the batch until save, when FillAutoReference swaps in a
             ' real sequence number. No number is consumed before then.
             newMv._mvmntRef = AutoReference
@@ -1217,7 +1217,7 @@ Public Class M
 
         Dim imbals = (From line In _lines Select line.ItemCode, line.ItemInfo.UnitStock, line.Location).Distinct
         For Each imbal In imbals
-            Dim ibdInfo = IBDynamicInfo.GetIBDynamicInfo(ic:=imbal.ItemCode, loc:=imbal.Location, forUpdate:=True)
+            Dim ibdInfo = IBDynamicInfo.GetIBDynamicInfo(imbal.ItemCode, imbal.Location, True)
             Dim fb = ibdInfo.Free
             Dim tempStockQty = Aggregate line In _lines _
                                Where (line.ItemCode = imbal.ItemCode AndAlso line.Location = imbal.Location) _
@@ -1264,7 +1264,7 @@ Public Class M
 
         Dim imbals = (From line In _lines Select line.ItemCode, line.ItemInfo.UnitStock, line.Location).Distinct
         For Each imbal In imbals
-            Dim ibdInfo = IBDynamicInfo.GetIBDynamicInfo(ic:=imbal.ItemCode, loc:=imbal.Location, forUpdate:=True)
+            Dim ibdInfo = IBDynamicInfo.GetIBDynamicInfo(imbal.ItemCode, imbal.Location, True)
             Dim OnOrder As Decimal = ibdInfo.OnOrder
             Dim tempStockQty = Aggregate line In _lines _
                                Where (line.ItemCode = imbal.ItemCode AndAlso line.Location = imbal.Location) _

@@ -753,7 +753,7 @@ Namespace PI
                         AndAlso data.KEY_FIELDS = criteria.MovementType
                         Select data)
 
-        For Each data In _MD
+        For Each data As SSRFMSC In _MD
           ' The stored key is trimmed, so padded keys come back without blanks. Each sub-field
           ' below is trimmed the same way.
           _movementType = data.KEY_FIELDS.Trim

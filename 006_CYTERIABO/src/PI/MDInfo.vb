@@ -432,7 +432,7 @@ Namespace PI
         ''' This clears the shared caches for every definition, not only this instance. The next
         ''' lookup reloads from reference data.
         ''' </summary>
-        Public Sub InvalidateCache()
+        Public Sub InvalidateCache() Implements velvatix.Helper.IInfo.InvalidateCache
             MDInfoList.InvalidateCache()
         End Sub
 

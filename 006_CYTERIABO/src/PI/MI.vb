@@ -228,7 +228,7 @@ Public Class MI
         Dim myMI As MI = EmptyMI()
         ' A column missing from the table leaves that property at its MILine default. A DBNull
         ' cell becomes an empty string, or "0" for Quantity.
-        Dim colsIndex As IDictionary(Of String, Integer) = dt.MyColumns
+        Dim colsIndex As IDictionary(Of String, Integer) = MyColumns(dt)
         For Each r As DataRow In dt.Rows
             Dim newline As New MILine
 

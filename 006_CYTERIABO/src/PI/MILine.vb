@@ -28,46 +28,46 @@ Namespace PI
     ''' </summary>
     Private Const STR_OVERFREEBALANCE As String = "OVERFREEBALANCE"
 
-    Private _mvmntRef As String
+    Private _mvmntRef As String = String.Empty
     Friend _mvmntLine As Integer
-    Private _mmKeyId As String
-    Private _location As String
-    Private _itemCode As String
+    Private _mmKeyId As String = String.Empty
+    Private _location As String = String.Empty
+    Private _itemCode As String = String.Empty
     Private _mvmntDate As SmartDate
     Private _sequence As Integer
-    Private _status As String
-    Friend _riInd As String
+    Private _status As String = String.Empty
+    Friend _riInd As String = String.Empty
     Friend _batchLine As Integer
-    Private _recptRef As String
+    Private _recptRef As String = String.Empty
     Private _quantity As SmartFloat
     Friend _stdValue As SmartFloat
     Friend _latValue As SmartFloat
     Friend _aveValue As SmartFloat
-    Private _period As SmartPeriod
-    Private _units As String
-    Friend _mvmntType As String
-    Private _updtePhys As String
-    Private _updteOrdr As String
-    Private _allocRef As String
+    Private _period As New SmartPeriod
+    Private _units As String = String.Empty
+    Friend _mvmntType As String = String.Empty
+    Private _updtePhys As String = String.Empty
+    Private _updteOrdr As String = String.Empty
+    Private _allocRef As String = String.Empty
     Private _auditDate As SmartDate
-    Private _serialIdx As String
-    Private _linkedText As String
-    Private _idEntered As String
-    Private _idAlloc As String
-    Private _accntCode As String
-    Private _assetCode As String
-    Private _assetSub As String
-    Private _analM0 As String
-    Private _analM1 As String
-    Private _analM2 As String
-    Private _analM3 As String
-    Private _analM4 As String
-    Private _analM5 As String
-    Private _analM6 As String
-    Private _analM7 As String
-    Private _analM8 As String
-    Private _analM9 As String
-    Private _origLineNo As String
+    Private _serialIdx As String = String.Empty
+    Private _linkedText As String = String.Empty
+    Private _idEntered As String = String.Empty
+    Private _idAlloc As String = String.Empty
+    Private _accntCode As String = String.Empty
+    Private _assetCode As String = String.Empty
+    Private _assetSub As String = String.Empty
+    Private _analM0 As String = String.Empty
+    Private _analM1 As String = String.Empty
+    Private _analM2 As String = String.Empty
+    Private _analM3 As String = String.Empty
+    Private _analM4 As String = String.Empty
+    Private _analM5 As String = String.Empty
+    Private _analM6 As String = String.Empty
+    Private _analM7 As String = String.Empty
+    Private _analM8 As String = String.Empty
+    Private _analM9 As String = String.Empty
+    Private _origLineNo As String = String.Empty
     Private _poValue As Decimal
     Private _cost1 As SmartFloat
     Private _Value1 As SmartFloat
@@ -1067,6 +1067,56 @@ Namespace PI
 
     Private Sub ExecuteDelete(ByVal cn As SqlConnection)
 
+    End Sub
+
+    Friend Sub New()
+        MarkAsChild()
+    End Sub
+
+    Private Sub New(ByVal XmlRD As Xml.XmlReader)
+        MarkAsChild()
+        Fetch(XmlRD)
+    End Sub
+
+    ''' <summary>
+    ''' A line to post from an allocation row, such as a held line: its codes, dates, signed
+    ''' quantity and stored values are taken as they stand.
+    ''' </summary>
+    Private Sub New(ByVal _IA As IA)
+        MarkAsChild()
+        _mvmntType = _IA.MvmntType
+        _period.Text = _IA.Period
+        _mvmntRef = _IA.MvmntRef
+        _mvmntDate = _IA.GetMvmntDate
+        _recptRef = _IA.RecptRef
+        _auditDate = _IA.GetAuditDate
+        _itemCode = _IA.ItemCode
+        _location = _IA.Location
+        _riInd = _IA._riInd
+        _quantity = _IA._quantity
+        _stdValue = _IA._stdValue
+        _latValue = _IA._latValue
+        _aveValue = _IA._aveValue
+        _units = _IA.Units
+        _allocRef = _IA.AllocRef
+        _serialIdx = _IA.SerialIdx
+        _idEntered = _IA.IdEntered
+        _idAlloc = _IA.IdAlloc
+        _accntCode = _IA.AccntCode
+        _assetCode = _IA.AssetCode
+        _assetSub = _IA.AssetSub
+        _analM0 = _IA.AnalM0
+        _analM1 = _IA.AnalM1
+        _analM2 = _IA.AnalM2
+        _analM3 = _IA.AnalM3
+        _analM4 = _IA.AnalM4
+        _analM5 = _IA.AnalM5
+        _analM6 = _IA.AnalM6
+        _analM7 = _IA.AnalM7
+        _analM8 = _IA.AnalM8
+        _analM9 = _IA.AnalM9
+        _origLineNo = _IA.OrigLineNo
+        _poValue = _IA.PoValue
     End Sub
 
     Friend Shared Function GetMILine(ByVal XmlRD As Xml.XmlReader) As MILine

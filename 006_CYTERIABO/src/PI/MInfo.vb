@@ -19,7 +19,7 @@ Public Class MInfo
         End Get
     End Property
 
-    Public ReadOnly Property Description() As String
+    Public ReadOnly Property Description() As String Implements IInfo.Description
         Get
             Return _mvmntRef
         End Get
@@ -52,7 +52,7 @@ Public Class MInfo
         End Get
     End Property
 
-    Public ReadOnly Property Code() As String
+    Public ReadOnly Property Code() As String Implements IInfo.Code
         Get
             ' Site is fitted to 15 characters with spaces and batch to 5 with zeros, joined by a
             ' colon, so codes have a fixed width.
@@ -144,7 +144,7 @@ Public Class MInfo
 
     End Function
 
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
     End Sub
 
 #End Region

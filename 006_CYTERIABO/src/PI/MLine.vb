@@ -7,6 +7,7 @@ Imports System.Data.SqlClient
 Imports System.ComponentModel
 Imports System.Runtime.Serialization
 Imports CYTERIA.BO.LA
+Imports CYTERIA.BO.PB
 Namespace PI
 <Serializable()> Partial Public Class MLine
     Inherits Csla.BusinessBase(Of MLine)
@@ -29,45 +30,45 @@ Namespace PI
     'Members
 #Region "Members"
     'Keys
-    Private _mvmntRef As String 'As String
-    Friend _mvmntLine As String 'As String
-    Friend _mmKeyId As String 'As String
+    Private _mvmntRef As String = String.Empty 'As String
+    Friend _mvmntLine As String = String.Empty 'As String
+    Friend _mmKeyId As String = String.Empty 'As String
     'Data
-    Private _location As String 'As String
-    Private _itemCode As String 'As String
+    Private _location As String = String.Empty 'As String
+    Private _itemCode As String = String.Empty 'As String
     Private _mvmntDate As SmartDate
     Friend _sequence As Integer 'As Integer
-    Friend _status As String 'As String
-    Friend _riInd As String 'As String
-    Private _batchLine As String
-    Private _recptRef As String 'As String
+    Friend _status As String = String.Empty 'As String
+    Friend _riInd As String = String.Empty 'As String
+    Private _batchLine As String = String.Empty
+    Private _recptRef As String = String.Empty 'As String
     Private _quantity As SmartFloat 'As Decimal
     Private _stdValue As SmartFloat 'As Decimal
     Private _latValue As SmartFloat 'As Decimal
     Private _aveValue As SmartFloat 'As Decimal
-    Private _period As SmartPeriod
-    Private _units As String 'As String
-    Friend _mvmntType As String 'As String
-    Private _allocRef As String 'As String
+    Private _period As New SmartPeriod
+    Private _units As String = String.Empty 'As String
+    Friend _mvmntType As String = String.Empty 'As String
+    Private _allocRef As String = String.Empty 'As String
     Private _auditDate As SmartDate
-    Friend _serialIdx As String 'As String
-    Friend _linkedText As String 'As String
-    Friend _idEntered As String 'As String
-    Private _idAlloc As String 'As String
-    Private _accntCode As String 'As String
-    Private _assetCode As String 'As String
-    Private _assetSub As String 'As String
-    Private _analM0 As String 'As String
-    Private _analM1 As String 'As String
-    Private _analM2 As String 'As String
-    Private _analM3 As String 'As String
-    Private _analM4 As String 'As String
-    Private _analM5 As String 'As String
-    Private _analM6 As String 'As String
-    Private _analM7 As String 'As String
-    Private _analM8 As String 'As String
-    Private _analM9 As String 'As String
-    Public _origLineNo As String
+    Friend _serialIdx As String = String.Empty 'As String
+    Friend _linkedText As String = String.Empty 'As String
+    Friend _idEntered As String = String.Empty 'As String
+    Private _idAlloc As String = String.Empty 'As String
+    Private _accntCode As String = String.Empty 'As String
+    Private _assetCode As String = String.Empty 'As String
+    Private _assetSub As String = String.Empty 'As String
+    Private _analM0 As String = String.Empty 'As String
+    Private _analM1 As String = String.Empty 'As String
+    Private _analM2 As String = String.Empty 'As String
+    Private _analM3 As String = String.Empty 'As String
+    Private _analM4 As String = String.Empty 'As String
+    Private _analM5 As String = String.Empty 'As String
+    Private _analM6 As String = String.Empty 'As String
+    Private _analM7 As String = String.Empty 'As String
+    Private _analM8 As String = String.Empty 'As String
+    Private _analM9 As String = String.Empty 'As String
+    Public _origLineNo As String = String.Empty
     Public _poValue As Decimal
     Private _cost1 As SmartFloat
     Private _cost2 As SmartFloat
@@ -75,17 +76,17 @@ Namespace PI
     Friend _dbValue1 As SmartFloat 'As Decimal
     Friend _dbValue2 As SmartFloat 'As Decimal
     Friend _dbValue3 As SmartFloat 'As Decimal
-    Private _toLocation As String 'As String
-    Private _toAnalM0 As String 'As String
-    Private _toAnalM1 As String 'As String
-    Private _toAnalM2 As String 'As String
-    Private _toAnalM3 As String 'As String
-    Private _toAnalM4 As String 'As String
-    Private _toAnalM5 As String 'As String
-    Private _toAnalM6 As String 'As String
-    Private _toAnalM7 As String 'As String
-    Private _toAnalM8 As String 'As String
-    Private _toAnalM9 As String 'As String
+    Private _toLocation As String = String.Empty 'As String
+    Private _toAnalM0 As String = String.Empty 'As String
+    Private _toAnalM1 As String = String.Empty 'As String
+    Private _toAnalM2 As String = String.Empty 'As String
+    Private _toAnalM3 As String = String.Empty 'As String
+    Private _toAnalM4 As String = String.Empty 'As String
+    Private _toAnalM5 As String = String.Empty 'As String
+    Private _toAnalM6 As String = String.Empty 'As String
+    Private _toAnalM7 As String = String.Empty 'As String
+    Private _toAnalM8 As String = String.Empty 'As String
+    Private _toAnalM9 As String = String.Empty 'As String
 
     Friend _isGRN As Boolean
     Private _newAVE As Decimal
@@ -1301,6 +1302,35 @@ Namespace PI
 #End Region
 
 #Region "Factory Methods"
+    Private Sub New()
+        MarkAsChild()
+    End Sub
+
+    ''' <summary>
+    ''' A new line of the given movement type and period, entered by the current user.
+    ''' </summary>
+    Private Sub New(ByVal mtype As String, ByVal period As String)
+        MarkAsChild()
+        _mvmntType = mtype
+        _period.Text = period
+        _idEntered = velvatixContext.CurrentUserCode
+        ValidationRules.CheckRules()
+    End Sub
+
+    ''' <summary>
+    ''' A stored line of a held batch. Its row is read without a period, so it takes the batch's.
+    ''' </summary>
+    Private Sub New(ByVal dr As Csla.Data.SafeDataReader, ByVal parent As M)
+        MarkAsChild()
+        _period.Text = parent.Period
+        Fetch(dr)
+    End Sub
+
+    Private Sub New(ByVal XmlRD As XmlReader)
+        MarkAsChild()
+        Fetch(XmlRD)
+    End Sub
+
     ''' <summary>
     ''' Event handlers are not serialized, so the handler is attached again after deserialization,
     ''' which also covers clones.

@@ -77,7 +77,7 @@ Public Class MP
     ''' here and changes only through create, fetch or CloneMP.
     ''' </summary>
     <System.ComponentModel.DataObjectField(True, False)> _
-    Public ReadOnly Property MvmntType() As String Implements IGenPartObject.Code
+    Public ReadOnly Property MvmntType() As String
         Get
             Return _mvmntType
         End Get
@@ -625,7 +625,7 @@ Public Class MP
     ''' CSLA uses the movement type code as the object's identity when comparing and tracking
     ''' instances.
     ''' </summary>
-    Protected Overrides Function GetIdValue() As Object Implements IGenPartObject.GetIdValue
+    Protected Overrides Function GetIdValue() As Object
         Return _mvmntType
     End Function
 

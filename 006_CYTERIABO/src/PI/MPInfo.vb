@@ -365,7 +365,7 @@ Namespace PI
         ''' This clears the shared list cache, not this instance. The current object keeps its
         ''' loaded values.
         ''' </summary>
-        Public Sub InvalidateCache()
+        Public Sub InvalidateCache() Implements velvatix.Helper.IInfo.InvalidateCache
             MPInfoList.InvalidateCache()
         End Sub
 
