@@ -7,7 +7,7 @@ Namespace BO
 
     ''' <summary>
     ''' The query designer on the SQL Server stand-in, over an add-in table (a QDA schema row as the
-    ''' QDA screen stores it); the schema table is made here when nothing has made it yet.
+    ''' QDA screen stores it, in the table of DBO.xml).
     ''' </summary>
     <Collection("SqlServer")>
     Public Class QDTests
@@ -27,9 +27,7 @@ Namespace BO
 
         <Fact>
         Public Sub AQueryWithCriteriaAndASumGroupsTheMatchingRows()
-            If SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM sys.objects WHERE name = 'velvatix_QD_SCHEMA'", "") = 0 Then
-                SQLCommander.RunInsertUpdate("CREATE TABLE [dbo].[velvatix_QD_SCHEMA] ([DTB] varchar(3) NOT NULL, [SCHEMA_ID] varchar(30) NOT NULL, [LOOK_UP] nvarchar(50) NOT NULL, [DESCRIPTN] nvarchar(100) NOT NULL, [FIELD_TEXT] nvarchar(max) NOT NULL, [FROM_TEXT] nvarchar(max) NOT NULL, [DAG] varchar(5) NOT NULL, [SCHEMA_STATUS] varchar(1) NOT NULL, [UPDATED] int NOT NULL, [ENTER_BY] varchar(5) NOT NULL, [DEFAULT_CONN] nvarchar(255) NOT NULL)", "")
-            End If
+            DboScripts.Install("velvatix_QD_SCHEMA")
             SQLCommander.RunInsertUpdate("CREATE TABLE T_SALE (REGION varchar(10), AMOUNT decimal(18,2))" & vbCrLf & "GO_Splitter" & vbCrLf &
                                          "INSERT INTO T_SALE VALUES ('N', 1), ('N', 2), ('S', 4), ('W', 8)" & vbCrLf & "GO_Splitter" & vbCrLf &
                                          "INSERT INTO velvatix_QD_SCHEMA VALUES ('T1', 'SALE', '', 'Sales', '<Schema table=""T_SALE""><row table=""SALE"" node=""REGION"" name=""Region"" type="""" /><row table=""SALE"" node=""AMOUNT"" name=""Amount"" type=""N"" /></Schema>', '<Source><row fromcode=""SALE"" lookup=""[T_SALE]"" /></Source>', '', 'Y', 0, '', '')", "")

@@ -7,18 +7,16 @@ Imports velvatix.BO
 Namespace Security
 
     ''' <summary>
-    ''' The login on the SQL Server stand-in. The users are the POD rows of SSINSTAL that OD writes,
-    ''' laid out by the schemaOD resource; the table is made here when nothing has made it yet.
+    ''' The login and the permissions on the SQL Server stand-in, with the objects of DBO.xml they
+    ''' read. The users are the POD rows of SSINSTAL that OD writes, laid out by schemaOD.
     ''' </summary>
     <Collection("SqlServer")>
-    Public Class LoginTests
+    Public Class SecurityTests
         Implements IDisposable
 
         Public Sub New(ByVal server As SqlServerFixture)
             Call New RegRepository().SaveToRepository("C1PSM", server.ConnectionString, True)
-            If SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM sys.objects WHERE name = 'SSINSTAL'", "") = 0 Then
-                SQLCommander.RunInsertUpdate("CREATE TABLE [dbo].[SSINSTAL] ([INS_TB] char(3) NOT NULL, [INS_KEY] char(61) NOT NULL, [SUN_DATA] nchar(960) NOT NULL, PRIMARY KEY ([INS_TB], [INS_KEY]))", "")
-            End If
+            DboScripts.Install("SSINSTAL", "velvatix_SSINSTAL_InsertUpdate", "velvatix_OP_Select", "velvatix_Permission")
             velvatixPrincipal.Logout()
         End Sub
 
@@ -68,9 +66,28 @@ Namespace Security
             Assert.True(Permission.isPermited("CYTERIA.BO.LA.CA"))
         End Sub
 
+        <Fact>
+        Public Sub AnActionTakesTheRolesCharacterForItOrForItsNearestFamily()
+            Dim op As PS.OP = PS.OP.NewOP("R1", "T1")
+            op.DefaultPermission = "N"
+            op.OPDList(0).Permission = "Y" ' CYTERIA.BO.LA
+            op.OPDList(1).Permission = "N" ' CYTERIA.BO.PI
+            op.Save()
+            Assert.Equal("Y", PS.OP.GetOP("R1", "T1").OPDList(0).Permission)
+            AddUser("T03", "R1", "pw")
+            Assert.True(velvatixPrincipal.Login("T03", "pw"))
+            Csla.ApplicationContext.GlobalContext("DTB") = "T1"
+            Permission.InvalidateCache()
+
+            Assert.True(Permission.isPermited("CYTERIA.BO.LA.CA.CREATE"))
+            Assert.False(Permission.isPermited("CYTERIA.BO.PI.IA"))
+            Assert.False(Permission.isPermited("velvatix.Security.PS.OD"))
+            Assert.False(Permission.isPermited(String.Empty))
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
             velvatixPrincipal.Logout()
-            SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD'", "")
+            SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] IN ('POD', 'POP')", "")
         End Sub
     End Class
 
