@@ -87,7 +87,7 @@ Namespace Security
 
         Public Sub Dispose() Implements IDisposable.Dispose
             velvatixPrincipal.Logout()
-            SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] IN ('POD', 'POP')", "")
+            SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] IN ('VELVATIX', 'T01', 'T02', 'T03') OR [INS_TB] = 'POP' AND [INS_KEY] = 'R1   T1'", "")
         End Sub
     End Class
 
