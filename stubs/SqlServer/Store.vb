@@ -200,6 +200,8 @@ Public Module Values
         If v Is Nothing OrElse IsDBNull(v) Then Return DBNull.Value
         Select Case t.Name
             Case "int", "bigint", "smallint", "tinyint", "bit", "decimal", "numeric", "money", "smallmoney", "float", "real"
+                ' T-SQL converts an empty or blank string to integer 0.
+                If TypeOf v Is String AndAlso CStr(v).Trim = "" AndAlso t.Name.EndsWith("int") Then Return 0L
                 Dim n As Double? = Number(v)
                 If Not n.HasValue Then
                     If TypeOf v Is DateTime Then Return (CDate(v) - New DateTime(1900, 1, 1)).TotalDays
@@ -259,7 +261,8 @@ Public Module Values
             End If
             i += 1
         End While
-        Return If(Regex.IsMatch(Text(value), sb.Append("$").ToString, RegexOptions.IgnoreCase Or RegexOptions.Singleline), 1L, 0L)
+        ' As in T-SQL, trailing blanks of the value (a padded char column) are ignored.
+        Return If(Regex.IsMatch(Text(value).TrimEnd(" "c), sb.Append("$").ToString, RegexOptions.IgnoreCase Or RegexOptions.Singleline), 1L, 0L)
     End Function
 End Module
 

@@ -219,7 +219,8 @@ Public Class Translator
             Case "GETUTCDATE" : Return "strftime('%Y-%m-%d %H:%M:%f', 'now')"
             Case "SCOPE_IDENTITY" : Return "last_insert_rowid()"
             Case "ISNULL" : Return "IFNULL(" & arg(0) & ", " & arg(1) & ")"
-            Case "SUBSTRING" : Return "substr(" & arg(0) & ", " & arg(1) & ", " & arg(2) & ")"
+            ' A part of a text column compares as the column does, trailing spaces ignored.
+            Case "SUBSTRING" : Return "(substr(" & arg(0) & ", " & arg(1) & ", " & arg(2) & ") COLLATE TSQL)"
             Case "CONVERT"
                 Dim type As String = Lexer.Join(t.GetRange(args(0).Item1, args(0).Item2 - args(0).Item1))
                 Return "tsql('CONVERT', '" & type & "', " & arg(1) & If(args.Count > 2, ", " & arg(2), "") & ")"
