@@ -19,8 +19,11 @@ Public Class Store
 
     ' Stored procedures and key constraints; their names start with "__" and stay out of the catalog.
     ' Object ids tell the kind: tables below 1000000, procedures from 1000000, views from 2000000.
+    ' Automatic indexes stay off: SQLite's partial ones compare a constant without the column's
+    ' TSQL collation, so a join would miss padded char values.
     Private Const Schema As String = "
 PRAGMA synchronous = OFF;
+PRAGMA automatic_index = OFF;
 CREATE TABLE IF NOT EXISTS __procs (name TEXT PRIMARY KEY COLLATE NOCASE, params TEXT, body TEXT, created TEXT);
 CREATE TABLE IF NOT EXISTS __keys (CONSTRAINT_NAME TEXT PRIMARY KEY COLLATE NOCASE, TABLE_NAME TEXT COLLATE NOCASE, CONSTRAINT_TYPE TEXT);
 CREATE TEMP VIEW sysobjects AS
@@ -200,9 +203,9 @@ Public Module Values
         If v Is Nothing OrElse IsDBNull(v) Then Return DBNull.Value
         Select Case t.Name
             Case "int", "bigint", "smallint", "tinyint", "bit", "decimal", "numeric", "money", "smallmoney", "float", "real"
-                ' T-SQL converts an empty or blank string to integer 0.
-                If TypeOf v Is String AndAlso CStr(v).Trim = "" AndAlso t.Name.EndsWith("int") Then Return 0L
                 Dim n As Double? = Number(v)
+                ' T-SQL reads a blank string as 0 for the integer types.
+                If Not n.HasValue AndAlso t.Name.EndsWith("int") AndAlso TypeOf v Is String AndAlso CStr(v).Trim = "" Then n = 0
                 If Not n.HasValue Then
                     If TypeOf v Is DateTime Then Return (CDate(v) - New DateTime(1900, 1, 1)).TotalDays
                     Throw New TsqlException("Conversion failed when converting the value '" & Text(v) & "' to data type " & t.Name & ".")
