@@ -22,6 +22,8 @@ Public Class Batch
         Public Type As SqlType
         Public Value As Object
         Public IsOutput As Boolean
+        ''' <summary>Sent as DEFAULT (a client's parameter without a value).</summary>
+        Public IsDefault As Boolean
     End Class
 
     Private Class Variable
@@ -497,7 +499,8 @@ Public Class Batch
                 a = args(positional)
                 positional += 1
             End If
-            If a IsNot Nothing Then
+            ' An argument sent as DEFAULT takes the parameter's declared default, or NULL where it has none.
+            If a IsNot Nothing AndAlso Not (a.IsDefault AndAlso eq > 0) Then
                 v.Value = Values.ConvertTo(a.Value, v.Type)
                 If a.IsOutput AndAlso isOut Then bound.Add(Tuple.Create(a, pname))
             ElseIf eq > 0 Then

@@ -141,6 +141,7 @@ Public Class TdsSession
                 a.Name = r.Chars(r.Byte1())
                 Dim status As Byte = r.Byte1()
                 a.IsOutput = (status And 1) = 1
+                a.IsDefault = (status And 2) = 2
                 a.Type = SqlType.ReadInfo(r)
                 a.Value = a.Type.ReadValue(r)
                 args.Add(a)
