@@ -811,7 +811,7 @@ Public Class AUD
                 Where data.VELVATIX_DB = _DTB AndAlso data.VELVATIX_TB = Me.ClassName _
                 AndAlso data.KEY_FIELDS = _DTB
             For Each dataRow In info
-                Dim cyteriaData$ = dataRow.CYTERIA_DATA.TrimEnd()
+                Dim cyteriaData$ = dataRow.PSM_DATA.TrimEnd()
 
                 _audCa = ClassSchema(Of AUD).GetSubData("_audCa", cyteriaData).Trim()
                 _audAr = ClassSchema(Of AUD).GetSubData("_audAr", cyteriaData).Trim()

@@ -2,11 +2,18 @@
 ''' Explicit numbers fix each value; code that casts these to or from integers depends on them
 ''' staying as they are.
 ''' </summary>
-Public Enum AMPairEffect
+Public Enum AMPairEffect As Byte
     NotAllowed = 0
     Allowed = 1
     Accumulate = 2
     Decumulate = 3
+    ' The same effects under the names of the allocation pair table (NVL_AM_Combination) and of
+    ' the ledger lines that read it (LQ).
+    Illegal = NotAllowed
+    SollMinus = Allowed
+    YearCheck = Decumulate
+    AccumulatToAllocBalance = Accumulate
+    RemoveFromAllocBalance = Decumulate
 End Enum
 Public Enum ProcessingMode
     SchemaOnly = 0

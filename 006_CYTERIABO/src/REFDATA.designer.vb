@@ -127,12 +127,6 @@ Partial Public Class REF_DATADataContext
 		End Get
 	End Property
 	
-	Public ReadOnly Property velvatix_CONTACTs() As System.Data.Linq.Table(Of velvatix_CONTACT)
-		Get
-			Return Me.GetTable(Of velvatix_CONTACT)()
-		End Get
-	End Property
-	
 	<Global.System.Data.Linq.Mapping.FunctionAttribute(Name:="dbo.velvatix_RFMSC_InsertUpdate")>  _
 	Public Function velvatix_RFMSC_InsertUpdate(<Global.System.Data.Linq.Mapping.ParameterAttribute(Name:="VELVATIX_DB", DbType:="Char(3)")> ByVal velvaTix_DB As String, <Global.System.Data.Linq.Mapping.ParameterAttribute(Name:="VELVATIX_TB", DbType:="Char(3)")> ByVal velvaTix_TB As String, <Global.System.Data.Linq.Mapping.ParameterAttribute(Name:="KEY_FIELDS", DbType:="Char(61)")> ByVal kEY_FIELDS As String, <Global.System.Data.Linq.Mapping.ParameterAttribute(Name:="LOOKUP", DbType:="Char(10)")> ByVal lOOKUP As String, <Global.System.Data.Linq.Mapping.ParameterAttribute(Name:="UPDATED", DbType:="Char(8)")> ByVal uPDATED As String, <Global.System.Data.Linq.Mapping.ParameterAttribute(Name:="PSM_DATA", DbType:="NText")> ByVal pSM_DATA As String) As Integer
 		Dim result As IExecuteResult = Me.ExecuteMethodCall(Me, CType(MethodInfo.GetCurrentMethod(),MethodInfo), velvaTix_DB, velvaTix_TB, kEY_FIELDS, lOOKUP, uPDATED, pSM_DATA)
@@ -368,4 +362,59 @@ Partial Public Class velvatix_RDLC
 			RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
 		End If
 	End Sub
+End Class
+
+''' <summary>
+''' One ledger account of a business entity.
+''' </summary>
+<Table(Name:="dbo.SSRFACC")>
+Partial Public Class SSRFACC
+    <Column(DbType:="Char(3) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property SUN_DB As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property ACCNT_CODE As String
+    <Column(DbType:="NChar(10) NOT NULL", CanBeNull:=False)> Public Property LOOKUP As String
+    <Column(DbType:="Char(8) NOT NULL", CanBeNull:=False)> Public Property UPDATED As String
+    <Column(DbType:="NChar(30) NOT NULL", CanBeNull:=False)> Public Property ACCNT_NAME As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property ACCNT_TYPE As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property BALNCE_OPN As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property SUSPEND As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property CONV_CNTRL As String
+    <Column(DbType:="Char(5) NOT NULL", CanBeNull:=False)> Public Property CONV_CODE As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property SUPP_REVAL As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property COMMIT_ACC As String
+    <Column(DbType:="NChar(20) NOT NULL", CanBeNull:=False)> Public Property COMMENTS As String
+    <Column(DbType:="Char(10) NOT NULL", CanBeNull:=False)> Public Property ENTER_ANAL As String
+    <Column(DbType:="Char(10) NOT NULL", CanBeNull:=False)> Public Property ADD_CODE As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property DIRECT_DB As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property PRIORITY As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property PAY_METHOD As String
+    <Column(DbType:="Decimal(18,3) NOT NULL")> Public Property CREDIT_LIM As Decimal
+    <Column(DbType:="SmallInt NOT NULL")> Public Property PAYMNT_DAY As Short
+    <Column(DbType:="Char(3) NOT NULL", CanBeNull:=False)> Public Property PAYMNT_TRM As String
+    <Column(DbType:="SmallInt NOT NULL")> Public Property DISC_DAYS As Short
+    <Column(DbType:="Decimal(18,5) NOT NULL")> Public Property DISCOUNT As Decimal
+    <Column(DbType:="SmallInt NOT NULL")> Public Property DISC_DAYS2 As Short
+    <Column(DbType:="Decimal(18,5) NOT NULL")> Public Property DISCOUNT_2 As Decimal
+    <Column(DbType:="Char(8) NOT NULL", CanBeNull:=False)> Public Property LAST_TRANS As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property TRANS_PRES As String
+    <Column(DbType:="Decimal(18,3) NOT NULL")> Public Property ACC_BALNCE As Decimal
+    <Column(DbType:="Decimal(18,3) NOT NULL")> Public Property ORD_BALNCE As Decimal
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property ALLOC_PROG As String
+    <Column(DbType:="NChar(30) NOT NULL", CanBeNull:=False)> Public Property USER_AREA As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A0 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A1 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A2 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A3 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A4 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A5 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A6 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A7 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A8 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_A9 As String
+    <Column(DbType:="Char(20) NOT NULL", CanBeNull:=False)> Public Property TAX_CODE As String
+    <Column(DbType:="Char(5) NOT NULL", CanBeNull:=False)> Public Property DATA_1 As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property SETTLEMENT As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property LINK_ACC As String
+    <Column(DbType:="Char(5) NOT NULL", CanBeNull:=False)> Public Property DEF_BANK_CODE As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property OVER_TOL_IND As String
+    <Column(DbType:="SmallInt NOT NULL")> Public Property TOL_DAYS As Short
 End Class

@@ -97,3 +97,91 @@ Partial Public Class SchoolDataContext
         Return CType(result.ReturnValue,Integer)
     End Function
 End Class
+
+''' <summary>
+''' School reference records (schools, classes, number sequences, school years ...): PSM_TB names the kind, PSM_DATA holds the rest by its SCHEMA resource.
+''' </summary>
+<Table(Name:="dbo.psm_RFMSC")>
+Partial Public Class psm_RFMSC
+    <Column(DbType:="Char(3) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property PSM_DB As String
+    <Column(DbType:="Char(3) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property PSM_TB As String
+    <Column(DbType:="Char(61) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property KEY_FIELDS As String
+    <Column(DbType:="NChar(10) NOT NULL", CanBeNull:=False)> Public Property LOOKUP As String
+    <Column(DbType:="Char(8) NOT NULL", CanBeNull:=False)> Public Property UPDATED As String
+    <Column(DbType:="NChar(939) NOT NULL", CanBeNull:=False)> Public Property PSM_DATA As String
+End Class
+
+''' <summary>
+''' One student.
+''' </summary>
+<Table(Name:="dbo.psm_ST")>
+Partial Public Class psm_ST
+    <Column(DbType:="Char(3) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property PSM_DB As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property STCODE As String
+    <Column(DbType:="NChar(30) NOT NULL", CanBeNull:=False)> Public Property STUDENT_NAME As String
+    <Column(DbType:="NChar(30) NOT NULL", CanBeNull:=False)> Public Property STUDENT_FIRST_NAME As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property GENDER As String
+    <Column(DbType:="Int NOT NULL")> Public Property DOB As Integer
+    <Column(DbType:="Char(8) NOT NULL", CanBeNull:=False)> Public Property UPDATED As String
+    <Column(DbType:="NVarChar(210) NOT NULL", CanBeNull:=False)> Public Property ADDRESS As String
+    <Column(DbType:="NVarChar(50) NOT NULL", CanBeNull:=False)> Public Property CITY As String
+    <Column(DbType:="NVarChar(50) NOT NULL", CanBeNull:=False)> Public Property COUNTRY As String
+    <Column(DbType:="NVarChar(50) NOT NULL", CanBeNull:=False)> Public Property NATIONALITY As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property TELEPHONE As String
+    <Column(DbType:="NChar(15) NOT NULL", CanBeNull:=False)> Public Property CONTACT As String
+    <Column(DbType:="Char(124) NOT NULL", CanBeNull:=False)> Public Property E_MAIL As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property CURRENT_SCHOOL_ID As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property CURRENT_CLASS_ID As String
+    <Column(DbType:="Char(1) NOT NULL", CanBeNull:=False)> Public Property STATUS As String
+    <Column(DbType:="Char(7) NOT NULL", CanBeNull:=False)> Public Property START_REV_PERIOD As String
+    <Column(DbType:="Char(7) NOT NULL", CanBeNull:=False)> Public Property LAST_REV_PERIOD As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ACCNT_CODE As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S0 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S1 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S2 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S3 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S4 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S5 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S6 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S7 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S8 As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ANAL_S9 As String
+End Class
+
+''' <summary>
+''' A student's subscription to a fee item for a range of periods.
+''' </summary>
+<Table(Name:="dbo.psm_Subscription")>
+Partial Public Class psm_Subscription
+    <Column(DbType:="Char(3) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property PSM_DB As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property STCODE As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property ITEM_CODE As String
+    <Column(DbType:="Char(8) NOT NULL", CanBeNull:=False)> Public Property SUBSCRIPTION_DATE As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ENTER_BY As String
+    <Column(DbType:="Char(8) NOT NULL", CanBeNull:=False)> Public Property ENTER_DATE As String
+    <Column(DbType:="Char(7) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property EFFECTIVE_FROM As String
+    <Column(DbType:="Char(7) NOT NULL", CanBeNull:=False)> Public Property EFFECTIVE_TO As String
+    <Column(DbType:="Bit NOT NULL")> Public Property LIVE As Boolean
+    <Column(DbType:="UniqueIdentifier NOT NULL")> Public Property rowguid As Guid
+End Class
+
+''' <summary>
+''' A payment request (physical document exchange) of a student.
+''' </summary>
+<Table(Name:="dbo.psmPDX")>
+Partial Public Class psmPDX
+    <Column(DbType:="Char(3) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property DTB As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> Public Property PDX_NO As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property SchoolID As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property STCODE As String
+    <Column(DbType:="Decimal(18, 3) NOT NULL")> Public Property AMOUNT As Decimal
+    <Column(DbType:="NVarChar(50) NOT NULL", CanBeNull:=False)> Public Property TITLE As String
+    <Column(DbType:="NVarChar(2000) NOT NULL", CanBeNull:=False)> Public Property DESCRIPTN As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property ENTRY As String
+    <Column(DbType:="Int NOT NULL")> Public Property ENTRY_DATE As Integer
+    <Column(DbType:="Int NOT NULL")> Public Property STATUS As Integer
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property APRROVED As String
+    <Column(DbType:="Int NOT NULL")> Public Property APPR_DATE As Integer
+    <Column(DbType:="NVarChar(1000) NOT NULL", CanBeNull:=False)> Public Property APPR_COMMENTS As String
+    <Column(DbType:="Char(15) NOT NULL", CanBeNull:=False)> Public Property REFERENCE As String
+End Class

@@ -49,7 +49,7 @@ Public Class NVL_AM_Combination
         IsReadOnly = False
         ' Codes are two characters. A pair missing from this table, such as "1F", falls to
         ' NotAllowed in AM_ChangeEffect, so allowing a new pair means adding a line here.
-        Add(New NameValuePair("_Y", AMPairEffect.NotAllowed))
+        Add(New NameValuePair("_Y", AMPairEffect.Accumulate))
         Add(New NameValuePair("_R", AMPairEffect.NotAllowed))
         Add(New NameValuePair("_C", AMPairEffect.NotAllowed))
         Add(New NameValuePair("__", AMPairEffect.SollMinus))
@@ -96,8 +96,9 @@ Public Class NVL_AM_Combination
         Add(New NameValuePair("P_", AMPairEffect.YearCheck))    'Alles, was nicht mehr pa beinhaltet, wird aus YEar (Reserve)abgezogen
         Add(New NameValuePair("R_", AMPairEffect.YearCheck))    'Alles, was nicht mehr pa beinhaltet, wird aus YEar (Reserve)abgezogen
         Add(New NameValuePair("C_", AMPairEffect.YearCheck))    'Alles, was nicht mehr pa beinhaltet, wird aus YEar (Reserve)abgezogen
-        ' Every pair ending in Y is NotAllowed except YY, which is SollMinus. Pairs starting
-        ' with Y, other than YY, are YearCheck.
+        ' Every pair ending in Y is NotAllowed except YY, which is SollMinus, and _Y, which
+        ' marks an open line and adds it to the allocation balance. Pairs starting with Y,
+        ' other than YY, are YearCheck.
         Add(New NameValuePair("FY", AMPairEffect.NotAllowed))    'Ist ungültig
         Add(New NameValuePair("WY", AMPairEffect.NotAllowed))    'Ist ungültig
         Add(New NameValuePair("0Y", AMPairEffect.NotAllowed))    'Ist ungültig
@@ -163,10 +164,10 @@ Public Class SimpleInfo
     ''' <summary>
     ''' Key, Code and ToString all return _Code, so lookup, sorting and display agree.
     ''' </summary>
-    Public Function Key() As String Implements IInfo.Key
+    Public Function Key() As String
         Return _Code
     End Function
-    Public ReadOnly Property Code() As String
+    Public ReadOnly Property Code() As String Implements IInfo.Code
         Get
             Return _Code
         End Get
@@ -200,6 +201,6 @@ Public Class SimpleInfo
         Return _Code
     End Function
 
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
     End Sub
 End Class
