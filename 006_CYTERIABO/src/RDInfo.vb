@@ -70,7 +70,7 @@ Public Class RDInfo
   ''' <summary>
   ''' An instance method that clears the shared list cache for every instance.
   ''' </summary>
-  Public Sub InvalidateCache()
+  Public Sub InvalidateCache() Implements IInfo.InvalidateCache
     RDInfoList.InvalidateCache()
   End Sub
 
