@@ -2,7 +2,7 @@ Imports velvatix.Helper
 ''' <summary>
 ''' The field layout of a class's packed data columns (SUN_DATA, KEY_FIELDS ...): the resource
 ''' SCHEMA followed by the class name (SCHEMAMD for MD), a list of field elements read once
-''' into ClassField items.
+''' into ClassField items. A field is found by its id in any case, as VB names are.
 ''' </summary>
 Friend NotInheritable Class ClassSchema(Of T)
 
@@ -28,7 +28,7 @@ Friend NotInheritable Class ClassSchema(Of T)
 
     Private Shared Function GetField(ByVal fieldId As String) As ClassField
         For Each f As ClassField In _fieldList
-            If f.FieldID = fieldId Then Return f
+            If f.FieldID.Equals(fieldId, StringComparison.OrdinalIgnoreCase) Then Return f
         Next
         Throw New ArgumentException(String.Format("{0} has no field {1}", GetType(T).Name, fieldId))
     End Function

@@ -26,7 +26,7 @@ Public Class STInfoList
             ' The range test compares each item's ToString text as strings, so "A10" falls between
             ' "A1" and "A2".
             If Student.ToString >= Code_From And Student.ToString <= Code_To Then
-                aDapter.Fill(dt, psm.BO.ST.GetBO(Student.ToString))
+                aDapter.Fill(dt, ST.GetBO(Student.ToString))
             End If
         Next
         Try
@@ -61,7 +61,7 @@ Public Class STInfoList
             _list = DataPortal.Fetch(Of STInfoList)(New FilterCriteria())
             'Ghi nhận học viên đã nộp tiền học phí
             For Each student As STInfo In _list
-                If psm.BO.StudentListHasFeeCollected.ContainsStCode(student.Stcode) Then
+                If StudentListHasFeeCollected.ContainsStCode(student.Stcode) Then
                     student.MarkAsFeeCollected()
                 End If
             Next
@@ -82,12 +82,12 @@ Public Class STInfoList
             velvatix.Helper.ExceptionThower.BusinessRuleStop(String.Format("Kỳ {0} không thuộc niên khóa {1}", _period.Text, SchoolYear))
         End If
         ' The fee-paid table is dropped first so the flags below come from a fresh query.
-        psm.BO.StudentListHasFeeCollected.InvalidateCache()
-        Dim CmdText As String = QDBO.QDFactory.Student.GetStudentBalanceByMonth_SchoolYear(SchoolYear, _period)
+        StudentListHasFeeCollected.InvalidateCache()
+        Dim CmdText As String = QDFactory.Student.GetStudentBalanceByMonth_SchoolYear(SchoolYear, _period)
         Dim list As STInfoList = DataPortal.Fetch(Of STInfoList)(New FilterCriteria(CmdText))
         'Ghi nhận học viên đã nộp tiền học phí
         For Each student As STInfo In list
-            If psm.BO.StudentListHasFeeCollected.ContainsStCode(student.Stcode) Then
+            If StudentListHasFeeCollected.ContainsStCode(student.Stcode) Then
                 student.MarkAsFeeCollected()
             End If
         Next
@@ -100,7 +100,7 @@ Public Class STInfoList
     ''' </summary>
     Public Shared Sub InvalidateCache()
         _list = Nothing
-        psm.BO.StudentListHasFeeCollected.InvalidateCache()
+        StudentListHasFeeCollected.InvalidateCache()
         _stDic = Nothing
     End Sub
     ''' <summary>
