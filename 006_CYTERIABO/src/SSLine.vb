@@ -202,6 +202,30 @@ Partial Public Class SSLine
         Return New SSLine(dr)
     End Function
 
+    ''' <summary>
+    ''' A new live subscription of the student to the item, taken today by the current user at the
+    ''' full coefficient.
+    ''' </summary>
+    Private Sub New(ByVal stcode As String, ByVal itemCode As String)
+        MarkAsChild()
+        _DTB = SS._DTB
+        _stcode = stcode
+        _itemCode = itemCode
+        _subscriptionDate = New SmartDate(Today)
+        _enterBy = Context.velvatixContext.CurrentUserCode
+        _enterDate = New SmartDate(Today)
+        _effectiveTo.Float = 1D
+        _live = True
+        _itemInfo = PB.IRInfoList.GetIRinfo(itemCode)
+    End Sub
+
+    Private Sub New(ByVal dr As Csla.Data.SafeDataReader)
+        MarkAsChild()
+        _DTB = SS._DTB
+        Fetch(dr)
+        _itemInfo = PB.IRInfoList.GetIRinfo(_itemCode)
+    End Sub
+
     Private Sub Fetch(ByVal dr As Csla.Data.SafeDataReader)
         FetchObject(dr)
         ' Loaded lines are marked old, so a later save runs the update path rather than the insert

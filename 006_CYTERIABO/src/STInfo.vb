@@ -258,7 +258,7 @@ Public Class STInfo
         Return _stcode
     End Function
 
-    Public Function CompareTo(ByVal ID As String) As Integer Implements velvatix.Helper.IInfo.CompareTo
+    Public Function CompareTo(ByVal ID As String) As Integer
         If _stcode < ID Then Return -1
         If _stcode > ID Then Return 1
         Return 0

@@ -239,8 +239,8 @@ Public Class Subscription
         subsList.AddRange(_postedValues)
 
         Dim gSubsList = From val In subsList Group By _itemCode = val._itemCode Into Group
-        For Each val In gSubsList
-            Dim amount As Decimal = Aggregate v In val.Group Into Sum(v._value)
+        For Each itemGroup In gSubsList
+            Dim amount As Decimal = Aggregate v In itemGroup.Group Into Sum(v._value)
             If Not amount = 0 Then
                 Dim jiLine = LA.JILine.NewJILine("ARSJ", False) : With jiLine
                     .JrnalSrce = velvatix.Helper.context.currentUserCode
@@ -250,7 +250,7 @@ Public Class Subscription
                     .AnalT1 = _stInfo.CurrentClassId
                     .AnalT6 = StCode
                     .AnalT7 = pSchoolYear
-                    .AnalT8 = val._itemCode
+                    .AnalT8 = itemGroup._itemCode
                     .AnalT0 = _stInfo.CurrentSchoolId
                     .Amount = amount
                     .Normalize_DC()

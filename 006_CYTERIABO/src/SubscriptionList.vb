@@ -90,7 +90,7 @@ Public Class SubscriptionList
         Me.Clear()
 
         'Create a list of STInfos at period end ===
-        Dim stInfoList = STInfoList.GetSTInfoListAtPeriodEndBySchoolYear(_schoolYear, _period)
+        Dim stInfoList = CYTERIA.BO.STInfoList.GetSTInfoListAtPeriodEndBySchoolYear(_schoolYear, _period)
 
         If CheckLedger Then
             StudentListHasFeeCollected.InvalidateCache()
