@@ -76,8 +76,7 @@ Public Class ASTComponent
     End Sub
 
     Public Function hasChild() As Boolean
-        ' Nothing is passed as the second argument to ContainsCode.
-        Return ASTInfoList.ContainsCode(_componentIRCode, Nothing)
+        Return PI.ASTInfoList.ContainsCode(_componentIRCode)
     End Function
 
     ''' <summary>
@@ -85,7 +84,7 @@ Public Class ASTComponent
     ''' </summary>
     Public Function myChildrens() As List(Of ASTComponent)
 
-        myChildrens = ASTInfoList.GetASTChildOfMasterIR(_componentIRCode)
+        myChildrens = PI.ASTInfoList.GetASTChildOfMasterIR(_componentIRCode)
 
     End Function
 

@@ -243,7 +243,7 @@ Public Class IBInfo
 
     End Function
 
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
 
         IBInfoList.InvalidateCache()
 

@@ -10,7 +10,7 @@ Namespace PB
 <Serializable()> _
 Public Class IRInfo
     Inherits Csla.ReadOnlyBase(Of IRInfo)
-    Implements velvatix.Helper.IInfo, velvatix.Helper.iVariableBag
+    Implements velvatix.Helper.IInfo, velvatix.Helper.iVariableBag, IComparable
 
     Private _itemCode As String = String.Empty
     Private _lookup As String = String.Empty
@@ -84,12 +84,12 @@ Public Class IRInfo
             Return _itemCode
         End Get
     End Property
-    Public ReadOnly Property Code As String
+    Public ReadOnly Property Code As String Implements IInfo.Code
         Get
             Return _itemCode
         End Get
     End Property
-    Public ReadOnly Property LookUp As String
+    Public ReadOnly Property LookUp As String Implements IInfo.LookUp
         Get
             Return _lookup
         End Get
@@ -99,7 +99,7 @@ Public Class IRInfo
             Return _updated
         End Get
     End Property
-    Public ReadOnly Property Description As String
+    Public ReadOnly Property Description As String Implements IInfo.Description
         Get
             ' The stored text is converted from VNI to Unicode on every read. Use Descriptn for
             ' the stored form.
@@ -439,7 +439,7 @@ Public Class IRInfo
     ''' VB's &lt; and &gt; string operators follow the file's Option Compare setting, which is
     ''' binary unless set otherwise, not culture ordering.
     ''' </summary>
-    Public Function CompareTo(ByVal ID As Object) As Integer Implements IInfo.CompareTo
+    Public Function CompareTo(ByVal ID As Object) As Integer Implements IComparable.CompareTo
         Dim sid As String = StrUtilities.Nz(CStr(ID), String.Empty)
         If Me._itemCode < sid Then
             Return -1
@@ -591,7 +591,7 @@ Public Class IRInfo
     ''' <summary>
     ''' This clears the whole IRInfoList cache, not just this item.
     ''' </summary>
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
         IRInfoList.InvalidateCache()
     End Sub
 

@@ -23,7 +23,7 @@ Partial Public Class ITV
             Return _valueId
         End Get
     End Property
-    Private _descriptn As String
+    Private _descriptn As String = String.Empty
     Public Property Descriptn() As String
         Get
             Return _descriptn
@@ -39,7 +39,7 @@ Partial Public Class ITV
             End If
         End Set
     End Property
-    Private _itemCode As String
+    Private _itemCode As String = String.Empty
     Public Property ItemCode() As String
         Get
             Return _itemCode
@@ -236,6 +236,10 @@ Partial Public Class ITV
         MyBase.AddBusinessRules()
     End Sub
 
+    Private Sub New()
+        _DTB = Context.velvatixContext.CurrentBECode()
+    End Sub
+
     Public Shared Function BlankITV() As ITV
         Return New ITV
     End Function 'BlankITV
@@ -422,22 +426,22 @@ Partial Public Class ITV
 
 #End Region
 #Region " Utility Members "
-    Public Function CommandOf(ByVal shortcut As String) As String
+    Public Function CommandOf(ByVal shortcut As String) As String Implements IGenPartObject.CommandOf
         Return Action.CommandOf(shortcut)
     End Function
     Public Function getBOObject(ByVal id As String) As Object Implements IGenPartObject.getBO
         Return ITV.GetBO(id)
     End Function
-    Public Function myCommands() As String()
+    Public Function myCommands() As String() Implements IGenPartObject.myCommands
         Return Action.StandardReferenceCommands
     End Function
-    Public Function myFullName() As String
+    Public Function myFullName() As String Implements IGenPartObject.myFullName
         Return GetType(ITV).ToString
     End Function
-    Public Function myName() As String
+    Public Function myName() As String Implements IGenPartObject.myName
         Return jalratoExtensions.Leaf(GetType(ITV).ToString)
     End Function
-    Public Function myQueryList() As System.Collections.IList
+    Public Function myQueryList() As System.Collections.IList Implements IGenPartObject.myQueryList
         Return ITVInfoList.GetITVInfoList()
     End Function
 

@@ -143,6 +143,23 @@ Partial Public Class ITVInfo
     ''' This is a placeholder with only an id set (-1 by default). Its other fields keep their
     ''' defaults.
     ''' </summary>
+    Private Sub New()
+    End Sub
+
+    Private Sub New(ByVal dr As cyteria_ITEM_VALUE)
+        _valueId = dr.VALUE_ID
+        _descriptn = dr.DESCRIPTN.Trim
+        _itemCode = dr.ITEM_CODE.Trim
+        _fromDate.Text = dr.FROM_DATE
+        _toDate.Text = dr.TO_DATE
+        _value1.Float = dr.VALUE_1
+        _value2.Float = dr.VALUE_2
+        _value3.Float = dr.VALUE_3
+        _value4.Float = dr.VALUE_4
+        _value5.Float = dr.VALUE_5
+        _closed = dr.CLOSED.Trim
+    End Sub
+
     Friend Shared Function EmptyITVInfo(Optional ByVal pValueId As Integer = -1) As ITVInfo
         Return New ITVInfo With {._valueId = pValueId}
     End Function

@@ -1025,7 +1025,7 @@ Namespace PS
 
 #Region "Common Global Methods"
 
-        Public Function CommandOf(ByVal shortcut As String) As String
+        Public Function CommandOf(ByVal shortcut As String) As String Implements velvatix.Helper.IGenPartObject.CommandOf
 
             Return Action.CommandOf(shortcut)
 

@@ -99,7 +99,7 @@ Public Class UTRInfo
         End Get
     End Property
 
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
         UTRInfoList.InvalidateCache()
     End Sub
     Friend Shared Function GetUTRInfo(ByVal dr As SSINSTAL) As UTRInfo

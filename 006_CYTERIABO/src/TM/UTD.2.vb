@@ -107,7 +107,7 @@ Public Class UTDInfo
     ''' <summary>
     ''' This clears the shared list for every caller, not just this instance.
     ''' </summary>
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
         UTDInfoList.InvalidateCache()
     End Sub
 
@@ -134,7 +134,7 @@ Public Class UTDInfo
         ' The code is assigned before the Try, so an entry with unreadable XML still keeps its
         ' code.
         _utdCode = _UTD.KEY_FIELDS.Trim
-        Dim _CYTERIA_DATA As String = _UTD.CYTERIA_DATA.TrimEnd
+        Dim _CYTERIA_DATA As String = _UTD.PSM_DATA.TrimEnd
         ' If parsing fails partway, fields read before the failure keep their values and the rest
         ' stay empty.
         Try
@@ -303,7 +303,7 @@ End Class
     Private Shared _DTB As String = String.Empty
 
     Public Shared Function TransferOut(ByVal Code_From As String, ByVal Code_To As String, ByVal FileName As String) As Integer
-        Dim dt As New Data.DataTable(GetType(UTD).ToString)
+        Dim dt As New System.Data.DataTable(GetType(UTD).ToString)
         Dim oa As New Csla.Data.ObjectAdapter
         For Each i As UTDInfo In GetUTDInfoList
             ' Both bounds are inclusive and compared as strings.
@@ -326,7 +326,7 @@ End Class
 
         ' Writing every column as an attribute puts each row on a single XML element.
         For Each _c As DataColumn In dt.Columns
-            _c.ColumnMapping = Data.MappingType.Attribute
+            _c.ColumnMapping = System.Data.MappingType.Attribute
         Next
 
         dt.WriteXml(FileName)

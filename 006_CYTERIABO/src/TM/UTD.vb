@@ -323,7 +323,7 @@ Namespace TM
                     And _UTD.KEY_FIELDS = criteria._utdCode Select _UTD
                     ' The stored key may carry padding, so it is trimmed on read.
                     _utdCode = row.KEY_FIELDS.Trim
-                    Dim d As String = row.CYTERIA_DATA.TrimEnd
+                    Dim d As String = row.PSM_DATA.TrimEnd
                     ' Fields are read in order. If an element is missing, Value is Nothing and
                     ' Trim throws, which is caught here. Fields read before that point keep their
                     ' parsed values and the rest keep their defaults.

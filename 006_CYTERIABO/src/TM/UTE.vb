@@ -370,7 +370,7 @@ Public Class UTE
                 _utdCode = _idValueStr.Substring(0, 15).Trim
                 _keys = System.Text.RegularExpressions.Regex.Replace( _
                                 _idValueStr, "^.{15}", String.Empty).Trim
-                _data = _row.CYTERIA_DATA.TrimEnd
+                _data = _row.PSM_DATA.TrimEnd
                 Exit For
             Next
         End Using
@@ -446,7 +446,7 @@ Public Class UTE
 #End Region
 
     Public Function CommandOf(ByVal shortcut As String) As String Implements IGenPartObject.CommandOf
-        Return Action.CommandOf(shortcut)
+        Return velvatix.Helper.Action.CommandOf(shortcut)
     End Function
 
     Public Function GetBOObject(ByVal id As String) As Object Implements IGenPartObject.getBO
@@ -454,7 +454,7 @@ Public Class UTE
     End Function
 
     Public Function myCommands() As String() Implements IGenPartObject.myCommands
-        Return Action.StandardReferenceCommands
+        Return velvatix.Helper.Action.StandardReferenceCommands
     End Function
 
     Public Function myFullName() As String Implements IGenPartObject.myFullName

@@ -118,7 +118,7 @@ Public Class UTEInfo
 
         ' Trailing blanks are dropped, the same as in UTE.DataPortal_Fetch, so both classes hold
         ' equal data strings.
-        _data = _row.CYTERIA_DATA.TrimEnd
+        _data = _row.PSM_DATA.TrimEnd
 
     End Sub
 
