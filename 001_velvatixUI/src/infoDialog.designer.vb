@@ -71,7 +71,7 @@ Partial Class infoDialog
       Me.lbHeader.TabIndex = 3
       Me.lbHeader.Text = "Lanletec Management Suite"
       Me.lbHeader.Values.ExtraText = ""
-      Me.lbHeader.Values.Image = My.Resources.Resources.ico_Spc
+      Me.lbHeader.Values.Image = My.Resources.Resources.ico_Jalrato
       Me.lbHeader.Values.ImageTransparentColor = System.Drawing.Color.White
       Me.lbHeader.Values.Text = "Lanletec Management Suite"
       '

@@ -92,6 +92,16 @@ Public Structure SmartDate
         mInitialized = True
     End Sub
 
+    ''' <summary>
+    ''' Reads the text as the other constructors do; Text then shows the date in formatString.
+    ''' </summary>
+    Public Sub New(ByVal value As String, ByVal formatString As String)
+        mEmptyValue = EmptyValue.MinDate
+        mFormat = formatString
+        Me.Text = value
+        mInitialized = True
+    End Sub
+
 #End Region
 
 #End Region

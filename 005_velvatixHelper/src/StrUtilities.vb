@@ -9,6 +9,8 @@ Public Module StrUtilities
     Public Const Empty_Text As String = "^!$"
     Public Const Comma As String = ","
     Public Const LastComma As String = "[\,]$"
+    ''' <summary>The en-GB short date format, day first.</summary>
+    Public Const EnglishGBDateFormat As String = "dd/MM/yyyy"
 
     Public Const STR_SELECT As String = "SELECT "
     Public Const STR_FROM As String = " FROM "

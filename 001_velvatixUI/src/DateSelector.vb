@@ -4,6 +4,11 @@ Public Class DateSelector
     Inherits KryptonForm
     Public _SelectStart As velvatix.helper.SmartDate
     Public _SelectEnd As velvatix.helper.SmartDate
+
+    Private Sub New(ByVal defaultDate As String)
+        _SelectStart = New velvatix.Helper.SmartDate(defaultDate)
+        InitializeComponent()
+    End Sub
     ''' <summary>
     ''' Both the calendar event and the Enter key lead here. Only SelectionStart/End are read, so
     ''' the sender and event arguments may be Nothing.
@@ -14,7 +19,7 @@ Public Class DateSelector
         DialogResult = Windows.Forms.DialogResult.OK
         Close()
     End Sub
-    Private Sub Calendar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Calendar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 DialogResult = Windows.Forms.DialogResult.Cancel
@@ -23,7 +28,7 @@ Public Class DateSelector
                 MonthCalendar1_DateSelected(Nothing, Nothing)
         End Select
     End Sub
-    Private Sub Calendar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Calendar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' With no preset date, the calendar opens on today.
         If _SelectStart.IsEmpty Then _SelectStart.Date = Today
         MonthCalendar1.SelectionStart = _SelectStart.Date
