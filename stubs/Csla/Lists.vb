@@ -7,12 +7,18 @@ Namespace Csla
   <Serializable()> _
   Public MustInherit Class BusinessListBase(Of T As BusinessListBase(Of T, C), C As Core.BusinessBase)
     Inherits BindingList(Of C)
-    Implements Core.IEditableBusinessObject, Core.IUndoableObject
+    Implements Core.IUndoableObject
 
     Private ReadOnly _deletedList As New List(Of C)
     Private _isChild As Boolean
     Private ReadOnly _stateStack As New Stack(Of C()())
     <NonSerialized()> Private _removingItem As EventHandler(Of Core.RemovingItemEventArgs)
+
+    ''' <summary>A list that makes its own new children (overrides AddNewCore) lets bound grids add rows.</summary>
+    Protected Sub New()
+      Dim addNew As MethodInfo = Me.GetType().GetMethod("AddNewCore", BindingFlags.Instance Or BindingFlags.NonPublic)
+      If addNew.DeclaringType IsNot GetType(BindingList(Of C)) Then AllowNew = True
+    End Sub
 
     ''' <summary>The removed children that were already stored, waiting for their delete.</summary>
     Protected ReadOnly Property DeletedList() As List(Of C)
@@ -30,12 +36,6 @@ Namespace Csla
     Public Overridable ReadOnly Property IsValid() As Boolean
       Get
         Return Me.All(Function(child) child.IsValid)
-      End Get
-    End Property
-
-    Protected ReadOnly Property IsChild() As Boolean
-      Get
-        Return _isChild
       End Get
     End Property
 
@@ -89,6 +89,12 @@ Namespace Csla
     End Sub
 
 #Region " Undo "
+
+    Private ReadOnly Property IsChildObject() As Boolean Implements Core.IUndoableObject.IsChildObject
+      Get
+        Return _isChild
+      End Get
+    End Property
 
     Private Sub CopyState() Implements Core.IUndoableObject.CopyState
       _stateStack.Push(New C()() {Me.ToArray(), _deletedList.ToArray()})

@@ -48,7 +48,7 @@ Namespace Janus.Windows.GridEX
         Public Event CellUpdated As EventHandler(Of ColumnActionEventArgs)
         Public Event EditingCell As EventHandler(Of EditingCellEventArgs)
         Public Event RowCheckStateChanged As EventHandler(Of RowCheckStateChangeEventArgs)
-        Public Shadows Event [Error] As EventHandler(Of ErrorEventArgs)
+        Public Event [Error] As EventHandler(Of ErrorEventArgs)
 
         Public Sub New()
             VirtualMode = True
@@ -92,6 +92,15 @@ Namespace Janus.Windows.GridEX
 
         Private Sub Bind()
             If _listChanges IsNot Nothing Then RemoveHandler _listChanges.ListChanged, AddressOf List_Changed
+            ReadList()
+            _listChanges = TryCast(_list, IBindingList)
+            If _listChanges IsNot Nothing Then AddHandler _listChanges.ListChanged, AddressOf List_Changed
+            HookManager()
+            Restructure()
+        End Sub
+
+        ''' <summary>The bound list; a source that is only enumerable is read into a list of its items.</summary>
+        Private Sub ReadList()
             Dim l As Object = If(_dataSource Is Nothing, Nothing, ListBindingHelper.GetList(_dataSource))
             If TypeOf l Is IList Then
                 _list = CType(l, IList)
@@ -100,16 +109,15 @@ Namespace Janus.Windows.GridEX
             Else
                 _list = Nothing
             End If
-            _listChanges = TryCast(_list, IBindingList)
-            If _listChanges IsNot Nothing Then AddHandler _listChanges.ListChanged, AddressOf List_Changed
-            HookManager()
-            Restructure()
         End Sub
 
-        ''' <summary>Reads the item properties again; builds the columns if there are none yet, else shows the rows again.</summary>
+        ''' <summary>
+        ''' Reads the item properties again. The columns are built anew when none of them is bound to
+        ''' one of these properties (a first binding, or items of another kind); otherwise they stay.
+        ''' </summary>
         Private Sub Restructure()
             _props = If(_list Is Nothing, Nothing, ListBindingHelper.GetListItemProperties(_list))
-            If _root Is Nothing OrElse _root.Columns.Count = 0 Then
+            If _root Is Nothing OrElse Not _root.Columns.Any(Function(c) FindProperty(c) IsNot Nothing) Then
                 RetrieveStructure()
                 Return
             End If
@@ -208,7 +216,12 @@ Namespace Janus.Windows.GridEX
         ''' <summary>Reads the bound list again and shows its items through the filters and the sort.</summary>
         Public Sub Refetch()
             Dim keep As GridEXRow = CurrentRow
-            Dim keepItem As Object = If(keep Is Nothing, Nothing, keep.DataRow)
+            Refetch(If(keep Is Nothing, Nothing, keep.DataRow), keep Is Nothing)
+        End Sub
+
+        ''' <summary>Shows the rows again; the item that was current stays current, else a fresh grid starts on its first record.</summary>
+        Private Sub Refetch(ByVal keepItem As Object, ByVal fresh As Boolean)
+            If TypeOf _list Is ArrayList AndAlso _list IsNot _dataSource Then ReadList()
             _rows.Clear()
             If _root IsNot Nothing AndAlso _list IsNot Nothing Then
                 Dim filters As New List(Of GridEXFilterCondition)
@@ -239,6 +252,8 @@ Namespace Janus.Windows.GridEX
             If keepItem IsNot Nothing Then
                 Dim r As GridEXRow = _rows.FirstOrDefault(Function(x) x.DataRow Is keepItem)
                 If r IsNot Nothing Then MoveTo(DisplayIndex(r), CurrentCellAddress.X)
+            ElseIf fresh AndAlso _rows.Count > 0 Then
+                MoveTo(DisplayIndex(_rows(0)), 0)
             End If
         End Sub
 
@@ -526,7 +541,7 @@ Namespace Janus.Windows.GridEX
             Return Convert.ToString(value, CultureInfo.CurrentCulture)
         End Function
 
-        Private Shared Function ToBoolean(ByVal value As Object) As Boolean
+        Friend Shared Function ToBoolean(ByVal value As Object) As Boolean
             If value Is Nothing OrElse IsDBNull(value) Then Return False
             Try
                 Return Convert.ToBoolean(value, CultureInfo.CurrentCulture)
@@ -588,7 +603,7 @@ Namespace Janus.Windows.GridEX
 
 #Region " Columns shown "
 
-        Private Shared Function IsCheckColumn(ByVal c As GridEXColumn) As Boolean
+        Friend Shared Function IsCheckColumn(ByVal c As GridEXColumn) As Boolean
             Return c.ActAsSelector OrElse c.EditType = EditType.CheckBox OrElse c.DataTypeCode = TypeCode.Boolean
         End Function
 
@@ -604,6 +619,10 @@ Namespace Janus.Windows.GridEX
         Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
             MyBase.OnHandleCreated(e)
             EnsureColumns()
+            ' Once shown, the grid starts on its first record rather than on the filter row.
+            BeginInvoke(New MethodInvoker(Sub()
+                                              If FilterRowShown AndAlso CurrentCellAddress.Y <= 0 AndAlso _rows.Count > 0 AndAlso Not IsCurrentCellInEditMode Then MoveTo(1, Math.Max(0, CurrentCellAddress.X))
+                                          End Sub))
         End Sub
 
         ''' <summary>One DataGridView column for each visible column, in Position order.</summary>
@@ -617,6 +636,8 @@ Namespace Janus.Windows.GridEX
                 For Each c As GridEXColumn In _root.Columns.Order.Where(Function(x) x.Visible)
                     Dim dc As DataGridViewColumn = If(IsCheckColumn(c), CType(New DataGridViewCheckBoxColumn(), DataGridViewColumn), New DataGridViewTextBoxColumn())
                     dc.Tag = c
+                    ' The selector is toggled by a click (see OnCellMouseClick), not edited.
+                    dc.ReadOnly = c.ActAsSelector
                     dc.Name = c.Key
                     dc.HeaderText = c.Caption
                     dc.ToolTipText = c.HeaderToolTip
@@ -735,9 +756,7 @@ Namespace Janus.Windows.GridEX
                 Case RowType.FilterRow
                     Return True
                 Case RowType.Record
-                    ' Checking rows is not editing data, so the selector works on read-only grids too.
-                    If c.ActAsSelector Then Return True
-                    Return AllowEdit <> InheritableBoolean.False AndAlso Writable(c)
+                    Return Not c.ActAsSelector AndAlso AllowEdit <> InheritableBoolean.False AndAlso Writable(c)
                 Case RowType.NewRecord
                     Return Not c.ActAsSelector AndAlso Writable(c)
             End Select
@@ -808,6 +827,19 @@ Namespace Janus.Windows.GridEX
             If e.Exception IsNot Nothing Then OnError(e.Exception)
         End Sub
 
+        ' Checking rows is not editing data, so the selector works on read-only grids too.
+        Protected Overrides Sub OnCellMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+            MyBase.OnCellMouseClick(e)
+            Dim r As GridEXRow = DisplayRow(e.RowIndex), c As GridEXColumn = ColumnAt(e.ColumnIndex)
+            If e.Button = MouseButtons.Left AndAlso r IsNot Nothing AndAlso c IsNot Nothing AndAlso c.ActAsSelector AndAlso r.RowType = RowType.Record Then r.IsChecked = Not r.IsChecked
+        End Sub
+
+        ' A right click makes the clicked cell current, so the context menu acts on it.
+        Protected Overrides Sub OnCellMouseDown(ByVal e As DataGridViewCellMouseEventArgs)
+            MyBase.OnCellMouseDown(e)
+            If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso Not IsCurrentCellInEditMode Then MoveTo(e.RowIndex, e.ColumnIndex)
+        End Sub
+
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
             Dim r As GridEXRow = DisplayRow(e.RowIndex)
@@ -823,10 +855,18 @@ Namespace Janus.Windows.GridEX
                 If IsCurrentCellInEditMode Then EndEdit()
                 Dim e As New KeyEventArgs(keyData)
                 OnKeyDown(e)
-                If Not e.Handled AndAlso EnterKeyBehavior <> EnterKeyBehavior.None AndAlso Not IsDisposed Then ProcessTabKey(Keys.Tab)
+                If Not e.Handled AndAlso Not IsDisposed Then ProcessDataGridViewKey(e)
                 Return True
             End If
             Return MyBase.ProcessDialogKey(keyData)
+        End Function
+
+        Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+            If e.KeyCode = Keys.Enter AndAlso e.Modifiers = Keys.None Then
+                If EnterKeyBehavior <> EnterKeyBehavior.None Then ProcessTabKey(Keys.Tab)
+                Return True
+            End If
+            Return MyBase.ProcessDataGridViewKey(e)
         End Function
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
@@ -938,9 +978,10 @@ Namespace Janus.Windows.GridEX
             End Get
             Set(ByVal value As FilterMode)
                 If value = _filterMode Then Return
+                Dim keep As GridEXRow = CurrentRow
                 _filterMode = value
                 _filterTexts.Clear()
-                Refetch()
+                Refetch(If(keep Is Nothing, Nothing, keep.DataRow), keep Is Nothing)
             End Set
         End Property
 
