@@ -123,6 +123,34 @@ Namespace UI
                 Assert.Equal(New String() {"Next"}, host.Launched)
             End Using
         End Sub
+
+        <Fact>
+        Public Sub F5InADateBoxOpensTheCalendarOnItsDateAndEnterPutsThePickBack()
+            Dim opened As Date
+            Using f As New Form
+                Dim box As New TextBox With {.Text = "2020-02-01"}
+                f.Controls.Add(box)
+                f.Controls.Add(New CalendarLink With {.DateTextBox = box, .Left = 200})
+                f.Show()
+                Dim pick As New Timer With {.Interval = 100}
+                AddHandler pick.Tick, Sub()
+                                          pick.Stop()
+                                          Dim dlg As DateSelector = Application.OpenForms.OfType(Of DateSelector)().Single()
+                                          Dim cal As MonthCalendar = dlg.Controls.OfType(Of MonthCalendar)().Single()
+                                          opened = cal.SelectionStart
+                                          cal.SetDate(New Date(2021, 3, 4))
+                                          PressOn(dlg, Keys.Enter)
+                                      End Sub
+                pick.Start()
+                PressOn(box, Keys.F5)
+                Assert.Equal(New Date(2020, 2, 1), opened)
+                Assert.Equal("2021-03-04", box.Text)
+            End Using
+        End Sub
+
+        Private Shared Sub PressOn(ByVal ctl As Control, ByVal key As Keys)
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, New Object() {New KeyEventArgs(key)})
+        End Sub
     End Class
 
 End Namespace
