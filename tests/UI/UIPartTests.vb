@@ -64,6 +64,10 @@ Namespace UI
             RouteCommand(command)
         End Sub
 
+        Private Sub ActionBar1_ActionBoxCommand(ByVal shortCmd As String) Handles ActionBar1.ActionBoxCommand
+            SendCmd(shortCmd)
+        End Sub
+
         Public Function Button(ByVal cmd As String) As ToolStripItem
             Return CType(ActionBar1.Controls(0), ToolStrip).Items(cmd)
         End Function
@@ -121,6 +125,22 @@ Namespace UI
                 part.ActionBar1.RunCommand("Save")
                 part.ActionBar1.RunCommand("Next")
                 Assert.Equal(New String() {"Next"}, host.Launched)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ATypedCodeRunsTheBarsOwnMapFirstThenTheCommonCodesElseGoesToTheHost()
+            Csla.ApplicationContext.User = New GenericPrincipal(New GenericIdentity("VELVATIX"), New String() {})
+            Using host As New PartHostForm
+                Dim part As New ActionPart("LA.JE", "Save")
+                part.ActionBar1.ShortCmdMap = <maps><map shortCmd="N" barCmd="Save"/></maps>
+                host.Open(part)
+                Dim box As Control = CType(part.Button("actTextBox"), ToolStripTextBox).Control
+                For Each typed As String In New String() {"n", "b", "JE"}
+                    box.Text = typed
+                    GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, New Object() {New KeyPressEventArgs(ChrW(Keys.Enter))})
+                Next
+                Assert.Equal(New String() {"Save", "Previous", "JE"}, host.Launched)
             End Using
         End Sub
 
