@@ -19,13 +19,13 @@ Namespace PB
         ''' "Y", _pickByXDate uses "1", and _analI1 uses "Y" or "N". FetchObject trims the values
         ''' read in.
         ''' </summary>
-        Private _DTB As String
-        Private _itemCode As String
-        Private _lookup As String
+        Private _DTB As String = Context.velvatixContext.CurrentBECode()
+        Private _itemCode As String = String.Empty
+        Private _lookup As String = String.Empty
         Private _updated As SmartDate
-        Private _descriptn As String
-        Private _unitStock As String
-        Private _unitSale As String
+        Private _descriptn As String = String.Empty
+        Private _unitStock As String = String.Empty
+        Private _unitSale As String = String.Empty
         Private _basePrice1 As Decimal
         Private _basePrice2 As Decimal
         Private _basePrice3 As Decimal
@@ -42,45 +42,45 @@ Namespace PB
         Private _stdCost As Decimal
         Private _latCost As Decimal
         Private _aveCost As Decimal
-        Private _wholeUnit As String
-        Private _wholeUnitSale As String
-        Private _allocMeth As String
-        Private _itemProc As String
-        Private _suppCntrl As String
-        Private _custCntrl As String
-        Private _comments As String
-        Private _salesAcc As String
-        Private _purchAcc As String
-        Private _stFreq As String
-        Private _altItemCode As String
-        Private _analI0 As String
-        Private _analI1 As String
-        Private _analI2 As String
-        Private _analI3 As String
-        Private _analI4 As String
-        Private _analI5 As String
-        Private _analI6 As String
-        Private _analI7 As String
-        Private _analI8 As String
-        Private _analI9 As String
-        Private _commCode As String
-        Private _assemblyLevel As String
-        Private _processComp As String
-        Private _sopExtDesc As String
-        Private _popExtDesc As String
-        Private _gliAccount1 As String
-        Private _gliAccount2 As String
-        Private _gliAccount3 As String
-        Private _gliAccount4 As String
-        Private _gliAccount5 As String
-        Private _gliAccount6 As String
-        Private _gliAccount7 As String
-        Private _gliAccount8 As String
-        Private _updPurchPrice As String
+        Private _wholeUnit As String = String.Empty
+        Private _wholeUnitSale As String = String.Empty
+        Private _allocMeth As String = String.Empty
+        Private _itemProc As String = String.Empty
+        Private _suppCntrl As String = String.Empty
+        Private _custCntrl As String = String.Empty
+        Private _comments As String = String.Empty
+        Private _salesAcc As String = String.Empty
+        Private _purchAcc As String = String.Empty
+        Private _stFreq As String = String.Empty
+        Private _altItemCode As String = String.Empty
+        Private _analI0 As String = String.Empty
+        Private _analI1 As String = String.Empty
+        Private _analI2 As String = String.Empty
+        Private _analI3 As String = String.Empty
+        Private _analI4 As String = String.Empty
+        Private _analI5 As String = String.Empty
+        Private _analI6 As String = String.Empty
+        Private _analI7 As String = String.Empty
+        Private _analI8 As String = String.Empty
+        Private _analI9 As String = String.Empty
+        Private _commCode As String = String.Empty
+        Private _assemblyLevel As String = String.Empty
+        Private _processComp As String = String.Empty
+        Private _sopExtDesc As String = String.Empty
+        Private _popExtDesc As String = String.Empty
+        Private _gliAccount1 As String = String.Empty
+        Private _gliAccount2 As String = String.Empty
+        Private _gliAccount3 As String = String.Empty
+        Private _gliAccount4 As String = String.Empty
+        Private _gliAccount5 As String = String.Empty
+        Private _gliAccount6 As String = String.Empty
+        Private _gliAccount7 As String = String.Empty
+        Private _gliAccount8 As String = String.Empty
+        Private _updPurchPrice As String = String.Empty
         Private _defPurchPrice As Decimal
-        Private _setPurchPrice As String
-        Private _pickByXDate As String
-        Private _itemQuantity As String
+        Private _setPurchPrice As String = String.Empty
+        Private _pickByXDate As String = String.Empty
+        Private _itemQuantity As String = String.Empty
 
         ''' <summary>
         ''' The item code is marked as the key and not as an identity column.

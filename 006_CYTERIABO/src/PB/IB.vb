@@ -16,15 +16,15 @@ Namespace PB
     Implements IGenPartObject
 #Region " Attributes & Parameters "
 
-    Private _DTB As String
+    Private _DTB As String = Context.velvatixContext.CurrentBECode()
     ' Primary Keys
-    Private _itemCode As String
-    Private _location As String
+    Private _itemCode As String = String.Empty
+    Private _location As String = String.Empty
     ''' <summary>
     ''' Intermediate data for obtaining business logic
     ''' </summary>
     ''' <remarks>Should clear after procedures on header completed.</remarks>
-    Private _lookup As String
+    Private _lookup As String = String.Empty
     ' Primary Attributes
     Friend _updated As SmartDate
     ''' <summary>
@@ -36,16 +36,16 @@ Namespace PB
     Friend _allocated As Decimal
     Friend _picked As Decimal
     Private _unapproved As Decimal
-    Private _minType As String
+    Private _minType As String = String.Empty
     Private _minimum As Decimal
-    Private _maxType As String
+    Private _maxType As String = String.Empty
     Private _maximum As Decimal
     Private _pusage As Decimal
-    Private _binName As String
+    Private _binName As String = String.Empty
     Private _stLastNo As Integer
     Private _stLastDt As Integer
     Private _stCurrNo As Integer
-    Private _stCurrDt As String
+    Private _stCurrDt As String = String.Empty
     Private _stdCost As SmartFloat
     Private _latCost As SmartFloat
     Private _aveCost As SmartFloat
