@@ -30,7 +30,7 @@ Public Class TableSchema
 
     Public Shared Function GetSubData(ByVal schemaName As String, ByVal fieldId As String, ByVal data As String) As String
         Dim f As Field = GetField(schemaName, fieldId)
-        Return Mid(Helper.StrUtilities.Nz(data, String.Empty), f.Start, f.Len)
+        Return Mid(Helper.StrUtilities.Nz(data, String.Empty), f.Start, f.Len).TrimEnd
     End Function
 
     Public Shared Sub SetSubData(ByVal schemaName As String, ByVal fieldId As String, ByVal value As String, ByRef data As String)
