@@ -20,6 +20,17 @@ Namespace Security
         End Sub
 
         <Fact>
+        Public Sub TheBootstrapUserLogsInBeforeTheUsersTableIsInstalled()
+            ' A new database: the start logs in before it installs the database objects.
+            SQLCommander.RunInsertUpdate("DROP TABLE SSINSTAL", "")
+            Try
+                Assert.True(velvatixPrincipal.Login("VELVATIX", "SUPERUSER_PASSWORD"))
+            Finally
+                DboScripts.Install("SSINSTAL")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub AUserMadeThroughODInARoleMadeThroughOGLogsIn()
             Assert.True(velvatixPrincipal.Login("VELVATIX", "SUPERUSER_PASSWORD"))
             Dim og As PS.OG = PS.OG.NewOG("CLK")
