@@ -32,27 +32,27 @@ Public Class BD
 #End Region
 
 #Region " class variables "
-    Private _DTB As String
-    Private SUNTB As String
+    Private _DTB As String = String.Empty
+    Private SUNTB As String = String.Empty
 
-    Private _currentPeriod As SmartPeriod
+    Private _currentPeriod As New SmartPeriod
 
-    Private _maxPeriod As String
-    Private _fromPeriod As String
-    Private _toPeriod As String
-    Private _fromDate As String
-    Private _toDate As String
-    Private _convCode As String
-    Private _integerQty As String
-    Private _lockBalance As String
+    Private _maxPeriod As String = String.Empty
+    Private _fromPeriod As String = String.Empty
+    Private _toPeriod As String = String.Empty
+    Private _fromDate As String = String.Empty
+    Private _toDate As String = String.Empty
+    Private _convCode As String = String.Empty
+    Private _integerQty As String = String.Empty
+    Private _lockBalance As String = String.Empty
     Private _StkTakePerYear As SmartFloat
     Private _DefaultStkTakeCycle As SmartFloat
     Private _StkTakeTolerance As SmartFloat
-    Private _StkTakeApproval As String
-    Private _AllocationType As String
-    Private _data As String
-    Private _rdDefaultLayout As String
-    Private _ledgerPostingMode As String 'P = Post Immediately. blank = Manual
+    Private _StkTakeApproval As String = String.Empty
+    Private _AllocationType As String = String.Empty
+    Private _data As String = String.Empty
+    Private _rdDefaultLayout As String = String.Empty
+    Private _ledgerPostingMode As String = String.Empty 'P = Post Immediately. blank = Manual
 #End Region
 
 #Region "Validation Rules"
@@ -461,6 +461,10 @@ Public Class BD
 #End Region 'Authorization rules
 
 #Region "Factory Methods"
+
+    Private Sub New()
+        _DTB = Context.velvatixContext.CurrentBECode
+    End Sub
 
     Public Shared Function BlankBD() As BD
         Return New BD

@@ -16,24 +16,24 @@ Namespace PI
         Public Const TBL As String = "LDG"
 
         Private Shared _ld As BDInfo
-        Private _currentPeriod As SmartPeriod
+        Private _currentPeriod As New SmartPeriod
         Private _maxPeriod As SmartInt32
 
         Private _fromPeriod, _toPeriod As String
 
         Private _fromDate, _toDate As String
 
-        Private _convCode As String
-        Private _IntegerQty As String
+        Private _convCode As String = String.Empty
+        Private _IntegerQty As String = String.Empty
 
-        Private _LockBalance As String
+        Private _LockBalance As String = String.Empty
 
-        Private _StkTakePerYear As String
-        Private _DefaultStkTakeCycle As String
+        Private _StkTakePerYear As String = String.Empty
+        Private _DefaultStkTakeCycle As String = String.Empty
         Private _StkTakeTolerance As SmartFloat
-        Private _StkTakeApproval As String
-        Private _AllocationType As String
-        Private _ledgerPostingMode As String
+        Private _StkTakeApproval As String = String.Empty
+        Private _AllocationType As String = String.Empty
+        Private _ledgerPostingMode As String = String.Empty
 
         Private Shared _sunDB As String = String.Empty
 

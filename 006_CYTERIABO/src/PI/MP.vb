@@ -914,6 +914,7 @@ Public Class MP
         ClassSchema(Of MP).SetSubData("_aveValue", _aveValue, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_auditDate", _auditDate, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_accntCode", _accntCode, strSUN_DATA)
+        ClassSchema(Of MP).SetSubData("_assetCode", _assetCode, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_assetSub", _assetSub, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_analM0", _analM0, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_analM1", _analM1, strSUN_DATA)
