@@ -23,10 +23,10 @@ Public Class BD
     ''' Table tag that separates budget rows from other reference data in the shared table.
     ''' </summary>
     Private Const STR_BUD As String = "BUD"
-    Private _DTB As String
+    Private _DTB As String = Context.velvatixContext.CurrentBECode
     Private SUN_TB As String
     Private data As String
-    Private _budgetCode As String
+    Private _budgetCode As String = String.Empty
     Private _lookup As String = String.Empty
     Private _descriptn As String = String.Empty
     Private _dag As String = String.Empty
@@ -367,35 +367,35 @@ Private Class ExistsCommand : Inherits Csla.CommandBase
 
 #Region "IGenPartObject"
 
-    Public Function CommandOf(ByVal shortcut As String) As String Implements IPartDescriptor.CommandOf
+    Public Function CommandOf(ByVal shortcut As String) As String Implements IGenPartObject.CommandOf
         Return Action.CommandOf(shortcut)
     End Function
 
-    Public Function getBusinessObject(ByVal id As String) As Object Implements IPartDescriptor.getBO
+    Public Function getBusinessObject(ByVal id As String) As Object Implements IGenPartObject.getBO
 
         Return GetBO(id)
 
     End Function
 
-    Public Function myCommands() As String() Implements IPartDescriptor.myCommands
+    Public Function myCommands() As String() Implements IGenPartObject.myCommands
 
         Return New String() {"Create", "Amend", "Examine", "Delete"}
 
     End Function
 
-    Public Function myFullName() As String Implements IPartDescriptor.myFullName
+    Public Function myFullName() As String Implements IGenPartObject.myFullName
 
         Return Me.GetType.ToString
 
     End Function
 
-    Public Function myName() As String Implements IPartDescriptor.myName
+    Public Function myName() As String Implements IGenPartObject.myName
 
         Return "BD"
 
     End Function
 
-    Public Function myQueryList() As System.Collections.IList Implements IPartDescriptor.myQueryList
+    Public Function myQueryList() As System.Collections.IList Implements IGenPartObject.myQueryList
 
         Return BDInfoList.GetBDInfoList
 

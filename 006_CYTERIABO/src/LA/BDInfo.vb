@@ -63,7 +63,7 @@ Public Class BDInfo : Inherits ReadOnlyBase(Of BDInfo) : Implements IInfo, IComp
     ''' <summary>
     ''' Clears both the shared table and the list cache, so the next read goes back to the database.
     ''' </summary>
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
         _budgetTable = Nothing
         BDInfoList.InvalidateCache()
     End Sub

@@ -19,17 +19,17 @@ Partial Public Class JInfo
     Implements IInfo, ILockable
 
 #Region " Business Methods "
-    Private _period As SmartPeriod
+    Private _period As New SmartPeriod
     Private _jrnalNo As Int32
     Private _lines As Int32
     Private _debit As New SmartFloat
     Private _credit As New SmartFloat
-    Private _jrnalType As String
-    Private _jrnalSrce As String
+    Private _jrnalType As String = String.Empty
+    Private _jrnalSrce As String = String.Empty
     Private _postingDate As New velvatix.Helper.SmartDate
-    Private _treference As String
-    Private _inUseFlag As String
-    Private _holdOpId As String
+    Private _treference As String = String.Empty
+    Private _inUseFlag As String = String.Empty
+    Private _holdOpId As String = String.Empty
     Private _key As System.Guid
 
     Public ReadOnly Property Period() As String
@@ -77,13 +77,13 @@ Partial Public Class JInfo
         End Get
     End Property
 
-    Public ReadOnly Property LookUp() As String
+    Public ReadOnly Property LookUp() As String Implements IInfo.LookUp
         Get
             Return _jrnalType
         End Get
     End Property
 
-    Public ReadOnly Property Description() As String
+    Public ReadOnly Property Description() As String Implements IInfo.Description
         Get
             Return _jrnalSrce
         End Get
@@ -118,7 +118,7 @@ Partial Public Class JInfo
     ''' <summary>
     ''' Clears the shared list cache for every caller, not just this journal.
     ''' </summary>
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
         JInfoList.InvalidateCache()
     End Sub
 
@@ -132,6 +132,10 @@ Partial Public Class JInfo
 
     End Function
 
+    Private Sub New(ByVal dr As SafeDataReader)
+        Fetch(dr)
+    End Sub
+
     Private Sub Fetch(ByVal dr As SafeDataReader)
 
         FetchObject(dr)
@@ -143,8 +147,8 @@ Partial Public Class JInfo
         _period.Text = CStr(dr.GetInt32("PERIOD"))
         _jrnalNo = dr.GetInt32("JRNAL_NO")
         _lines = dr.GetInt32("LINES")
-        _credit.Float = dr.GetDecimal("DEBIT")
-        _debit.Float = dr.GetDecimal("CREDIT")
+        _debit.Float = dr.GetDecimal("DEBIT")
+        _credit.Float = dr.GetDecimal("CREDIT")
         _jrnalType = dr.GetString("JRNAL_TYPE").Trim
         _jrnalSrce = dr.GetString("JRNAL_SRCE").Trim
         ' Only trailing spaces are trimmed from the reference, so leading spaces are kept. The
@@ -521,7 +525,7 @@ Public Class JInfoTable
 
     Public Shared Function HighestJournal() As Int32
         ' Returns 0 when the table is empty. LowestJournal does the same.
-        Dim Sel = From r As DataRow In GetJInfoTable().Rows Order By r.Field(Of Int32)("JRNAL_NO") Descending Take 1
+        Dim Sel = From r As DataRow In GetJInfoTable().AsEnumerable Order By r.Field(Of Int32)("JRNAL_NO") Descending Take 1
         If Sel.Count > 0 Then
             Return Sel.Single.Field(Of Int32)("JRNAL_NO")
         Else
@@ -530,7 +534,7 @@ Public Class JInfoTable
     End Function
 
     Public Shared Function LowestJournal() As Int32
-        Dim Sel = From r As DataRow In GetJInfoTable().Rows Order By r.Field(Of Int32)("JRNAL_NO") Take 1
+        Dim Sel = From r As DataRow In GetJInfoTable().AsEnumerable Order By r.Field(Of Int32)("JRNAL_NO") Take 1
         If Sel.Count > 0 Then
             Return Sel.Single.Field(Of Int32)("JRNAL_NO")
         Else
@@ -540,7 +544,7 @@ Public Class JInfoTable
 
     Public Shared Function NextJournal(ByVal currentJournalNo As Int32) As Int32
         ' Picks the smallest journal number above the current one. Gaps in numbering are skipped.
-        Dim Sel = From r As DataRow In GetJInfoTable().Rows Where r.Field(Of Int32)("JRNAL_NO") > currentJournalNo Order By r.Field(Of Int32)("JRNAL_NO") Take 1
+        Dim Sel = From r As DataRow In GetJInfoTable().AsEnumerable Where r.Field(Of Int32)("JRNAL_NO") > currentJournalNo Order By r.Field(Of Int32)("JRNAL_NO") Take 1
         If Sel.Count > 0 Then
             Return Sel.Single.Field(Of Int32)("JRNAL_NO")
         Else
@@ -551,7 +555,7 @@ Public Class JInfoTable
 
     Public Shared Function PreviousJournal(ByVal currentJournalNo As Int32) As Int32
         ' Picks the largest journal number below the current one.
-        Dim Sel = From r As DataRow In GetJInfoTable().Rows Where r.Field(Of Int32)("JRNAL_NO") < currentJournalNo Order By r.Field(Of Int32)("JRNAL_NO") Descending Take 1
+        Dim Sel = From r As DataRow In GetJInfoTable().AsEnumerable Where r.Field(Of Int32)("JRNAL_NO") < currentJournalNo Order By r.Field(Of Int32)("JRNAL_NO") Descending Take 1
         If Sel.Count > 0 Then
             Return Sel.Single.Field(Of Int32)("JRNAL_NO")
         Else

@@ -19,8 +19,8 @@ Public Class CA
 
 #Region " Business Methods "
 
-  Private _DTB As String
-  Private _accntCode As String
+  Private _DTB As String = Context.velvatixContext.CurrentBECode
+  Private _accntCode As String = String.Empty
 
   Public Sub New()
 
@@ -37,7 +37,7 @@ Public Class CA
     End Get
   End Property
 
-  Private _lookup As String
+  Private _lookup As String = String.Empty
   Public Property Lookup() As String
     Get
       Return _lookup
@@ -73,7 +73,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _accntName As String
+  Private _accntName As String = String.Empty
   Public Property AccntName() As String
     Get
       Return _accntName
@@ -88,7 +88,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _accntType As String
+  Private _accntType As String = String.Empty
   Public Property AccntType() As String
     Get
       Return _accntType
@@ -103,7 +103,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _balnceOpn As String
+  Private _balnceOpn As String = String.Empty
   Public Property BalnceOpn() As String
     Get
       Return _balnceOpn
@@ -118,7 +118,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _suspend As String
+  Private _suspend As String = String.Empty
   Public Property Suspend() As String
     Get
       Return _suspend
@@ -133,7 +133,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _convCntrl As String
+  Private _convCntrl As String = String.Empty
   ''' <summary>
   ''' Stored as the single character "Y" or an empty string, and exposed as a Boolean. Only an exact
   ''' "Y" reads as True. Fetch trims, so " Y" from the database still counts, but "y" does not.
@@ -158,7 +158,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _convCode As String
+  Private _convCode As String = String.Empty
   Public Property ConvCode() As String
     Get
       Return _convCode
@@ -173,7 +173,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _suppReval As String
+  Private _suppReval As String = String.Empty
   Public Property SuppReval() As String
     Get
       Return _suppReval
@@ -188,7 +188,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _commitAcc As String
+  Private _commitAcc As String = String.Empty
   Public Property CommitAcc() As String
     Get
       Return _commitAcc
@@ -203,7 +203,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _comments As String
+  Private _comments As String = String.Empty
   Public Property Comments() As String
     Get
       Return _comments
@@ -218,7 +218,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _enterAnal As String
+  Private _enterAnal As String = String.Empty
   Public Property EnterAnal() As String
     Get
       Return _enterAnal
@@ -233,7 +233,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _addCode As String
+  Private _addCode As String = String.Empty
   Public Property AddCode() As String
     Get
       Return _addCode
@@ -248,7 +248,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _directDb As String
+  Private _directDb As String = String.Empty
   Public Property DirectDb() As String
     Get
       Return _directDb
@@ -263,7 +263,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _priority As String
+  Private _priority As String = String.Empty
   Public Property Priority() As String
     Get
       Return _priority
@@ -278,7 +278,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _payMethod As String
+  Private _payMethod As String = String.Empty
   Public Property PayMethod() As String
     Get
       Return _payMethod
@@ -321,7 +321,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _paymntTrm As String
+  Private _paymntTrm As String = String.Empty
   Public Property PaymntTrm() As String
     Get
       Return _paymntTrm
@@ -406,7 +406,7 @@ Public Class CA
   ''' Read-only here. It is loaded from TRANS_PRES and sent back unchanged on every save, and
   ''' DeleteCA reads it to refuse deleting an account with transactions.
   ''' </summary>
-  Private _transPres As String
+  Private _transPres As String = String.Empty
   Public ReadOnly Property TransPres() As String
     Get
       Return _transPres
@@ -441,7 +441,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _allocProg As String
+  Private _allocProg As String = String.Empty
   Public Property AllocProg() As String
     Get
       Return _allocProg
@@ -456,7 +456,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _userArea As String
+  Private _userArea As String = String.Empty
   Public Property UserArea() As String
     Get
       Return _userArea
@@ -471,7 +471,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA0 As String
+  Private _analA0 As String = String.Empty
   Public Property AnalA0() As String
     Get
       Return _analA0
@@ -486,7 +486,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA1 As String
+  Private _analA1 As String = String.Empty
   Public Property AnalA1() As String
     Get
       Return _analA1
@@ -501,7 +501,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA2 As String
+  Private _analA2 As String = String.Empty
   Public Property AnalA2() As String
     Get
       Return _analA2
@@ -516,7 +516,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA3 As String
+  Private _analA3 As String = String.Empty
   Public Property AnalA3() As String
     Get
       Return _analA3
@@ -531,7 +531,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA4 As String
+  Private _analA4 As String = String.Empty
   Public Property AnalA4() As String
     Get
       Return _analA4
@@ -546,7 +546,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA5 As String
+  Private _analA5 As String = String.Empty
   Public Property AnalA5() As String
     Get
       Return _analA5
@@ -561,7 +561,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA6 As String
+  Private _analA6 As String = String.Empty
   Public Property AnalA6() As String
     Get
       Return _analA6
@@ -576,7 +576,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA7 As String
+  Private _analA7 As String = String.Empty
   Public Property AnalA7() As String
     Get
       Return _analA7
@@ -591,7 +591,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA8 As String
+  Private _analA8 As String = String.Empty
   Public Property AnalA8() As String
     Get
       Return _analA8
@@ -606,7 +606,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _analA9 As String
+  Private _analA9 As String = String.Empty
   Public Property AnalA9() As String
     Get
       Return _analA9
@@ -621,7 +621,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _taxCode As String
+  Private _taxCode As String = String.Empty
   Public Property TaxCode() As String
     Get
       Return _taxCode
@@ -636,7 +636,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _data1 As String
+  Private _data1 As String = String.Empty
   ''' <summary>
   ''' Backed by _data1 and the DATA_1 column. Write permission and change notification use the name
   ''' "Data1".
@@ -655,7 +655,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _settlement As String
+  Private _settlement As String = String.Empty
   Public Property Settlement() As String
     Get
       Return _settlement
@@ -670,7 +670,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _linkAcc As String
+  Private _linkAcc As String = String.Empty
   Public Property LinkAcc() As String
     Get
       Return _linkAcc
@@ -685,7 +685,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _defBankCode As String
+  Private _defBankCode As String = String.Empty
   Public Property DefBankCode() As String
     Get
       Return _defBankCode
@@ -700,7 +700,7 @@ Public Class CA
     End Set
   End Property
 
-  Private _overTolInd As String
+  Private _overTolInd As String = String.Empty
   Public Property OverTolInd() As String
     Get
       Return _overTolInd

@@ -363,7 +363,7 @@ Public Class CAInfo
     ''' Clears the shared list cache for every caller, not just this object. The next lookup reloads
     ''' from the database.
     ''' </summary>
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements velvatix.Helper.IInfo.InvalidateCache
         CAInfoList.InvalidateCache()
     End Sub
 #End Region
@@ -504,4 +504,17 @@ Public Class CAInfo
 #End Region
 
 End Class
+' The values of CAInfo.NeedT: the account's EnterAnal character for the category.
+Public Enum DataInputCode
+    NotNeed = 0
+    Need = 1
+    DefaultNeed = 2
+End Enum
+
+' The values of CAInfo.Status and NCInfo.Status, as NCInfoList.ContainsLiveCode reads them.
+Public Enum ccStatus
+    Live = 0
+    Closed = 1
+    Suspended = 2
+End Enum
 End Namespace

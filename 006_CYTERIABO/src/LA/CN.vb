@@ -21,26 +21,26 @@ Public Class CN
   '     "" or other prefixes are other working fields (not stored in the database and not to be edited) 
 
 
-  Private _DTB As String
-  Private _code As String 'Currency Code
-  Private _lookup As String 'Lookup Name
+  Private _DTB As String = Context.velvatixContext.CurrentBECode
+  Private _code As String = String.Empty 'Currency Code
+  Private _lookup As String = String.Empty 'Lookup Name
   Private _updated As New velvatix.Helper.SmartDate("") 'Valid From
-  Private _convName As String 'Conversion Rules Name
-  Private _currName As String 'Name of Currency
-  Private _useDaily As String ' Use Daily Limit
+  Private _convName As String = String.Empty 'Conversion Rules Name
+  Private _currName As String = String.Empty 'Name of Currency
+  Private _useDaily As String = String.Empty ' Use Daily Limit
   Private _dayLimit As Int32
-  Private _netAcctReal As String 'Net A/C
-  Private _lossAcctReal As String 'Loss A/C
-  Private _gainAcctReal As String 'Gain A/C
-  Private _netAcctNonReal As String 'Net A/C
-  Private _lossAcctNonReal As String 'Loss A/C
-  Private _gainAcctNonReal As String 'Gain A/C
-  Private _paymentAc As String
-  Private _debitAc As String
-  Private _decPlaces As String
-  Private _currUnitName As String
-  Private _currGender As String
-  Private _euroZeroTol As String
+  Private _netAcctReal As String = String.Empty 'Net A/C
+  Private _lossAcctReal As String = String.Empty 'Loss A/C
+  Private _gainAcctReal As String = String.Empty 'Gain A/C
+  Private _netAcctNonReal As String = String.Empty 'Net A/C
+  Private _lossAcctNonReal As String = String.Empty 'Loss A/C
+  Private _gainAcctNonReal As String = String.Empty 'Gain A/C
+  Private _paymentAc As String = String.Empty
+  Private _debitAc As String = String.Empty
+  Private _decPlaces As String = String.Empty
+  Private _currUnitName As String = String.Empty
+  Private _currGender As String = String.Empty
+  Private _euroZeroTol As String = String.Empty
 
   ''' <summary>
   ''' Marks Code as the primary key (not an identity) for designers and data-binding tools.

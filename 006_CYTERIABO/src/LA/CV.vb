@@ -14,29 +14,29 @@ Public Class CV
 #Region " Business Methods "
 
     ' NOTE THAT USER SELECTED FIELDS MUST ALL BE NULLABLE
-    Private _DTB As String
-    Private _code As String
-    Private _period As SmartPeriod
-    Private _fromAcct As String
-    Private _toAcct As String
-    Private _lookup As String
+    Private _DTB As String = String.Empty
+    Private _code As String = String.Empty
+    Private _period As New SmartPeriod
+    Private _fromAcct As String = String.Empty
+    Private _toAcct As String = String.Empty
+    Private _lookup As String = String.Empty
     Private _updated As velvatix.Helper.SmartDate
-    Private _name As String
-    Private _operator As String
+    Private _name As String = String.Empty
+    Private _operator As String = String.Empty
     Private _rate As Decimal
-    Private _decPlaces As String
-    Private _netAcctReal As String
-    Private _lossAcctReal As String
-    Private _gainAcctReal As String
+    Private _decPlaces As String = String.Empty
+    Private _netAcctReal As String = String.Empty
+    Private _lossAcctReal As String = String.Empty
+    Private _gainAcctReal As String = String.Empty
     Private _rate2 As Decimal
     Private _rate3 As Decimal
     Private _rate4 As Decimal
     Private _rate5 As Decimal
     Private _rate6 As Decimal
-    Private _currency As String
-    Private _netAcctNonReal As String
-    Private _lossAcctNonReal As String
-    Private _gainAcctNonReal As String
+    Private _currency As String = String.Empty
+    Private _netAcctNonReal As String = String.Empty
+    Private _lossAcctNonReal As String = String.Empty
+    Private _gainAcctNonReal As String = String.Empty
     Private _euroRate As Decimal
 
 
@@ -501,7 +501,7 @@ Public Class CV
 
     Private Sub New()
         ' Provide parameterless constructor to force use of factory methods
-        _DTB = Database.CYTERIADb
+        _DTB = Context.velvatixContext.CurrentBECode
     End Sub
     ' Criteria is a Serializable nested class that stores the data
     ' values that uniquely identify the current instance.

@@ -17,11 +17,11 @@ Namespace LA
 
 #Region " Business Properties"
 
-        Private _DTB As String
-        Private _code As String
+        Private _DTB As String = velvatix.Helper.Context.velvatixContext.CurrentBECode
+        Private _code As String = String.Empty
         Private _convDate As velvatix.Helper.SmartDate
-        Private _fromAcct As String
-        Private _toAcct As String
+        Private _fromAcct As String = String.Empty
+        Private _toAcct As String = String.Empty
         ''' <summary>
         ''' Text fields start empty rather than Nothing, so the setters' _x.Equals(Value) call
         ''' always has an object to compare on.

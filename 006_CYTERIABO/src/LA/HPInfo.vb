@@ -17,17 +17,17 @@ Namespace LA
         ''' Journal header read from the ledger table, with the in-use flag and holding operator
         ''' used to lock it for one user.
         ''' </summary>
-        Private _period As velvatix.Helper.SmartPeriod
+        Private _period As New velvatix.Helper.SmartPeriod
         Private _jrnalNo As Integer
         Private _lines As Integer
         Private _debit As velvatix.Helper.SmartFloat
         Private _credit As velvatix.Helper.SmartFloat
-        Private _jrnalType As String                                    'DESCR
-        Private _jrnalSrce As String                                    'DESCR
+        Private _jrnalType As String = String.Empty                                    'DESCR
+        Private _jrnalSrce As String = String.Empty                                    'DESCR
         Private _postingDate As velvatix.Helper.SmartDate
-        Private _treference As String                                    'DESCR
-        Private _inUseFlag As String
-        Private _holdOpId As String
+        Private _treference As String = String.Empty                                    'DESCR
+        Private _inUseFlag As String = String.Empty
+        Private _holdOpId As String = String.Empty
         Private _key As Guid                                            'A 'key'
 
         Public ReadOnly Property Period() As String
@@ -124,6 +124,10 @@ Namespace LA
         Friend Shared Function GetHPInfo(ByVal dr As SafeDataReader) As HPInfo
             Return New HPInfo(dr)
         End Function
+
+        Private Sub New(ByVal dr As SafeDataReader)
+            Fetch(dr)
+        End Sub
 #End Region
 
 #Region " Data Access & Object Fill "

@@ -180,7 +180,7 @@ GROUP BY JRNAL_NO, PERIOD,  JRNAL_TYPE, JRNAL_SRCE,TREFERENCE,IN_USE_FLAG,HOLD_O
     Return "HPUI"
   End Function
 
-  Public Function IsolatedFileName() As String Implements Helper.IQueryWorkSheet.IsolatedFileName
+  Public Function IsolatedFileName() As String Implements IQueryWorkSheet.IsolatedFileName
     Return "HPUI"
   End Function
 
@@ -199,7 +199,7 @@ GROUP BY JRNAL_NO, PERIOD,  JRNAL_TYPE, JRNAL_SRCE,TREFERENCE,IN_USE_FLAG,HOLD_O
   ''' <summary>
   ''' This clears every row held by the current user, whatever its flags.
   ''' </summary>
-  Public Sub UnlockAll() Implements Helper.IQueryWorkSheet.UnlockAll
+  Public Sub UnlockAll() Implements IQueryWorkSheet.UnlockAll
     Dim SAFLDG = String.Format("SA{0}FLDG{1}", Context.velvatixContext.CurrentLDG.Replace("A", "L"), Context.velvatixContext.CurrentBECode)
 
     Dim SQL As String, XE As XElement

@@ -51,7 +51,7 @@ Namespace LA
                     If value.MatchesRegExp("T[0-9]|^\s*$", False) Then
                         _newAccountHolder = value
                     Else
-                        BusinessRuleStop("Holder for correspondent account must be in range T0->T9")
+                        ExceptionThower.BusinessRuleStop("Holder for correspondent account must be in range T0->T9")
                     End If
                 End If
             End Set

@@ -26,12 +26,12 @@ Public Class JD
 #Region " Properties "
 
 #Region " SUN Fixed Properties "
-    Private _DTB As String
+    Private _DTB As String = Context.velvatixContext.CurrentBECode
     Public Const _SUNTB As String = "AJD"
 #End Region
 
 #Region " Shared "
-    Private _journalType As String
+    Private _journalType As String = String.Empty
 #End Region
 
 #Region " Company Specific "
@@ -45,7 +45,7 @@ Public Class JD
         End Get
     End Property
 
-    Private _lookup As String
+    Private _lookup As String = String.Empty
     ''' <summary>
     ''' Every string property follows this pattern. Nothing is stored as empty, and
     ''' PropertyHasChanged fires only when the value really differs, so assigning the same value
@@ -87,7 +87,7 @@ Public Class JD
     End Property
 #End Region
 
-    Private _journalName As String
+    Private _journalName As String = String.Empty
     Public Property JournalName() As String
         Get
             CanReadProperty("JournalName", True)
@@ -103,7 +103,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _journalPresetCode As String
+    Private _journalPresetCode As String = String.Empty
     Public Property JournalPresetCode() As String
         Get
             CanReadProperty("JournalPresetCode", True)
@@ -119,7 +119,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T1 As String
+    Private _T1 As String = String.Empty
     Public Property T1() As String
         Get
             CanReadProperty("T1", True)
@@ -135,7 +135,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T2 As String
+    Private _T2 As String = String.Empty
     Public Property T2() As String
         Get
             CanReadProperty("T2", True)
@@ -151,7 +151,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T3 As String
+    Private _T3 As String = String.Empty
     Public Property T3() As String
         Get
             CanReadProperty("T3", True)
@@ -167,7 +167,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T4 As String
+    Private _T4 As String = String.Empty
     Public Property T4() As String
         Get
             CanReadProperty("T4", True)
@@ -183,7 +183,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T5 As String
+    Private _T5 As String = String.Empty
     Public Property T5() As String
         Get
             CanReadProperty("T5", True)
@@ -199,7 +199,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T6 As String
+    Private _T6 As String = String.Empty
     Public Property T6() As String
         Get
             CanReadProperty("T6", True)
@@ -215,7 +215,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T7 As String
+    Private _T7 As String = String.Empty
     Public Property T7() As String
         Get
             CanReadProperty("T7", True)
@@ -231,7 +231,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T8 As String
+    Private _T8 As String = String.Empty
     Public Property T8() As String
         Get
             CanReadProperty("T8", True)
@@ -247,7 +247,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T9 As String
+    Private _T9 As String = String.Empty
     Public Property T9() As String
         Get
             CanReadProperty("T9", True)
@@ -263,7 +263,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _T0 As String
+    Private _T0 As String = String.Empty
     Public Property T0() As String
         Get
             CanReadProperty("T0", True)
@@ -279,7 +279,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _suppressAgeing As String
+    Private _suppressAgeing As String = String.Empty
     Public Property SuppressAgeing() As String
         Get
             CanReadProperty("SuppressAgeing", True)
@@ -295,7 +295,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _descriptionPerLine As String
+    Private _descriptionPerLine As String = String.Empty
     Public Property DescriptionPerLine() As String
         Get
             CanReadProperty("DescriptionPerLine", True)
@@ -311,7 +311,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _allocationMarker As String
+    Private _allocationMarker As String = String.Empty
     Public Property AllocationMarker() As String
         Get
             CanReadProperty("AllocationMarker", True)
@@ -327,7 +327,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _nextPeriodReversal As String
+    Private _nextPeriodReversal As String = String.Empty
     Public Property NextPeriodReversal() As String
         Get
             CanReadProperty("NextPeriodReversal", True)
@@ -363,7 +363,7 @@ Public Class JD
     End Property
 
 
-    Private _dueDateEntry As String
+    Private _dueDateEntry As String = String.Empty
     ''' <summary>
     ''' Same flag pattern as AutoReverse: only "Y" is True, and False is stored as "".
     ''' </summary>
@@ -382,7 +382,7 @@ Public Class JD
     End Property
 
 
-    Private _uniqueReference As String
+    Private _uniqueReference As String = String.Empty
     Public Property UniqueReference() As Boolean
         Get
             CanReadProperty("UniqueReference", True)
@@ -397,7 +397,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _createWithoutPause As String
+    Private _createWithoutPause As String = String.Empty
     Public Property CreateWithoutPause() As String
         Get
             CanReadProperty("CreateWithoutPause", True)
@@ -413,7 +413,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _conversion As String
+    Private _conversion As String = String.Empty
     Public Property Conversion() As Boolean
         Get
             CanReadProperty("Conversion", True)
@@ -429,7 +429,7 @@ Public Class JD
     End Property
 
 
-    Private _assetEntry As String
+    Private _assetEntry As String = String.Empty
     Public Property AssetEntry() As Boolean
         Get
             CanReadProperty("AssetEntry", True)
@@ -444,7 +444,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _suppressJournalEntry As String
+    Private _suppressJournalEntry As String = String.Empty
     Public Property SuppressJournalEntry() As String
         Get
             CanReadProperty("SuppressJournalEntry", True)
@@ -460,7 +460,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _suppressJournalImport As String
+    Private _suppressJournalImport As String = String.Empty
     Public Property SuppressJournalImport() As String
         Get
             CanReadProperty("SuppressJournalImport", True)
@@ -476,7 +476,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _suppressAccountAllocation As String
+    Private _suppressAccountAllocation As String = String.Empty
     Public Property SuppressAccountAllocation() As String
         Get
             CanReadProperty("SuppressAccountAllocation", True)
@@ -492,7 +492,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _sequenceCode As String
+    Private _sequenceCode As String = String.Empty
     Public Property SequenceCode() As String
         Get
             CanReadProperty("SequenceCode", True)
@@ -508,7 +508,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _transactionSequenceNumber As String
+    Private _transactionSequenceNumber As String = String.Empty
     Public Property TransactionSequenceNumber() As String
         Get
             CanReadProperty("TransactionSequenceNumber", True)
@@ -524,7 +524,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _inputDiscountAccount As String
+    Private _inputDiscountAccount As String = String.Empty
     Public Property InputDiscountAccount() As String
         Get
             CanReadProperty("InputDiscountAccount", True)
@@ -540,7 +540,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _outputDiscountAccount As String
+    Private _outputDiscountAccount As String = String.Empty
     Public Property OutputDiscountAccount() As String
         Get
             CanReadProperty("OutputDiscountAccount", True)
@@ -556,7 +556,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _discountTotalPercent As String
+    Private _discountTotalPercent As String = String.Empty
     Public Property DiscountTotalPercent() As String
         Get
             CanReadProperty("DiscountTotalPercent", True)
@@ -572,7 +572,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _discountTotalValue As String
+    Private _discountTotalValue As String = String.Empty
     Public Property DiscountTotalValue() As String
         Get
             CanReadProperty("DiscountTotalValue", True)
@@ -588,7 +588,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _autoTaxIndicator As String
+    Private _autoTaxIndicator As String = String.Empty
     Public Property AutoTaxIndicator() As String
         Get
             CanReadProperty("AutoTaxIndicator", True)
@@ -604,7 +604,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _taxDebitIndicator As String
+    Private _taxDebitIndicator As String = String.Empty
     Public Property TaxDebitIndicator() As String
         Get
             CanReadProperty("TaxDebitIndicator", True)
@@ -620,7 +620,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _taxCreditIndicator As String
+    Private _taxCreditIndicator As String = String.Empty
     Public Property TaxCreditIndicator() As String
         Get
             CanReadProperty("TaxCreditIndicator", True)
@@ -636,7 +636,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _taxCreditorTradeIndicator As String
+    Private _taxCreditorTradeIndicator As String = String.Empty
     Public Property TaxCreditorTradeIndicator() As String
         Get
             CanReadProperty("TaxCreditorTradeIndicator", True)
@@ -652,7 +652,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _taxProfitOrLossIndicator As String
+    Private _taxProfitOrLossIndicator As String = String.Empty
     Public Property TaxProfitOrLossIndicator() As String
         Get
             CanReadProperty("TaxProfitOrLossIndicator", True)
@@ -668,7 +668,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _taxBalanceSheetIndicator As String
+    Private _taxBalanceSheetIndicator As String = String.Empty
     Public Property TaxBalanceSheetIndicator() As String
         Get
             CanReadProperty("TaxBalanceSheetIndicator", True)
@@ -684,7 +684,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _taxMemoIndicator As String
+    Private _taxMemoIndicator As String = String.Empty
     Public Property TaxMemoIndicator() As String
         Get
             CanReadProperty("TaxMemoIndicator", True)
@@ -700,7 +700,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _stopCreditIndicator As String
+    Private _stopCreditIndicator As String = String.Empty
     Public Property StopCreditIndicator() As String
         Get
             CanReadProperty("StopCreditIndicator", True)
@@ -716,7 +716,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _stopDebitIndicator As String
+    Private _stopDebitIndicator As String = String.Empty
     Public Property StopDebitIndicator() As String
         Get
             CanReadProperty("StopDebitIndicator", True)
@@ -732,7 +732,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _stopCreditorTradeIndicator As String
+    Private _stopCreditorTradeIndicator As String = String.Empty
     Public Property StopCreditorTradeIndicator() As String
         Get
             CanReadProperty("StopCreditorTradeIndicator", True)
@@ -748,7 +748,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _stopProfitOrLossIndicator As String
+    Private _stopProfitOrLossIndicator As String = String.Empty
     Public Property StopProfitOrLossIndicator() As String
         Get
             CanReadProperty("StopProfitOrLossIndicator", True)
@@ -764,7 +764,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _stopBalanceSheetIndicator As String
+    Private _stopBalanceSheetIndicator As String = String.Empty
     Public Property StopBalanceSheetIndicator() As String
         Get
             CanReadProperty("StopBalanceSheetIndicator", True)
@@ -780,7 +780,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _stopMemoIndicator As String
+    Private _stopMemoIndicator As String = String.Empty
     Public Property StopMemoIndicator() As String
         Get
             CanReadProperty("StopMemoIndicator", True)
@@ -796,7 +796,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _ioTaxIndicator As String
+    Private _ioTaxIndicator As String = String.Empty
     Public Property IoTaxIndicator() As String
         Get
             CanReadProperty("IoTaxIndicator", True)
@@ -812,7 +812,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _otherAmtBalOv As String
+    Private _otherAmtBalOv As String = String.Empty
     Public Property OtherAmtBalOv() As String
         Get
             CanReadProperty("OtherAmtBalOv", True)
@@ -828,7 +828,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _dag As String
+    Private _dag As String = String.Empty
     Public Property Dag() As String
         Get
             CanReadProperty("Dag", True)
@@ -844,7 +844,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _reportDefinition As String
+    Private _reportDefinition As String = String.Empty
     Public Property ReportDefinition() As String
         Get
             CanReadProperty("ReportDefinition", True)
@@ -860,7 +860,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _pettyCashJournal As String
+    Private _pettyCashJournal As String = String.Empty
     ''' <summary>
     ''' Stored only in the packed SUN_DATA string, not in a column of its own. Only "Y" reads as
     ''' True.
@@ -878,7 +878,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _data As String
+    Private _data As String = String.Empty
 
 #End Region
 
@@ -977,7 +977,7 @@ Public Class JD
         ' Creating a journal type that already exists in the database of the current business
         ' entity raises a SecurityException with the NOACCESS message. The check runs before any
         ' object is built.
-        If KeyDuplicated(journalType) Then Throw New Security.SecurityException(String.Format(SatResourceProxy.ResStr("NOACCESS"), SatResourceProxy.ResStr("JD")))
+        If KeyDuplicated(journalType) Then Throw New System.Security.SecurityException(String.Format(SatResourceProxy.ResStr("NOACCESS"), SatResourceProxy.ResStr("JD")))
 
         Return DataPortal.Create(Of JD)(New Criteria(journalType))
 
@@ -1360,7 +1360,7 @@ Public Class JD
     Private Class ExistsCommand
         Inherits CommandBase
         Private _DTB As String = String.Empty
-        Private _journalType As String
+        Private _journalType As String = String.Empty
 
         Private mExists As Boolean
 
@@ -1421,7 +1421,7 @@ Public Class JD
     'XXF common properties and methods
 
 
-    Private _docNumPref1 As String
+    Private _docNumPref1 As String = String.Empty
     ''' <summary>
     ''' Stored only inside the packed SUN_DATA string, together with Regex1 and Sample1 as a set.
     ''' The same applies to sets 2 and 3.
@@ -1439,7 +1439,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _regex1 As String
+    Private _regex1 As String = String.Empty
     Public Property Regex1() As String
         Get
             Return _regex1
@@ -1454,7 +1454,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _sample1 As String
+    Private _sample1 As String = String.Empty
     Public Property Sample1() As String
         Get
             Return _sample1
@@ -1470,7 +1470,7 @@ Public Class JD
     End Property
 
 
-    Private _docNumPref2 As String
+    Private _docNumPref2 As String = String.Empty
     Public Property DocNumPref2() As String
         Get
             Return _docNumPref2
@@ -1484,7 +1484,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _regex2 As String
+    Private _regex2 As String = String.Empty
     Public Property Regex2() As String
         Get
             Return _regex2
@@ -1499,7 +1499,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _sample2 As String
+    Private _sample2 As String = String.Empty
     Public Property Sample2() As String
         Get
             Return _sample2
@@ -1514,7 +1514,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _docNumPref3 As String
+    Private _docNumPref3 As String = String.Empty
     Public Property DocNumPref3() As String
         Get
             Return _docNumPref3
@@ -1528,7 +1528,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _regex3 As String
+    Private _regex3 As String = String.Empty
     Public Property Regex3() As String
         Get
             Return _regex3
@@ -1543,7 +1543,7 @@ Public Class JD
         End Set
     End Property
 
-    Private _sample3 As String
+    Private _sample3 As String = String.Empty
     Public Property Sample3() As String
         Get
             Return _sample3

@@ -430,7 +430,7 @@ Public Class JDInfo
     ''' <summary>
     ''' This clears the shared JDInfoList cache for every journal type, not just this record.
     ''' </summary>
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
         JDInfoList.InvalidateCache()
     End Sub
 

@@ -119,7 +119,7 @@ Namespace LA
     Public Shared Function Import(ByVal dt As DataTable) As JI
         If dt Is Nothing Then ExceptionThower.BusinessRuleStop(SatResourceProxy.ResStr("Datatable is empty"))
         Dim je As New JI
-        For Each _line In dt.Build_JILines(False)
+        For Each _line In Build_JILines(dt, False)
             ' Zero lines are dropped from table imports. The XML import keeps every row.
             If Not _line.IsZero Then
                 je.AddLine(_line)

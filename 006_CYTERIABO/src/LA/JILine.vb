@@ -14,7 +14,7 @@ Namespace LA
 #Region " Business Methods "
 
     Public _Touched As Boolean
-    Public _importkey As String
+    Public _importkey As String = String.Empty
     ''' <summary> 
     ''' po_hdr.ACCNT_CODE%TYPE               --Vendor/Customer code
     ''' </summary> 
@@ -43,7 +43,7 @@ Namespace LA
     ''' <summary> 
     ''' po_hdr.PERIOD%TYPE                   --period id
     ''' </summary>
-    Private _period As SmartPeriod
+    Private _period As New SmartPeriod
     Public Property Period() As String
       Get
         Return _period.ToString("yyyy-ppp")
@@ -96,7 +96,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _dc As String
+    Private _dc As String = String.Empty
     Public Property D_C() As String
       Get
         Return _dc
@@ -201,7 +201,7 @@ Namespace LA
     End Property
 
     Private _entryDate As SmartDate
-    Private _entryPrd As SmartPeriod
+    Private _entryPrd As New SmartPeriod
 
     Private _dueDate As SmartDate
     Public Property DueDate() As String
@@ -219,7 +219,7 @@ Namespace LA
 
     Private _allocRef As Integer
     Private _allocDate As SmartDate
-    Private _allocPeriod As SmartPeriod
+    Private _allocPeriod As New SmartPeriod
 
     Private _assetInd As String = String.Empty
     Public Property AssetInd() As String
@@ -264,7 +264,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _convCode As String
+    Private _convCode As String = String.Empty
     Private _convRate As Decimal
     Private _converter As ICurrencyConverter
 
@@ -325,8 +325,8 @@ Namespace LA
       End Set
     End Property
 
-    Private _otherDp As String
-    Private _roughFlag As String
+    Private _otherDp As String = String.Empty
+    Private _roughFlag As String = String.Empty
 
     Private _analT0 As String = String.Empty
     Public Property AnalT0() As String
@@ -470,7 +470,7 @@ Namespace LA
 
     Private _postingDate As SmartDate
     Private _holdRef As Integer
-    Private _holdOpId As String
+    Private _holdOpId As String = String.Empty
     Private _updateBudget As Boolean
 
     ''' <summary>
@@ -894,10 +894,71 @@ Namespace LA
       Return New JILine(dr)
     End Function
 
+    ''' <summary>
+    ''' A new line of the journal type, entered now by the current user.
+    ''' </summary>
+    Private Sub New(ByVal pJrnalType As String, ByVal SuppressValidation As Boolean)
+      MarkAsChild()
+      _jrnalType = pJrnalType
+      _jrnalSrce = Context.velvatixContext.CurrentUserCode()
+      _entryDate.Text = Today.ToSunDate()
+      _entryPrd = SmartPeriod.CurrentPeriod()
+      If Not SuppressValidation Then ValidationRules.CheckRules()
+    End Sub
+
+    ''' <summary>
+    ''' A new line on the ledger line's account, reference, conversion, asset and analysis codes;
+    ''' the caller sets its period, date, amounts and side.
+    ''' </summary>
+    Private Sub New(ByVal pLQ As LQ)
+      Me.New(pLQ.JrnalType, True)
+      _accntCode = pLQ.AccntCode
+      _treference = pLQ.Treference
+      _descriptn = pLQ.Descriptn
+      _convCode = pLQ.ConvCode
+      _convRate = pLQ.ConvRate
+      _assetInd = pLQ.AssetInd
+      _assetCode = pLQ.AssetCode
+      _assetSub = pLQ.AssetSub
+      _analT0 = pLQ.AnalT0
+      _analT1 = pLQ.AnalT1
+      _analT2 = pLQ.AnalT2
+      _analT3 = pLQ.AnalT3
+      _analT4 = pLQ.AnalT4
+      _analT5 = pLQ.AnalT5
+      _analT6 = pLQ.AnalT6
+      _analT7 = pLQ.AnalT7
+      _analT8 = pLQ.AnalT8
+      _analT9 = pLQ.AnalT9
+    End Sub
+
+    Private Sub New(ByVal xele As XElement)
+      MarkAsChild()
+      Fetch(xele)
+    End Sub
+
+    Private Sub New(ByVal dr As DataRow, ByVal SuppressValidation As Boolean)
+      MarkAsChild()
+      Fetch(dr, SuppressValidation)
+    End Sub
+
+    Private Sub New(ByVal dr As Csla.Data.SafeDataReader)
+      MarkAsChild()
+      Fetch(dr)
+    End Sub
+
+    ''' <summary>
+    ''' A line without a due date takes the one its account's payment terms give.
+    ''' </summary>
+    Friend Sub CalculateDueDate()
+      If Not _dueDate.IsEmpty OrElse _transDate.IsEmpty OrElse String.IsNullOrEmpty(_accntCode) Then Exit Sub
+      _dueDate = New SmartDate(JLine.DueDateByTerms(_transDate.Date, AccntInfo()))
+    End Sub
+
 #Region "Data Access & Factory Methods"
 
     Private Sub Fetch(ByVal dr As DataRow, Optional ByVal SuppressValidation As Boolean = False)
-      Dim _dcString As String
+      Dim _dcString As String = String.Empty
       Dim reverse As Boolean
       ' Any failure stops reading at that column. Later fields keep their defaults, and the
       ' exception is only logged.
@@ -1338,7 +1399,7 @@ Namespace LA
     End Sub
 #Region "report feature"
     Private _sourceAmount, _ratioValue As Decimal
-    Private _allocationOption As String
+    Private _allocationOption As String = String.Empty
     Public Property SourceAmount() As Decimal
       Get
         Return Me._sourceAmount
@@ -1437,7 +1498,7 @@ Namespace LA
     End Function
 #End Region
     Friend _reportRate As Decimal
-    Friend _reportOperator As String
+    Friend _reportOperator As String = String.Empty
     Private _reportAmt As SmartFloat
     Public _isImportReportAmt As Boolean
     Public Property ReportAmt() As String
@@ -1498,9 +1559,9 @@ Namespace LA
       End Set
     End Property
     Private _cv4ConvRate As Decimal
-    Private _cv4Operator As String
-    Private _cv4Dp As String
-    Private _cv5ConvCode As String
+    Private _cv4Operator As String = String.Empty
+    Private _cv4Dp As String = String.Empty
+    Private _cv5ConvCode As String = String.Empty
     Public Property Cv5ConvCode() As String
       Get
         Return _cv5ConvCode
@@ -1529,8 +1590,8 @@ Namespace LA
       End Set
     End Property
     Private _cv5ConvRate As Decimal
-    Private _cv5Operator As String
-    Private _cv5Dp As String
+    Private _cv5Operator As String = String.Empty
+    Private _cv5Dp As String = String.Empty
     Private _splitOrigLine As Integer
     Public ReadOnly Property Cv4Operator() As String
       Get
@@ -1557,7 +1618,7 @@ Namespace LA
         Return _splitOrigLine
       End Get
     End Property
-    Private _vchrNum As String
+    Private _vchrNum As String = String.Empty
 
     Public Property VchrNum() As String
       Get
@@ -1572,7 +1633,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _allocId As String
+    Private _allocId As String = String.Empty
     Public ReadOnly Property AllocId() As String
       Get
         Return _allocId
@@ -1638,7 +1699,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _docNumPref1 As String
+    Private _docNumPref1 As String = String.Empty
     Public Property DocNumPref1() As String
       Get
         Return _docNumPref1
@@ -1653,7 +1714,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _docNumPref2 As String
+    Private _docNumPref2 As String = String.Empty
     Public Property DocNumPref2() As String
       Get
         Return _docNumPref2
@@ -1668,7 +1729,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _docNumPref3 As String
+    Private _docNumPref3 As String = String.Empty
     Public Property DocNumPref3() As String
       Get
         Return _docNumPref3
@@ -1683,7 +1744,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _docNumPref4 As String
+    Private _docNumPref4 As String = String.Empty
     Public Property DocNumPref4() As String
       Get
         Return _docNumPref4
@@ -1755,7 +1816,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _extDesc0 As String
+    Private _extDesc0 As String = String.Empty
     Public Property ExtDesc0() As String
       Get
         Return _extDesc0
@@ -1770,7 +1831,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _extDesc1 As String
+    Private _extDesc1 As String = String.Empty
     Public Property ExtDesc1() As String
       Get
         Return _extDesc1
@@ -1785,7 +1846,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _extDesc2 As String
+    Private _extDesc2 As String = String.Empty
     Public Property ExtDesc2() As String
       Get
         Return _extDesc2
@@ -1800,7 +1861,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _extDesc3 As String
+    Private _extDesc3 As String = String.Empty
     Public Property ExtDesc3() As String
       Get
         Return _extDesc3
@@ -1815,7 +1876,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _extDesc4 As String
+    Private _extDesc4 As String = String.Empty
     Public Property ExtDesc4() As String
       Get
         Return _extDesc4

@@ -14,8 +14,8 @@ Namespace LA
 
         'fields pre-declaration
 
-        Private _accntCode As String
-        Private _period As SmartPeriod
+        Private _accntCode As String = String.Empty
+        Private _period As New SmartPeriod
         Private _transDate As SmartDate
         ''' <summary>
         ''' Friend so numbering in JLines and the helpers below can read it directly. Lines numbered
@@ -23,49 +23,49 @@ Namespace LA
         ''' </summary>
         Friend _jrnalLine As Integer
         Private _amount As SmartFloat
-        Private _dc As String
-        Private _allocation As String
-        Private _jrnalType As String
-        Private _jrnalSrce As String
-        Private _treference As String
-        Private _descriptn As String
+        Private _dc As String = String.Empty
+        Private _allocation As String = String.Empty
+        Private _jrnalType As String = String.Empty
+        Private _jrnalSrce As String = String.Empty
+        Private _treference As String = String.Empty
+        Private _descriptn As String = String.Empty
         Private _entryDate As SmartDate
-        Private _entryPrd As SmartPeriod
+        Private _entryPrd As New SmartPeriod
         Private _dueDate As SmartDate
         Private _allocRef As Integer
         Private _allocDate As SmartDate
-        Private _allocPeriod As SmartPeriod
-        Private _assetInd As String
-        Private _assetCode As String
-        Private _assetSub As String
-        Private _convCode As String
+        Private _allocPeriod As New SmartPeriod
+        Private _assetInd As String = String.Empty
+        Private _assetCode As String = String.Empty
+        Private _assetSub As String = String.Empty
+        Private _convCode As String = String.Empty
         Private _convRate As Decimal
         Private _otherAmt As SmartFloat
-        Private _otherDp As String
+        Private _otherDp As String = String.Empty
         ''' <summary>
         ''' Reference line number kept as text. ReferenceLine parses it and Cleardown pads it.
         ''' </summary>
-        Friend _cleardown As String
-        Private _reversal As String
-        Private _lossGain As String
-        Private _roughFlag As String
-        Private _inUseFlag As String
-        Private _analT0 As String
-        Private _analT1 As String
-        Private _analT2 As String
-        Private _analT3 As String
-        Private _analT4 As String
-        Private _analT5 As String
-        Private _analT6 As String
-        Private _analT7 As String
-        Private _analT8 As String
-        Private _analT9 As String
+        Friend _cleardown As String = String.Empty
+        Private _reversal As String = String.Empty
+        Private _lossGain As String = String.Empty
+        Private _roughFlag As String = String.Empty
+        Private _inUseFlag As String = String.Empty
+        Private _analT0 As String = String.Empty
+        Private _analT1 As String = String.Empty
+        Private _analT2 As String = String.Empty
+        Private _analT3 As String = String.Empty
+        Private _analT4 As String = String.Empty
+        Private _analT5 As String = String.Empty
+        Private _analT6 As String = String.Empty
+        Private _analT7 As String = String.Empty
+        Private _analT8 As String = String.Empty
+        Private _analT9 As String = String.Empty
         Private _postingDate As SmartDate
-        Private _allocInProgress As String
+        Private _allocInProgress As String = String.Empty
         Private _holdRef As Integer
-        Private _holdOpId As String
+        Private _holdOpId As String = String.Empty
         Private _updateBudget As Boolean
-        Private _prompt As String
+        Private _prompt As String = String.Empty
         ''' <summary>
         ''' Base lines are never written and are left out of every balance except the U shortcut.
         ''' </summary>
@@ -1506,6 +1506,48 @@ Namespace LA
             Return New JLine(dr)
         End Function
 
+        ''' <summary>
+        ''' A new line of the journal type, entered now by the current user.
+        ''' </summary>
+        Private Sub New(ByVal JrnalType As String)
+            MarkAsChild()
+            _jrnalType = JrnalType
+            _jrnalSrce = Context.velvatixContext.CurrentUserCode()
+            _entryDate.Text = Today.ToSunDate()
+            _entryPrd = SmartPeriod.CurrentPeriod()
+        End Sub
+
+        Private Sub New(ByVal xele As XElement)
+            MarkAsChild()
+            Fetch(xele)
+        End Sub
+
+        Private Sub New(ByVal dr As SafeDataReader)
+            MarkAsChild()
+            Fetch(dr)
+        End Sub
+
+        ''' <summary>
+        ''' The due date from the transaction date and the account's payment terms: "M" counts the
+        ''' payment days from the end of the transaction's month, "N" adds them as months, and any
+        ''' other term adds them as days.
+        ''' </summary>
+        Friend Sub CalculateDueDate()
+            If _transDate.IsEmpty OrElse String.IsNullOrEmpty(_accntCode) Then Exit Sub
+            _dueDate = New SmartDate(DueDateByTerms(_transDate.Date, AccntInfo()))
+        End Sub
+
+        Friend Shared Function DueDateByTerms(ByVal transDate As Date, ByVal account As CAInfo) As Date
+            Select Case account.PaymntTrm.Trim.ToUpper
+                Case "M"
+                    Return New Date(transDate.Year, transDate.Month, Date.DaysInMonth(transDate.Year, transDate.Month)).AddDays(account.PaymntDay)
+                Case "N"
+                    Return transDate.AddMonths(account.PaymntDay)
+                Case Else
+                    Return transDate.AddDays(account.PaymntDay)
+            End Select
+        End Function
+
 #End Region
 
 #Region " Data Access - add here"
@@ -2338,39 +2380,39 @@ SELECT COUNT(TREFERENCE) FROM SALFLDG{Context.velvatixContext.CurrentBECode} WHE
         'Lines Fields 
         '----------------------------------------------------
         Private _reportRate As Decimal
-        Private _reportOperator As String
+        Private _reportOperator As String = String.Empty
         Private _reportAmt As SmartFloat
         Private _memoAmt As SmartFloat
         Private _cv4Amt As SmartFloat
         Private _cv4ConvRate As Decimal
-        Private _cv4Operator As String
-        Private _cv4Dp As String
-        Private _cv5ConvCode As String
+        Private _cv4Operator As String = String.Empty
+        Private _cv4Dp As String = String.Empty
+        Private _cv5ConvCode As String = String.Empty
         Private _cv5Amt As SmartFloat
         Private _cv5ConvRate As Decimal
-        Private _cv5Operator As String
-        Private _cv5Dp As String
+        Private _cv5Operator As String = String.Empty
+        Private _cv5Dp As String = String.Empty
         Private _splitOrigLine As Integer
-        Private _vchrNum As String
-        Private _allocId As String
+        Private _vchrNum As String = String.Empty
+        Private _allocId As String = String.Empty
         Private _doc1Datetime As SmartDate
         Private _doc2Datetime As SmartDate
         Private _doc3Datetime As SmartDate
         Private _doc4Datetime As SmartDate
-        Private _docNumPref1 As String
-        Private _docNumPref2 As String
-        Private _docNumPref3 As String
-        Private _docNumPref4 As String
+        Private _docNumPref1 As String = String.Empty
+        Private _docNumPref2 As String = String.Empty
+        Private _docNumPref3 As String = String.Empty
+        Private _docNumPref4 As String = String.Empty
         Private _docNumber1 As SmartInt32
         Private _docNumber2 As SmartInt32
         Private _docNumber3 As SmartInt32
         Private _docNumber4 As SmartInt32
 
-        Private _extDesc0 As String
-        Private _extDesc1 As String
-        Private _extDesc2 As String
-        Private _extDesc3 As String
-        Private _extDesc4 As String
+        Private _extDesc0 As String = String.Empty
+        Private _extDesc1 As String = String.Empty
+        Private _extDesc2 As String = String.Empty
+        Private _extDesc3 As String = String.Empty
+        Private _extDesc4 As String = String.Empty
         Friend _extDate0 As SmartDate
         Friend _extDate1 As SmartDate
         Friend _extDate2 As SmartDate

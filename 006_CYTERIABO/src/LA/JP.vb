@@ -20,11 +20,11 @@ Namespace LA
         Private Const STR_AJP As String = "AJP"
 
         ' Determine which database is open
-        Private _DTB As String
-        Private _jrnalType As String
+        Private _DTB As String = Context.velvatixContext.CurrentBECode
+        Private _jrnalType As String = String.Empty
         Private _lineNo As SmartInt32
-        Private _lookup As String
-        Private _updated As String
+        Private _lookup As String = String.Empty
+        Private _updated As String = String.Empty
 
         <System.ComponentModel.DataObjectField(True, False)> _
         Public ReadOnly Property JrnalType() As String
@@ -97,7 +97,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _linePrompt As String
+        Private _linePrompt As String = String.Empty
 
         Public Property BaseLineNo() As String
             Get
@@ -133,7 +133,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _period As String
+        Private _period As String = String.Empty
 
         Public Property TransDate() As String
             Get
@@ -149,7 +149,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _transDate As String
+        Private _transDate As String = String.Empty
 
         Public Property Descriptn() As String
             Get
@@ -165,7 +165,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _descriptn As String
+        Private _descriptn As String = String.Empty
 
         Public Property AccntCode() As String
             Get
@@ -181,7 +181,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _accntCode As String
+        Private _accntCode As String = String.Empty
 
         Public Property AssetCode() As String
             Get
@@ -197,7 +197,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _assetCode As String
+        Private _assetCode As String = String.Empty
 
         Public Property SubCode() As String
             Get
@@ -213,7 +213,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _subCode As String
+        Private _subCode As String = String.Empty
 
         Public Property ConvCode() As String
             Get
@@ -229,7 +229,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _convCode As String
+        Private _convCode As String = String.Empty
 
         Public Property OtherAmt() As String
             Get
@@ -245,7 +245,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _otherAmt As String
+        Private _otherAmt As String = String.Empty
 
         Public Property Amount() As String
             Get
@@ -261,7 +261,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _amount As String
+        Private _amount As String = String.Empty
 
         Public Property Force() As Boolean
             Get
@@ -283,7 +283,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _force As String
+        Private _force As String = String.Empty
 
         Public Property OnlineAlloc() As String
             Get
@@ -299,7 +299,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _onlineAlloc As String
+        Private _onlineAlloc As String = String.Empty
 
         Public Property DueDate() As String
             Get
@@ -315,7 +315,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _dueDate As String
+        Private _dueDate As String = String.Empty
 
         Public Property AccntType1() As String
             Get
@@ -331,7 +331,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _accntType1 As String
+        Private _accntType1 As String = String.Empty
 
         Public Property AccntType2() As String
             Get
@@ -347,7 +347,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _accntType2 As String
+        Private _accntType2 As String = String.Empty
 
         Public Property VID() As String
             Get
@@ -363,7 +363,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _vID As String
+        Private _vID As String = String.Empty
 
         Public Property ConvRate() As String
             Get
@@ -379,7 +379,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _convRate As String
+        Private _convRate As String = String.Empty
 
         Public Property DC() As String
             Get
@@ -395,7 +395,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _dc As String
+        Private _dc As String = String.Empty
 
         Public Property AnalT0() As String
             Get
@@ -411,7 +411,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT0 As String
+        Private _analT0 As String = String.Empty
 
         Public Property AnalT1() As String
             Get
@@ -427,7 +427,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT1 As String
+        Private _analT1 As String = String.Empty
 
         Public Property AnalT2() As String
             Get
@@ -443,7 +443,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT2 As String
+        Private _analT2 As String = String.Empty
 
         Public Property AnalT3() As String
             Get
@@ -459,7 +459,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT3 As String
+        Private _analT3 As String = String.Empty
 
         Public Property AnalT4() As String
             Get
@@ -475,7 +475,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT4 As String
+        Private _analT4 As String = String.Empty
 
         Public Property AnalT5() As String
             Get
@@ -491,7 +491,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT5 As String
+        Private _analT5 As String = String.Empty
 
         Public Property AnalT6() As String
             Get
@@ -507,7 +507,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT6 As String
+        Private _analT6 As String = String.Empty
 
         Public Property AnalT7() As String
             Get
@@ -523,7 +523,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT7 As String
+        Private _analT7 As String = String.Empty
 
         Public Property AnalT8() As String
             Get
@@ -539,7 +539,7 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT8 As String
+        Private _analT8 As String = String.Empty
 
         Public Property AnalT9() As String
             Get
@@ -555,9 +555,9 @@ Namespace LA
                 End If
             End Set
         End Property
-        Private _analT9 As String
+        Private _analT9 As String = String.Empty
 
-        Private _data As String
+        Private _data As String = String.Empty
 
 
         ''' <summary>

@@ -31,7 +31,7 @@ Public Class JPInfoList
 
     <Serializable()> _
     Private Class Criteria
-        Public _DTB As String
+        Public _DTB As String = String.Empty
         Public Sub New(ByVal DTB As String)
             _DTB = DTB
         End Sub

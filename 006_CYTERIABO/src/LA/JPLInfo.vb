@@ -11,7 +11,7 @@ Namespace LA
     <Serializable()> _
     Partial Public Class JPLInfo
         Inherits Csla.ReadOnlyBase(Of JPLInfo)
-        Implements velvatix.Helper.IInfo
+        Implements velvatix.Helper.IInfo, IComparable
 #Region "Regex Strings"
         ''' <summary>
         ''' A leading "=" marks a formula for the evaluator. The "=" is stripped before parsing.
@@ -37,7 +37,7 @@ Namespace LA
 #End Region
 
 #Region " AR Business Properties "
-        Private _jrnalType As String
+        Private _jrnalType As String = String.Empty
         Private _lineNo As New SmartInt32
         Private _lookup, _updated, _linePrompt, _baseLineNo, _period, _transDate, _descriptn, _accntCode As String
         Private _assetCode, _subCode, _convCode, _otherAmt, _amount, _force, _onlineAlloc, _dueDate As String
@@ -288,7 +288,7 @@ Namespace LA
             End If
         End Function
 
-        Public Sub InvalidateCache()
+        Public Sub InvalidateCache() Implements velvatix.Helper.IInfo.InvalidateCache
             JPLInfoList.InvalidateCache()
         End Sub
 
@@ -852,6 +852,18 @@ Namespace LA
         Friend Shared Function GetJPLInfo(ByVal dr As Csla.Data.SafeDataReader) As JPLInfo
             Return New JPLInfo(dr)
         End Function
+
+        ''' <summary>
+        ''' Formulas in the presets read the line they are applied to through the evaluator.
+        ''' </summary>
+        Private Sub New()
+            _ev = New Evaluator(eParserSyntax.Vb, False)
+        End Sub
+
+        Private Sub New(ByVal dr As Csla.Data.SafeDataReader)
+            Me.New()
+            Fetch(dr)
+        End Sub
 
         ''' <summary>
         ''' Only the journal type is set. Every preset field is left unset.

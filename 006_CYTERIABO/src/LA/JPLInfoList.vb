@@ -67,7 +67,7 @@ Public Class JPLInfoList
 
     <Serializable()> _
     Private Class Criteria
-        Public _DTB As String
+        Public _DTB As String = String.Empty
         Public Sub New(ByVal DTB As String)
             _DTB = DTB
         End Sub

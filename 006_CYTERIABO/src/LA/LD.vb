@@ -538,7 +538,7 @@ Public Class LD
     <Serializable()> _
     Private Class ExistsCommand
         Inherits CommandBase
-        Private _DTB As String
+        Private _DTB As String = String.Empty
         Private mExists As Boolean
 
         Public ReadOnly Property Exists() As Boolean

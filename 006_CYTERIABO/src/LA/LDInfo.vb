@@ -242,7 +242,7 @@ Namespace LA
 
         <Serializable()> _
         Private Class Criteria
-            Public _DTB As String
+            Public _DTB As String = String.Empty
             Public Sub New(ByVal DTB As String)
                 _DTB = DTB
             End Sub

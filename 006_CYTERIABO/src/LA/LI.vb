@@ -546,7 +546,7 @@ Public Class LI
                 For Each objLI As velvatix_RFMSC In q
                     _liCode = objLI.KEY_FIELDS.Trim
                     _lookUp = objLI.LOOKUP.Trim
-                    _descriptn = objLI.CYTERIA_DATA.Trim
+                    _descriptn = objLI.PSM_DATA.Trim
                     _updated.Text = objLI.UPDATED.Trim
                 Next
 

@@ -97,7 +97,7 @@ Namespace LA
   ''' <summary>
   ''' Clears the shared list cache, so the next lookup reloads every code, not only this one.
   ''' </summary>
-  Public Sub InvalidateCache()
+  Public Sub InvalidateCache() Implements velvatix.Helper.IInfo.InvalidateCache
     'no caching for INFO objects
     LIInfoList.InvalidateCache()
   End Sub
@@ -127,7 +127,7 @@ Namespace LA
   Private Sub New(ByVal _LI As velvatix_RFMSC)
     Me._liCode = _LI.KEY_FIELDS.Trim
     Me._lookUp = _LI.LOOKUP.Trim
-    Me._descriptn = _LI.CYTERIA_DATA.Trim
+    Me._descriptn = _LI.PSM_DATA.Trim
     Me._updated.Text = _LI.UPDATED.Trim
   End Sub
 

@@ -977,7 +977,7 @@ Public Class LILine
   End Function
 #End Region
 
-  Public Function GetMyTableInfo() As String Implements IGenPartObject.GetMyTableInfo
+  Public Function GetMyTableInfo() As String
     ' GRN and AINV sources are validated against the POD dictionary. Every other LookUp is used as
     ' its own table code.
     If _lookUp.Trim = "GRN" OrElse _lookUp.Trim = "AINV" Then
@@ -1171,7 +1171,7 @@ Public Class LILine
       Using ctx = ContextManager(Of REF_DATADataContext).GetDataContext
         ' If no row matches, the loop does not run and the object keeps its empty defaults without
         ' raising an error.
-        For Each data In (From _LILine In ctx.DataContext.velvatix_RFMSCs _
+        For Each data As velvatix_RFMSC In (From _LILine In ctx.DataContext.velvatix_RFMSCs _
                                       Where _LILine.VELVATIX_DB = _DTB _
                                       AndAlso _LILine.VELVATIX_TB = _SUNTB _
                                       AndAlso _LILine.KEY_FIELDS = _
@@ -1381,27 +1381,27 @@ Public Class LILine
 #End Region
 
 #Region "IPSMBase"
-  Public Function CommandOf(ByVal shortcut As String) As String Implements IPSMBase.CommandOf
+  Public Function CommandOf(ByVal shortcut As String) As String Implements IGenPartObject.CommandOf
     Return velvatix.Helper.Action.CommandOf(shortcut)
   End Function
 
-  Public Function GetBOObject(ByVal id As String) As Object Implements IPSMBase.getBO
+  Public Function GetBOObject(ByVal id As String) As Object Implements IGenPartObject.getBO
     Return GetBO(id)
   End Function
 
-  Public Function myCommands() As String() Implements IPSMBase.myCommands
+  Public Function myCommands() As String() Implements IGenPartObject.myCommands
     Return New String() {"Create", "Amend", "Examine", "Delete", "Copy", "TransferIn", "TransferOut", "Document", "|", "Test"}
   End Function
 
-  Public Function myFullName() As String Implements IPSMBase.myFullName
+  Public Function myFullName() As String Implements IGenPartObject.myFullName
     Return GetType(LILine).ToString
   End Function
 
-  Public Function myName() As String Implements IPSMBase.myName
+  Public Function myName() As String Implements IGenPartObject.myName
     Return GetType(LILine).ToString.Leaf
   End Function
 
-  Public Function myQueryList() As System.Collections.IList Implements IPSMBase.myQueryList
+  Public Function myQueryList() As System.Collections.IList Implements IGenPartObject.myQueryList
     Return LILineInfoList.GetLILineInfoList
   End Function
 

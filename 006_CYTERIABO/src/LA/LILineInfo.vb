@@ -425,7 +425,7 @@ Namespace LA
 
         Private _lookUp As String = String.Empty
 
-        Public ReadOnly Property LookUp() As String
+        Public ReadOnly Property LookUp() As String Implements IInfo.LookUp
             Get
                 Return _lookUp
             End Get
@@ -459,7 +459,7 @@ Namespace LA
         ''' <summary>
         ''' Despite its name, this property returns the journal type mapping.
         ''' </summary>
-        Public ReadOnly Property Description() As String
+        Public ReadOnly Property Description() As String Implements IInfo.Description
             Get
                 Return _jrnalType
             End Get
@@ -800,7 +800,7 @@ Namespace LA
         ''' Clears the shared cache held by LILineInfoList, not state on this instance. Every list
         ''' built afterwards reloads.
         ''' </summary>
-        Public Sub InvalidateCache()
+        Public Sub InvalidateCache() Implements IInfo.InvalidateCache
             LILineInfoList.InvalidateCache()
         End Sub
 

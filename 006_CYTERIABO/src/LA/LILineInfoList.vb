@@ -46,7 +46,7 @@ Public Class LILineInfoList
 
   Private Shared _DTB As String = String.Empty
   Public Shared Function TransferOut(ByVal Code_From As String, ByVal Code_To As String, ByVal FileName As String) As Integer
-    Dim dt As New Data.DataTable(GetType(LILine).ToString)
+    Dim dt As New System.Data.DataTable(GetType(LILine).ToString)
     Dim ada As New ObjectAdapter
     For Each line In GetLILineInfoList
       If line.Code >= Code_From AndAlso line.Code <= Code_To Then
@@ -63,7 +63,7 @@ Public Class LILineInfoList
     Catch ex As Exception
 
     End Try
-    For Each col As Data.DataColumn In dt.Columns
+    For Each col As System.Data.DataColumn In dt.Columns
       ' Writing columns as attributes puts each row on one XML element.
       col.ColumnMapping = MappingType.Attribute
     Next

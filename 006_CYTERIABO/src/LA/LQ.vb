@@ -49,8 +49,8 @@ Partial Public Class LQ
         End Set
 
     End Property
-    Private _allocation As String
-    Private _oldAllocation As String
+    Private _allocation As String = String.Empty
+    Private _oldAllocation As String = String.Empty
     ''' <summary>
     ''' Effect of the last transition. AllocationChanged reads it to decide whether a save stamps
     ''' new allocation details.
@@ -530,7 +530,7 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
             Return _accntCode
         End Get
     End Property
-    Private _accntCode As String
+    Private _accntCode As String = String.Empty
     Public ReadOnly Property Period() As String
         Get
             Return _period.ToString("yyyy-ppp")
@@ -541,7 +541,7 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
         Return _period.toSunPeriod
     End Function
 
-    Private _period As SmartPeriod
+    Private _period As New SmartPeriod
     Public ReadOnly Property TransDate() As DateTime
         Get
             Return _transDate.Date
@@ -579,13 +579,13 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
             Return _dc
         End Get
     End Property
-    Private _dc As String
+    Private _dc As String = String.Empty
     Public ReadOnly Property JrnalType() As String
         Get
             Return _jrnalType
         End Get
     End Property
-    Private _jrnalType As String
+    Private _jrnalType As String = String.Empty
 
     Public Function GetJDInfo() As JDInfo
         Return JDInfoList.GetJDInfo(_jrnalType)
@@ -601,15 +601,15 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
             PropertyHasChanged("JrnalSrce")
         End Set
     End Property
-    Private _jrnalSrce As String
+    Private _jrnalSrce As String = String.Empty
     Public ReadOnly Property Treference() As String
         Get
             If _noAccountAccess Then Return "Hidden"
             Return _treference
         End Get
     End Property
-    Private _treference As String
-    Private _descriptn As String
+    Private _treference As String = String.Empty
+    Private _descriptn As String = String.Empty
     Public ReadOnly Property EntryDate() As String
         Get
             Return _entryDate.Text
@@ -626,32 +626,32 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
     Private _allocRef As Integer
     Private _allocDate As Integer
     Private _allocPeriod As Integer
-    Private _assetInd As String
-    Private _assetCode As String
-    Private _assetSub As String
-    Private _convCode As String
+    Private _assetInd As String = String.Empty
+    Private _assetCode As String = String.Empty
+    Private _assetSub As String = String.Empty
+    Private _convCode As String = String.Empty
     Private _convRate As Decimal
     Private _otherAmt As SmartFloat
-    Private _otherDp As String
-    Private _cleardown As String
-    Private _reversal As String
-    Private _lossGain As String
-    Private _roughFlag As String
-    Private _inUseFlag As String
-    Private _analT0 As String
-    Private _analT1 As String
-    Private _analT2 As String
-    Private _analT3 As String
-    Private _analT4 As String
-    Private _analT5 As String
-    Private _analT6 As String
-    Private _analT7 As String
-    Private _analT8 As String
-    Private _analT9 As String
+    Private _otherDp As String = String.Empty
+    Private _cleardown As String = String.Empty
+    Private _reversal As String = String.Empty
+    Private _lossGain As String = String.Empty
+    Private _roughFlag As String = String.Empty
+    Private _inUseFlag As String = String.Empty
+    Private _analT0 As String = String.Empty
+    Private _analT1 As String = String.Empty
+    Private _analT2 As String = String.Empty
+    Private _analT3 As String = String.Empty
+    Private _analT4 As String = String.Empty
+    Private _analT5 As String = String.Empty
+    Private _analT6 As String = String.Empty
+    Private _analT7 As String = String.Empty
+    Private _analT8 As String = String.Empty
+    Private _analT9 As String = String.Empty
     Private _postingDate As Integer
-    Private _allocInProgress As String
+    Private _allocInProgress As String = String.Empty
     Private _holdRef As Integer
-    Private _holdOpId As String
+    Private _holdOpId As String = String.Empty
     Public _isNewEntryLine As Boolean
     Public ReadOnly Property AllocRef() As Integer
         Get
@@ -1163,6 +1163,14 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
         Return New LQ(dr)
     End Function
 
+    Private Sub New()
+    End Sub
+
+    Private Sub New(ByVal dr As Csla.Data.SafeDataReader)
+        MarkAsChild()
+        Fetch(dr)
+    End Sub
+
 #End Region
 
 #Region "Data Access"
@@ -1505,37 +1513,37 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
 #Region "Lower Transaction File"
 #Region "Ext Props"
     Private _reportRate As Decimal
-    Private _reportOperator As String
+    Private _reportOperator As String = String.Empty
     Private _reportAmt As SmartFloat
     Private _memoAmt As SmartFloat
-    Private _cv4Dp As String
+    Private _cv4Dp As String = String.Empty
     Private _cv4Amt As SmartFloat
     Private _cv4ConvRate As Decimal
-    Private _cv4Operator As String
-    Private _cv5ConvCode As String
+    Private _cv4Operator As String = String.Empty
+    Private _cv5ConvCode As String = String.Empty
     Private _cv5Amt As SmartFloat
     Private _cv5ConvRate As Decimal
-    Private _cv5Operator As String
-    Private _cv5Dp As String
+    Private _cv5Operator As String = String.Empty
+    Private _cv5Dp As String = String.Empty
     Private _splitOrigLine As Integer
-    Private _vchrNum As String
-    Private _allocId As String
+    Private _vchrNum As String = String.Empty
+    Private _allocId As String = String.Empty
     Private _doc1Datetime As SmartDate
     Private _doc2Datetime As SmartDate
     Private _doc3Datetime As SmartDate
     Private _doc4Datetime As SmartDate
-    Private _docNumPref1 As String
+    Private _docNumPref1 As String = String.Empty
     Private _docNumber1 As Integer
-    Private _docNumPref2 As String
+    Private _docNumPref2 As String = String.Empty
     Private _docNumber2 As Integer
-    Private _docNumPref3 As String
+    Private _docNumPref3 As String = String.Empty
     Private _docNumber3 As Integer
     Private _docNumber4 As Integer
-    Private _extDesc0 As String
-    Private _extDesc1 As String
-    Private _extDesc2 As String
-    Private _extDesc3 As String
-    Private _extDesc4 As String
+    Private _extDesc0 As String = String.Empty
+    Private _extDesc1 As String = String.Empty
+    Private _extDesc2 As String = String.Empty
+    Private _extDesc3 As String = String.Empty
+    Private _extDesc4 As String = String.Empty
     Private _extDate0 As SmartDate
     Private _extDate1 As SmartDate
     Private _extDate2 As SmartDate
@@ -1937,26 +1945,26 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
             Return StrUtilities.VNI2UniCode(_studentName)
         End Get
     End Property
-    Friend _studentName As String
+    Friend _studentName As String = String.Empty
     Public ReadOnly Property StudentFirstName() As String
         Get
             Return StrUtilities.VNI2UniCode(_studentFirstName)
         End Get
     End Property
-    Friend _studentFirstName As String
+    Friend _studentFirstName As String = String.Empty
 
     Public ReadOnly Property CurrentSchoolId() As String
         Get
             Return _currentSchoolId
         End Get
     End Property
-    Friend _currentSchoolId As String
+    Friend _currentSchoolId As String = String.Empty
     Public ReadOnly Property ItemGroup() As String
         Get
             Return _itemGroup
         End Get
     End Property
-    Friend _itemGroup As String
+    Friend _itemGroup As String = String.Empty
     Public ReadOnly Property Site() As String
         Get
             Return _analT0

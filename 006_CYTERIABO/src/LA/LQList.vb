@@ -548,7 +548,7 @@ ELSE
         ' The pattern is a character class, so any marker containing A, P, R, Y or a comma
         ' triggers the balance check.
         If Text.RegularExpressions.Regex.IsMatch(marker, "[A,P,R,Y]") Then CheckSumOfAmount()
-        For Each item In Me
+        For Each item As LQ In Me
             item.Allocation = marker
         Next
         _updateMode = UpdateMode.Allocation

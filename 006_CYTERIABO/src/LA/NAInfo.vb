@@ -34,7 +34,7 @@ Namespace LA
         End Get
     End Property
 
-    Public ReadOnly Property LookUp() As String
+    Public ReadOnly Property LookUp() As String Implements IInfo.LookUp
         Get
             Return _lookup
         End Get
@@ -125,7 +125,7 @@ Namespace LA
     ''' <summary>
     ''' This clears the shared list for every caller, not just this item.
     ''' </summary>
-    Public Sub InvalidateCache()
+    Public Sub InvalidateCache() Implements IInfo.InvalidateCache
         NAInfoList.InvalidateCache()
     End Sub
 

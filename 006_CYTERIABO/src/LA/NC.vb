@@ -17,16 +17,16 @@ Namespace LA
         Implements IGenPartObject
 
 #Region " Business Properties and Methods "
-        Private _DTB As String
-        Private _category As String
-        Private _code As String
-        Private _lookup As String
+        Private _DTB As String = Context.velvatixContext.CurrentBECode
+        Private _category As String = String.Empty
+        Private _code As String = String.Empty
+        Private _lookup As String = String.Empty
         Private _updated As velvatix.Helper.SmartDate
-        Private _name As String
-        Private _prohbPost As String
-        Private _budgetCheck As String
-        Private _budgetStop As String
-        Private _data1 As String
+        Private _name As String = String.Empty
+        Private _prohbPost As String = String.Empty
+        Private _budgetCheck As String = String.Empty
+        Private _budgetStop As String = String.Empty
+        Private _data1 As String = String.Empty
 
 
         ''' <summary>
@@ -539,29 +539,29 @@ Namespace LA
 #End Region
 
 #Region " IGenPartObject Members "
-        Public Function CommandOf(ByVal shortcut As String) As String Implements velvatix.Helper.IGenPartObject.CommandOf, velvatix.Helper.IPartObject.CommandOf
+        Public Function CommandOf(ByVal shortcut As String) As String Implements velvatix.Helper.IGenPartObject.CommandOf
             Return Action.CommandOf(shortcut)
         End Function
 
-        Public Function GetBusinessObject(ByVal id As String) As Object Implements velvatix.Helper.IGenPartObject.getBO, velvatix.Helper.IPartObject.BO4GetBO
+        Public Function GetBusinessObject(ByVal id As String) As Object Implements velvatix.Helper.IGenPartObject.getBO
             Return GetBO(id)
         End Function
 
-        Public Function myCommands() As String() Implements velvatix.Helper.IGenPartObject.myCommands, velvatix.Helper.IPartObject.myCommands
+        Public Function myCommands() As String() Implements velvatix.Helper.IGenPartObject.myCommands
             Return Action.StandardReferenceCommands
         End Function
 
-        Public Function myFullName() As String Implements velvatix.Helper.IGenPartObject.myFullName, velvatix.Helper.IPartObject.myFullName
+        Public Function myFullName() As String Implements velvatix.Helper.IGenPartObject.myFullName
             Return Me.GetType().ToString()
         End Function
 
-        Public Function myName() As String Implements velvatix.Helper.IGenPartObject.myName, velvatix.Helper.IPartObject.myName
+        Public Function myName() As String Implements velvatix.Helper.IGenPartObject.myName
             ' Short name used by the generic part framework. The full type name comes from
             ' myFullName.
             Return "NC"
         End Function
 
-        Public Function myQueryList() As System.Collections.IList Implements velvatix.Helper.IPartObject.myQueryList
+        Public Function myQueryList() As System.Collections.IList Implements velvatix.Helper.IGenPartObject.myQueryList
             Return NCInfoList.GetNCInfoList()
         End Function
 #End Region

@@ -79,7 +79,7 @@ Namespace LA
         ''' Status is 1 when posting is prohibited and 0 otherwise. The check ignores case and
         ''' surrounding spaces.
         ''' </summary>
-        Public ReadOnly Property Status() As Byte Implements IInfo.Status
+        Public ReadOnly Property Status() As Byte
             Get
                 If _prohbPost.Trim.ToUpper = "Y" Then
                     Return 1
@@ -123,7 +123,7 @@ Namespace LA
         ''' follow the project's Option Compare setting. For example, this entry "A:2" against the
         ''' ID "A:10" returns 1, because "2" sorts after "10" as text.
         ''' </summary>
-        Public Function CompareTo(ByVal ID As Object) As Integer Implements velvatix.Helper.IInfo.CompareTo
+        Public Function CompareTo(ByVal ID As Object) As Integer
 
             Dim category As String = Regex.Match(CType(ID, String), "(?<=[\:])[^\:]*|^[^\:]*").ToString
             Dim code As String = Regex.Match(CType(ID, String), "(?<=[\:])[^\:]*|^[^\:]*").NextMatch.ToString
@@ -202,7 +202,7 @@ Namespace LA
         ''' <summary>
         ''' Clears the shared list cache, not just this entry.
         ''' </summary>
-        Public Sub InvalidateCache()
+        Public Sub InvalidateCache() Implements IInfo.InvalidateCache
             NCInfoList.InvalidateCache()
         End Sub
 

@@ -18,18 +18,18 @@ Public Class ND
 #Region " Business Methods "
 
 #Region " Properties "
-    Private _DTB As String
+    Private _DTB As String = Context.velvatixContext.CurrentBECode
     Const _SUNTB As String = "AND"
-    Private _category As String
-    Private _subCategory As String
-    Private _lookUp As String
-    Private _description As String
-    Private _shortDesc As String
-    Private _mask As String
-    Private _nonValidated As String
-    Private _amendable As String
-    Private _inputRule As String
-    Private _sample As String
+    Private _category As String = String.Empty
+    Private _subCategory As String = String.Empty
+    Private _lookUp As String = String.Empty
+    Private _description As String = String.Empty
+    Private _shortDesc As String = String.Empty
+    Private _mask As String = String.Empty
+    Private _nonValidated As String = String.Empty
+    Private _amendable As String = String.Empty
+    Private _inputRule As String = String.Empty
+    Private _sample As String = String.Empty
     Private _updated As SmartDate
 
     <System.ComponentModel.DataObjectField(True, False)> _

@@ -119,7 +119,7 @@ Public Class SDDInfoList
 
     <Serializable()> _
     Private Class Criteria
-        Public _DTB As String
+        Public _DTB As String = String.Empty
         Public Sub New(ByVal DTB As String)
             _DTB = DTB
         End Sub

@@ -13,24 +13,24 @@ Namespace LA
 <Serializable()> Public Class SimpleLedgerTrans
     Inherits Csla.BusinessBase(Of SimpleLedgerTrans)
     Public _jrnalLine As Integer
-    Private _accntCode As String
-    Private _period As SmartPeriod
+    Private _accntCode As String = String.Empty
+    Private _period As New SmartPeriod
     Private _transDate As SmartDate
     Public _amount As SmartFloat
-    Private _dc As String
-    Private _jrnalType As String
-    Private _treference As String
-    Private _descriptn As String
-    Private _analT0 As String
-    Private _analT1 As String
-    Private _analT2 As String
-    Private _analT3 As String
-    Private _analT4 As String
-    Private _analT5 As String
-    Private _analT6 As String
-    Private _analT7 As String
-    Private _analT8 As String
-    Private _analT9 As String
+    Private _dc As String = String.Empty
+    Private _jrnalType As String = String.Empty
+    Private _treference As String = String.Empty
+    Private _descriptn As String = String.Empty
+    Private _analT0 As String = String.Empty
+    Private _analT1 As String = String.Empty
+    Private _analT2 As String = String.Empty
+    Private _analT3 As String = String.Empty
+    Private _analT4 As String = String.Empty
+    Private _analT5 As String = String.Empty
+    Private _analT6 As String = String.Empty
+    Private _analT7 As String = String.Empty
+    Private _analT8 As String = String.Empty
+    Private _analT9 As String = String.Empty
 
     Public Property AccntCode() As String
         Get
@@ -295,11 +295,11 @@ Namespace LA
     Public Function NeedT(ByVal TCategory As String) As Boolean
         If NDInfoList.ContainsCode(TCategory) = False Then Return False
         Select Case AccntCodeInfo.NeedT(TCategory)
-            Case AnalDefault.NoT
+            Case DataInputCode.NotNeed
                 Return False
-            Case AnalDefault.YesT
+            Case DataInputCode.Need
                 Return True
-            Case Else   'AnalDefault.DefT
+            Case Else   'DataInputCode.DefaultNeed
                 Return JrnalTypeInfo.NeedT(TCategory)
         End Select
     End Function
