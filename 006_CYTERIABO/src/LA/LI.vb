@@ -218,7 +218,7 @@ Public Class LI
         ' fifth is dropped. Keys must be ANAL_T0 + ':' + JRNAL_NO left-padded with zeros to 10
         ' digits. For example, ANAL_T0 "AB" with JRNAL_NO 42 must be passed as "AB:0000000042".
         strSQL = <Script>
-                  UPDATE cyteriaCJH<%= CurrentBECode() %> 
+                  UPDATE psmCJH<%= CurrentBECode() %> 
                      SET [ENTRY_BY] = SUBSTRING(ENTRY_BY,1,4) + 'Y'
                      WHERE ANAL_T0 + ':' + right('0000000000' + (CONVERT(varchar, JRNAL_NO)),10) IN (<%= s %>)
                  </Script>.Value
