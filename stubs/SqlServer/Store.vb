@@ -264,7 +264,8 @@ Public Module Values
             End If
             i += 1
         End While
-        Return If(Regex.IsMatch(Text(value), sb.Append("$").ToString, RegexOptions.IgnoreCase Or RegexOptions.Singleline), 1L, 0L)
+        ' As in T-SQL, trailing blanks of the value (a padded char column) are ignored.
+        Return If(Regex.IsMatch(Text(value).TrimEnd(" "c), sb.Append("$").ToString, RegexOptions.IgnoreCase Or RegexOptions.Singleline), 1L, 0L)
     End Function
 End Module
 
