@@ -932,6 +932,16 @@ Partial Public Class CJDLine
 
     End Function
 
+    Private Sub New(ByVal lineNo As Integer)
+        MarkAsChild()
+        _lineNo = lineNo
+    End Sub
+
+    Private Sub New(ByVal dr As Csla.Data.SafeDataReader)
+        MarkAsChild()
+        Fetch(dr)
+    End Sub
+
     Private Sub Fetch(ByVal dr As Csla.Data.SafeDataReader)
         FetchObject(dr)
         ' mark old

@@ -585,14 +585,15 @@ Public Class CJDLines
     End Function
 
     Public Function AddNewCJDLine() As CJDLine
-        Dim LineNo As Int32
-        Dim xLn As CJDLine
+        Return AddNewCJDLine(CJDLine.NewCJDLine(GetNextLineNumber()))
+    End Function
 
+    ''' <summary>
+    ''' Adds a line made elsewhere, such as the rounding line, with the header's analysis codes.
+    ''' </summary>
+    Public Function AddNewCJDLine(ByVal xLn As CJDLine) As CJDLine
         'The line needs to be populated with the header fields,
         'and the Anal_T0 field needs to be populated
-
-        LineNo = GetNextLineNumber()
-        xLn = CJDLine.NewCJDLine(LineNo)
 
         xLn.AnalT0 = _CJH.AnalT0
         xLn.AnalT1 = _CJH.AnalT1

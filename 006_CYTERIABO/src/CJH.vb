@@ -192,7 +192,7 @@ UPDATE ")
     Private Sub WarningAboutZeroAmount()
         If Me.Lines.Count = 0 Then
 
-            If ConfirmDialog.Confirm("Phiếu thu/chi chưa có dòng chi tiết nào. Chỉ lưu tiêu đề ?") <> Windows.Forms.DialogResult.OK Then
+            If ConfirmDialog.Confirm("Phiếu thu/chi chưa có dòng chi tiết nào. Chỉ lưu tiêu đề ?") <> System.Windows.Forms.DialogResult.OK Then
                 Throw New Exception("Hủy tác vụ lưu phiếu")
             End If
         End If
@@ -419,6 +419,7 @@ UPDATE ")
     Public Enum CJAction
         newCJ
         holdCJ
+        deleteCJ
         postCJ
         printCJ
         Complete
@@ -1503,7 +1504,7 @@ UPDATE psmCJH")
     ''' "L" and "N" map only in upper case. "C" and "A" also map to Print, and any other
     ''' shortcut is returned as it is.
     ''' </summary>
-    Public Function CommandOf(ByVal shortcut As String) As String
+    Public Function CommandOf(ByVal shortcut As String) As String Implements velvatix.Helper.IGenPartObject.CommandOf
         Select Case shortcut
             Case "P", "p", "L"
                 Return "Post"

@@ -328,7 +328,7 @@ Public Class JS
             End If
         End Set
     End Property
-    Public Property GlInterface() As String Implements velvatix.Helper.IGenPartObject.GlInterface
+    Public Property GlInterface() As String
         Get
             Return _glInterface
         End Get

@@ -4,7 +4,7 @@ Public Class RFMSCRepository
     Implements velvatix.Helper.IRepository
     Private _DTB As String = String.Empty
     Private _TBL As Object = "PRT"
-    Public Property ProductCode As String
+    Public Property ProductCode As String Implements IRepository.ProductCode
         Get
             Return _DTB
         End Get
@@ -91,7 +91,7 @@ END
         SQLCommander.RunInsertUpdate(strSQL, "")
     End Sub
 
-    Function DataExists(key As String) As Boolean Implements IRepository.DataExists
+    Function DataExists(key As String) As Boolean
         Dim strSQL As String = _
 <Script>
 SELECT count(*) FROM [dbo].velvatix_RFMSC WHERE [VELVATIX_DB] = '<%= SqlSafe(Me._DTB) %>' AND [VELVATIX_TB] = '<%= SqlSafe(Me._TBL) %>' AND [KEY_FIELDS] = '<%= SqlSafe(key) %>'
