@@ -75,6 +75,9 @@ Public Enum MSGStatus ' for Mail Sent list and mail Received List
     Approved = 2
     Cancel = 3
     Review = 4
+    ' The same statuses under the names of a message's approval and denial (MSG).
+    AnswerConfirmed = Approved
+    RejectionConfirmed = Cancel
 End Enum
 Public Enum PDXStatus ' for Physical Document Exchange status
     Create = 1

@@ -577,6 +577,13 @@ Partial Public Class SQNInfo
         Return New SQNInfo(dr)
     End Function
 
+    Private Sub New()
+    End Sub
+
+    Private Sub New(ByVal dr As SafeDataReader)
+        Fetch(dr)
+    End Sub
+
     ' used by DataPortal when the object returned from the child object
     Private Sub Fetch(ByVal dr As SafeDataReader)
         FetchObject(dr)
