@@ -451,3 +451,230 @@ Public Class Unicode_Imp
     End Function
 
 End Class
+
+''' <summary>
+''' The period tags of the report templates: each takes a period, the current one when left out,
+''' and returns the period that it names, as text. A quarter is three periods from period 1.
+''' </summary>
+Public MustInherit Class PeriodTag_Imp
+    Inherits FlexCel.Report.TFlexCelUserFunction
+
+    Public Overrides Function Evaluate(ByVal parameters() As Object) As Object
+        Try
+            Dim p As SmartPeriod = If(parameters Is Nothing OrElse parameters.Length = 0, SmartPeriod.CurrentPeriod, New SmartPeriod(CStr(parameters(0))))
+            Return Named(p).Text
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
+
+    Protected MustOverride Function Named(ByVal p As SmartPeriod) As SmartPeriod
+
+    Protected Shared Function Make(ByVal year As Integer, ByVal period As Integer) As SmartPeriod
+        Return New SmartPeriod With {.Year = year, .Period = period}
+    End Function
+
+    Protected Shared Function QuarterFrom(ByVal p As SmartPeriod) As SmartPeriod
+        Return Make(p.Year, (p.Period - 1) \ 3 * 3 + 1)
+    End Function
+
+End Class
+
+''' <summary>
+''' MONTH2PERIOD(month; period): the period of that number in the year of the period, the current
+''' one when left out.
+''' </summary>
+Public Class MONTH2PERIOD_Imp
+    Inherits FlexCel.Report.TFlexCelUserFunction
+
+    Public Overrides Function Evaluate(ByVal parameters() As Object) As Object
+        Try
+            If parameters Is Nothing OrElse parameters.Length = 0 Then Throw New ArgumentException("MONTH2PERIOD needs the month")
+            Dim p As SmartPeriod = If(parameters.Length = 1, SmartPeriod.CurrentPeriod, New SmartPeriod(CStr(parameters(1))))
+            Return New SmartPeriod With {.Year = p.Year, .Period = CInt(parameters(0))}.Text
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
+
+End Class
+
+''' <summary>
+''' PA: the period itself.
+''' </summary>
+Public Class PA_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return p
+    End Function
+
+End Class
+
+''' <summary>
+''' FP: the first period of its year.
+''' </summary>
+Public Class FP_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return Make(p.Year, 1)
+    End Function
+
+End Class
+
+''' <summary>
+''' PE: the same period of the year before.
+''' </summary>
+Public Class PE_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return Make(p.Year - 1, p.Period)
+    End Function
+
+End Class
+
+''' <summary>
+''' PH: the period before.
+''' </summary>
+Public Class PH_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return p.PeriodSpan(-1)
+    End Function
+
+End Class
+
+''' <summary>
+''' PN: the period after.
+''' </summary>
+Public Class PN_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return p.PeriodSpan(1)
+    End Function
+
+End Class
+
+''' <summary>
+''' YEF: the first period of the year before.
+''' </summary>
+Public Class YEF_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return Make(p.Year - 1, 1)
+    End Function
+
+End Class
+
+''' <summary>
+''' YH: the last period of the year before.
+''' </summary>
+Public Class YH_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return Make(p.Year, 1).PeriodSpan(-1)
+    End Function
+
+End Class
+
+''' <summary>
+''' QAF: the first period of its quarter.
+''' </summary>
+Public Class QAF_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return QuarterFrom(p)
+    End Function
+
+End Class
+
+''' <summary>
+''' QAT: the last period of its quarter.
+''' </summary>
+Public Class QAT_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return QuarterFrom(p).PeriodSpan(2)
+    End Function
+
+End Class
+
+''' <summary>
+''' QEF: the first period of its quarter a year before.
+''' </summary>
+Public Class QEF_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return QuarterFrom(Make(p.Year - 1, p.Period))
+    End Function
+
+End Class
+
+''' <summary>
+''' QET: the last period of its quarter a year before.
+''' </summary>
+Public Class QET_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return QuarterFrom(Make(p.Year - 1, p.Period)).PeriodSpan(2)
+    End Function
+
+End Class
+
+''' <summary>
+''' QHF: the first period of the quarter before.
+''' </summary>
+Public Class QHF_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return QuarterFrom(p).PeriodSpan(-3)
+    End Function
+
+End Class
+
+''' <summary>
+''' QHT: the last period of the quarter before.
+''' </summary>
+Public Class QHT_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return QuarterFrom(p).PeriodSpan(-1)
+    End Function
+
+End Class
+
+''' <summary>
+''' QNF: the first period of the quarter after.
+''' </summary>
+Public Class QNF_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return QuarterFrom(p).PeriodSpan(3)
+    End Function
+
+End Class
+
+''' <summary>
+''' QNT: the last period of the quarter after.
+''' </summary>
+Public Class QNT_Imp
+    Inherits PeriodTag_Imp
+
+    Protected Overrides Function Named(ByVal p As SmartPeriod) As SmartPeriod
+        Return QuarterFrom(p).PeriodSpan(5)
+    End Function
+
+End Class

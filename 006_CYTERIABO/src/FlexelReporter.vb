@@ -100,7 +100,7 @@ Public Class FlexelReporter
         If Elems.Count < 2 Then ExceptionThower.BusinessRuleStop("TT_XLB_EB needs atleast 2 parameters")
 
         Dim _QDTag As String
-        Dim _QD_ As SQLBuilder.XLF2QD
+        Dim _QD_ As velvatix.BO.SQLBuilder.XLF2QD
 
         _QDTag = Elems(0)
         _QD_ = New XLF2QD(_QDTag)
