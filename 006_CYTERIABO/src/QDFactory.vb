@@ -198,6 +198,26 @@ Public Class QDFactory
             Return "SELECT MAX(HIGH_BATCH) FROM SMMFMSC WHERE ([D_BASE] = '{XXX}')"
         End Function
 
+        Public Shared Function BuildSQL_UpdateNewBatchNumber() As String
+            ' Stores the highest batch number in the single SMMFMSC row for one business entity.
+            ' An existing row is updated; otherwise a row is inserted with the other columns set
+            ' to fixed starting values. Both {XXX} occurrences and both {@BN} occurrences sit
+            ' inside quoted literals and must be replaced by the caller.
+            Return _
+               String.Concat(" IF EXISTS (SELECT [D_BASE] FROM [SMMFMSC] WHERE [D_BASE] = '{XXX}') ", Environment.NewLine, _
+              "BEGIN ", Environment.NewLine, _
+"   Update [SMMFMSC] ", Environment.NewLine, _
+"   SET  [HIGH_BATCH] = '{@BN}'", Environment.NewLine, _
+"   WHERE ([D_BASE] = '{XXX}')", Environment.NewLine, _
+"END ", Environment.NewLine, _
+"ELSE ", Environment.NewLine, _
+"BEGIN ", Environment.NewLine, _
+"   INSERT INTO [SMMFMSC] ", Environment.NewLine, _
+"   ([D_BASE],[VERSION],[HIGH_BATCH],[HIGH_USAGE],[LANGUAGE_CODE] ) ", Environment.NewLine, _
+"   VALUES ('{XXX}', 420, '{@BN}', 00000,'') ", Environment.NewLine, _
+"END")
+        End Function
+
         ''' <summary>
         ''' Each filter is added with a wide starting range rather than a single value.
         ''' </summary>
@@ -888,6 +908,41 @@ Public Class QDFactory
             End If
 
             Return result
+        End Function
+
+        ''' <summary>
+        ''' Unless the caller passes True, {LLL} and {XXX} are returned unreplaced.
+        ''' </summary>
+        Public Shared Function JInfoList(Optional ByVal DecoratedWithContext As Boolean = False) As String
+            Dim scriptString As String
+            ' Rows are grouped by every column that is not aggregated. A journal whose lines
+            ' differ in period, posting date, type, source, reference, in-use flag or HOLD_OP_ID
+            ' therefore comes back as several rows. A line with a D_C other than 'D' or 'C' is
+            ' counted in LINES but added to neither DEBIT nor CREDIT.
+            Dim script = <Script>
+SELECT  JRNAL_NO, 
+		JRNAL_TYPE,
+        TREFERENCE, 
+		COUNT(JRNAL_LINE) AS LINES, 
+		JRNAL_SRCE, 
+		PERIOD, 
+		IN_USE_FLAG,  
+        POSTING_DATE,  
+        HOLD_OP_ID,  
+		SUM(CASE [D_C] WHEN 'D' THEN AMOUNT ELSE 0 END) AS DEBIT, 
+        SUM(CASE [D_C] WHEN 'C' THEN AMOUNT ELSE 0 END) AS CREDIT
+FROM
+	[dbo].[SA{LLL}FLDG{XXX}]
+GROUP BY JRNAL_NO, PERIOD, POSTING_DATE, JRNAL_TYPE, JRNAL_SRCE,TREFERENCE,IN_USE_FLAG,HOLD_OP_ID
+                </Script>
+            scriptString = script.Value
+            If DecoratedWithContext Then
+                scriptString = scriptString.Replace("{XXX}", velvatix.Helper.Context.velvatixContext.CurrentBECode)
+                ' This uses the same table-name rule as BuildAccountBalance: each "A" in the
+                ' ledger code becomes "L".
+                scriptString = scriptString.Replace("{LLL}", velvatix.Helper.Context.velvatixContext.CurrentLDG.Replace("A", "L"))
+            End If
+            Return scriptString
         End Function
 
     End Class

@@ -396,7 +396,7 @@ Public Class JInfoList
 
         Using cm As SqlClient.SqlCommand = cn.CreateCommand
             Dim n_script As String
-            n_script = BO.SQLBuilder.QDFactory.Ledger.JInfoList(False)
+            n_script = QDFactory.Ledger.JInfoList(False)
             ' {XXX} and {LLL} in the query text are replaced by the business unit code and the
             ' ledger letter.
             n_script = n_script.Replace("{XXX}", Context.velvatixContext.CurrentBECode)

@@ -936,7 +936,7 @@ Public Class M
     Private Sub UpdateLastBatchNum(ByVal cn As SqlConnection)
         Using cm As SqlCommand = cn.CreateCommand
             cm.CommandType = CommandType.Text
-            Dim Script As String = SQLBuilder.QDFactory.Movement.BuildSQL_UpdateNewBatchNumber
+            Dim Script As String = QDFactory.Movement.BuildSQL_UpdateNewBatchNumber
             Script = Script.Replace("{XXX}", _DTB)
             ' Stored zero-padded to 5 digits, so 121 becomes 00121, which matches the key format
             ' used by Criteria.

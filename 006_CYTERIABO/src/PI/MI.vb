@@ -477,7 +477,7 @@ Public Class MI
     Private Sub UpdateLastBatchNum(ByVal cn As SqlClient.SqlConnection)
         Using cmd As SqlClient.SqlCommand = cn.CreateCommand
             cmd.CommandType = CommandType.Text
-            Dim temp As String = SQLBuilder.QDFactory.Movement.BuildSQL_UpdateNewBatchNumber
+            Dim temp As String = QDFactory.Movement.BuildSQL_UpdateNewBatchNumber
             temp = temp.Replace("{XXX}", _DTB)
             ' The placeholder takes the zero-padded BatchNo string.
             temp = temp.Replace("{@BN}", BatchNo)
