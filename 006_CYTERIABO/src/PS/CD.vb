@@ -1,0 +1,37 @@
+Imports velvatix.Helper
+
+''' <summary>
+''' Change Database: makes a business entity of DB the current one, as the start and the CD screen
+''' ask, installs the database objects it lacks, and keeps its parameters in the context that
+''' velvatixContext reads (DTB, DTBInfo, BUDGET, DEC, BDEC).
+''' </summary>
+Public NotInheritable Class CD
+
+    Private Sub New()
+    End Sub
+
+    Public Shared Sub ChangeDB(ByVal dbCode As String)
+        Dim info As PS.DBInfo = Nothing
+        If Not PS.DBInfoList.ContainsCode(dbCode, info) OrElse info Is Nothing Then
+            ExceptionThower.BusinessRuleStop(SatResourceProxy.ResStr("NOSUCHITEM"), SatResourceProxy.ResStr("DB"), dbCode)
+        End If
+        DBO.Install_Entity_DBOs_If_Needed(info.Code)
+        SetGlobalParameters(info.Code)
+    End Sub
+
+    ''' <summary>
+    ''' An empty code stands for the current business entity. Its record is read again, so a DB
+    ''' just saved shows its new parameters.
+    ''' </summary>
+    Public Shared Sub SetGlobalParameters(ByVal dbCode As String)
+        If String.IsNullOrEmpty(dbCode) Then dbCode = Context.velvatixContext.CurrentBECode()
+        PS.DBInfoList.InvalidateCache()
+        Dim info As PS.DBInfo = PS.DBInfoList.GetDBInfo(dbCode)
+        Csla.ApplicationContext.GlobalContext("DTB") = dbCode
+        Csla.ApplicationContext.GlobalContext("DTBInfo") = info
+        Csla.ApplicationContext.GlobalContext("BUDGET") = info.PrimaryBudget
+        Csla.ApplicationContext.LocalContext("DEC") = info.DecimalPlaces
+        Csla.ApplicationContext.LocalContext("BDEC") = info.SunbusinessDecimalPlaces
+    End Sub
+
+End Class
