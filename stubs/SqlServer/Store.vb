@@ -222,6 +222,8 @@ Public Module Values
                 Dim s As String = Text(v)
                 If style = 103 AndAlso DateTime.TryParseExact(s, {"dd/MM/yyyy", "d/M/yyyy", "dd/MM/yyyy HH:mm:ss"}, Invariant, DateTimeStyles.None, d) Then Return ToStore(d)
                 If TryDate(v, d) Then Return ToStore(If(t.Name = "date", d.Date, d))
+                ' T-SQL reads a blank string as 1900-01-01.
+                If s.Trim = "" Then Return ToStore(New DateTime(1900, 1, 1))
                 Dim n As Double? = Number(v)
                 If n.HasValue Then Return ToStore(New DateTime(1900, 1, 1).AddDays(n.Value))
                 Throw New TsqlException("Conversion failed when converting date and/or time from character string.")
