@@ -78,7 +78,7 @@ Namespace LA
       End Get
     End Property
 
-    Private _amount As SmartFloat
+    Private _amount As New SmartFloat(0D)
     Public Property Amount() As String
       Get
         ' Always unsigned. Use SAmount for the signed value.
@@ -307,7 +307,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _otherAmt As SmartFloat
+    Private _otherAmt As New SmartFloat(0D)
     Public Property OtherAmt() As String
       Get
         ' Shown as an unsigned amount formatted for the line's currency. The sign is carried by
@@ -1499,7 +1499,7 @@ Namespace LA
 #End Region
     Friend _reportRate As Decimal
     Friend _reportOperator As String = String.Empty
-    Private _reportAmt As SmartFloat
+    Private _reportAmt As New SmartFloat(0D)
     Public _isImportReportAmt As Boolean
     Public Property ReportAmt() As String
       Get
@@ -1528,7 +1528,7 @@ Namespace LA
         End If
       End Get
     End Property
-    Private _memoAmt As SmartFloat
+    Private _memoAmt As New SmartFloat(0D)
     Public Property MemoAmt() As String
       Get
         Return _memoAmt.Float.ToBusinessAmountStr
@@ -1544,7 +1544,7 @@ Namespace LA
       End Set
     End Property
 
-    Private _cv4Amt As SmartFloat
+    Private _cv4Amt As New SmartFloat(0D)
     Public Property Cv4Amt() As String
       Get
         Return _cv4Amt.Float.ToBusinessAmountStr
@@ -1575,7 +1575,7 @@ Namespace LA
         End If
       End Set
     End Property
-    Private _cv5Amt As SmartFloat
+    Private _cv5Amt As New SmartFloat(0D)
     Public Property Cv5Amt() As String
       Get
         Return _cv5Amt.Float.ToBusinessAmountStr

@@ -22,7 +22,7 @@ Namespace LA
         ''' 5000000 or more are left out of all numbering.
         ''' </summary>
         Friend _jrnalLine As Integer
-        Private _amount As SmartFloat
+        Private _amount As New SmartFloat(0D)
         Private _dc As String = String.Empty
         Private _allocation As String = String.Empty
         Private _jrnalType As String = String.Empty
@@ -40,7 +40,7 @@ Namespace LA
         Private _assetSub As String = String.Empty
         Private _convCode As String = String.Empty
         Private _convRate As Decimal
-        Private _otherAmt As SmartFloat
+        Private _otherAmt As New SmartFloat(0D)
         Private _otherDp As String = String.Empty
         ''' <summary>
         ''' Reference line number kept as text. ReferenceLine parses it and Cleardown pads it.
@@ -1507,11 +1507,13 @@ Namespace LA
         End Function
 
         ''' <summary>
-        ''' A new line of the journal type, entered now by the current user.
+        ''' A new line of the journal type, entered now by the current user, on the debit side
+        ''' until an amount says otherwise.
         ''' </summary>
         Private Sub New(ByVal JrnalType As String)
             MarkAsChild()
             _jrnalType = JrnalType
+            _dc = "D"
             _jrnalSrce = Context.velvatixContext.CurrentUserCode()
             _entryDate.Text = Today.ToSunDate()
             _entryPrd = SmartPeriod.CurrentPeriod()
@@ -1528,9 +1530,7 @@ Namespace LA
         End Sub
 
         ''' <summary>
-        ''' The due date from the transaction date and the account's payment terms: "M" counts the
-        ''' payment days from the end of the transaction's month, "N" adds them as months, and any
-        ''' other term adds them as days.
+        ''' The due date: the transaction date plus the account's payment terms, in days.
         ''' </summary>
         Friend Sub CalculateDueDate()
             If _transDate.IsEmpty OrElse String.IsNullOrEmpty(_accntCode) Then Exit Sub
@@ -1538,14 +1538,9 @@ Namespace LA
         End Sub
 
         Friend Shared Function DueDateByTerms(ByVal transDate As Date, ByVal account As CAInfo) As Date
-            Select Case account.PaymntTrm.Trim.ToUpper
-                Case "M"
-                    Return New Date(transDate.Year, transDate.Month, Date.DaysInMonth(transDate.Year, transDate.Month)).AddDays(account.PaymntDay)
-                Case "N"
-                    Return transDate.AddMonths(account.PaymntDay)
-                Case Else
-                    Return transDate.AddDays(account.PaymntDay)
-            End Select
+            Dim days As Integer
+            Integer.TryParse(account.PaymntTrm, days)
+            Return transDate.AddDays(days)
         End Function
 
 #End Region
@@ -2381,14 +2376,14 @@ SELECT COUNT(TREFERENCE) FROM SALFLDG{Context.velvatixContext.CurrentBECode} WHE
         '----------------------------------------------------
         Private _reportRate As Decimal
         Private _reportOperator As String = String.Empty
-        Private _reportAmt As SmartFloat
-        Private _memoAmt As SmartFloat
-        Private _cv4Amt As SmartFloat
+        Private _reportAmt As New SmartFloat(0D)
+        Private _memoAmt As New SmartFloat(0D)
+        Private _cv4Amt As New SmartFloat(0D)
         Private _cv4ConvRate As Decimal
         Private _cv4Operator As String = String.Empty
         Private _cv4Dp As String = String.Empty
         Private _cv5ConvCode As String = String.Empty
-        Private _cv5Amt As SmartFloat
+        Private _cv5Amt As New SmartFloat(0D)
         Private _cv5ConvRate As Decimal
         Private _cv5Operator As String = String.Empty
         Private _cv5Dp As String = String.Empty
