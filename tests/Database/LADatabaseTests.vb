@@ -17,6 +17,20 @@ Namespace Database
             Csla.ApplicationContext.GlobalContext("LDG") = "A"
             DBO.VeryfyingAndRepair_All_DBOs()
             DBO.Install_Entity_DBOs_If_Needed(Entity)
+            ' Lines post only into the open periods of the ledger definition, and analysis codes
+            ' only under a known category.
+            If Not LA.LD.Exists() Then
+                Dim definition As LA.LD = LA.LD.NewLD()
+                definition.MaxPeriod = "12"
+                definition.CurrentPeriod = SmartPeriod.CurrentPeriod().Text
+                definition.Save()
+            End If
+            If Not LA.ND.KeyDuplicated("T0", String.Empty) Then
+                Dim nd As LA.ND = LA.ND.NewND("T0", String.Empty)
+                nd.Description = "Cơ sở"
+                nd.ShortDesc = "CS"
+                nd.Save()
+            End If
         End Sub
 
         Private Shared Sub SaveAccount(ByVal code As String, ByVal name As String)
