@@ -87,14 +87,14 @@ Namespace Ledger
 
         <Fact>
         Public Sub AJournalOutOfBalanceIsRefusedAndOneOutOfBalanceByReferenceWhenTheLedgerAsksForIt()
-            Assert.ThrowsAny(Of Exception)(Function() NewJournal("PT1", "111", 250D, "331", -200D).Post())
+            Assert.Throws(Of Exception)(Function() NewJournal("PT1", "111", 250D, "331", -200D).Post())
 
             Dim definition As LA.LD = LA.LD.GetLD()
             definition.BalanceBy = "R"
             definition.Save()
             Dim byReference As LA.J = NewJournal("PT2", "111", 250D, "331", -250D)
             byReference.Lines(1).Treference = "PT3"
-            Assert.ThrowsAny(Of Exception)(Function() byReference.Post())
+            Assert.Throws(Of Exception)(Function() byReference.Post())
 
             definition = LA.LD.GetLD()
             definition.BalanceBy = String.Empty
