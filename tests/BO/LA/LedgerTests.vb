@@ -112,6 +112,34 @@ Namespace Ledger
         End Sub
 
         <Fact>
+        Public Sub APresetLineTakesItsAccountAndAShareOfItsBaseLineOnTheOtherSide()
+            If Not LA.JP.Exists("PT", "1") Then
+                Dim first As LA.JP = LA.JP.NewJP("PT", "1")
+                first.AccntCode = "111"
+                first.Save()
+                Dim second As LA.JP = LA.JP.NewJP("PT", "2")
+                second.AccntCode = "331"
+                second.BaseLineNo = "1"
+                second.Amount = "40%"
+                second.DC = "R"
+                second.Save()
+            End If
+            Dim journal As LA.J = NewJournal("PT6")
+            journal.Treference = "PT6"
+            Dim lines As System.ComponentModel.IBindingList = journal.Lines
+
+            Dim baseLine As LA.JLine = CType(lines.AddNew(), LA.JLine)
+            LA.JPLInfoList.GetJPLInfo("PT", 1).ApplyPreset(baseLine)
+            baseLine.Debit = 250D
+            Dim line As LA.JLine = CType(lines.AddNew(), LA.JLine)
+            LA.JPLInfoList.GetJPLInfo("PT", 2).ApplyPreset(line)
+
+            Assert.Equal("111", baseLine.AccntCode)
+            Assert.Equal("331", line.AccntCode)
+            Assert.Equal(100D, line.Credit)
+        End Sub
+
+        <Fact>
         Public Sub EachAllocationTakesTheNextReference()
             Dim first As Integer = LA.LD.GetNextAllocationReference()
             LA.LD.SetNextAllocationReference()
