@@ -45,9 +45,9 @@ Public Class BD
     Private _convCode As String = String.Empty
     Private _integerQty As String = String.Empty
     Private _lockBalance As String = String.Empty
-    Private _StkTakePerYear As SmartFloat
-    Private _DefaultStkTakeCycle As SmartFloat
-    Private _StkTakeTolerance As SmartFloat
+    Private _StkTakePerYear As New SmartFloat(0D)
+    Private _DefaultStkTakeCycle As New SmartFloat(0D)
+    Private _StkTakeTolerance As New SmartFloat(0D)
     Private _StkTakeApproval As String = String.Empty
     Private _AllocationType As String = String.Empty
     Private _data As String = String.Empty

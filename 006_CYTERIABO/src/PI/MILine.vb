@@ -39,10 +39,10 @@ Namespace PI
     Friend _riInd As String = String.Empty
     Friend _batchLine As Integer
     Private _recptRef As String = String.Empty
-    Private _quantity As SmartFloat
-    Friend _stdValue As SmartFloat
-    Friend _latValue As SmartFloat
-    Friend _aveValue As SmartFloat
+    Private _quantity As New SmartFloat(0D)
+    Friend _stdValue As New SmartFloat(0D)
+    Friend _latValue As New SmartFloat(0D)
+    Friend _aveValue As New SmartFloat(0D)
     Private _period As New SmartPeriod
     Private _units As String = String.Empty
     Friend _mvmntType As String = String.Empty
@@ -69,12 +69,12 @@ Namespace PI
     Private _analM9 As String = String.Empty
     Private _origLineNo As String = String.Empty
     Private _poValue As Decimal
-    Private _cost1 As SmartFloat
-    Private _Value1 As SmartFloat
-    Private _cost2 As SmartFloat
-    Private _Value2 As SmartFloat
-    Private _cost3 As SmartFloat
-    Private _Value3 As SmartFloat
+    Private _cost1 As New SmartFloat(0D)
+    Private _Value1 As New SmartFloat(0D)
+    Private _cost2 As New SmartFloat(0D)
+    Private _Value2 As New SmartFloat(0D)
+    Private _cost3 As New SmartFloat(0D)
+    Private _Value3 As New SmartFloat(0D)
 
 
 #Region " Properties "

@@ -42,10 +42,10 @@ Namespace PI
     Friend _riInd As String = String.Empty 'As String
     Private _batchLine As String = String.Empty
     Private _recptRef As String = String.Empty 'As String
-    Private _quantity As SmartFloat 'As Decimal
-    Private _stdValue As SmartFloat 'As Decimal
-    Private _latValue As SmartFloat 'As Decimal
-    Private _aveValue As SmartFloat 'As Decimal
+    Private _quantity As New SmartFloat(0D) 'As Decimal
+    Private _stdValue As New SmartFloat(0D) 'As Decimal
+    Private _latValue As New SmartFloat(0D) 'As Decimal
+    Private _aveValue As New SmartFloat(0D) 'As Decimal
     Private _period As New SmartPeriod
     Private _units As String = String.Empty 'As String
     Friend _mvmntType As String = String.Empty 'As String
@@ -70,12 +70,12 @@ Namespace PI
     Private _analM9 As String = String.Empty 'As String
     Public _origLineNo As String = String.Empty
     Public _poValue As Decimal
-    Private _cost1 As SmartFloat
-    Private _cost2 As SmartFloat
-    Private _cost3 As SmartFloat
-    Friend _dbValue1 As SmartFloat 'As Decimal
-    Friend _dbValue2 As SmartFloat 'As Decimal
-    Friend _dbValue3 As SmartFloat 'As Decimal
+    Private _cost1 As New SmartFloat(0D)
+    Private _cost2 As New SmartFloat(0D)
+    Private _cost3 As New SmartFloat(0D)
+    Friend _dbValue1 As New SmartFloat(0D) 'As Decimal
+    Friend _dbValue2 As New SmartFloat(0D) 'As Decimal
+    Friend _dbValue3 As New SmartFloat(0D) 'As Decimal
     Private _toLocation As String = String.Empty 'As String
     Private _toAnalM0 As String = String.Empty 'As String
     Private _toAnalM1 As String = String.Empty 'As String

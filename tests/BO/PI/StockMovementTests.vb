@@ -50,13 +50,13 @@ Namespace Stock
         ''' <summary>A movement type that moves physical stock; a receipt keeps the cost entered.</summary>
         Private Shared Sub SaveType(ByVal code As String, ByVal rit As String, ByVal group As String)
             If MD.Exists(code) Then Return
-            Dim md As MD = MD.NewMD(code)
-            md.Descriptn = code
-            md.Rit = rit
-            md.PhBalance = True
-            If rit = "R" Then md.Cost1Ctrl = "Y"
-            md.PurchMvmnt = (group = "P")
-            md.Save()
+            Dim definition As MD = MD.NewMD(code)
+            definition.Descriptn = code
+            definition.Rit = rit
+            definition.PhBalance = True
+            If rit = "R" Then definition.Cost1Ctrl = "Y"
+            definition.PurchMvmnt = (group = "P")
+            definition.Save()
         End Sub
 
         Private Shared Sub SaveItem(ByVal code As String)
@@ -69,18 +69,18 @@ Namespace Stock
         ''' <summary>A movement of the type at the store, one line per item, quantity and unit cost.</summary>
         Private Shared Function NewMovement(ByVal type As String, ByVal item As String, ByVal ParamArray quantityAndCost() As Decimal) As M
             SaveItem(item)
-            Dim m As M = M.NewM(type)
-            m.Period = Period
-            m.MvmntDate = New SmartDate(New Date(2024, 1, 15)).Text
-            m.MvmntRef = type & "01"
-            m.Location = Store
+            Dim movement As M = M.NewM(type)
+            movement.Period = Period
+            movement.MvmntDate = New SmartDate(New Date(2024, 1, 15)).Text
+            movement.MvmntRef = type & "01"
+            movement.Location = Store
             For i As Integer = 0 To quantityAndCost.Length - 1 Step 2
-                m.AddSelectedItems({item})
-                Dim line As MLine = m.Mlines(m.Mlines.Count - 1)
+                movement.AddSelectedItems({item})
+                Dim line As MLine = movement.Mlines(movement.Mlines.Count - 1)
                 line.Quantity = quantityAndCost(i).ToString(Globalization.CultureInfo.InvariantCulture)
                 line.Cost1 = quantityAndCost(i + 1)
             Next
-            Return m
+            Return movement
         End Function
 
         Private Shared Function Physical(ByVal item As String) As Decimal
@@ -110,7 +110,7 @@ Namespace Stock
             Dim lines As IAList = IAList.GetIAListByBatchNo(batchNo)
             Assert.Equal(2, lines.Count)
             Assert.Equal(80D, lines.Sum(Function(l As IA) l.SValue2()))
-            Assert.Contains(MInfoList.GetInterfaceableMovements(), Function(i As MInfo) i.BatchNo.Trim = batchNo.Trim)
+            Assert.Contains(MInfoList.GetInterfaceableMovements(), Function(i As MInfo) CInt(i.BatchNo) = CInt(batchNo))
             Assert.Equal(20D, Physical("IT2"))
         End Sub
 
@@ -128,8 +128,10 @@ Namespace Stock
 
         <Fact>
         Public Sub TheAverageCostUpdateValuesIssuesAtThePeriodsPurchaseAverage()
-            NewMovement("NK", "IT4", 10D, 3D, 10D, 5D).Post()
+            NewMovement("NK", "IT4", 10D, 3D).Post()
             Dim issued As String = NewMovement("XK", "IT4", 8D, 0D).Post()
+            Assert.Equal(-24D, IAList.GetIAListByBatchNo(issued).Sum(Function(l As IA) l.SValue2()))
+            NewMovement("NK", "IT4", 10D, 5D).Post()
 
             IAList.GetItemMvmntByPeriod("IT4", New SmartPeriod(Period).toSunPeriod, {"NK", "XK"}).CalculateIss(New SmartPeriod(Period).toSunPeriod, "IT4")
 
