@@ -140,6 +140,35 @@ Namespace Ledger
         End Sub
 
         <Fact>
+        Public Sub ABudgetLedgerIsSavedAndSwitchedToAndATemplateChecksItsDescriptions()
+            If Not LA.BD.Exists("B") Then
+                Dim budget As LA.BD = LA.BD.NewBD("B")
+                budget.Descriptn = "Ngân sách 2024"
+                budget.Save()
+            End If
+            LA.BDInfoList.InvalidateCache()
+            LA.BD.SwitchLedger("B")
+            Assert.Equal("B", Context.velvatixContext.CurrentLDG)
+            Assert.Equal("Ngân sách 2024", LA.BD.GetBD("B").Descriptn)
+            LA.BD.SwitchLedger("A")
+
+            If Not LA.SDD.Exists("HD") Then
+                Dim template As LA.SDD = LA.SDD.NewSDD("HD")
+                template.Desc1 = "Số hóa đơn"
+                template.Regex1 = "^[0-9]{7}$"
+                template.Save()
+            End If
+            Dim info As LA.SDDInfo = Nothing
+            Assert.True(LA.SDDInfoList.ContainsCode("HD", info))
+            Dim esr As LA.ESR = LA.ESR.BlankESR()
+            esr.AssignSDDInfo(info)
+            esr.ExtDescriptn1 = "12A"
+            Assert.False(esr.IsValid)
+            esr.ExtDescriptn1 = "0001234"
+            Assert.True(esr.IsValid)
+        End Sub
+
+        <Fact>
         Public Sub EachAllocationTakesTheNextReference()
             Dim first As Integer = LA.LD.GetNextAllocationReference()
             LA.LD.SetNextAllocationReference()
