@@ -169,6 +169,36 @@ Namespace Ledger
         End Sub
 
         <Fact>
+        Public Sub ALineInACurrencyConvertsItsAmountAtThePeriodsRate()
+            If Not LA.CN.Exists("USD") Then
+                Dim currency As LA.CN = LA.CN.NewCN("USD")
+                currency.ConvName = "Đô la"
+                currency.CurrName = "USD"
+                currency.Save()
+                Dim rate As LA.CV = LA.CV.NewCV("USD", "003/2024", String.Empty, String.Empty)
+                rate.Name = "Tháng 3"
+                rate.Operator = "*"
+                rate.Rate = 24000D
+                rate.Save()
+                Dim jd As LA.JD = LA.JD.NewJD("PC")
+                jd.JournalName = "Phiếu chi ngoại tệ"
+                jd.Conversion = True
+                jd.Save()
+            End If
+            LA.CNInfoList.InvalidateCache()
+            LA.CVInfoList.InvalidateCache()
+            Dim journal As LA.J = LA.J.NewJ("PC")
+            Dim line As LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), LA.JLine)
+            line.AccntCode = "111"
+            line.Period = "003/2024"
+            line.ConvCode = "USD"
+            line.Debit = 2400000D
+
+            Assert.Equal(24000D, line.ConvRate)
+            Assert.Equal(100D, line.SOtherAmt)
+        End Sub
+
+        <Fact>
         Public Sub EachAllocationTakesTheNextReference()
             Dim first As Integer = LA.LD.GetNextAllocationReference()
             LA.LD.SetNextAllocationReference()
