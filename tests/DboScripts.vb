@@ -8,7 +8,7 @@ Friend Module DboScripts
 
     Friend Sub Install(ByVal ParamArray names() As String)
         Dim dbos As XElement = XElement.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "006_CYTERIABO", "src", "DBO.xml"))
-        Using cn As New SqlConnection(Database.LanletecConnection)
+        Using cn As New SqlConnection(velvatix.Helper.Database.LanletecConnection)
             cn.Open()
             For Each name As String In names
                 Using cm As New SqlCommand("SELECT COUNT(*) FROM sys.objects WHERE name = @name", cn)

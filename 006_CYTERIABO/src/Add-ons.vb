@@ -475,7 +475,7 @@ Public MustInherit Class PeriodTag_Imp
     End Function
 
     Protected Shared Function QuarterFrom(ByVal p As SmartPeriod) As SmartPeriod
-        Return Make(p.Year, (p.Period - 1) \ 3 * 3 + 1)
+        Return Make(p.Year, ((p.Period - 1) \ 3) * 3 + 1)
     End Function
 
 End Class

@@ -1,10 +1,23 @@
 Imports System.IO
 Imports NPOI.SS.UserModel
 Imports Xunit
+Imports velvatix.Helper
 
 Namespace Reports
 
+    ''' <summary>A report carries the entity's own address (NA 0000000000), so it reads the database.</summary>
+    <Collection("SqlServer")>
     Public Class FlexelReporterTests
+
+        Public Sub New(ByVal server As SqlServerFixture)
+            Call New RegRepository With {.ProductCode = "Lanletec"}.SaveToRepository("C1PSM", server.ConnectionString, True)
+            Csla.ApplicationContext.GlobalContext("DTB") = "REV"
+            ' The current period and the periods a year that the login puts in the context; the report names them.
+            Csla.ApplicationContext.GlobalContext("CP") = "2015005"
+            Csla.ApplicationContext.GlobalContext("MNP") = 12
+            CYTERIA.BO.DBO.VeryfyingAndRepair_All_DBOs()
+            CYTERIA.BO.DBO.Install_Entity_DBOs_If_Needed("REV")
+        End Sub
 
         ''' <summary>
         ''' With no template on disk, FlexelReporter writes one (a header row of captions and a

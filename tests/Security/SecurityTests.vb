@@ -26,7 +26,7 @@ Namespace Security
             Str.Fill(data, 1, 6, "POD" & userId, " "c)
             TableSchema.SetSubData("schemaOD", "_roleId", roleId, data)
             TableSchema.SetSubData("schemaOD", "_password", StrUtilities.Hash(password), data)
-            Using cn As New SqlConnection(Database.LanletecConnection)
+            Using cn As New SqlConnection(velvatix.Helper.Database.LanletecConnection)
                 cn.Open()
                 Using cm As New SqlCommand("INSERT INTO [SSINSTAL] ([INS_TB], [INS_KEY], [SUN_DATA]) VALUES ('POD', @key, @data)", cn)
                     cm.Parameters.AddWithValue("@key", userId)

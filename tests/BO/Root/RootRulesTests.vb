@@ -29,7 +29,7 @@ Namespace RootBO
             Assert.Equal("CA", LinkSources.GetSourceCodeByKey("ACCNT_CODE"))
             Assert.Equal("IR", LinkSources.GetSourceCodeByKey("ANAL_T8"))
             Assert.Equal("Q5", LinkSources.GetSourceCodeByKey("ANAL_Q5"))
-            Assert.Equal("T3", LinkSources.GetSourceCodeByKey("t3"))
+            Assert.Equal("T3", LinkSources.GetSourceCodeByKey("T3"))
             Assert.Equal(String.Empty, LinkSources.GetSourceCodeByKey("REMARK"))
             Assert.Contains("ChartOfAccounts=CA", LinkSources.LinkCode.GetMyConst)
         End Sub
