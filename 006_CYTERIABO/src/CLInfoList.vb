@@ -38,7 +38,7 @@ Public Class CLInfoList
 
     Public Shared Function ContainsCode(ByVal Target As Object, ByVal e As Csla.Validation.RuleArgs) As Boolean
         Dim Code As String = CStr(CallByName(Target, e.PropertyName, CallType.Get))
-        If ContainsCode(Code) Then Return True
+        If String.IsNullOrEmpty(Code) OrElse ContainsCode(Code) Then Return True
         e.Description = String.Format(SatResourceProxy.ResStr("NOSUCHITEM"), SatResourceProxy.ResStr("CL"), Code)
         Return False
     End Function

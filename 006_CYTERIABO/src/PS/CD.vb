@@ -12,6 +12,7 @@ Public NotInheritable Class CD
 
     Public Shared Sub ChangeDB(ByVal dbCode As String)
         Dim info As PS.DBInfo = Nothing
+        PS.DBInfoList.InvalidateCache()
         If Not PS.DBInfoList.ContainsCode(dbCode, info) OrElse info Is Nothing Then
             ExceptionThower.BusinessRuleStop(SatResourceProxy.ResStr("NOSUCHITEM"), SatResourceProxy.ResStr("DB"), dbCode)
         End If
@@ -20,12 +21,10 @@ Public NotInheritable Class CD
     End Sub
 
     ''' <summary>
-    ''' An empty code stands for the current business entity. Its record is read again, so a DB
-    ''' just saved shows its new parameters.
+    ''' An empty code stands for the current business entity.
     ''' </summary>
     Public Shared Sub SetGlobalParameters(ByVal dbCode As String)
         If String.IsNullOrEmpty(dbCode) Then dbCode = Context.velvatixContext.CurrentBECode()
-        PS.DBInfoList.InvalidateCache()
         Dim info As PS.DBInfo = PS.DBInfoList.GetDBInfo(dbCode)
         Csla.ApplicationContext.GlobalContext("DTB") = dbCode
         Csla.ApplicationContext.GlobalContext("DTBInfo") = info

@@ -23,8 +23,8 @@ Namespace PBBO
             Dim itv As PB.ITV = PB.ITV.NewITV(0)
             itv.ItemCode = itemCode
             itv.Descriptn = "Học phí " & fromDate
-            itv.ToDate = toDate
             itv.FromDate = fromDate
+            itv.ToDate = toDate
             itv.Value1 = value
             Return itv.Save()
         End Function
