@@ -1,5 +1,6 @@
 ' The school objects through the program's own classes, against the SQL Server stand-in. Left
 ' out of the build (Tests.vbproj) until 006_CYTERIABO compiles and is referenced.
+Imports System.Security.Principal
 Imports Xunit
 Imports velvatix.Helper
 Imports CYTERIA.BO
@@ -12,6 +13,7 @@ Namespace Database
 
         Public Sub New(ByVal server As SqlServerFixture)
             Call New RegRepository With {.ProductCode = "Lanletec"}.SaveToRepository("C1PSM", server.ConnectionString, True)
+            Csla.ApplicationContext.User = New GenericPrincipal(New GenericIdentity("VELVATIX"), New String() {})
             Csla.ApplicationContext.GlobalContext("DTB") = Entity
             DBO.VeryfyingAndRepair_All_DBOs()
             DBO.Install_Entity_DBOs_If_Needed(Entity)
@@ -40,13 +42,17 @@ Namespace Database
 
         <Fact>
         Public Sub AStudentMovementGetsItsLineNumberFromTheDatabase()
-            Dim mv As SMMOV = SMMOV.NewSMMOVING()
-            mv.SchoolID = "01"
-            mv.Descriptn = "Nhập học"
-            mv = mv.Save()
+            Dim sm As SM = SM.NewSM()
+            sm.Stcode = "S002"
+            sm.MvmntType = "I"
+            sm.SchoolYear = "2015"
+            sm.RegDate = "01/09/2015"
+            sm.StartDate = "01/09/2015"
+            sm.Descriptn = "Nhập học"
+            sm = sm.Save()
 
-            Assert.True(mv.LineNo > 0)
-            Assert.Equal("Nhập học", SMMOV.GetSMMOVING(mv.LineNo).Descriptn)
+            Assert.True(sm.LineNo > 0)
+            Assert.Equal("Nhập học", SM.GetSM(sm.LineNo).Descriptn.TrimEnd)
         End Sub
     End Class
 
