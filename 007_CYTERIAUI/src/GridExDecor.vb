@@ -219,9 +219,11 @@ Public Module GridExDecor
 
     '*************************************** PSM Core Methods *****************************************************
 #Region " Core 2"
+    <Runtime.CompilerServices.Extension()> _
     Public Sub ArrangeMyColumnsWithLayout(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal ColSet() As GridExCol)
         PositioningColumns(GridEx1, ColSet)
     End Sub
+    <Runtime.CompilerServices.Extension()> _
     Public Sub PositioningColumns(ByRef GridEx1 As GridEX, ByVal ColSet() As GridExCol)
         If GridEx1 Is Nothing Then
             Exit Sub
@@ -261,6 +263,7 @@ Public Module GridExDecor
         Next i
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateMeWithLayout(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal ColSet() As GridExCol)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing OrElse GridEx1.RootTable.Columns Is Nothing Then
             Exit Sub
@@ -336,6 +339,7 @@ Public Module GridExDecor
     End Sub
 
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Add_F5Filter(ByRef Gridex1 As GridEX, StartFormValue As String)
         If Gridex1 Is Nothing Then
             Exit Sub
@@ -361,6 +365,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub SetKryptonThemes(ByRef GridEx1 As GridEX)
         GridEx1.AllowRemoveColumns = InheritableBoolean.True
         If GridEx1 Is Nothing Then Exit Sub
@@ -411,6 +416,7 @@ Public Module GridExDecor
             TextLogger.Log(ex)
         End Try
     End Sub
+    <Runtime.CompilerServices.Extension()> _
     Public Sub SetGridGlobalProperties(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing Then
             Exit Sub
@@ -434,6 +440,7 @@ Public Module GridExDecor
         End With
 
     End Sub
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Add_UnAllocatedFilter(ByRef Gridex1 As GridEX)
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing Then Exit Sub
 
@@ -453,6 +460,7 @@ Public Module GridExDecor
         End Try
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Add_FreeInventoryFilter(ByRef Gridex1 As GridEX)
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing Then Exit Sub
 
@@ -478,6 +486,7 @@ Public Module GridExDecor
     ''' ViewAll has an empty condition. ViewUnAllocated (NotIn) and ViewAllocated (In) split
     ''' rows on the same list A, P, C.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Add_ViewlAllStoredFilters(ByRef Gridex1 As GridEX)
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing OrElse Not Gridex1.RootTable.Columns.Contains("Allocation") Then
             Exit Sub
@@ -512,6 +521,7 @@ Public Module GridExDecor
         End Try
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub RemoveAllFilters(ByRef Gridex1 As GridEX)
 
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing Then Exit Sub
@@ -541,6 +551,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub SetFirstCurrentCell(ByRef Gridex1 As Janus.Windows.GridEX.GridEX)
 
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing Then Exit Sub
@@ -558,6 +569,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub OnOffColumn(ByRef GridEx1 As GridEX, ByVal colKey As String, ByVal onoff As Boolean)
         If String.IsNullOrEmpty(colKey) Then Exit Sub
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing Then Exit Sub
@@ -572,6 +584,7 @@ Public Module GridExDecor
     ''' Read-only query grid. Global properties are set first, then add, edit and delete are
     ''' turned off, then captions and currency formats are applied. Failures are logged.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorQDEXGrid(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
 
 
@@ -595,6 +608,7 @@ Public Module GridExDecor
     End Sub
 
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_JQ(ByRef GridEx1 As GridEX)
 
         If GridEx1 Is Nothing Then Exit Sub
@@ -616,6 +630,7 @@ Public Module GridExDecor
         End Try
 
     End Sub
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_IQ(ByRef GridEx1 As GridEX)
         If GridEx1 Is Nothing Then Exit Sub
 
@@ -638,6 +653,7 @@ Public Module GridExDecor
         End Try
 
     End Sub
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_MEGRID(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -654,6 +670,7 @@ Public Module GridExDecor
         End Try
 
     End Sub
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_MH(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
 
@@ -669,6 +686,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_JEGRID(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
 
@@ -685,6 +703,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_JH(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
 
@@ -730,6 +749,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub AddSelector(ByVal GridEx1 As GridEX)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing Then Exit Sub
 
@@ -750,6 +770,7 @@ Public Module GridExDecor
         End With
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub ShowSelectColumn(ByRef GridEx1 As GridEX)
 
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing Then Exit Sub
@@ -775,6 +796,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub HideSelectColumn(ByRef GridEx1 As GridEX)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing OrElse Not GridEx1.RootTable.Columns.Contains("Selector") Then
             Exit Sub
@@ -793,6 +815,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub UISheet_Reset(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing OrElse GridEx1.RootTable.Columns Is Nothing Then
             Exit Sub
@@ -812,6 +835,7 @@ Public Module GridExDecor
 #Region " BO UI Mode "
 
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub LQGridAAUIMode(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
 
         If GridEx1 Is Nothing Then Exit Sub
@@ -843,6 +867,7 @@ Public Module GridExDecor
 
 
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub LQGridUIGenerating(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -871,6 +896,7 @@ Public Module GridExDecor
 
 
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub LQGridUIAmend(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -923,6 +949,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub IQGridUIAmend(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -1024,6 +1051,7 @@ Public Module GridExDecor
         End If
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub UISheet_Amend(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
 
         If GridEx1 Is Nothing Then Exit Sub
@@ -1038,6 +1066,7 @@ Public Module GridExDecor
         End Try
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub MakeColumnEditable(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal Key As String)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing Then Exit Sub
         Try
@@ -1057,6 +1086,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub MakeColumnReadOnly(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal Key As String)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing Then Exit Sub
         Try
@@ -1071,6 +1101,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub UISheet_InsertDelete(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -1094,6 +1125,7 @@ Public Module GridExDecor
 #End Region
 
 #Region " LF DR UI Mode"
+    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateInfoGrid(ByRef GridEx1 As GridEX)
         ' GridEx1 itself must not be Nothing; only its root table is checked.
         If GridEx1.RootTable Is Nothing OrElse GridEx1.RootTable.Columns.Count <= 0 Then
@@ -1158,6 +1190,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateColumnCaption(ByVal Gridex1 As GridEX, Optional ByVal show As Boolean = True)
         If Gridex1.RootTable Is Nothing OrElse Gridex1.RootTable.Columns.Count <= 0 Then
             Exit Sub
@@ -1187,6 +1220,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateCurrencyColumnFormat(ByVal Gridex1 As GridEX)
         If Gridex1.RootTable Is Nothing OrElse Gridex1.RootTable.Columns.Count <= 0 Then
             Exit Sub
@@ -1219,6 +1253,7 @@ Public Module GridExDecor
         Next
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateDoubleColumnFormat(ByVal Gridex1 As GridEX)
         If Gridex1.RootTable Is Nothing OrElse Gridex1.RootTable.Columns.Count <= 0 Then
             Exit Sub
@@ -1253,6 +1288,7 @@ Public Module GridExDecor
     ''' GridEx1 and its root table must exist and must have Code, LookUp and Description
     ''' columns. No failure here is caught.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateReportGrid(ByRef GridEx1 As GridEX)
         GridEx1.FilterMode = FilterMode.Automatic
         GridEx1.Focus()
@@ -1268,6 +1304,7 @@ Public Module GridExDecor
     End Sub
 
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub DecoratePreviewGrid(ByRef GridEx1 As GridEX)
         GridEx1.AlternatingColors = True
         GridEx1.ColumnAutoResize = False
@@ -1297,6 +1334,7 @@ Public Module GridExDecor
     ''' description", taken from the info list linked to the grouped column. Example: group
     ''' value "AB  " and an item with Code "AB" and Description "Bank" give "AB - Bank".
     ''' </summary>
+    <Runtime.CompilerServices.Extension()> _
     Public Sub GridEX1_GroupHeaderDescription(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal e As Janus.Windows.GridEX.RowLoadEventArgs)
         Try
 
@@ -1362,6 +1400,7 @@ Public Module GridExDecor
         End Try
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub GridEX1_HighlighStyle(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal e As Janus.Windows.GridEX.RowLoadEventArgs)
         If Not e.Row.Table.Equals(GridEx1.RootTable) Then Exit Sub
 
@@ -1386,6 +1425,7 @@ Public Module GridExDecor
     End Sub
 
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub GridEX1_ExplodableStyle(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal e As Janus.Windows.GridEX.RowLoadEventArgs)
         If e.Row Is Nothing OrElse e.Row.DataRow Is Nothing Then
             Exit Sub
@@ -1405,6 +1445,7 @@ Public Module GridExDecor
     ''' <summary>
     ''' There is no check for existing keys, so call this once per grid.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Add_Highlight_Styles(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         Dim _HighlightColor As System.Drawing.Color = Color.SlateBlue
         GridEx1.FormatStyles.Add(New GridEXFormatStyle With {.ForeColor = _HighlightColor, .Key = STR_HighlightStyle})
@@ -1412,6 +1453,7 @@ Public Module GridExDecor
         Dim ForeColor As System.Drawing.Color = KryptonManager.CurrentGlobalPalette.GetContentShortTextColor1(CType(0, PaletteContentStyle), PaletteState.Disabled)
         GridEx1.FormatStyles.Add(New GridEXFormatStyle With {.ForeColor = ForeColor, .BackColor = BackColor, .Key = STR_Lock})
     End Sub
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Add_Explodable_Styles(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         GridEx1.FormatStyles.Add(New GridEXFormatStyle With {.ForeColor = Color.Maroon, .FontBold = Janus.Windows.GridEX.TriState.True, .Key = STR_ExplodableStyle})
     End Sub
@@ -1434,6 +1476,7 @@ Public Module GridExDecor
         End If
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub AddRowFormat_Base_On_AllocationMarker(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1.RootTable Is Nothing Then Exit Sub
         If GridEx1.RootTable.Columns.Contains("Allocation") Then
@@ -1453,6 +1496,7 @@ Public Module GridExDecor
 
     End Sub
 
+    <Runtime.CompilerServices.Extension()> _
     Public Sub ShowMeAsSelfReference(ByVal Gridex1 As GridEX)
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing Then Exit Sub
         Dim colNamesEx As List(Of String) = Gridex1.RootTable.Columns.Cast(Of GridEXColumn).Select(Function(col) col.Key).ToList

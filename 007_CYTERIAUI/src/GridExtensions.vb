@@ -1,6 +1,7 @@
 Imports Janus.Windows.GridEX
 
 Public Module GridExtensions
+    <Runtime.CompilerServices.Extension()> _
     Public Sub AddRowFormat_Base_On_Revenue_Posting_Status(ByRef GridEx1 As GridEX)
         ' A grid with no root table yet is left unchanged; each call adds one more condition, so
         ' calling twice adds it twice.
@@ -13,6 +14,7 @@ Public Module GridExtensions
                 GridEx1.RootTable.FormatConditions.Add(fm)
             End If
     End Sub
+    <Runtime.CompilerServices.Extension()> _
     Public Sub AddRowFormat_Base_On_Interfaced_Status(ByRef GridEx1 As GridEX)
         If GridEx1.RootTable Is Nothing Then Exit Sub
 

@@ -8,7 +8,7 @@ Imports CYTERIA.BO.PB
 ''' students up for services or cancels them, and syncs sign-ups from cash receipts.
 ''' </summary>
 Public Class SSUI
-    Inherits velvatix.UI.UISheet
+    Inherits UISheet
 
     Public Sub New(ByVal Args As Helper.velvatixCmdArgs)
         SecurityKey = "PSM.BO.SS"

@@ -8,7 +8,7 @@ Imports CYTERIA.BO.RS
 ''' Sheet listing the cash receipts of one student, with a command to print the current receipt.
 ''' </summary>
 Public Class STCQUI
-    Inherits velvatix.UI.UISheet
+    Inherits UISheet
 
 
     Public Overrides Function GetIdValue() As Object

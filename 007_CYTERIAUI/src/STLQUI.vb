@@ -9,7 +9,7 @@ Imports CYTERIA.BO.LA
 ''' Sheet showing the debt details of one student. It reuses the SRQUI column layout.
 ''' </summary>
 Public Class STLQUI
-    Inherits velvatix.UI.UISheet
+    Inherits UISheet
 
     Public Sub New(ByVal Args As Helper.velvatixCmdArgs)
         MyBase.New()

@@ -517,7 +517,7 @@ Public Class UIGenPart
         ' the others all free a record held by Amend.
         If velvatix.Helper.jalratoExtensions.LockRefRec Then CYTERIA.BO.LOCK.UnLock(_obj)
 
-        _uiStage = velvatix.UI.PartStages.UIReset
+        _uiStage = velvatix.UI.PartStages.Ready
         CancelEdit()
 
         WP.Tag = String.Empty
@@ -664,7 +664,7 @@ child:
 
     'Makesure the data elements can be inputed
     Protected Overridable Sub UIAmend()
-        _uiStage = velvatix.UI.PartStages.UIAmend
+        _uiStage = velvatix.UI.PartStages.Amend
         _state = State.DataAccept
         Amend(WP)
         FocusDataFields()

@@ -117,7 +117,7 @@ Public Class UISheet
             Case "Refresh"
                 Me.RefreshUIPart()
             Case Is = "Amend", "AmendDetails"
-                _uiStage = PartStages.Changing
+                _uiStage = PartStages.Amend
                 GridExDecor.UISheet_Amend(GridEX1)
             Case "Select"
                 GridExDecor.ShowSelectColumn(Me.GridEX1)
@@ -164,7 +164,7 @@ Public Class UISheet
 
     Protected Overrides Sub UIReset()
         GridExDecor.UISheet_Reset(GridEX1)
-        _uiStage = PartStages.Showing
+        _uiStage = PartStages.Ready
         Me.ActionBar1.FocusActionBox(False)
     End Sub
 
