@@ -6,7 +6,6 @@ Partial Public Class QDUI
     Inherits UIGenPart
 
     Private WithEvents _currentQD As QD
-    Private WithEvents _QD As QD
 
     Protected Overrides Function GetMyReportDataset() As System.Collections.Generic.List(Of System.Data.DataTable)
         ' The cache is dropped first, so designs saved during this session appear in the report.
