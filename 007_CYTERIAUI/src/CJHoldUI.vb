@@ -142,7 +142,7 @@ Partial Public Class CJHoldUI
                         If String.IsNullOrEmpty(ReportDefName) Then ReportDefName = ValueSelector.SelectValue("RD", "Chọn định dạng in phiếu", "")
                         If String.IsNullOrEmpty(ReportDefName) Then Exit Sub
                         Dim dts As List(Of DataTable) = CJUI.CJ2Dataset(CJ)
-                        Me.SendCmd("DGUI", New velvatix.Depot.Account.RD_ParamsBag With {.RdCode = ReportDefName, .Data = dts})
+                        Me.SendCmd("DGUI", New RD_ParamsBag With {.RdCode = ReportDefName, .Data = dts})
                     End If
                 Catch ex As Exception
                     Me.SendMsg(ex)

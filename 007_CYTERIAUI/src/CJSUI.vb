@@ -15,8 +15,8 @@ Public Class CJSUI
 
     Private Sub CJSUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.BindBO()
-        ResetControl(Part)
-        Me.Part.Amend()
+        UIGenPart.ResetControl(Part)
+        UIGenPart.Amend(Me.Part)
         Me.DecorateTBoxes()
 
         STInfoListBindingSource.DataSource = STInfoList.GetSTInfoList

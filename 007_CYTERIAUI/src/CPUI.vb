@@ -28,7 +28,7 @@ Public Class CPUI
             End If
             ' The match check compares the untrimmed text, but trimmed values are sent, so
             ' surrounding spaces never reach the stored password.
-            PS.OD.ApplyNewPassword(txtOldPass.Text.Trim(), txtNewPass2.Text.Trim())
+            velvatix.Security.PS.OD.ApplyNewPassword(txtOldPass.Text.Trim(), txtNewPass2.Text.Trim())
             SendMsg(String.Format(SatResourceProxy.ResStr("Result_Saved"), _boUIName))
             Me.Close()
         Catch ex As Csla.DataPortalException

@@ -69,12 +69,12 @@ Public Class DGUI
                         _tables = CJUI.CJ2Dataset(_CJ)
                     ElseIf Not .Data Is Nothing AndAlso TypeOf .Data Is DataTable Then
                         _tables.Add(DirectCast(.Data, DataTable))
-                    ElseIf Not .Data Is Nothing AndAlso TypeOf .Data Is LA.LQList Then
-                        Dim s As New ObjectShredder(Of LA.LQ)
-                        _tables.Add(s.Shred(DirectCast(.Data, LA.LQList), Nothing, LoadOption.OverwriteChanges))
-                    ElseIf Not .Data Is Nothing AndAlso TypeOf .Data Is PI.IAList Then
-                        Dim s As New ObjectShredder(Of PI.IA)
-                        _tables.Add(s.Shred(DirectCast(.Data, PI.IAList), Nothing, LoadOption.OverwriteChanges))
+                    ElseIf Not .Data Is Nothing AndAlso TypeOf .Data Is BO.LA.LQList Then
+                        Dim s As New ObjectShredder(Of BO.LA.LQ)
+                        _tables.Add(s.Shred(DirectCast(.Data, BO.LA.LQList), Nothing, LoadOption.OverwriteChanges))
+                    ElseIf Not .Data Is Nothing AndAlso TypeOf .Data Is BO.PI.IAList Then
+                        Dim s As New ObjectShredder(Of BO.PI.IA)
+                        _tables.Add(s.Shred(DirectCast(.Data, BO.PI.IAList), Nothing, LoadOption.OverwriteChanges))
                     ElseIf Not .Data Is Nothing AndAlso TypeOf .Data Is velvatix.BO.SQLBuilder.QD Then
                         ' _CalledByQD stays False on this path, so the eBanking step and the
                         ' Design command treat it like table data.

@@ -8,8 +8,8 @@ Public Class ExpressionBuilder
     ''' Build assigns _reportedFields before ShowDialog because Load reads it. Build returns _f,
     ''' which stays Nothing unless OK passes all checks.
     ''' </summary>
-    Public _reportedFields As BO.SQLBuilder.QDFields
-    Public _f As BO.SQLBuilder.Field
+    Public _reportedFields As velvatix.BO.SQLBuilder.QDFields
+    Public _f As velvatix.BO.SQLBuilder.Field
 
     Public Sub New()
 
@@ -29,7 +29,7 @@ Public Class ExpressionBuilder
         _dic = Dictionary
     End Sub
 
-    Public Shared Function Build(ByVal Dic As String, ByVal FieldList As BO.SQLBuilder.QDFields) As BO.SQLBuilder.Field
+    Public Shared Function Build(ByVal Dic As String, ByVal FieldList As velvatix.BO.SQLBuilder.QDFields) As velvatix.BO.SQLBuilder.Field
         Using ExpressionBuilder As New ExpressionBuilder(Dic, String.Empty)
             ExpressionBuilder._reportedFields = FieldList
             Dim result = ExpressionBuilder.ShowDialog()
@@ -39,7 +39,7 @@ Public Class ExpressionBuilder
             Return ExpressionBuilder._f
         End Using
     End Function
-    Public Shared Function Build(ByVal ExpressionField As BO.SQLBuilder.Field, ByVal dic As String, ByVal FieldList As BO.SQLBuilder.QDFields) As BO.SQLBuilder.Field
+    Public Shared Function Build(ByVal ExpressionField As velvatix.BO.SQLBuilder.Field, ByVal dic As String, ByVal FieldList As velvatix.BO.SQLBuilder.QDFields) As velvatix.BO.SQLBuilder.Field
         Using ExpressionBuilder As New ExpressionBuilder(dic, ExpressionField.Expression)
             ExpressionBuilder._reportedFields = FieldList
             ExpressionBuilder.UDOName.Text = ExpressionField.MyCode
@@ -61,8 +61,8 @@ Public Class ExpressionBuilder
 
     Private Sub ExpressionBuilder_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If ((Not (_reportedFields Is Nothing))) Then
-            Dim list As New System.ComponentModel.BindingList(Of BO.SQLBuilder.Field)
-            For Each field As BO.SQLBuilder.Field In _reportedFields
+            Dim list As New System.ComponentModel.BindingList(Of velvatix.BO.SQLBuilder.Field)
+            For Each field As velvatix.BO.SQLBuilder.Field In _reportedFields
                 ' Leaves out the field being edited, whose name Build put in UDOName. It can't be
                 ' inserted into its own expression, and the name check in btnOK does not reject
                 ' its current name. In the first overload UDOName is empty.
@@ -89,7 +89,7 @@ Public Class ExpressionBuilder
             ErrorProvider1.SetError(Me.UDOName, "")
         End If
         ErrorProvider1.SetError(Me.UDOName, "")
-        For Each ifirst As BO.SQLBuilder.Field In Me.SelectedBindingSource.DataSource
+        For Each ifirst As velvatix.BO.SQLBuilder.Field In Me.SelectedBindingSource.DataSource
             ' Trimmed and case-insensitive, so "Total " clashes with an existing "TOTAL".
             If Me.UDOName.Text.Trim.ToUpper = ifirst.MyCode.ToUpper Then
                 ErrorProvider1.SetError(Me.UDOName, velvatix.Helper.SatResourceProxy.ResStr("ColumnNameExisted"))
@@ -114,7 +114,7 @@ Public Class ExpressionBuilder
                 _fieldType = "SD"
             End If
         End If
-        _f = New BO.SQLBuilder.Field("", Me.UDOName.Text, "", _fieldType, False)
+        _f = New velvatix.BO.SQLBuilder.Field("", Me.UDOName.Text, "", _fieldType, False)
         _f.Expression = Me.ExpressionTextBox.Text
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
@@ -122,7 +122,7 @@ Public Class ExpressionBuilder
     Private Sub Grid_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KryptonDataGridView1.MouseDoubleClick
 
         If Me.KryptonDataGridView1.CurrentRow IsNot Nothing Then
-            Dim f As BO.SQLBuilder.Field = Me.KryptonDataGridView1.CurrentRow.DataBoundItem
+            Dim f As velvatix.BO.SQLBuilder.Field = Me.KryptonDataGridView1.CurrentRow.DataBoundItem
             ' Double-click always appends at the end of the text, unlike a drop, which inserts at
             ' the caret.
             Me.ExpressionTextBox.Text &= String.Format("[{0}]", f.MyCode)
@@ -131,13 +131,13 @@ Public Class ExpressionBuilder
 
     Private Sub KryptonDataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KryptonDataGridView1.MouseDown
         If Me.KryptonDataGridView1.SelectedRows IsNot Nothing AndAlso Me.KryptonDataGridView1.SelectedRows.Count > 0 Then
-            Dim rowToDragDrop As BO.SQLBuilder.Field = KryptonDataGridView1.SelectedRows(0).DataBoundItem
+            Dim rowToDragDrop As velvatix.BO.SQLBuilder.Field = KryptonDataGridView1.SelectedRows(0).DataBoundItem
             ' The dragged data is the Field object itself, which is the type DragEnter accepts.
             KryptonDataGridView1.DoDragDrop(rowToDragDrop, DragDropEffects.Move Or DragDropEffects.Copy)
         End If
     End Sub
     Private Sub ExpressionTextBox_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ExpressionTextBox.DragEnter
-        If e.Data.GetDataPresent(GetType(BO.SQLBuilder.Field)) Then
+        If e.Data.GetDataPresent(GetType(velvatix.BO.SQLBuilder.Field)) Then
             e.Effect = DragDropEffects.All
         Else
             e.Effect = DragDropEffects.None
@@ -152,6 +152,6 @@ Public Class ExpressionBuilder
         Me.Expression.Values.Description = Me.ExpressionTextBox.SelectionStart
     End Sub
     Private Sub ExpressionTextBox_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ExpressionTextBox.DragDrop
-        Me.ExpressionTextBox.Paste(String.Format("[{0}]", e.Data.GetData(GetType(BO.SQLBuilder.Field)).MyCode))
+        Me.ExpressionTextBox.Paste(String.Format("[{0}]", e.Data.GetData(GetType(velvatix.BO.SQLBuilder.Field)).MyCode))
     End Sub
 End Class

@@ -49,7 +49,7 @@ Public Class GenerateJrnal
         SimpleLedgerTransBindingSource.DataSource = _SLTs
 
         velvatix.UI.Localize(KryptonPanel)
-        ToEditMode(KryptonPanel)
+        KryptonPanel.ToEditMode()
         ' The offset is zero when no line was passed in.
         TextExtra = velvatix.Helper.jalratoExtensions.ToFinancialAmountStr(_offsetAmount)
 

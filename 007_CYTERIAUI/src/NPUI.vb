@@ -31,9 +31,9 @@ Public Class NPUI
 #Region " method "
     Private Sub btnNP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNP.Click
         Try
-            LD.NewPeriod(TextNP.Text)
+            BO.LA.LD.NewPeriod(TextNP.Text)
             ' The current period is read only after NewPeriod returns without error.
-            SendMsg(String.Format(SatResourceProxy.ResStr("NPIs"), LDInfo.CurrentPeriod.Text))
+            SendMsg(String.Format(SatResourceProxy.ResStr("NPIs"), BO.LA.LDInfo.CurrentPeriod.Text))
             ' Closes only after a successful switch; on failure the screen stays open with the
             ' entered period for another try.
             Me.Close()

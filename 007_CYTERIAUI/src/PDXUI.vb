@@ -82,7 +82,7 @@ Public Class PDXUI
         If _state = State.DataAccept Then
             'Check Data status
             If _PDX.Status = PDXStatus.Approved Then
-                If ConfirmDialog.Confirm("Bạn muốn phê duyệt phiếu đề xuất {0} như sau{1} {2}", _PDX.PdxNo, vbCrLf, _PDX.ApprComments) <> Windows.Forms.DialogResult.OK Then Exit Sub
+                If ConfirmDialog.Confirm("Bạn muốn phê duyệt phiếu đề xuất {0} như sau{1} {2}", _PDX.PdxNo, vbCrLf, _PDX.ApprComments) <> DialogResult.OK Then Exit Sub
             End If
             'End Check Data statu
             If SavePDX() Then

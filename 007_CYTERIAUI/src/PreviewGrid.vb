@@ -159,7 +159,7 @@ Public Class PreviewGrid
         If GridEX1.CurrentRow IsNot Nothing Then
             Dim obj As Object = GridEX1.CurrentRow.DataRow
             If obj IsNot Nothing Then
-                If TypeOf obj Is Data.DataRowView Then
+                If TypeOf obj Is DataRowView Then
                     If KeyColumns.Length = 0 Then
                         ' With no key columns the ID is only the row's ToString text. Callers
                         ' needing the data should read _ReturnBO.

@@ -229,8 +229,8 @@ Public Class QueryLink
     ''' the text box, both labels and this control are all hidden.
     ''' </summary>
     Public Sub UpdateLabel()
-        Dim li As LA.NDInfo = Nothing
-        If LA.NDInfoList.ContainsCode(Me._linkSourceCode, li) Then
+        Dim li As BO.LA.NDInfo = Nothing
+        If BO.LA.NDInfoList.ContainsCode(Me._linkSourceCode, li) Then
             If Not Me._linkLabel Is Nothing Then
                 _linkLabel.Values.Text = li.Description
                 ' The property is typed as KryptonLabel, so the hover style applies only when a

@@ -42,7 +42,7 @@ Public Partial Class SMAPPRUI: Inherits UISheet
   End Property
 
   Public Sub New()
-    LA.LDInfo.InvalidateCache()
+    BO.LA.LDInfo.InvalidateCache()
     _list = SMList.NewSMList
     ' This call is required by the Windows Form Designer.
     Me.InitializeComponent()

@@ -178,7 +178,7 @@ Public Class SMQUI
 					FlexcelOuput(cmd)
 
 				Case "Update"
-					If BO.cyteriaContext.SchoolID = "00" Then
+					If BO.psmContext.SchoolID = "00" Then
 						ExceptionThower.BusinessRuleStop("Cập nhật danh sách đăng ký học sinh dựa trên phiếu thu chỉ có thể thực hiện được từ các trường")
 					End If
 

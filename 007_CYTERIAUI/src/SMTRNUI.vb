@@ -299,8 +299,8 @@ Public Class SMTRNUI
     Private Function GetSelectedStInfo() As List(Of STInfo)
         Dim _result As New List(Of STInfo)
         For Each gRow As GridEXRow In Me.GridEX1.GetCheckedRows
-            If Not gRow.DataRow Is Nothing AndAlso TypeOf (gRow.DataRow) Is psm.BO.STInfo Then
-                _result.Add(DirectCast(gRow.DataRow, psm.BO.STInfo))
+            If Not gRow.DataRow Is Nothing AndAlso TypeOf (gRow.DataRow) Is STInfo Then
+                _result.Add(DirectCast(gRow.DataRow, STInfo))
             End If
         Next
         If _result.Count = 0 Then

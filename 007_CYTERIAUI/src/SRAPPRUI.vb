@@ -131,7 +131,7 @@ Partial Public Class SRAPPRUI
                             Dim mi As MSGInfo = GridEX1.CurrentRow.DataRow
                             ' Messages already in haPHUHUYNHDongY or haPHUHUYNHTuChoi status are
                             ' left untouched.
-                            If mi.Status = AllMsgStatus.haPHUHUYNHDongY Or mi.Status = AllMsgStatus.haPHUHUYNHTuChoi Then
+                            If mi.Status = MSGStatus.AnswerConfirmed Or mi.Status = MSGStatus.RejectionConfirmed Then
                             Else
                                 Dim m As MSG = MSG.GetMSG(mi.MsgId)
                                 RefreshUIPart()

@@ -177,7 +177,7 @@ Public Class SRQUI
                     Check_CanProcessBusinessTransactions()
                     LQGridAAUIMode(GridEX1)
                 Case "Split"
-                    If CYTERIA.BO.cyteriaContext.SchoolID = "00" Then
+                    If CYTERIA.BO.psmContext.SchoolID = "00" Then
                         Check_CanProcessBusinessTransactions()
                         ' Exit Try skips the rest of the command but still reaches the cursor
                         ' reset below.
@@ -195,12 +195,12 @@ Public Class SRQUI
                         SendMsg("Tác vụ này chỉ có thể thực hiện ở Trung tâm")
                     End If
                 Case "AutoSplitAndMatch"
-                    If CYTERIA.BO.cyteriaContext.SchoolID = "00" Then
+                    If CYTERIA.BO.psmContext.SchoolID = "00" Then
                         Me.Cursor = Cursors.WaitCursor
                         Check_CanProcessBusinessTransactions()
                         ' Matching refuses to run while the list holds unsaved edits.
                         If CType(Me._List, LQList).IsDirty Then ExceptionThower.BusinessRuleStop("Bạn phải lưu thay đổi hoặc refresh trước khi thực hiện so khớp")
-                        CType(_List, LQList).AutoSplitAndMatch(, "Y")
+                        CType(_List, LQList).AutoSplitAndMatch(Nothing, "Y")
                         BindBO()
                     Else
                         SendMsg("Tác vụ này chỉ có thể thực hiện ở Trung tâm")
@@ -209,7 +209,7 @@ Public Class SRQUI
                     Me.Cursor = Cursors.WaitCursor
                     Check_CanProcessBusinessTransactions()
                     If CType(Me._List, LQList).IsDirty Then ExceptionThower.BusinessRuleStop("Bạn phải lưu thay đổi hoặc refresh trước khi thực hiện so khớp")
-                    CType(_List, LQList).AutoMatch(, "Y")
+                    CType(_List, LQList).AutoMatch(Nothing, "Y")
                     BindBO()
                 Case "ManualMatch"
                     Check_CanProcessBusinessTransactions()
@@ -302,7 +302,7 @@ Public Class SRQUI
                     SendMsg("Đã lưu sổ {0} dòng nk", i)
                     RefetchData()
                 Case "SendData"
-                    If CYTERIA.BO.cyteriaContext.SchoolID = "00" Then
+                    If CYTERIA.BO.psmContext.SchoolID = "00" Then
                         Me.Cursor = Cursors.WaitCursor
                         Dim sendCount As Int32 = 0
                         For Each row As Janus.Windows.GridEX.GridEXRow In GridEX1.GetCheckedRows
@@ -313,7 +313,7 @@ Public Class SRQUI
                                 If line.SendStudentReceivableData > 0 Then sendCount += 1
                             End If
                         Next
-                        SendMsg("{0} nghiệp vụ của trường {1} được gửi đi", sendCount, CYTERIA.BO.cyteriaContext.SchoolID)
+                        SendMsg("{0} nghiệp vụ của trường {1} được gửi đi", sendCount, CYTERIA.BO.psmContext.SchoolID)
                         RefreshUIPart()
                     Else
                         SendMsg("Tác vụ này chỉ có thể thực hiện ở Trung tâm")

@@ -20,7 +20,7 @@ Partial Public Class TreeLink
     Private WithEvents _linkTextBox As KryptonTextBox = Nothing
     Private WithEvents _linkLabel As KryptonLinkLabel = Nothing 'this is for query link
     Private _descriptionLabel As KryptonLabel = Nothing
-    Private _linkSource As ComponentModel.IBindingList = Nothing
+    Private _linkSource As IBindingList = Nothing
     Private _linkSourceCode As String = String.Empty
 
 #End Region ' Control Declaration 
