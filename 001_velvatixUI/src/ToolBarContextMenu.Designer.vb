@@ -82,8 +82,8 @@ Partial Class ToolBarContextMenu
         Me.CMS.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents cmLargeButton As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents cmSmallButton As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents cmLargeButton As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents cmSmallButton As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents cmProperties As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CMS As System.Windows.Forms.ContextMenuStrip

@@ -235,7 +235,7 @@ Partial Public Class GRUI
                     End Using
                 Case "UpdateStartDate"
                     Dim List As SubscriptionList = GetSelected()
-                    Dim ListStartDate As String = velvatix.UI.DateSelector.SelectValue("")
+                    Dim ListStartDate As String = DateSelector.SelectValue("")
                     If Not String.IsNullOrEmpty(ListStartDate) Then
                         Dim startDate As DateTime = SmartDate.Parse(ListStartDate).Date
                         If Not SYInfoList.Date2SY(startDate).Contains(_schoolYear) Then

@@ -8,6 +8,16 @@ Public Class LQSplitDialog
   Private _otherAmt As SmartFloat
   Public msg As String
 
+  ''' <summary>
+  ''' The line to split; both new amounts start at zero.
+  ''' </summary>
+  Public Sub New(ByVal pLQ As LQ)
+    InitializeComponent()
+    _LQ = pLQ
+    _amount = New SmartFloat(0D)
+    _otherAmt = New SmartFloat(0D)
+  End Sub
+
   Public Property Amount() As String
     Get
       Return _amount.Text

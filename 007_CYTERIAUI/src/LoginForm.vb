@@ -49,6 +49,9 @@ Partial Public Class LoginForm
 
    
     Private mouseOffset As Point
+    Private Sub Me_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        mouseOffset = New Point(Me.Left - Control.MousePosition.X, Me.Top - Control.MousePosition.Y)
+    End Sub
     Private Sub Me_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LoginHeader.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim mousePos As Point = Control.MousePosition

@@ -223,6 +223,26 @@ Partial Public Class TIDL(Of T As Csla.BusinessBase(Of T))
         BindBO()
     End Sub
 
+    ''' <summary>
+    ''' Saves every record read in; a record that fails is told in the status line and the others
+    ''' are still saved. The dialog closes when all are saved.
+    ''' </summary>
+    Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim result As String = String.Empty
+        Cursor = Cursors.WaitCursor
+        For Each trow As T In _list
+            Try
+                trow.ApplyEdit()
+                trow.Save()
+            Catch ex As Exception
+                ex.Dump(result)
+            End Try
+        Next
+        Cursor = Cursors.Arrow
+        StatusLabel.Text = result
+        If String.IsNullOrEmpty(result) Then CloseMe()
+    End Sub
+
     Private Sub GridEX1_Error(ByVal sender As System.Object, ByVal e As Janus.Windows.GridEX.ErrorEventArgs) Handles GridEX1.Error
         ConfirmDialog.ShowError(e.Exception)
         e.DisplayErrorMessage = False

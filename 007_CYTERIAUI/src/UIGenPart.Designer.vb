@@ -29,7 +29,7 @@ Partial Class UIGenPart
         Me.ConfirmPanel = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
         Me.btnOK = New ComponentFactory.Krypton.Toolkit.KryptonButton()
         Me.btnCancel = New ComponentFactory.Krypton.Toolkit.KryptonButton()
-        Me.BarMenu = New CYTERIA.UI.ToolBarContextMenu(Me.components)
+        Me.BarMenu = New velvatix.UI.ToolBarContextMenu(Me.components)
         CType(Me.Part, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.Part.Panel, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Part.Panel.SuspendLayout()
@@ -176,6 +176,6 @@ Partial Class UIGenPart
     Friend WithEvents btnOK As ComponentFactory.Krypton.Toolkit.KryptonButton
     Friend WithEvents btnCancel As ComponentFactory.Krypton.Toolkit.KryptonButton
     Private WithEvents ConfirmPanel As ComponentFactory.Krypton.Toolkit.KryptonPanel
-    Friend WithEvents BarMenu As CYTERIA.UI.ToolBarContextMenu
+    Friend WithEvents BarMenu As velvatix.UI.ToolBarContextMenu
 
 End Class

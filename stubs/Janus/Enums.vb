@@ -148,6 +148,7 @@ Namespace Janus.Windows.GridEX
     Public Enum IncrementalSearchMode
         None
         ColumnValue
+        StartsWithPattern
     End Enum
 
     Public Enum HierarchicalMode

@@ -13,6 +13,11 @@ Public Class ObjectShredder(Of T)
     Return table
   End Function
 
+  ''' <summary>One object as a one-row table.</summary>
+  Public Function ShredSingle(ByVal item As T, ByVal table As DataTable, ByVal options As LoadOption) As DataTable
+    Return Shred(New T() {item}, table, options)
+  End Function
+
 End Class
 
 End Namespace
