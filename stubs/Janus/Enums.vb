@@ -138,6 +138,7 @@ Namespace Janus.Windows.GridEX
         None
         TabNextColumnCell
         EnterAcceptChangesAndMovesToNextCell
+        NextCell
     End Enum
 
     Public Enum TabKeyBehavior

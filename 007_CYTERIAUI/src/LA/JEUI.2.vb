@@ -159,7 +159,7 @@ Partial Public Class JEUI
                         SendMsg(ResStr("Result_Transfer_Out"), NoOfLineTransferred, aFileName)
                     End If
                 Case "Hold"
-                    If Not _journal.JrnalTypeInfo.PettyCashJournal Then CheckWorkingSiteMustBeAtHO()
+                    If Not _journal.JrnalTypeInfo.PettyCashJournal Then LI.CheckWorkingSiteMustBeAtHO()
                     ' Each check throws on failure, so Hold never runs. The catch keeps the screen
                     ' open because Close is skipped.
                     _journal.Check_If_Date_Consistent_With_Period()
@@ -169,7 +169,7 @@ Partial Public Class JEUI
                     SendMsg(String.Format(ResStr("JHeld"), _journal.Hold))
                     MyBase.Close()
                 Case "Post"
-                    If Not _journal.JrnalTypeInfo.PettyCashJournal Then CheckWorkingSiteMustBeAtHO()
+                    If Not _journal.JrnalTypeInfo.PettyCashJournal Then LI.CheckWorkingSiteMustBeAtHO()
                     _journal.Check_If_Date_Consistent_With_Period()
                     _journal.Check_If_Journal_Have_Only_One_Period()
                     _journal.CheckLineExists()
@@ -184,7 +184,7 @@ Partial Public Class JEUI
 
                     MyBase.Close()
                 Case "PostRough"
-                    If Not _journal.JrnalTypeInfo.PettyCashJournal Then CheckWorkingSiteMustBeAtHO()
+                    If Not _journal.JrnalTypeInfo.PettyCashJournal Then LI.CheckWorkingSiteMustBeAtHO()
                     _journal.Check_If_Date_Consistent_With_Period()
                     _journal.Check_If_Journal_Have_Only_One_Period()
                     _journal.CheckLineExists()
@@ -196,7 +196,7 @@ Partial Public Class JEUI
                 ' Unlike Post and PostRough, this path runs only the site check and the line
                 ' check.
                 Case "zPost"
-                    If Not _journal.JrnalTypeInfo.PettyCashJournal Then CheckWorkingSiteMustBeAtHO()
+                    If Not _journal.JrnalTypeInfo.PettyCashJournal Then LI.CheckWorkingSiteMustBeAtHO()
                     _journal.CheckLineExists()
                     ConfirmReverseInNextPeriod(_journal)
                     SendMsg(String.Format(ResStr("JPOSTED"), _journal.zPost))
@@ -275,6 +275,42 @@ Partial Public Class JEUI
         End Try
         Me.Cursor = Cursors.Arrow
 
+    End Sub
+
+    ''' <summary>
+    ''' The journal type's report definition, else a "JL" layout the user picks. A journal number
+    ''' reports that journal as posted; 0 reports the journal on screen.
+    ''' </summary>
+    Private Sub FlexcelOuput(ByVal cmd As String, ByVal pJrnalNo As Integer)
+        Dim rd As String = _journal.JrnalTypeInfo.ReportDefinition
+        If String.IsNullOrEmpty(rd) Then
+            rd = ValueSelector.SelectValue(RDInfoList.GetRDInfoList_ByLayoutType("JL"), ResStr("Journal doesn't have a default layout. Please select one layout below"), "")
+        End If
+        If String.IsNullOrEmpty(rd) Then
+            SendMsg(ResStr("Cancel preview report"))
+            Return
+        End If
+        Dim reportData As List(Of DataTable) = If(pJrnalNo = 0, DataSetFactory.GetJQDataset(_journal), DataSetFactory.GetJQDataset(pJrnalNo, pJrnalNo))
+        If cmd = "Excel" Then
+            FlexelReporter.CreateReport(reportData, rd)
+            Process.Start(FlexelReporter.GetReportFileName(rd))
+            SendMsg(ResStr("Journal data has been report to the Excel file {0}.xls. Openning {0}.xls ..."), rd)
+        Else
+            SendCmd("DGUI", New RD_ParamsBag() With {.RdCode = rd, .Data = reportData})
+        End If
+    End Sub
+
+    Private Sub FlexcelOuputPostedJournal(ByVal pJrnalNo As Integer)
+        FlexcelOuput("Report", pJrnalNo)
+    End Sub
+
+    ''' <summary>
+    ''' A journal type that reverses in the next period asks the user; posting creates the reversal
+    ''' only when the user agrees.
+    ''' </summary>
+    Private Sub ConfirmReverseInNextPeriod(ByVal pJ As J)
+        pJ._ReverseInNextPeriodConfirmed = pJ.JrnalTypeInfo.ReverseInNextPeriod AndAlso _
+            ConfirmDialog.Confirm(ResStr("Do you want to reverse this journal in the next period?")) = DialogResult.OK
     End Sub
     Private Sub TransDateTextBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TransDateTextBox.Validated
 
@@ -396,7 +432,7 @@ Partial Public Class JEUI
         SendMsg(ResStr("Ready"))
     End Sub
     Private Sub UIAmend()
-        _uiStage = PartStages.Amendable
+        _uiStage = PartStages.Amend
         ' When amending, the transaction reference stays read-only and focus goes to the date. For
         ' new lines, the reference is editable.
         If btnOK.Tag = "Amend" Then

@@ -222,7 +222,7 @@ Partial Public Class JEUI : Inherits UIPart
 
             Dim current = CType(LinesBindingSource.Current, JLine)
             If current Is Nothing Then Return
-            _Head.Values.Description = current.Prompt
+            Part.ValuesPrimary.Description = current.Prompt
 
             DecorateTBoxes()
             OverrideAnalysisDesc()

@@ -29,7 +29,7 @@ Partial Public Class JEUI
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents T9Link As CYTERIA.UI.LA.QueryLink
+    Friend WithEvents T9Link As CYTERIA.UI.QueryLink
     Friend WithEvents AnalT0 As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
     Friend WithEvents AnalT1 As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
     Friend WithEvents AnalT2 As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
@@ -48,7 +48,7 @@ Partial Public Class JEUI
     Friend WithEvents AssetNameKLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents ActionBar1 As velvatix.UI.ActionBar
     Friend WithEvents lnkDocumentLink As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
-    Friend WithEvents QueryLink1 As CYTERIA.UI.LA.QueryLink
+    Friend WithEvents QueryLink1 As CYTERIA.UI.QueryLink
     Friend WithEvents readonly1 As ComponentFactory.Krypton.Toolkit.KryptonPanel
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents KryptonLabel2 As ComponentFactory.Krypton.Toolkit.KryptonLabel

@@ -207,5 +207,13 @@ Public Class JHUI : Inherits UISheet
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' The error is logged and the sheet closes.
+    ''' </summary>
+    Private Sub DestroyMe(ByVal ex As Exception)
+        TextLogger.Log(ex)
+        Me.Close()
+    End Sub
 End Class
 End Namespace

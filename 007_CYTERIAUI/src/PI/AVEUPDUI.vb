@@ -149,7 +149,7 @@ Public Class AVEUPDUI
 
         BindBO()
         GridEX1.UISheet_Reset()
-        _uiStage = PartStages.Pristine
+        _uiStage = PartStages.Ready
         Me.Cursor = Cursors.Arrow
         ' The select column is shown again after the reset so rows can be checked for SelectedIAs.
         GridEX1.ShowSelectColumn()
@@ -230,7 +230,7 @@ Public Class AVEUPDUI
                 Case "CalculateRec"
                     ' This warning does not stop the calculation; only CalculateIss refuses to run
                     ' while edits are pending.
-                    If _uiStage = PartStages.Altered Then
+                    If _uiStage = PartStages.Amend Then
                         SendMsg("Hãy ghi sổ những cập nhật trước khi tiến hành tính giá bình quân")
                     End If
                     Dim bo As IAList = _List
@@ -241,7 +241,7 @@ Public Class AVEUPDUI
                     If bo.IsDirty Then MyBase.RouteCommand("AmendDetails")
                     SendMsg(msg)
                 Case "CalculateIss"
-                    If _uiStage = PartStages.Altered Then
+                    If _uiStage = PartStages.Amend Then
                         SendMsg("Hãy ghi sổ những cập nhật trước khi tiến hành tính giá bình quân")
                     Else
                         Dim bo As IAList = _List
@@ -283,7 +283,7 @@ Public Class AVEUPDUI
                         RefreshUIPart()
                     End If
                 Case "CalculateTrn"
-                    If _uiStage = PartStages.Altered Then
+                    If _uiStage = PartStages.Amend Then
                         SendMsg("Hãy ghi sổ những cập nhật trước khi tiến hành tính giá bình quân")
                     End If
                     Dim bo As IAList = _List

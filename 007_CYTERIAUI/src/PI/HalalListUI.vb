@@ -4,7 +4,7 @@ Imports Janus.Windows.GridEX
 Imports velvatix.Helper
 Imports velvatix.Helper.Context
 Imports CYTERIA.BO
-Imports psm.BO.PI
+Imports CYTERIA.BO.PI
 Imports CYTERIA.BO.ToolKit
 Imports velvatix.Security
 

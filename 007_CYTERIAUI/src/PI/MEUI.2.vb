@@ -15,7 +15,7 @@ Partial Public Class MEUI
 
     '--------------- PREVIEWS -----------------------------------------
 
-    Shared Preview_Layout() As GridExDecor.GridExCol = { _
+    Friend Shared Preview_Layout() As GridExDecor.GridExCol = { _
      New GridExDecor.GridExCol("BatchLine", False), _
      New GridExDecor.GridExCol("MvmntRef", False), _
      New GridExDecor.GridExCol("MvmntLine", False), _

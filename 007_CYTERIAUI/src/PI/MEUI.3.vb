@@ -86,7 +86,7 @@ Partial Public Class MEUI
         DecorateMBoxes()
         DecorateActionBar()
 
-        With Me.ActionBar1
+        With Me
             .btnFirst.Visible = True
             .btnPrevious.Visible = True
             .btnNext.Visible = True
@@ -95,7 +95,7 @@ Partial Public Class MEUI
             .btnNavPosition.Visible = True
         End With
 
-        Me.ActionBar1.btnNavPosition.Text = SatResourceProxy.ResStr("Movement Line")
+        Me.btnNavPosition.Text = SatResourceProxy.ResStr("Movement Line")
         Me.lnkDocumentLink.Values.Image = SatResourceProxy.ResImg("miniFile")
 
 
@@ -293,7 +293,7 @@ Partial Public Class MEUI
 
                 Case "View", "NavPosition", "Query"
                     ' Navigation is refused outside View so an open edit is not left behind.
-                    If _uiStage = PartStages.View Then
+                    If _uiStage = PartStages.Ready Then
                         ' Clones are given to the selector so the preview cannot alter the bound
                         ' lines.
                         Dim allLine As New List(Of MLine)
@@ -324,7 +324,7 @@ Partial Public Class MEUI
                     End If
                 Case "Document"
                 Case "First"
-                    If _uiStage = PartStages.View Then
+                    If _uiStage = PartStages.Ready Then
                         ' The line being left is recorded before the move.
                         _m.Mlines.PrevLine = CType(MlinesBindingSource.Current, MLine)
                         MlinesBindingSource.MoveFirst()
@@ -333,7 +333,7 @@ Partial Public Class MEUI
                         SendMsg(SatResourceProxy.ResStr("Please finished editing before navigate to other line"))
                     End If
                 Case "Previous"
-                    If _uiStage = PartStages.View Then
+                    If _uiStage = PartStages.Ready Then
                         _m.Mlines.PrevLine = CType(MlinesBindingSource.Current, MLine)
                         MlinesBindingSource.MovePrevious()
                         RefreshUIPart()
@@ -341,7 +341,7 @@ Partial Public Class MEUI
                         SendMsg(SatResourceProxy.ResStr("Please finished editing before navigate to other line"))
                     End If
                 Case "Next"
-                    If _uiStage = PartStages.View Then
+                    If _uiStage = PartStages.Ready Then
                         _m.Mlines.PrevLine = CType(MlinesBindingSource.Current, MLine)
                         MlinesBindingSource.MoveNext()
                         RefreshUIPart()
@@ -349,7 +349,7 @@ Partial Public Class MEUI
                         SendMsg(SatResourceProxy.ResStr("Please finished editing before navigate to other line"))
                     End If
                 Case "Last"
-                    If _uiStage = PartStages.View Then
+                    If _uiStage = PartStages.Ready Then
                         _m.Mlines.PrevLine = CType(MlinesBindingSource.Current, MLine)
                         MlinesBindingSource.MoveLast()
                         RefreshUIPart()

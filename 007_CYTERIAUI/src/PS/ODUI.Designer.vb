@@ -22,7 +22,7 @@ Partial Class ODUI
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Me.key = New System.Windows.Forms.Panel
-        Me.ODLink = New CYTERIA.UI.PS.QueryLink
+        Me.ODLink = New CYTERIA.UI.QueryLink
         Me.UserIdTextBox = New System.Windows.Forms.TextBox
         Me.ODBindingSource = New System.Windows.Forms.BindingSource(Me.components)
         Me.NameTextBox = New System.Windows.Forms.TextBox
@@ -38,7 +38,7 @@ Partial Class ODUI
         Me.TRANSDRV = New ComponentFactory.Krypton.Toolkit.KryptonLabel
         Me.WORKDRV = New ComponentFactory.Krypton.Toolkit.KryptonLabel
         Me.TransDrvTextBox = New System.Windows.Forms.TextBox
-        Me.OPLink = New CYTERIA.UI.PS.QueryLink
+        Me.OPLink = New CYTERIA.UI.QueryLink
         Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
         CType(Me.WP, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.WP.SuspendLayout()
@@ -338,8 +338,8 @@ Partial Class ODUI
     Friend WithEvents ODNAME As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents USERID As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents TransDrvTextBox As TextBox
-    Friend WithEvents OPLink As CYTERIA.UI.PS.QueryLink
-    Friend WithEvents ODLink As CYTERIA.UI.PS.QueryLink
+    Friend WithEvents OPLink As CYTERIA.UI.QueryLink
+    Friend WithEvents ODLink As CYTERIA.UI.QueryLink
     Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
 
 End Class
