@@ -132,13 +132,13 @@ Public Class MIUI
         If _MI.isMultiType Then
             Dim _MIBatchNos As New List(Of String)
             For Each _MIofanType As BO.PI.MI In _MI.SubSetsOfMIByType
-                Dim _MIdest As BO.PI.MI = CType(_MIofanType.Post(True), BO.PI.MI)
+                Dim _MIdest As BO.PI.MI = CType(_MIofanType.PostRevision(True), BO.PI.MI)
                 _MIBatchNos.Add(CStr(_MIdest._BatchNo))
             Next
             SendMsg(SatResourceProxy.ResStr("BPOSTED"), String.Join(",", _MIBatchNos.ToArray))
 
         Else
-            _MI = CType(_MI.Post(True), BO.PI.MI)
+            _MI = CType(_MI.PostRevision(True), BO.PI.MI)
             SendMsg(SatResourceProxy.ResStr("BPOSTED"), _MI._BatchNo)
         End If
 
