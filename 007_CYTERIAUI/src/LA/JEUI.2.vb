@@ -417,7 +417,7 @@ Partial Public Class JEUI
         End If
     End Sub
 
-    Private Sub lnkDocumentLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lnkDocumentLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lnkDocumentLink.Click
 
         Me.RouteCommand("Document")
     End Sub

@@ -241,52 +241,52 @@ Partial Public Class JEUI : Inherits UIPart
     ''' Lookup command for an analysis code. The argument is the code name, a colon, then the box
     ''' text with trailing spaces removed, e.g. "T0:" followed by the text. Leading spaces are kept.
     ''' </summary>
-    Private Sub lbT0_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT0_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT0.LinkClicked
         SendCmd("NC", "T0:" & AnalT0TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT1_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT1_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT1.LinkClicked
         SendCmd("NC", "T1:" & AnalT1TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT2_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT2_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT2.LinkClicked
         SendCmd("NC", "T2:" & AnalT2TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT3_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT3_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT3.LinkClicked
         SendCmd("NC", "T3:" & AnalT3TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT4_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT4_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT4.LinkClicked
         SendCmd("NC", "T4:" & AnalT4TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT5_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT5_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT5.LinkClicked
         SendCmd("NC", "T5:" & AnalT5TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT6_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT6_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT6.LinkClicked
         SendCmd("NC", "T6:" & AnalT6TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT7_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT7_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT7.LinkClicked
         SendCmd("NC", "T7:" & AnalT7TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT8_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT8_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT8.LinkClicked
         SendCmd("NC", "T8:" & AnalT8TextBox.Text.TrimEnd)
     End Sub
-    Private Sub lbT9_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbT9_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AnalT9.LinkClicked
         SendCmd("NC", "T9:" & AnalT9TextBox.Text.TrimEnd)
     End Sub
     ''' <summary>
     ''' Lookup command for the conversion code; only trailing spaces are trimmed.
     ''' </summary>
-    Private Sub lbConvCode_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lbConvCode_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ConvCode.LinkClicked
         SendCmd("CN", ConvCodeTextBox.Text.TrimEnd)
     End Sub
     ''' <summary>
     ''' Lookup command for the account code; only trailing spaces are trimmed.
     ''' </summary>
-    Private Sub AccntCode_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AccntCode_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AccntCode.LinkClicked
         SendCmd("CA", AccntCodeTextBox.Text.TrimEnd)
     End Sub
     ''' <summary>
     ''' Lookup command for the asset code; only trailing spaces are trimmed.
     ''' </summary>
-    Private Sub AssetCode_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AssetCode_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles AssetCode.LinkClicked
         SendCmd("AR", AssetCodeTextBox.Text.TrimEnd)
     End Sub
 

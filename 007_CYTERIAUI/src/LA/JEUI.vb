@@ -80,6 +80,71 @@ Partial Public Class JEUI
     Private _journal As J
 #End Region
 
+#Region "CSLA data binding"
+    ''' <summary>
+    ''' JED hands on the journal JEJD started; JEHold names a held journal by its number. Without
+    ''' either the screen starts on a new journal.
+    ''' </summary>
+    Public Sub New(ByVal Args As velvatixCmdArgs)
+        SecurityKey = GetType(J).ToString
+        InitializeComponent()
+        If Args IsNot Nothing AndAlso TypeOf Args.BO Is J Then
+            _journal = CType(Args.BO, J)
+        ElseIf Args IsNot Nothing AndAlso Not String.IsNullOrEmpty(Args.ID) Then
+            _journal = J.GetHoldJ(Args.ID)
+        Else
+            _journal = J.NewJ()
+        End If
+    End Sub
+
+    Public Overrides Function GetIdValue() As Object
+        Return "JEUI"
+    End Function
+
+    Private Sub JEUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Me.DesignMode Then Return
+        JBindingSource.DataSource = _journal
+        LinesBindingSource.DataSource = _journal.Lines
+        DecorateTextBoxes()
+        DecorateTBoxes()
+        OverrideAnalysisDesc()
+        DecorateActionBar()
+        btnFirst.Visible = True
+        btnPrevious.Visible = True
+        btnNext.Visible = True
+        btnLast.Visible = True
+        btnQuery.Visible = True
+        btnNavPosition.Visible = True
+        btnNavPosition.Text = ResStr("Journal Line")
+        UIReset()
+    End Sub
+
+    Private Sub ActionBar1_BarCommand(ByVal command As String) Handles ActionBar1.BarCommand
+        RouteCommand(command)
+    End Sub
+
+    Private Sub ActionBar1_ActionBoxCommand(ByVal shortCmd As String) Handles ActionBar1.ActionBoxCommand
+        SendCmd(shortCmd)
+    End Sub
+
+    Private Sub DecorateActionBar()
+        ActionBar1.ShortCmdMap = shortCmdMap
+        ActionBar1.AddCommand("Create")
+        ActionBar1.AddCommand("Amend")
+        ActionBar1.AddCommand("Delete")
+        ActionBar1.AddCommand("Copy")
+        ActionBar1.AddCommand("TransferOut")
+        ActionBar1.AddCommand("View")
+        ActionBar1.AddCommand("Seperator")
+        ActionBar1.AddCommand("Hold")
+        ActionBar1.AddCommand("Post")
+        ActionBar1.AddCommand("Seperator")
+        ActionBar1.AddCommand("Document")
+        ActionBar1.SpecCmd1 = "Print"
+        ActionBar1.MakeupMyButtons()
+    End Sub
+#End Region
+
 #Region "Short Cut Setting"
     ''' <summary>
     ''' A class-level Dim is Private, so this map is reachable only from JEUI's own partial files.
