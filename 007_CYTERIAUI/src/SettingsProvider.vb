@@ -73,6 +73,7 @@ Public Class SettingsProvider
         xe.Add(New XElement(XName.Get("DebugMode"), _debugMode))
         xe.Add(New XElement(XName.Get("IsolatedStorageMode"), _isolatedStorageMode))
         xe.Add(New XElement(XName.Get("Check_Integrity_On_Start"), _Check_Integrity_On_Start))
+        xe.Add(New XElement(XName.Get("Set_Highest_Post_Number_On_Start"), _Set_Highest_Post_Number_On_Start))
         xe.Add(New XElement(XName.Get("SQLDebugMode"), _SQLDebugMode))
 
         xe.Add(New XElement(XName.Get("SQLTimeOut"), New XAttribute(XName.Get("tips"), "if your query timeout increase timeout value (default 30 second)"), _sqlTimeOut))

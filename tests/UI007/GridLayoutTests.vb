@@ -1,0 +1,49 @@
+Imports Xunit
+Imports CYTERIA.BO
+Imports CYTERIA.UI
+Imports Janus.Windows.GridEX
+
+Namespace UI007
+
+    Public Class GridLayoutTests
+
+        <Fact>
+        Public Sub AGridsSavedLayoutComesBackUntilItIsReset()
+            Dim g As New GridEX With {.DataSource = New List(Of SimpleInfo) From {New SimpleInfo With {._Code = "A"}}}
+            g.RetrieveStructure()
+            Dim menu As New cmsGridEx With {.TargetGrid = g}
+            Dim view As String = "UI007.GridLayoutTests"
+            g.RootTable.Columns("Code").Width = 123
+            g.RootTable.Columns("Description").Visible = False
+            menu.SaveLayoutToFile(view)
+
+            g.RootTable.Columns("Code").Width = 50
+            g.RootTable.Columns("Description").Visible = True
+            menu.LoadLayout(view)
+            Assert.Equal(123, g.RootTable.Columns("Code").Width)
+            Assert.False(g.RootTable.Columns("Description").Visible)
+
+            cmsGridEx.ResetLayout(view)
+            Assert.ThrowsAny(Of IO.IOException)(Sub() menu.LoadLayout(view))
+        End Sub
+    End Class
+
+    Public Class GridExportTests
+
+        <Fact>
+        Public Sub AGridExportedToHtmlHoldsItsTitleAndOneRowARecord()
+            Dim g As New GridEX With {.DataSource = New List(Of SimpleInfo) From {
+                New SimpleInfo With {._Code = "A1", ._Description = "First"},
+                New SimpleInfo With {._Code = "B2", ._Description = "Second"}}}
+            g.RetrieveStructure()
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "UI007.GridExportTests.htm")
+            Call New GridEXExporter("Codes & names", "", g).ExportToHTML(file, False)
+
+            Dim html As String = IO.File.ReadAllText(file)
+            Assert.Contains("<TITLE>Codes &amp; names</TITLE>", html)
+            Assert.Contains("Second", html)
+            Assert.True(html.IndexOf("A1") < html.IndexOf("B2"))
+        End Sub
+    End Class
+
+End Namespace

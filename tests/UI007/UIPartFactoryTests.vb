@@ -1,0 +1,19 @@
+Imports Xunit
+Imports CYTERIA.UI
+
+Namespace UI007
+
+    Public Class UIPartFactoryTests
+
+        <Fact>
+        Public Sub ACodeOpensItsScreenInAnyCaseAndAnUnknownCodeOpensNone()
+            Assert.IsType(Of CDUI)(UIPartFactory.GetPart("cd", Nothing))
+            Assert.IsType(Of CPUI)(UIPartFactory.GetPart("Cp", Nothing))
+            Assert.IsType(Of SQNUI)(UIPartFactory.GetPart("SQ", Nothing))
+            Assert.IsType(Of SQNUI)(UIPartFactory.GetPart("sn", Nothing))
+            Assert.Null(UIPartFactory.GetPart("HP", Nothing))
+            Assert.Null(UIPartFactory.GetPart("NOSUCHCODE", Nothing))
+        End Sub
+    End Class
+
+End Namespace
