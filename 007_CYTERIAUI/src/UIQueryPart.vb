@@ -116,7 +116,7 @@ Public Class UIQueryPart
                 Case "DeleteUserQD"
 
                     Dim selectedInfo As QDinfo = GetSelectedQD()
-                    If ConfirmDialog.Confirm(SatResourceProxy.ResStr("Delete query {0}?"), selectedInfo.Description) Then
+                    If ConfirmDialog.Confirm(SatResourceProxy.ResStr("Delete query {0}?"), selectedInfo.Description) = DialogResult.OK Then
                         QD.DeleteQD(selectedInfo.QdId)
                         LoadUserQDList()
                         SendMsg(SatResourceProxy.ResStr("User query has been deleted"))
