@@ -1,0 +1,113 @@
+' The stock screens of PI (MEUI, AVEUPDUI), opened by their codes as the main window opens them,
+' against the SQL Server stand-in. Each test moves its own item.
+Imports Xunit
+Imports velvatix.Helper
+Imports velvatix.UI
+Imports CYTERIA.BO
+Imports CYTERIA.BO.PI
+
+Namespace UI007.PI
+
+    <Collection("SqlServer")>
+    Public Class MovementScreenTests
+        Implements IDisposable
+
+        Private Const Entity As String = "MVU"
+        Private Const Period As String = "001/2024"
+        Private Const Store As String = "KHO1"
+        Private ReadOnly _cp As Object = Csla.ApplicationContext.GlobalContext("CP")
+
+        Public Sub New(ByVal server As SqlServerFixture)
+            Call New RegRepository With {.ProductCode = "Lanletec"}.SaveToRepository("C1PSM", server.ConnectionString, True)
+            Csla.ApplicationContext.GlobalContext("DTB") = Entity
+            Csla.ApplicationContext.GlobalContext("CP") = Period
+            DBO.VeryfyingAndRepair_All_DBOs()
+            DBO.Install_Entity_DBOs_If_Needed(Entity)
+            Dim school As GP = CType(GP.BlankGP(), GP)
+            school.MySchoolID = "00"
+            Csla.ApplicationContext.GlobalContext("SCHOOL") = school
+            If Not BD.Exists() Then
+                Dim definition As BD = BD.NewBD()
+                definition.MaxPeriod = "12"
+                definition.CurrentPeriod = Period
+                definition.Save()
+            End If
+            If Not MV.Exists() Then
+                Dim values As MV = MV.NewMV()
+                values.Value1 = "STD"
+                values.Value2 = "C1"
+                values.Value3 = "AVE"
+                values.Save()
+            End If
+            SaveType("NK", "R", True)
+            SaveType("XK", "I", False)
+            If Not CYTERIA.BO.PB.LO.Exists(Store) Then
+                Dim lo As CYTERIA.BO.PB.LO = CYTERIA.BO.PB.LO.NewLO(Store)
+                lo.Descriptn = "Kho chính"
+                lo.Save()
+            End If
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Csla.ApplicationContext.GlobalContext("CP") = _cp
+        End Sub
+
+        Private Shared Sub SaveType(ByVal code As String, ByVal rit As String, ByVal purchase As Boolean)
+            If MD.Exists(code) Then Return
+            Dim type As MD = MD.NewMD(code)
+            type.Descriptn = code
+            type.Rit = rit
+            type.PhBalance = True
+            If rit = "R" Then type.Cost1Ctrl = "Y"
+            type.PurchMvmnt = purchase
+            type.Save()
+        End Sub
+
+        ''' <summary>A movement of the type at the store, one line per quantity and unit cost.</summary>
+        Private Shared Function NewMovement(ByVal type As String, ByVal item As String, ByVal ParamArray quantityAndCost() As Decimal) As M
+            If Not CYTERIA.BO.PB.IRInfoList.ContainsCode(item, Nothing) Then
+                Dim ir As CYTERIA.BO.PB.IR = CYTERIA.BO.PB.IR.NewIR(item)
+                ir.Descriptn = item
+                ir.Save()
+            End If
+            Dim m As M = M.NewM(type)
+            m.Period = Period
+            m.MvmntDate = New SmartDate(New Date(2024, 1, 15)).Text
+            m.MvmntRef = type & "01"
+            m.Location = Store
+            For i As Integer = 0 To quantityAndCost.Length - 1 Step 2
+                m.AddSelectedItems({item})
+                Dim line As MLine = m.Mlines(m.Mlines.Count - 1)
+                line.Quantity = quantityAndCost(i).ToString(Globalization.CultureInfo.InvariantCulture)
+                line.Cost1 = quantityAndCost(i + 1)
+            Next
+            Return m
+        End Function
+
+        <Fact>
+        Public Sub AHeldMovementOpensByTheFirstNumberInItsCode()
+            Dim held As Integer = CInt(NewMovement("NK", "IU1", 3D, 2D, 4D, 2D).Hold())
+            Using host As New UI.PartHostForm
+                Dim part As UIPart = Screens.Open(host, "MED", New velvatixCmdArgs("MED", "H" & held & "-1"))
+
+                Dim lines As BindingSource = CType(Screens.Member(part, "MlinesBindingSource"), BindingSource)
+                Assert.Equal(2, lines.Count)
+                Assert.Equal("IU1", CType(lines(0), MLine).ItemCode.Trim)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub TheSheetOfAnItemValuesItsIssuesAtThePeriodsPurchaseAverage()
+            NewMovement("NK", "IU2", 10D, 3D, 10D, 5D).Post()
+            Dim issued As String = NewMovement("XK", "IU2", 8D, 0D).Post()
+            Using host As New UI.PartHostForm
+                Dim part As UIPart = Screens.Open(host, "AVE", New velvatixCmdArgs("AVE", "IU2"))
+
+                Screens.Route(part, "CalculateIss")
+            End Using
+
+            Assert.Equal(-32D, IAList.GetIAListByBatchNo(issued).Sum(Function(l As IA) l.SValue2()))
+        End Sub
+    End Class
+
+End Namespace
