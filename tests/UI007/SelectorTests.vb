@@ -83,27 +83,41 @@ Namespace UI007
             Assert.Equal({"200", "400"}, {fromCode, toCode})
         End Sub
 
+        ''' <summary>Runs test with the current period of 2024, then puts the current period back.</summary>
+        Private Shared Sub In2024(ByVal test As Action)
+            Dim cp As Object = Csla.ApplicationContext.GlobalContext("CP")
+            Csla.ApplicationContext.GlobalContext("CP") = "2024003"
+            NVL_Period.InvalidateCache()
+            Try
+                test()
+            Finally
+                Csla.ApplicationContext.GlobalContext("CP") = cp
+                NVL_Period.InvalidateCache()
+            End Try
+        End Sub
+
         <Fact>
         Public Sub APeriodRangeIsTakenFromTheSelectedPeriodsOfTheYear()
             Dim fromPeriod As String = "", toPeriod As String = ""
-            WhenOpen(Of RangeSelectorPeriod)(Sub(dlg)
-                                                 SelectRows(Grid(dlg), 2, 5)
-                                                 Click(dlg, "btnOK")
-                                             End Sub,
-                                             Sub() RangeSelectorPeriod.SelectValue(fromPeriod, toPeriod))
-            Assert.Equal(NVL_Period.GetNVL_Period()(2).Key, fromPeriod)
-            Assert.Equal(NVL_Period.GetNVL_Period()(5).Key, toPeriod)
+            In2024(Sub() WhenOpen(Of RangeSelectorPeriod)(Sub(dlg)
+                                                              SelectRows(Grid(dlg), 2, 5)
+                                                              Click(dlg, "btnOK")
+                                                          End Sub,
+                                                          Sub() RangeSelectorPeriod.SelectValue(fromPeriod, toPeriod)))
+            Assert.Equal({"2024-003", "2024-006"}, {fromPeriod, toPeriod})
         End Sub
 
         <Fact>
         Public Sub EnterOnAPeriodReturnsThatPeriodAndCancelReturnsNone()
             Dim picked, cancelled As velvatix.Helper.SmartPeriod
-            WhenOpen(Of PeriodSelector)(Sub(dlg)
-                                            Grid(dlg).Row = 4
-                                            Press(dlg, Keys.Enter)
-                                        End Sub, Sub() picked = PeriodSelector.SelectValue())
-            WhenOpen(Of PeriodSelector)(Sub(dlg) Click(dlg, "btnCancel"), Sub() cancelled = PeriodSelector.SelectValue())
-            Assert.Equal(NVL_Period.GetNVL_Period()(4).Key, picked.ToString("yyyy-ppp"))
+            In2024(Sub()
+                       WhenOpen(Of PeriodSelector)(Sub(dlg)
+                                                       Grid(dlg).Row = 4
+                                                       Press(dlg, Keys.Enter)
+                                                   End Sub, Sub() picked = PeriodSelector.SelectValue())
+                       WhenOpen(Of PeriodSelector)(Sub(dlg) Click(dlg, "btnCancel"), Sub() cancelled = PeriodSelector.SelectValue())
+                   End Sub)
+            Assert.Equal(2024005, picked.DBValue)
             Assert.True(cancelled.IsEmpty)
         End Sub
 
