@@ -138,6 +138,7 @@ Namespace Janus.Windows.GridEX
         None
         TabNextColumnCell
         EnterAcceptChangesAndMovesToNextCell
+        NextCell
     End Enum
 
     Public Enum TabKeyBehavior
@@ -148,6 +149,7 @@ Namespace Janus.Windows.GridEX
     Public Enum IncrementalSearchMode
         None
         ColumnValue
+        StartsWithPattern
     End Enum
 
     Public Enum HierarchicalMode
