@@ -481,7 +481,7 @@ Public Class LanletecSM
     End Sub
 
 #Region "Xu ly Lanletec UI"
-    Public Sub DisplayException(ByVal ex As Exception)
+    Public Sub DisplayException(ByVal ex As Exception) Implements velvatix.UI.IPartHost.DisplayException
         TextLogger.Log(ex)
         DisplayMsg(ex.Message)
     End Sub
@@ -816,7 +816,7 @@ Public Class LanletecSM
                 ChangeCulture("vi-VN", "vi")
                 MakeUpLanletec()
             Case "Info"
-                Dim infoDialog As New UI.infoDialog()
+                Dim infoDialog As New velvatix.UI.infoDialog()
                 infoDialog.ShowDialog()
             Case "ToggleNavigator"
                 ToggleNavigator()

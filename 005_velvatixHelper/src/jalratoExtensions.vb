@@ -87,6 +87,7 @@ Public Module jalratoExtensions
     End Function
 
 #Region " Dump Exceptions "
+    <Runtime.CompilerServices.Extension()> _
     Public Sub Dump(ByVal ex As Exception, ByRef msg As String)
         If ex IsNot Nothing Then
             msg &= ex.Message & Environment.NewLine

@@ -12,6 +12,7 @@ Namespace ComponentFactory.Krypton.Navigator
         BarCheckButtonGroupInside
         OutlookFull
         OutlookMini
+        Panel
     End Enum
 
     Public Enum CloseButtonAction
@@ -382,6 +383,7 @@ Namespace ComponentFactory.Krypton.Navigator
             _strip.Painter.Values.Heading = heading
             _strip.Painter.Values.Image = If(heading <> "", _selected.ImageSmall, Nothing)
             _strip.Dock = If(Not Outlook AndAlso Bar.BarOrientation = VisualOrientation.Bottom, DockStyle.Bottom, DockStyle.Top)
+            _strip.Visible = _mode <> NavigatorMode.Panel
 
             Dim tabs As New List(Of ButtonSpec)
             For Each page In Pages

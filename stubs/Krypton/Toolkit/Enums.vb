@@ -150,6 +150,7 @@ Namespace ComponentFactory.Krypton.Toolkit
     Public Enum VisualOrientation
         Top
         Bottom
+        Right
     End Enum
 
     Public Enum ButtonOrientation
