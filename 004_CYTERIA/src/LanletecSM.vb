@@ -848,7 +848,7 @@ Public Class LanletecSM
     ''' culture name is also saved as DefaultLanguage.
     ''' </summary>
     Private Shared Sub ChangeCulture(ByVal cultureName As String, ByVal cultureUIName As String)
-        My.Application.ChangeCulture(cultureName)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(cultureName) ' writable, as the separators below need (mono's ChangeCulture gives a read-only one)
         My.Application.ChangeUICulture(cultureUIName)
         My.Settings.DefaultLanguage = cultureUIName
         My.Application.Culture.NumberFormat.NumberDecimalSeparator = "."

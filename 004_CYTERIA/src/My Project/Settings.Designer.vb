@@ -1,7 +1,8 @@
 Namespace My
 
     ' The program's settings: what LanletecSM reads at start and saves at exit, shown in the
-    ' Parameters dialog. Defaults as in Settings.settings and app.config.
+    ' Parameters dialog. The defaults stand here and in Settings.settings only: mono's settings
+    ' provider drops the values that an app.config's userSettings section names.
     <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "9.0.0.0"),  _
      Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
@@ -56,7 +57,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("PSMHelp")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
         Public Property Help_File_Name() As String
             Get
                 Return CType(Me("Help_File_Name"),String)
