@@ -811,7 +811,7 @@ Public Class AUD
                 Where data.VELVATIX_DB = _DTB AndAlso data.VELVATIX_TB = Me.ClassName _
                 AndAlso data.KEY_FIELDS = _DTB
             For Each dataRow In info
-                Dim cyteriaData$ = dataRow.CYTERIA_DATA.TrimEnd()
+                Dim cyteriaData$ = dataRow.PSM_DATA.TrimEnd()
 
                 _audCa = ClassSchema(Of AUD).GetSubData("_audCa", cyteriaData).Trim()
                 _audAr = ClassSchema(Of AUD).GetSubData("_audAr", cyteriaData).Trim()
@@ -869,6 +869,9 @@ Public Class AUD
             ClassSchema(Of AUD).SetSubData("_audAa", _audAa, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audNd", _audNd, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audNc", _audNc, CYTERIA_DATA)
+            ClassSchema(Of AUD).SetSubData("_audCn", _audCn, CYTERIA_DATA)
+            ClassSchema(Of AUD).SetSubData("_audCv", _audCv, CYTERIA_DATA)
+            ClassSchema(Of AUD).SetSubData("_audDc", _audDc, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audJd", _audJd, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audJp", _audJp, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audNa", _audNa, CYTERIA_DATA)
@@ -886,6 +889,7 @@ Public Class AUD
             ClassSchema(Of AUD).SetSubData("_audOd", _audOd, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audOg", _audOg, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audLq", _audLq, CYTERIA_DATA)
+            ClassSchema(Of AUD).SetSubData("_audJline", _audJline, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audARLQ", _audARLQ, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audCtr", _audCtr, CYTERIA_DATA)
             ClassSchema(Of AUD).SetSubData("_audPro", _audPro, CYTERIA_DATA)

@@ -2,11 +2,18 @@
 ''' Explicit numbers fix each value; code that casts these to or from integers depends on them
 ''' staying as they are.
 ''' </summary>
-Public Enum AMPairEffect
+Public Enum AMPairEffect As Byte
     NotAllowed = 0
     Allowed = 1
     Accumulate = 2
     Decumulate = 3
+    ' The same effects under the names of the allocation pair table (NVL_AM_Combination) and of
+    ' the ledger lines that read it (LQ).
+    Illegal = NotAllowed
+    SollMinus = Allowed
+    YearCheck = Decumulate
+    AccumulatToAllocBalance = Accumulate
+    RemoveFromAllocBalance = Decumulate
 End Enum
 Public Enum ProcessingMode
     SchemaOnly = 0
@@ -68,6 +75,9 @@ Public Enum MSGStatus ' for Mail Sent list and mail Received List
     Approved = 2
     Cancel = 3
     Review = 4
+    ' The same statuses under the names of a message's approval and denial (MSG).
+    AnswerConfirmed = Approved
+    RejectionConfirmed = Cancel
 End Enum
 Public Enum PDXStatus ' for Physical Document Exchange status
     Create = 1
@@ -118,6 +128,14 @@ Public Interface IQueryWorkSheet
     Function myCommands() As String()
     Function CommandOf(ByVal shortcut As String) As String
 End Interface
+''' <summary>
+''' Rule priorities: a rule runs before those of a higher number, and when it breaks they are
+''' skipped, so a Critical1 rule stops the rules of the default priority 0.
+''' </summary>
+Public Enum RulePriority
+    Critical1 = -1
+    Low = 1
+End Enum
 Public Enum velvatixPaymentType
     Payment = 1
     Debit = 2

@@ -8,7 +8,7 @@ Imports Csla
 <Serializable()> _
 Public Class STInfoList
     Inherits ReadOnlyListBase(Of STInfoList, STInfo)
-    Implements velvatix.BO.IQueryWorkSheet
+    Implements IQueryWorkSheet
 #Region " Shared Methods "
     Private Shared _list As STInfoList
     Private Shared _DTB As String = String.Empty
@@ -26,7 +26,7 @@ Public Class STInfoList
             ' The range test compares each item's ToString text as strings, so "A10" falls between
             ' "A1" and "A2".
             If Student.ToString >= Code_From And Student.ToString <= Code_To Then
-                aDapter.Fill(dt, psm.BO.ST.GetBO(Student.ToString))
+                aDapter.Fill(dt, ST.GetBO(Student.ToString))
             End If
         Next
         Try
@@ -61,7 +61,7 @@ Public Class STInfoList
             _list = DataPortal.Fetch(Of STInfoList)(New FilterCriteria())
             'Ghi nhận học viên đã nộp tiền học phí
             For Each student As STInfo In _list
-                If psm.BO.StudentListHasFeeCollected.ContainsStCode(student.Stcode) Then
+                If StudentListHasFeeCollected.ContainsStCode(student.Stcode) Then
                     student.MarkAsFeeCollected()
                 End If
             Next
@@ -82,12 +82,12 @@ Public Class STInfoList
             velvatix.Helper.ExceptionThower.BusinessRuleStop(String.Format("Kỳ {0} không thuộc niên khóa {1}", _period.Text, SchoolYear))
         End If
         ' The fee-paid table is dropped first so the flags below come from a fresh query.
-        psm.BO.StudentListHasFeeCollected.InvalidateCache()
-        Dim CmdText As String = QDBO.QDFactory.Student.GetStudentBalanceByMonth_SchoolYear(SchoolYear, _period)
+        StudentListHasFeeCollected.InvalidateCache()
+        Dim CmdText As String = QDFactory.Student.GetStudentBalanceByMonth_SchoolYear(SchoolYear, _period)
         Dim list As STInfoList = DataPortal.Fetch(Of STInfoList)(New FilterCriteria(CmdText))
         'Ghi nhận học viên đã nộp tiền học phí
         For Each student As STInfo In list
-            If psm.BO.StudentListHasFeeCollected.ContainsStCode(student.Stcode) Then
+            If StudentListHasFeeCollected.ContainsStCode(student.Stcode) Then
                 student.MarkAsFeeCollected()
             End If
         Next
@@ -100,7 +100,7 @@ Public Class STInfoList
     ''' </summary>
     Public Shared Sub InvalidateCache()
         _list = Nothing
-        psm.BO.StudentListHasFeeCollected.InvalidateCache()
+        StudentListHasFeeCollected.InvalidateCache()
         _stDic = Nothing
     End Sub
     ''' <summary>
@@ -226,7 +226,7 @@ Public Class STInfoList
     ''' <summary>
     ''' "G" and "P" map to command names. Any other shortcut is returned unchanged.
     ''' </summary>
-    Public Function CommandOf(ByVal shortcut As String) As String Implements velvatix.BO.IQueryWorkSheet.CommandOf
+    Public Function CommandOf(ByVal shortcut As String) As String Implements IQueryWorkSheet.CommandOf
         Select Case shortcut
             Case "G"
                 Return "GenerateRevenue"
@@ -237,31 +237,31 @@ Public Class STInfoList
         End Select
     End Function
 
-    Public Function ExtendedDescriptn() As String Implements velvatix.BO.IQueryWorkSheet.ExtendedDescriptn
+    Public Function ExtendedDescriptn() As String Implements IQueryWorkSheet.ExtendedDescriptn
         Return String.Empty
     End Function
 
-    Public Function IconName() As String Implements velvatix.BO.IQueryWorkSheet.IconName
+    Public Function IconName() As String Implements IQueryWorkSheet.IconName
         Return "ST"
     End Function
 
-    Public Function IsolatedFileName() As String Implements velvatix.BO.IQueryWorkSheet.IsolatedFileName
+    Public Function IsolatedFileName() As String Implements IQueryWorkSheet.IsolatedFileName
         Return "STInfoSelector"
     End Function
 
-    Public Function myCommands() As String() Implements velvatix.BO.IQueryWorkSheet.myCommands
+    Public Function myCommands() As String() Implements IQueryWorkSheet.myCommands
         Return New String() {"GenerateRevenue", "Post"}
     End Function
 
-    Public Function myFullName() As String Implements velvatix.BO.IQueryWorkSheet.myFullName
+    Public Function myFullName() As String Implements IQueryWorkSheet.myFullName
         Return GetType(STInfoList).ToString
     End Function
 
-    Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements velvatix.BO.IQueryWorkSheet.PostRevision
+    Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements IQueryWorkSheet.PostRevision
         Return Nothing
     End Function
 
-    Public Sub UnlockAll() Implements velvatix.BO.IQueryWorkSheet.UnlockAll
+    Public Sub UnlockAll() Implements IQueryWorkSheet.UnlockAll
 
     End Sub
 

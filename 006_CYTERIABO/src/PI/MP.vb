@@ -77,7 +77,7 @@ Public Class MP
     ''' here and changes only through create, fetch or CloneMP.
     ''' </summary>
     <System.ComponentModel.DataObjectField(True, False)> _
-    Public ReadOnly Property MvmntType() As String Implements IGenPartObject.Code
+    Public ReadOnly Property MvmntType() As String
         Get
             Return _mvmntType
         End Get
@@ -625,7 +625,7 @@ Public Class MP
     ''' CSLA uses the movement type code as the object's identity when comparing and tracking
     ''' instances.
     ''' </summary>
-    Protected Overrides Function GetIdValue() As Object Implements IGenPartObject.GetIdValue
+    Protected Overrides Function GetIdValue() As Object
         Return _mvmntType
     End Function
 
@@ -914,6 +914,7 @@ Public Class MP
         ClassSchema(Of MP).SetSubData("_aveValue", _aveValue, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_auditDate", _auditDate, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_accntCode", _accntCode, strSUN_DATA)
+        ClassSchema(Of MP).SetSubData("_assetCode", _assetCode, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_assetSub", _assetSub, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_analM0", _analM0, strSUN_DATA)
         ClassSchema(Of MP).SetSubData("_analM1", _analM1, strSUN_DATA)
