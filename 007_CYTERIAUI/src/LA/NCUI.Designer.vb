@@ -71,123 +71,67 @@ Partial Class NCUI
         Me.key.Location = New System.Drawing.Point(150, 8)
         Me.key.Name = "key"
         Me.key.Size = New System.Drawing.Size(170, 48)
-        '
-        'lbCategory
-        '
         Me.lbCategory.Location = New System.Drawing.Point(12, 8)
         Me.lbCategory.Name = "lbCategory"
-        Me.lbCategory.TabStop = False
         Me.lbCategory.Values.Text = "Category"
-        '
-        'CategoryTextBox
-        '
         Me.CategoryTextBox.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
         Me.CategoryTextBox.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.NCBindingSource, "Category", True))
         Me.CategoryTextBox.Location = New System.Drawing.Point(0, 0)
         Me.CategoryTextBox.Name = "CategoryTextBox"
         Me.CategoryTextBox.Size = New System.Drawing.Size(160, 20)
         Me.CategoryTextBox.TabIndex = 1
-        '
-        'lbCode
-        '
         Me.lbCode.Location = New System.Drawing.Point(12, 32)
         Me.lbCode.Name = "lbCode"
-        Me.lbCode.TabStop = False
         Me.lbCode.Values.Text = "Code"
-        '
-        'CodeTextBox
-        '
         Me.CodeTextBox.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
         Me.CodeTextBox.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.NCBindingSource, "Code", True))
         Me.CodeTextBox.Location = New System.Drawing.Point(0, 24)
         Me.CodeTextBox.Name = "CodeTextBox"
         Me.CodeTextBox.Size = New System.Drawing.Size(160, 20)
         Me.CodeTextBox.TabIndex = 2
-        '
-        'lbLookup
-        '
         Me.lbLookup.Location = New System.Drawing.Point(12, 72)
         Me.lbLookup.Name = "lbLookup"
-        Me.lbLookup.TabStop = False
         Me.lbLookup.Values.Text = "Lookup"
-        '
-        'LookupTextBox
-        '
         Me.LookupTextBox.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.NCBindingSource, "Lookup", True))
         Me.LookupTextBox.Location = New System.Drawing.Point(150, 72)
         Me.LookupTextBox.Name = "LookupTextBox"
         Me.LookupTextBox.Size = New System.Drawing.Size(250, 20)
         Me.LookupTextBox.TabIndex = 3
-        '
-        'lbName
-        '
         Me.lbName.Location = New System.Drawing.Point(12, 96)
         Me.lbName.Name = "lbName"
-        Me.lbName.TabStop = False
         Me.lbName.Values.Text = "Name"
-        '
-        'NameTextBox
-        '
         Me.NameTextBox.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.NCBindingSource, "Name", True))
         Me.NameTextBox.Location = New System.Drawing.Point(150, 96)
         Me.NameTextBox.Name = "NameTextBox"
         Me.NameTextBox.Size = New System.Drawing.Size(250, 20)
         Me.NameTextBox.TabIndex = 4
-        '
-        'lbProhbPost
-        '
         Me.lbProhbPost.Location = New System.Drawing.Point(12, 120)
         Me.lbProhbPost.Name = "lbProhbPost"
-        Me.lbProhbPost.TabStop = False
         Me.lbProhbPost.Values.Text = "ProhbPost"
-        '
-        'ProhbPostCheckBox
-        '
         Me.ProhbPostCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.NCBindingSource, "ProhbPost", True))
         Me.ProhbPostCheckBox.Location = New System.Drawing.Point(150, 120)
         Me.ProhbPostCheckBox.Name = "ProhbPostCheckBox"
         Me.ProhbPostCheckBox.Size = New System.Drawing.Size(20, 20)
         Me.ProhbPostCheckBox.TabIndex = 5
-        '
-        'lbBudgetCheck
-        '
         Me.lbBudgetCheck.Location = New System.Drawing.Point(12, 144)
         Me.lbBudgetCheck.Name = "lbBudgetCheck"
-        Me.lbBudgetCheck.TabStop = False
         Me.lbBudgetCheck.Values.Text = "BudgetCheck"
-        '
-        'BudgetCheckTextBox
-        '
         Me.BudgetCheckTextBox.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.NCBindingSource, "BudgetCheck", True))
         Me.BudgetCheckTextBox.Location = New System.Drawing.Point(150, 144)
         Me.BudgetCheckTextBox.Name = "BudgetCheckTextBox"
         Me.BudgetCheckTextBox.Size = New System.Drawing.Size(250, 20)
         Me.BudgetCheckTextBox.TabIndex = 6
-        '
-        'lbBudgetStop
-        '
         Me.lbBudgetStop.Location = New System.Drawing.Point(12, 168)
         Me.lbBudgetStop.Name = "lbBudgetStop"
-        Me.lbBudgetStop.TabStop = False
         Me.lbBudgetStop.Values.Text = "BudgetStop"
-        '
-        'BudgetStopCheckBox
-        '
         Me.BudgetStopCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.NCBindingSource, "BudgetStop", True))
         Me.BudgetStopCheckBox.Location = New System.Drawing.Point(150, 168)
         Me.BudgetStopCheckBox.Name = "BudgetStopCheckBox"
         Me.BudgetStopCheckBox.Size = New System.Drawing.Size(20, 20)
         Me.BudgetStopCheckBox.TabIndex = 7
-        '
-        'lbDataAccessGroup
-        '
         Me.lbDataAccessGroup.Location = New System.Drawing.Point(12, 192)
         Me.lbDataAccessGroup.Name = "lbDataAccessGroup"
-        Me.lbDataAccessGroup.TabStop = False
         Me.lbDataAccessGroup.Values.Text = "DataAccessGroup"
-        '
-        'DataAccessGroupTextBox
-        '
         Me.DataAccessGroupTextBox.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.NCBindingSource, "DataAccessGroup", True))
         Me.DataAccessGroupTextBox.Location = New System.Drawing.Point(150, 192)
         Me.DataAccessGroupTextBox.Name = "DataAccessGroupTextBox"
