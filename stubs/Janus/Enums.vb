@@ -149,6 +149,7 @@ Namespace Janus.Windows.GridEX
     Public Enum IncrementalSearchMode
         None
         ColumnValue
+        StartsWithPattern
     End Enum
 
     Public Enum HierarchicalMode
