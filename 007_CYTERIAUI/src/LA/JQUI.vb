@@ -94,7 +94,7 @@ Public Class JQUI
         btnNext.Visible = stepping
         btnLast.Visible = stepping
         btnQuery.Visible = True
-        If _jrnalNo > 0 Then RefreshUIPart()
+        If _jrnalNo > 0 Then RouteCommand("Refresh")
     End Sub
 
     Public Overrides Sub RefreshUIPart()

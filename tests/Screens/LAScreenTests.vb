@@ -1,0 +1,225 @@
+' The ledger screens that UIPartFactory opens and no first-commit file held (JS, JD, JP, NC, LIL,
+' JQ, PCJQ, CJLS), opened by their codes in a host as the main window opens them, against the SQL
+' Server stand-in.
+Imports Xunit
+Imports velvatix.Helper
+Imports velvatix.Security
+Imports velvatix.UI
+Imports CYTERIA.BO
+
+Namespace Screens
+
+    ''' <summary>The main window as a host: it opens a screen by its code and keeps what the screen sends.</summary>
+    Public Class ScreenHost
+        Inherits Form
+        Implements IPartHost
+
+        Public ReadOnly Launched As New List(Of velvatixCmdArgs)
+        Public ReadOnly Messages As New List(Of String)
+        Public ReadOnly Errors As New List(Of Exception)
+
+        Public Function Open(ByVal code As String, ByVal args As velvatixCmdArgs) As UIPart
+            Dim part As UIPart = CYTERIA.UI.UIPartFactory.GetPart(code, args)
+            part.WireUpTo(Me)
+            part.Dock = DockStyle.Fill
+            Size = New Size(1000, 700)
+            Controls.Clear()
+            Controls.Add(part)
+            Show()
+            Application.DoEvents()
+            Return part
+        End Function
+
+        Public Sub LaunchCmd(ByVal cmdShortCut As String, ByVal cmdArgs As velvatixCmdArgs) Implements IPartHost.LaunchCmd
+            Launched.Add(If(cmdArgs, New velvatixCmdArgs(cmdShortCut)))
+        End Sub
+
+        Public Sub DisplayMsg(ByVal msg As String) Implements IPartHost.DisplayMsg
+            Messages.Add(msg)
+        End Sub
+
+        Public Sub DisplayException(ByVal ex As Exception) Implements IPartHost.DisplayException
+            Errors.Add(ex)
+        End Sub
+
+        Public Sub PartClose(ByVal part As UIPart) Implements IPartHost.PartClose
+        End Sub
+
+        Public Sub PartContextMenu() Implements IPartHost.PartContextMenu
+        End Sub
+    End Class
+
+    <Collection("SqlServer")>
+    Public Class LAScreenTests
+        Implements IDisposable
+
+        Private Const Entity As String = "ABC"
+
+        Public Sub New(ByVal server As SqlServerFixture)
+            Call New RegRepository With {.ProductCode = "Lanletec"}.SaveToRepository("C1PSM", server.ConnectionString, True)
+            DBO.VeryfyingAndRepair_All_DBOs()
+            velvatixPrincipal.Logout()
+            Assert.True(velvatixPrincipal.Login("VELVATIX", "SUPERUSER_PASSWORD"))
+            Csla.ApplicationContext.GlobalContext("DTB") = Entity
+            Csla.ApplicationContext.GlobalContext("LDG") = "A"
+            DBO.Install_Entity_DBOs_If_Needed(Entity)
+            Dim school As GP = CType(GP.BlankGP(), GP)
+            school.MySchoolID = "00"
+            Csla.ApplicationContext.GlobalContext("SCHOOL") = school
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            velvatixPrincipal.Logout()
+        End Sub
+
+        ''' <summary>What the user types into a box of the screen, written to the object as leaving the box writes it.</summary>
+        Private Shared Sub Type(ByVal part As UIPart, ByVal box As String, ByVal text As String)
+            Dim tb As TextBox = CType(UI007.Screens.Member(part, box & "TextBox"), TextBox)
+            tb.Text = text
+            If tb.DataBindings.Count > 0 AndAlso Not tb.ReadOnly Then tb.DataBindings(0).WriteValue()
+        End Sub
+
+        ''' <summary>A command of the action bar with the keys typed and confirmed (F7), as an editor takes them.</summary>
+        Private Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal typed As String)
+            UI007.Screens.Route(part, cmd)
+            For Each key As String In typed.Split(";"c)
+                Type(part, key.Split("="c)(0), key.Split("="c)(1))
+            Next
+            part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+        End Sub
+
+        ''' <summary>The records the editors hang on: the analysis dimension of NC and the interface of LIL.</summary>
+        Private Shared Sub Prerequisites()
+            If Not CYTERIA.BO.LA.ND.Exists("T0", "") Then
+                Dim nd As CYTERIA.BO.LA.ND = CYTERIA.BO.LA.ND.NewND("T0", "")
+                nd.Description = "Cơ sở"
+                nd.ShortDesc = "CS"
+                nd.Save()
+            End If
+            CYTERIA.BO.LA.NDInfoList.InvalidateCache()
+            If Not CYTERIA.BO.LA.LI.Exists("LI1") Then
+                Dim li As CYTERIA.BO.LA.LI = CYTERIA.BO.LA.LI.NewLI("LI1")
+                li.LookUp = "CJH"
+                li.Save()
+            End If
+            CYTERIA.BO.LA.LIInfoList.InvalidateCache()
+        End Sub
+
+        <Theory>
+        <InlineData("NC", "Category=T0;Code=S01", "Name", "Cơ sở 1")>
+        <InlineData("JS", "JournalType=JS1", "JournalName", "Thu học phí")>
+        <InlineData("JD", "JournalType=JD1", "JournalName", "Phiếu chi")>
+        <InlineData("JP", "JrnalType=JD1;LineNo=1", "Descriptn", "Chi lương")>
+        <InlineData("LIL", "LiCode=LI1;LineNo=1", "AccntCode", "='111'")>
+        Public Sub AnEditorCreatesARecordUnderTheKeysTypedAndExaminesItAgain(ByVal code As String, ByVal typed As String, ByVal field As String, ByVal value As String)
+            Prerequisites()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open(code, Nothing)
+                Run(part, "Create", typed)
+                Type(part, field, value)
+                part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+                Assert.Empty(host.Errors)
+                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+            End Using
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open(code, Nothing)
+                Run(part, "Examine", typed)
+                Assert.Equal(value, CType(UI007.Screens.Member(part, field & "TextBox"), TextBox).Text)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub TheAnalysisCodeAndTheInterfaceLineOpenOnTheIdsTheirCallersSend()
+            Prerequisites()
+            If Not CYTERIA.BO.LA.NC.Exists("T0", "S02") Then
+                Dim nc As CYTERIA.BO.LA.NC = CYTERIA.BO.LA.NC.NewNC("T0", "S02")
+                nc.Name = "Cơ sở 2"
+                nc.Save()
+            End If
+            If Not CYTERIA.BO.LA.LILine.KeyDuplicated("LI1", "2") Then
+                Dim line As CYTERIA.BO.LA.LILine = CYTERIA.BO.LA.LILine.NewLILine("LI1", "2")
+                line.Descriptn = "='Thu'"
+                line.Save()
+            End If
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("NC", New velvatixCmdArgs("NC", "T0:S02"))
+                Assert.Equal("Cơ sở 2", CType(UI007.Screens.Member(part, "NameTextBox"), TextBox).Text)
+                part = host.Open("LIL", New velvatixCmdArgs("LIL", "LI1:2"))
+                Assert.Equal("='Thu'", CType(UI007.Screens.Member(part, "DescriptnTextBox"), TextBox).Text)
+                Assert.Empty(host.Errors)
+            End Using
+        End Sub
+
+        ''' <summary>A journal of two lines posted as JE posts it: a petty cash journal type's goes to ledger C.</summary>
+        Private Shared Function PostJournal(ByVal type As String, ByVal amount As Decimal) As Integer
+            For Each code As String In {"111", "131"}
+                If CYTERIA.BO.LA.CA.KeyDuplicated(code) Then Continue For
+                Dim ca As CYTERIA.BO.LA.CA = CYTERIA.BO.LA.CA.NewCA(code)
+                ca.AccntName = code
+                ca.AccntType = "B"
+                ca.BalnceOpn = "O"
+                ca.Save()
+            Next
+            If Not CYTERIA.BO.LA.JD.Exists(type) Then
+                Dim jd As CYTERIA.BO.LA.JD = CYTERIA.BO.LA.JD.NewJD(type)
+                jd.JournalName = type
+                jd.PettyCashJournal = (type = "PC")
+                jd.Save()
+            End If
+            Dim journal As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ(type)
+            For Each side In {"111:D", "131:C"}
+                Dim line As CYTERIA.BO.LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), CYTERIA.BO.LA.JLine)
+                line.AccntCode = side.Split(":"c)(0)
+                line.Period = SmartPeriod.CurrentPeriod().Text
+                line.TransDate = New SmartDate(Today).Text
+                line.Treference = "PT0001"
+                line.Descriptn = "Thu học phí"
+                line.D_C = side.Split(":"c)(1)
+                If side.EndsWith("D") Then line.Debit = amount Else line.Credit = amount
+            Next
+            Return journal.Post()
+        End Function
+
+        <Fact>
+        Public Sub TheJournalQueryListsTheLinesOfTheJournalDrilledToAndStepsToTheNext()
+            Dim first As Integer = PostJournal("PT", 250D)
+            Dim second As Integer = PostJournal("PT", 100D)
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("JQ", New velvatixCmdArgs("JQ", first.ToString))
+                Dim lines As CYTERIA.BO.LA.LQList = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
+                Assert.Equal(2, lines.Count)
+                Assert.Equal(250D, lines.Sum(Function(l As CYTERIA.BO.LA.LQ) l.Debit))
+                Assert.Equal(2, CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX).GetRows().Length)
+                Assert.Empty(host.Errors)
+
+                UI007.Screens.Route(part, "Next")
+                lines = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
+                Assert.True(lines.All(Function(l As CYTERIA.BO.LA.LQ) l.JrnalNo = second))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ThePettyCashJournalQueryListsTheJournalPostedToLedgerC()
+            Dim number As Integer = PostJournal("PC", 40D)
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("PCJQ", New velvatixCmdArgs("PCJQ", number.ToString))
+                Dim lines As CYTERIA.BO.LA.LQList = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
+                Assert.Equal(40D, lines.Sum(Function(l As CYTERIA.BO.LA.LQ) l.Credit))
+                Assert.Empty(host.Errors)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub TheCashJournalSelectionOpensTheListingOnItsJournals()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("CJLS", Nothing)
+                UI007.Screens.Route(part, "Extract")
+                Assert.Empty(host.Errors)
+                Dim listing As UIPart = host.Open("CQ", Assert.Single(host.Launched))
+                Assert.IsType(Of DataTable)(CType(UI007.Screens.Member(listing, "BindingSource1"), BindingSource).DataSource)
+                Assert.Empty(host.Errors)
+            End Using
+        End Sub
+    End Class
+
+End Namespace
