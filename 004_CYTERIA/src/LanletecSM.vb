@@ -824,7 +824,7 @@ Public Class LanletecSM
             ' re-applied here.
             Case mnuParameters.Name
                 Dim obj As Object = My.Settings
-                UI.PropertiesDialog.ShowPropertiesOf(obj, "Lanletec Parameters")
+                velvatix.UI.PropertiesDialog.ShowPropertiesOf(obj, "Lanletec Parameters")
                 BO.FlexelReporter._XLSX = My.MySettings.Default.XLSX
             Case MnuSkinSystem.Name, MnuSkinOffice2003.Name, MnuSkinVistaBlack.Name, MnuSkinVistaBlue.Name, MnuSkinVistaGray.Name, MnuSkinCustom.Name, MnuSkinSparkleBlue.Name, MnuSkinSparkleOrange.Name, MnuSkinSparklePurple.Name
                 Try
