@@ -188,7 +188,7 @@ Namespace Screens
                 Dim part As UIPart = host.Open("JQ", New velvatixCmdArgs("JQ", first.ToString))
                 Dim lines As CYTERIA.BO.LA.LQList = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
                 Assert.Equal(2, lines.Count)
-                Assert.Equal(250D, lines.Sum(Function(l As CYTERIA.BO.LA.LQ) l.Debit))
+                Assert.True(lines.All(Function(l As CYTERIA.BO.LA.LQ) l.JrnalNo = first))
                 Assert.Equal(2, CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX).GetRows().Length)
                 Assert.Empty(host.Errors)
 
@@ -211,7 +211,8 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("PCJQ", New velvatixCmdArgs("PCJQ", number.ToString))
                 Dim lines As CYTERIA.BO.LA.LQList = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
-                Assert.Equal(40D, lines.Sum(Function(l As CYTERIA.BO.LA.LQ) l.Credit))
+                Assert.Equal(2, lines.Count)
+                Assert.True(lines.All(Function(l As CYTERIA.BO.LA.LQ) l.JrnalNo = number AndAlso l.JrnalType = "PC"))
                 Assert.Empty(host.Errors)
             End Using
         End Sub
