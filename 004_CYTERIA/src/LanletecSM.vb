@@ -481,7 +481,7 @@ Public Class LanletecSM
     End Sub
 
 #Region "Xu ly Lanletec UI"
-    Public Sub DisplayException(ByVal ex As Exception)
+    Public Sub DisplayException(ByVal ex As Exception) Implements velvatix.UI.IPartHost.DisplayException
         TextLogger.Log(ex)
         DisplayMsg(ex.Message)
     End Sub
@@ -816,7 +816,7 @@ Public Class LanletecSM
                 ChangeCulture("vi-VN", "vi")
                 MakeUpLanletec()
             Case "Info"
-                Dim infoDialog As New UI.infoDialog()
+                Dim infoDialog As New velvatix.UI.infoDialog()
                 infoDialog.ShowDialog()
             Case "ToggleNavigator"
                 ToggleNavigator()
@@ -824,7 +824,7 @@ Public Class LanletecSM
             ' re-applied here.
             Case mnuParameters.Name
                 Dim obj As Object = My.Settings
-                UI.PropertiesDialog.ShowPropertiesOf(obj, "Lanletec Parameters")
+                velvatix.UI.PropertiesDialog.ShowPropertiesOf(obj, "Lanletec Parameters")
                 BO.FlexelReporter._XLSX = My.MySettings.Default.XLSX
             Case MnuSkinSystem.Name, MnuSkinOffice2003.Name, MnuSkinVistaBlack.Name, MnuSkinVistaBlue.Name, MnuSkinVistaGray.Name, MnuSkinCustom.Name, MnuSkinSparkleBlue.Name, MnuSkinSparkleOrange.Name, MnuSkinSparklePurple.Name
                 Try
@@ -848,7 +848,7 @@ Public Class LanletecSM
     ''' culture name is also saved as DefaultLanguage.
     ''' </summary>
     Private Shared Sub ChangeCulture(ByVal cultureName As String, ByVal cultureUIName As String)
-        My.Application.ChangeCulture(cultureName)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(cultureName) ' writable, as the separators below need (mono's ChangeCulture gives a read-only one)
         My.Application.ChangeUICulture(cultureUIName)
         My.Settings.DefaultLanguage = cultureUIName
         My.Application.Culture.NumberFormat.NumberDecimalSeparator = "."
