@@ -79,6 +79,7 @@ Public Class JQUI
         If DesignMode Then Exit Sub
         ActionBar1.Cmds = {"AmendDetails", "PostRevision", "|", "PostReversal", "Recall", "|", "Report", "Excel"}
         ActionBar1.MakeupMyButtons()
+        If _jrnalNo > 0 Then RouteCommand("Refresh")
         Try
             CmsGridEx1.LoadLayout(IsolatedFileName)
             GridExDecor.DecorateMeWithLayout(GridEX1, GridExCol_JQ)
@@ -94,7 +95,6 @@ Public Class JQUI
         btnNext.Visible = stepping
         btnLast.Visible = stepping
         btnQuery.Visible = True
-        If _jrnalNo > 0 Then RouteCommand("Refresh")
     End Sub
 
     Public Overrides Sub RefreshUIPart()
