@@ -91,6 +91,20 @@ Imports velvatix.Helper
 
   End Function
 
+  ''' <summary>
+  ''' The audit report's tables: its Parameters (the category and the entity), then the log entries
+  ''' when there are any.
+  ''' </summary>
+  Public Function GetMyReportDataset() As List(Of DataTable)
+    Dim prm As New DataTable("Parameters")
+    prm.Columns.Add("Source")
+    prm.Columns.Add("DTB")
+    prm.Rows.Add(If(Count > 0, Me(0).Source, String.Empty), _DTB)
+    Dim dtList As New List(Of DataTable) From {prm}
+    If Count > 0 Then dtList.Add(New ObjectShredder(Of ALOGInfo)().Shred(Me, Nothing, LoadOption.OverwriteChanges))
+    Return dtList
+  End Function
+
   Private Shared Function GetLog(ByVal pSQLText As String) As ALOGInfoList
     Dim crit As New FilterCriteria
     crit._sqlText = pSQLText

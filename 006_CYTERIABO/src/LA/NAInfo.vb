@@ -48,6 +48,11 @@ Namespace LA
             Return StrUtilities.VNI2UniCode(_address1)
         End Get
     End Property
+    Public ReadOnly Property Address1() As String
+        Get
+            Return StrUtilities.VNI2UniCode(_address1)
+        End Get
+    End Property
     Public ReadOnly Property Address2() As String
         Get
             Return _address2

@@ -62,7 +62,7 @@ Partial Public Class JEUI
 
                         Dim ln As JLine = LinesBindingSource.AddNew()
                         Dim ReferenceLine As Integer = _journal.Lines.PrevLine.ReferenceLine + 1
-                        JPLInfoList.GetJPLInfo(_journal.JrnalTypeInfo.JournalPresetCode, ReferenceLine).ApplyPreset(ln)
+                        JPLInfoList.GetJPLInfo(_journal.JrnalTypeInfo.LookUp, ReferenceLine).ApplyPreset(ln)
                         Part.ValuesPrimary.Description = ln.Prompt
 
                         ' With CreateWithoutPause, a preset line that is valid and has a non-zero

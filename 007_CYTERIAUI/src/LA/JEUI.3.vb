@@ -90,7 +90,7 @@ Partial Public Class JEUI : Inherits UIPart
     Private Sub DecorateTextBoxes()
         If String.IsNullOrEmpty(_journal.JrnalType) Then Return
         Dim ji = _journal.JrnalTypeInfo
-        JrnalTypeLabel.Values.Text = ji.JournalName
+        JrnalTypeLabel.Values.Text = ji.Description
         'NOTE>> we should hide the special box for certain screen.any assumption  to the Defaultdoc of control
         'will led to a mess.
         Dim vVisible As Boolean
@@ -167,7 +167,7 @@ Partial Public Class JEUI : Inherits UIPart
         If current Is Nothing Then Return
         DecorateTBoxes()
         OverrideAnalysisDesc()
-        Dim preset = JPLInfoList.GetJPLInfo(_journal.JrnalTypeInfo.JournalPresetCode, current.ReferenceLine)
+        Dim preset = JPLInfoList.GetJPLInfo(_journal.JrnalTypeInfo.LookUp, current.ReferenceLine)
         preset.ApplyPresetForTCode(current)
         current.SetConvByAccountCode()
         Check_Treference()

@@ -138,8 +138,8 @@ Public Class JHUI : Inherits UISheet
                         Dim CurrentJInfo = CType(GridEX1.CurrentRow.DataRow, CYTERIA.BO.LA.JInfo)
 
                         'PreCheck2: Permission 
-                        If Not BO.LA.JDInfoList.ContainsCode(CurrentJInfo.JrnalType, Nothing) Then
-                            SendMsg(SatResourceProxy.ResStr("You may not have access to the journal type {0}"), CurrentJInfo.JrnalType)
+                        If Not BO.LA.JDInfoList.ContainsCode(CurrentJInfo.LookUp, Nothing) Then
+                            SendMsg(SatResourceProxy.ResStr("You may not have access to the journal type {0}"), CurrentJInfo.LookUp)
                             Return
                         End If
                         If CurrentJInfo.LockMe Then
