@@ -7,7 +7,7 @@ Imports velvatix.BO
 Friend Module DboScripts
 
     Friend Sub Install(ByVal ParamArray names() As String)
-        Dim dbos As XElement = XElement.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "006_CYTERIABO", "src", "DBO.xml"))
+        Dim dbos As XElement = XElement.Load(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SqlServerFixture).Assembly.Location), "..", "..", "..", "006_CYTERIABO", "src", "DBO.xml"))
         Using cn As New SqlConnection(velvatix.Helper.Database.LanletecConnection)
             cn.Open()
             For Each name As String In names

@@ -19,7 +19,7 @@ Public Class SqlServerFixture
         Port = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
         ConnectionString = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=Lanletec;User ID=sa;Password=x", Port)
-        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SqlServer.exe")
+        Dim exe As String = Path.Combine(Path.GetDirectoryName(GetType(SqlServerFixture).Assembly.Location), "SqlServer.exe")
         _server = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""", exe, Port, _file)) With {
                                     .UseShellExecute = False, .RedirectStandardOutput = True})
         ' The server prints "listening on PORT" once it takes connections.

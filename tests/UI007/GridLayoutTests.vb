@@ -28,7 +28,13 @@ Namespace UI007
         End Sub
     End Class
 
+    <Collection("SqlServer")>
     Public Class GridExportTests
+
+        ' The export reads the company's address from the database.
+        Public Sub New(ByVal server As SqlServerFixture)
+            Call New velvatix.Helper.RegRepository().SaveToRepository("C1PSM", server.ConnectionString, True)
+        End Sub
 
         <Fact>
         Public Sub AGridExportedToHtmlHoldsItsTitleAndOneRowARecord()

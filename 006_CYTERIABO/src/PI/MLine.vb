@@ -25,7 +25,7 @@ Namespace PI
     Private Const STR_REFERENCE_EXISTED As String = "REFERENCE_EXISTED"
 
     'Other properties
-    Public _tips As String
+    Public _tips As String = String.Empty
 #End Region
     'Members
 #Region "Members"

@@ -20,7 +20,7 @@ Namespace UI007.PI
         Public Sub New(ByVal server As SqlServerFixture)
             Call New RegRepository With {.ProductCode = "Lanletec"}.SaveToRepository("C1PSM", server.ConnectionString, True)
             Csla.ApplicationContext.GlobalContext("DTB") = Entity
-            Csla.ApplicationContext.GlobalContext("CP") = Period
+            Csla.ApplicationContext.GlobalContext("CP") = "2024001"
             DBO.VeryfyingAndRepair_All_DBOs()
             DBO.Install_Entity_DBOs_If_Needed(Entity)
             Dim school As GP = CType(GP.BlankGP(), GP)
