@@ -111,6 +111,7 @@ Partial Class OPUI
         Me.OPDGridView.AutoGenerateColumns = False
         Me.OPDGridView.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.OPDGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.GroupColumn, Me.velvatixModuleColumn, Me.velvatixFunctionColumn, Me.ActionColumn, Me.PermissionColumn})
+        Me.OPDListBindingSource.DataSource = GetType(velvatix.Security.PS.OPD)
         Me.OPDGridView.DataSource = Me.OPDListBindingSource
         Me.OPDGridView.Location = New System.Drawing.Point(12, 96)
         Me.OPDGridView.Name = "OPDGridView"
