@@ -107,7 +107,6 @@ Partial Class OPUI
         '
         Me.OPDGridView.AllowUserToAddRows = False
         Me.OPDGridView.AllowUserToDeleteRows = False
-        Me.OPDGridView.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.OPDGridView.AutoGenerateColumns = False
         Me.OPDGridView.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.OPDGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.GroupColumn, Me.velvatixModuleColumn, Me.velvatixFunctionColumn, Me.ActionColumn, Me.PermissionColumn})
