@@ -107,10 +107,10 @@ Partial Class OPUI
         '
         Me.OPDGridView.AllowUserToAddRows = False
         Me.OPDGridView.AllowUserToDeleteRows = False
-        Me.OPDGridView.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.OPDGridView.AutoGenerateColumns = False
         Me.OPDGridView.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.OPDGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.GroupColumn, Me.velvatixModuleColumn, Me.velvatixFunctionColumn, Me.ActionColumn, Me.PermissionColumn})
+        Me.OPDListBindingSource.DataSource = GetType(velvatix.Security.PS.OPD)
         Me.OPDGridView.DataSource = Me.OPDListBindingSource
         Me.OPDGridView.Location = New System.Drawing.Point(12, 96)
         Me.OPDGridView.Name = "OPDGridView"
