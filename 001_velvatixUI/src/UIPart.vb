@@ -238,6 +238,7 @@ Partial Public Class UIPart
 
     Private Sub UIPart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Not Me.DesignMode Then
+            HandOnBindingContext(Me)
             Me.btnFirst.Image = Helper.SatResourceProxy.ResImg("btnFirst")
             Me.btnLast.Image = Helper.SatResourceProxy.ResImg("btnLast")
             Me.btnNext.Image = Helper.SatResourceProxy.ResImg("btnNext")
@@ -253,6 +254,18 @@ Partial Public Class UIPart
             End If
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Mono hands a binding context on only to the children that a control holds when it gets one,
+    ''' and a designer that sets its error provider's data source gives the part its context before
+    ''' it fills the panels: each control gets it here, so that its bindings start.
+    ''' </summary>
+    Private Shared Sub HandOnBindingContext(ByVal parent As Control)
+        For Each child As Control In parent.Controls
+            child.BindingContext = parent.BindingContext
+            HandOnBindingContext(child)
+        Next
     End Sub
 
     Overridable Sub MakeUpHeaders()
