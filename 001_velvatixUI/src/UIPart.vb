@@ -259,11 +259,17 @@ Partial Public Class UIPart
     ''' <summary>
     ''' Mono hands a binding context on only to the children that a control holds when it gets one,
     ''' and a designer that sets its error provider's data source gives the part its context before
-    ''' it fills the panels: each control gets it here, so that its bindings start.
+    ''' it fills the panels: the controls whose bindings found no context get it here, so that their
+    ''' bindings start, with the formatting that the designer asked for and Mono's constructor drops.
     ''' </summary>
     Private Shared Sub HandOnBindingContext(ByVal parent As Control)
         For Each child As Control In parent.Controls
-            child.BindingContext = parent.BindingContext
+            If child.DataBindings.Count > 0 AndAlso child.DataBindings(0).BindingManagerBase Is Nothing Then
+                For Each b As Binding In child.DataBindings
+                    b.FormattingEnabled = True
+                Next
+                child.BindingContext = parent.BindingContext
+            End If
             HandOnBindingContext(child)
         Next
     End Sub
