@@ -48,6 +48,7 @@ Partial Public Class JEUI
                         SendMsg(ResStr("Current line is not valid. Please finish editing current line before create a new line.{0}{1}"), vbCrLf, _journal.BrokenRulesMsg)
                     Else
                         Dim ln As JLine = LinesBindingSource.AddNew()
+                        LinesBindingSource.Position = LinesBindingSource.IndexOf(ln)
                         ' This marks the line so that no preset is applied to it.
                         ln._SuppressPreset = True
                         btnOK.Tag = cmd
@@ -61,6 +62,9 @@ Partial Public Class JEUI
                     Else
 
                         Dim ln As JLine = LinesBindingSource.AddNew()
+                        ' The new line becomes the current one that the boxes edit (Mono's AddNew
+                        ' leaves the position where it was).
+                        LinesBindingSource.Position = LinesBindingSource.IndexOf(ln)
                         Dim ReferenceLine As Integer = _journal.Lines.PrevLine.ReferenceLine + 1
                         JPLInfoList.GetJPLInfo(_journal.JrnalTypeInfo.LookUp, ReferenceLine).ApplyPreset(ln)
                         Part.ValuesPrimary.Description = ln.Prompt
