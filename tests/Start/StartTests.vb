@@ -78,8 +78,9 @@ Namespace Start
 
         <Fact>
         Public Sub TheStartLogsInInstallsTheDatabaseObjectsAndOpensTheNavigatorOfEveryModule()
-            SQLCommander.RunInsertUpdate("IF OBJECT_ID('SSINSTAL') IS NOT NULL DROP TABLE SSINSTAL", "")
-            CYTERIA.UI.SettingsProvider._Check_Integrity_On_Start = True ' as on a new install
+            ' No super user stored, as in a new database; the objects are checked as on a new install.
+            SQLCommander.RunInsertUpdate("IF OBJECT_ID('SSINSTAL') IS NOT NULL DELETE FROM SSINSTAL WHERE INS_TB = 'POD' AND INS_KEY = 'VELVATIX'", "")
+            CYTERIA.UI.SettingsProvider._Check_Integrity_On_Start = True
             Answering(Function()
                           _form.Show()
                           Return Nothing
