@@ -669,9 +669,9 @@ Public Class LanletecSM
 
     Private Sub Navigator_SelectedPageChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Navigator.SelectedPageChanged
         If Navigator.SelectedPage Is Nothing Then Exit Sub
-        ' While the current BE code is "***", selecting a navigator page not named "PS" launches
+        ' While the current BE code is "***", selecting a navigator page other than the PS module's ("modPS") launches
         ' "CD" with no arguments.
-        If Context.velvatixContext.CurrentBECode = "***" AndAlso Not Navigator.SelectedPage.Name = "PS" Then LaunchCmd("CD", Nothing)
+        If Context.velvatixContext.CurrentBECode = "***" AndAlso Not Navigator.SelectedPage.Name = "modPS" Then LaunchCmd("CD", Nothing)
     End Sub
 
     ''' <summary>
