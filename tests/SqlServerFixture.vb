@@ -30,6 +30,9 @@ Public Class SqlServerFixture
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The screens the tests left behind are finalized while the server still answers them.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         If Not _server.HasExited Then _server.Kill()
         _server.WaitForExit()
         File.Delete(_file)
