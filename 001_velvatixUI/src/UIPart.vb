@@ -238,6 +238,7 @@ Partial Public Class UIPart
 
     Private Sub UIPart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Not Me.DesignMode Then
+            ConvertCheckStates(Me)
             HandOnBindingContext(Me)
             Me.btnFirst.Image = Helper.SatResourceProxy.ResImg("btnFirst")
             Me.btnLast.Image = Helper.SatResourceProxy.ResImg("btnLast")
@@ -265,6 +266,21 @@ Partial Public Class UIPart
         For Each child As Control In parent.Controls
             child.BindingContext = parent.BindingContext
             HandOnBindingContext(child)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A check box may bind its CheckState to a Boolean property: Windows Forms on .NET converts
+    ''' between the two, Mono's binding does not, so both ways are given here to every such box.
+    ''' </summary>
+    Private Shared Sub ConvertCheckStates(ByVal parent As Control)
+        For Each child As Control In parent.Controls
+            Dim b As Binding = child.DataBindings("CheckState")
+            If b IsNot Nothing Then
+                AddHandler b.Format, Sub(s, e) If TypeOf e.Value Is Boolean Then e.Value = If(CBool(e.Value), CheckState.Checked, CheckState.Unchecked)
+                AddHandler b.Parse, Sub(s, e) If TypeOf e.Value Is CheckState Then e.Value = (CType(e.Value, CheckState) = CheckState.Checked)
+            End If
+            ConvertCheckStates(child)
         Next
     End Sub
 

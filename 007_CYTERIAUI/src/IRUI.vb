@@ -19,10 +19,6 @@ Public Class IRUI
 
     Public Sub New(ByVal args As velvatixCmdArgs)
         InitializeComponent()
-        For Each b As Binding In {PickByXDateCheckBox.DataBindings("CheckState"), IsServiceKryptonCheckBox.DataBindings("CheckState")}
-            AddHandler b.Format, AddressOf CheckStateFormat
-            AddHandler b.Parse, AddressOf CheckStateParse
-        Next
         _IR = IR.BlankIR()
         If args Is Nothing OrElse String.IsNullOrEmpty(args.ID) Then Exit Sub
         Try
@@ -30,18 +26,6 @@ Public Class IRUI
         Catch ex As Exception
             SendMsg(String.Format(SatResourceProxy.ResStr("NoSuchItem"), SatResourceProxy.ResStr("IR"), args.ID))
         End Try
-    End Sub
-
-    ''' <summary>
-    ''' The check boxes bind their CheckState to Boolean properties: Windows Forms on .NET converts
-    ''' between the two, Mono's binding does not, so both ways are given here.
-    ''' </summary>
-    Private Sub CheckStateFormat(ByVal sender As Object, ByVal e As ConvertEventArgs)
-        If TypeOf e.Value Is Boolean Then e.Value = If(CBool(e.Value), CheckState.Checked, CheckState.Unchecked)
-    End Sub
-
-    Private Sub CheckStateParse(ByVal sender As Object, ByVal e As ConvertEventArgs)
-        If TypeOf e.Value Is CheckState Then e.Value = (CType(e.Value, CheckState) = CheckState.Checked)
     End Sub
 
     Private Sub IRUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
