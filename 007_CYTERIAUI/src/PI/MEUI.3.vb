@@ -194,6 +194,8 @@ Partial Public Class MEUI
                         Throw New Exception(String.Format(SatResourceProxy.ResStr("FINISHMOVLINE"), cmd))
                     End If
                     Dim newLine As MLine = CType(MlinesBindingSource.AddNew(), MLine)
+                    ' Mono's AddNew stays on the current line (.NET's moves to the new one).
+                    MlinesBindingSource.Position = MlinesBindingSource.IndexOf(newLine)
                     Dim info As MPInfo = MPInfoList.GetMPInfo(_m.MvmntType)
                     ' The new line takes its defaults from the preset for the movement type.
                     info.ApplyPreset(newLine)
