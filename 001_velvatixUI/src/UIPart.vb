@@ -240,6 +240,7 @@ Partial Public Class UIPart
         If Not Me.DesignMode Then
             ConvertCheckStates(Me)
             HandOnBindingContext(Me)
+            ReadBackOnItemChange(Me)
             Me.btnFirst.Image = Helper.SatResourceProxy.ResImg("btnFirst")
             Me.btnLast.Image = Helper.SatResourceProxy.ResImg("btnLast")
             Me.btnNext.Image = Helper.SatResourceProxy.ResImg("btnNext")
@@ -281,6 +282,22 @@ Partial Public Class UIPart
                 AddHandler b.Parse, Sub(s, e) If TypeOf e.Value Is CheckState Then e.Value = (CType(e.Value, CheckState) = CheckState.Checked)
             End If
             ConvertCheckStates(child)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Windows Forms on .NET shows a list's current item anew in every box when the item tells of a
+    ''' change; Mono's currency manager does not, so a box showing a value that another field
+    ''' computes kept its old text, and wrote it back when left: each box bound to a list reads its
+    ''' value again here when an item of that list changes.
+    ''' </summary>
+    Private Shared Sub ReadBackOnItemChange(ByVal parent As Control)
+        For Each child As Control In parent.Controls
+            For Each b As Binding In child.DataBindings
+                Dim list As System.ComponentModel.IBindingList = TryCast(b.DataSource, System.ComponentModel.IBindingList)
+                If list IsNot Nothing Then AddHandler list.ListChanged, Sub(s, e) If e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged AndAlso b.IsBinding Then b.ReadValue()
+            Next
+            ReadBackOnItemChange(child)
         Next
     End Sub
 
