@@ -24,6 +24,16 @@ Namespace ComponentFactory.Krypton.Toolkit
             BackColor = KryptonManager.CurrentGlobalPalette.GetBackColor1(BackStyle, PaletteState.Normal)
         End Sub
 
+        ''' <summary>
+        ''' A bound control added to this container takes the container's binding context, so that its
+        ''' bindings join their data source: Mono hands a context on only when it changes, or to a
+        ''' child already created.
+        ''' </summary>
+        Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            If e.Control.DataBindings.Count > 0 Then e.Control.BindingContext = BindingContext
+        End Sub
+
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
