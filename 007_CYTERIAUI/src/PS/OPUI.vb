@@ -98,11 +98,13 @@ Public Class OPUI
     End Function
 
     ''' <summary>
-    ''' The grid follows the permission list of the object on screen.
+    ''' The grid follows the permission list of the object on screen; its columns are sized to
+    ''' the entries again, which Mono's grid does not do when its list is bound.
     ''' </summary>
     Protected Overrides Sub BindBO()
         OPBindingSource.DataSource = _OP
         OPDListBindingSource.DataSource = _OP.OPDList
+        OPDGridView.AutoResizeColumns()
     End Sub
 
     Protected Overrides Sub FocusFirstKey()
