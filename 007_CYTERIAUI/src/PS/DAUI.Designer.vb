@@ -317,7 +317,7 @@ Partial Class DAUI
         '
         'OgBindingSource
         '
-        Me.OgBindingSource.AllowNew = True
+        Me.OgBindingSource.AllowNew = False
         Me.OgBindingSource.DataMember = "Og"
         Me.OgBindingSource.DataSource = Me.DABindingSource
         '
