@@ -212,6 +212,19 @@ Public Class SQN
 
 #Region " Factory Methods "
 
+    ''' <summary>
+    ''' A sequence of the current business entity and school.
+    ''' </summary>
+    Private Sub New()
+        _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode
+        _schoolID = psmContext.SchoolID
+        _description = String.Empty
+        _mode = String.Empty
+        _format = String.Empty
+        _regClass = String.Empty
+        _psmData = String.Empty
+    End Sub
+
     Public Shared Function BlankSQN() As Object
         Return New SQN()
     End Function
