@@ -20,18 +20,18 @@ Partial Public Class CJDLine
     Private _itemCode As String = String.Empty
     Private _descriptn As String = String.Empty
 #Region " Quan, Price, Net Amount, Tax Amount, Total Amount "
-    Private _quantity As New SmartFloat
-    Friend _price As New SmartFloat
-    Private _value01 As New SmartFloat
-    Private _value02 As New SmartFloat
-    Private _value03 As New SmartFloat
-    Private _value04 As New SmartFloat
-    Private _value05 As New SmartFloat
-    Private _value06 As New SmartFloat
-    Private _value07 As New SmartFloat
-    Private _value08 As New SmartFloat
-    Private _value09 As New SmartFloat
-    Private _value10 As New SmartFloat
+    Private _quantity As New SmartFloat(0D)
+    Friend _price As New SmartFloat(0D)
+    Private _value01 As New SmartFloat(0D)
+    Private _value02 As New SmartFloat(0D)
+    Private _value03 As New SmartFloat(0D)
+    Private _value04 As New SmartFloat(0D)
+    Private _value05 As New SmartFloat(0D)
+    Private _value06 As New SmartFloat(0D)
+    Private _value07 As New SmartFloat(0D)
+    Private _value08 As New SmartFloat(0D)
+    Private _value09 As New SmartFloat(0D)
+    Private _value10 As New SmartFloat(0D)
 #End Region
     Private _analT0 As String = String.Empty
     Private _analT1 As String = String.Empty
@@ -935,11 +935,13 @@ Partial Public Class CJDLine
     Private Sub New(ByVal lineNo As Integer)
         MarkAsChild()
         _lineNo = lineNo
+        AddHandler PropertyChanged, AddressOf CJDLine_PropertyChanged
     End Sub
 
     Private Sub New(ByVal dr As Csla.Data.SafeDataReader)
         MarkAsChild()
         Fetch(dr)
+        AddHandler PropertyChanged, AddressOf CJDLine_PropertyChanged
     End Sub
 
     Private Sub Fetch(ByVal dr As Csla.Data.SafeDataReader)

@@ -55,7 +55,7 @@ Public Class CJInfo
         End Get
     End Property
 
-    Private _period As velvatix.Helper.SmartPeriod
+    Private _period As New velvatix.Helper.SmartPeriod
     Public ReadOnly Property Period() As String
         Get
             Return _period.Text

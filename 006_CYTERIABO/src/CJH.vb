@@ -1084,6 +1084,34 @@ UPDATE psmCJH")
         Return Permission.isPermited(String.Format("{0}.{1}", GetType(CJH).ToString, "Delete".ToUpper))
     End Function
 
+    ''' <summary>
+    ''' A new voucher of the current school and period, entered by the current user (four
+    ''' characters, as ENTRY_BY keeps them).
+    ''' </summary>
+    Private Sub New()
+        _DTB = velvatixContext.CurrentBECode
+        _jrnalType = String.Empty
+        _stcode = String.Empty
+        _period = SmartPeriod.CurrentPeriod
+        _treference = String.Empty
+        _descriptn = String.Empty
+        _status = String.Empty
+        _entryBy = velvatix.Helper.Str.FitRight(velvatixContext.CurrentUserCode, 4, " "c)
+        _printedBy = String.Empty
+        _printDocNumber = String.Empty
+        _analT0 = psmContext.SchoolID
+        _analT1 = String.Empty
+        _analT2 = String.Empty
+        _analT3 = String.Empty
+        _analT4 = String.Empty
+        _analT5 = String.Empty
+        _analT6 = String.Empty
+        _analT7 = String.Empty
+        _analT8 = String.Empty
+        _analT9 = String.Empty
+        _lines = CJDLines.NewCJDLines(Me)
+    End Sub
+
     Public Shared Function BlankCJH()
         Dim rtn As CJH
 
