@@ -251,6 +251,20 @@ Namespace ComponentFactory.Krypton.Toolkit
             button.Image = image
             button.TextImageRelation = TextImageRelation.ImageBeforeText
         End Sub
+
+        ' As on Windows, a press is no click once the focus has left the button before the release
+        ' (an Enter handler that moves the focus on); Mono's button still clicks.
+        Private _pressLost As Boolean
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            _pressLost = Not Focused
+            MyBase.OnMouseUp(e)
+            _pressLost = False
+        End Sub
+
+        Protected Overrides Sub OnClick(e As EventArgs)
+            If Not _pressLost Then MyBase.OnClick(e)
+        End Sub
     End Class
 
     Public Class KryptonCheckButton
