@@ -24,16 +24,6 @@ Namespace ComponentFactory.Krypton.Toolkit
             BackColor = KryptonManager.CurrentGlobalPalette.GetBackColor1(BackStyle, PaletteState.Normal)
         End Sub
 
-        ''' <summary>
-        ''' A bound control added to this container takes the container's binding context, so that its
-        ''' bindings join their data source: Mono hands a context on only when it changes, or to a
-        ''' child already created.
-        ''' </summary>
-        Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
-            MyBase.OnControlAdded(e)
-            If e.Control.DataBindings.Count > 0 Then e.Control.BindingContext = BindingContext
-        End Sub
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
@@ -284,35 +274,12 @@ Namespace ComponentFactory.Krypton.Toolkit
     Public Class KryptonCheckBox
         Inherits CheckBox
 
-        ''' <summary>A check box bound on CheckState to a Boolean: Mono's binding converts through the enum's converter.</summary>
-        Shared Sub New()
-            TypeDescriptor.AddAttributes(GetType(CheckState), New TypeConverterAttribute(GetType(CheckStateConverter)))
-        End Sub
-
         Public Sub New()
             Values = New ContentValues(Me)
             Values.Changed = Sub() KryptonButton.ShowImage(Me, Values.Image)
         End Sub
 
         Public ReadOnly Property Values As ContentValues
-    End Class
-
-    ''' <summary>CheckState from a Boolean, as the .NET binding formats it.</summary>
-    Public Class CheckStateConverter
-        Inherits EnumConverter
-
-        Public Sub New()
-            MyBase.New(GetType(CheckState))
-        End Sub
-
-        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
-            Return sourceType Is GetType(Boolean) OrElse MyBase.CanConvertFrom(context, sourceType)
-        End Function
-
-        Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As Globalization.CultureInfo, value As Object) As Object
-            If TypeOf value Is Boolean Then Return If(CBool(value), CheckState.Checked, CheckState.Unchecked)
-            Return MyBase.ConvertFrom(context, culture, value)
-        End Function
     End Class
 
     Public Class KryptonRadioButton
