@@ -1,5 +1,5 @@
-' The user table entry screen (UTE), opened by its code as the main window opens it, on a user
-' table defined (UTD) against the SQL Server stand-in.
+' The user table screens, opened by their codes as the main window opens them: a table defined on
+' its screen (UTD), and the entries of a table (UTE), against the SQL Server stand-in.
 Imports Xunit
 Imports velvatix.Helper
 Imports velvatix.Security
@@ -71,6 +71,43 @@ Namespace Screens
                 Assert.Equal("Học phí", CType(part.Controls.Find("NAMETextBox", True).Single(), TextBox).Text)
                 Assert.Equal("1500", CType(part.Controls.Find("PRICETextBox", True).Single(), TextBox).Text)
             End Using
+        End Sub
+
+        ''' <summary>What the user types into a box of the UTD screen, written to the definition as leaving the box writes it.</summary>
+        Private Shared Sub Enter(ByVal part As UIPart, ByVal box As String, ByVal text As String)
+            Dim c As Control = part.Controls.Find(box, True).Single()
+            c.Text = text
+            If c.DataBindings.Count > 0 Then c.DataBindings(0).WriteValue()
+        End Sub
+
+        <Fact>
+        Public Sub ATableDefinedOnItsScreenIsSavedWithItsSchemaAndExaminedAgain()
+            Const schema As String = "<UtdSchema><field fieldId=""CODE"" caption=""Mã"" start=""1"" len=""5"" IsPK=""Y""/></UtdSchema>"
+            If TM.UTD.KeyDuplicated("FEES") Then TM.UTD.DeleteUTD("FEES")
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("UTD", Nothing)
+                UI007.Screens.Route(part, "Create")
+                Enter(part, "UtdCodeKryptonTextBox", "FEES")
+                part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+                Enter(part, "DescriptnKryptonTextBox", "Biểu phí")
+                Enter(part, "UtdSchemaKryptonTextBox", schema)
+                Dim allowInsert As CheckBox = CType(part.Controls.Find("AllowInsertKryptonCheckBox", True).Single(), CheckBox)
+                allowInsert.Checked = True
+                allowInsert.DataBindings(0).WriteValue()
+                part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+                Assert.Empty(host.Errors)
+                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+            End Using
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("UTD", Nothing)
+                UI007.Screens.Route(part, "Examine")
+                Enter(part, "UtdCodeKryptonTextBox", "FEES")
+                part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+                Assert.Equal(schema, part.Controls.Find("UtdSchemaKryptonTextBox", True).Single().Text)
+                Assert.True(CType(part.Controls.Find("AllowInsertKryptonCheckBox", True).Single(), CheckBox).Checked)
+                Assert.Empty(host.Errors)
+            End Using
+            Assert.Equal("Biểu phí", TM.UTD.GetUTD("FEES").Descriptn)
         End Sub
 
         <Fact>
