@@ -318,8 +318,7 @@ Partial Class DAUI
         'OgBindingSource
         '
         Me.OgBindingSource.AllowNew = False
-        Me.OgBindingSource.DataMember = "Og"
-        Me.OgBindingSource.DataSource = Me.DABindingSource
+        Me.OgBindingSource.DataSource = GetType(velvatix.Security.PS.DAOG)
         '
         'DAUI
         '
