@@ -117,6 +117,9 @@ Namespace Janus.Windows.GridEX
         ''' </summary>
         Private Sub Restructure()
             _props = If(_list Is Nothing, Nothing, ListBindingHelper.GetListItemProperties(_list))
+            ' A source emptied before its next list (a BindingSource set to Nothing) keeps the
+            ' columns, the selector and the layout, as Janus keeps its root table.
+            If _root IsNot Nothing AndAlso (_props Is Nothing OrElse _props.Count = 0) Then Refetch() : Return
             If _root Is Nothing OrElse Not _root.Columns.Any(Function(c) FindProperty(c) IsNot Nothing) Then
                 RetrieveStructure()
                 Return
