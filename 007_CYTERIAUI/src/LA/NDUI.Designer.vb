@@ -216,7 +216,7 @@ Partial Class NDUI
         'NonValidatedCheckBox
         '
         Me.NonValidatedCheckBox.BackColor = System.Drawing.Color.Transparent
-        Me.NonValidatedCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.NDBindingSource, "NonValidated", True))
+        Me.NonValidatedCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.NDBindingSource, "NonValidated", True))
         resources.ApplyResources(Me.NonValidatedCheckBox, "NonValidatedCheckBox")
         Me.NonValidatedCheckBox.Name = "NonValidatedCheckBox"
         Me.NonValidatedCheckBox.UseVisualStyleBackColor = False
@@ -224,7 +224,7 @@ Partial Class NDUI
         'AmendableCheckBox
         '
         Me.AmendableCheckBox.BackColor = System.Drawing.Color.Transparent
-        Me.AmendableCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.NDBindingSource, "Amendable", True))
+        Me.AmendableCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.NDBindingSource, "Amendable", True))
         resources.ApplyResources(Me.AmendableCheckBox, "AmendableCheckBox")
         Me.AmendableCheckBox.Name = "AmendableCheckBox"
         Me.AmendableCheckBox.UseVisualStyleBackColor = False
