@@ -1156,9 +1156,9 @@ Public Module GridExDecor
                 c.Caption = SatResourceProxy.ResStr(c.Key)
 
                 ' Whatever sits at positions 0 to 2 after the moves above is hidden, together
-                ' with the listed keys. This includes Code, LookUp and Description when they
-                ' exist.
-                If c.Position <= 2 _
+                ' with the listed keys, unless those three are all the list has (a SimpleInfo
+                ' list, whose rows would show no column).
+                If (c.Position <= 2 AndAlso .RootTable.Columns.Count > 3) _
                 Or c.Key = "Status" _
                 Or c.Key = "Suspend" _
                 Or c.Key = "Category" _
