@@ -67,7 +67,7 @@ Public Module velvatixContext
     End Function
 
     Public Function FormatStr_FinanceAmount() As String
-        Return StrUtilities.Nz(Csla.ApplicationContext.LocalContext("BF"), "#,###.00;-#,###.00;-")
+        Return StrUtilities.Nz(Csla.ApplicationContext.LocalContext("BF"), "-#,###.00;#,###.00;-")
     End Function
 
     Public Function DecimalPlaces() As Integer
