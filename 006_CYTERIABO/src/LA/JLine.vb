@@ -2099,7 +2099,7 @@ DELETE FROM SSRFMSC WHERE (SUN_TB = 'ESR') AND (SUN_DB = @SUN_DB) AND ([KEY_FIEL
                                            Treference=<%= _treference %>
                                            Descriptn=<%= _descriptn %>
                                            EntryDate=<%= _entryDate.DBValue %>
-                                           EntryPrd=<%= _entryPrd %>
+                                           EntryPrd=<%= _entryPrd.DBValue %>
                                            DueDate=<%= _dueDate.DBValue %>
                                            AssetInd=<%= _assetInd %>
                                            AssetCode=<%= _assetCode %>
