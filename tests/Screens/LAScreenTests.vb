@@ -63,6 +63,7 @@ Namespace Screens
             Csla.ApplicationContext.GlobalContext("DTB") = Entity
             Csla.ApplicationContext.GlobalContext("LDG") = "A"
             DBO.Install_Entity_DBOs_If_Needed(Entity)
+            CD.SetGlobalParameters(Entity)
             Dim school As GP = CType(GP.BlankGP(), GP)
             school.MySchoolID = "00"
             Csla.ApplicationContext.GlobalContext("SCHOOL") = school
@@ -111,6 +112,9 @@ Namespace Screens
         <InlineData("JD", "JournalType=JD1", "JournalName", "Phiếu chi")>
         <InlineData("JP", "JrnalType=JD1;LineNo=1", "Descriptn", "Chi lương")>
         <InlineData("LIL", "LiCode=LI1;LineNo=1", "AccntCode", "='111'")>
+        <InlineData("ND", "Category=T1", "ShortDesc", "KL")>
+        <InlineData("NA", "AddCode=KH001", "Address1", "12 Lê Lợi")>
+        <InlineData("LI", "LiCode=LI2", "LookUp", "CJH")>
         Public Sub AnEditorCreatesARecordUnderTheKeysTypedAndExaminesItAgain(ByVal code As String, ByVal typed As String, ByVal field As String, ByVal value As String)
             Prerequisites()
             Using host As New ScreenHost
@@ -152,6 +156,31 @@ Namespace Screens
 
         ''' <summary>A journal of two lines posted as JE posts it: a petty cash journal type's goes to ledger C.</summary>
         Private Shared Function PostJournal(ByVal type As String, ByVal amount As Decimal) As Integer
+            Books(type)
+            Dim journal As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ(type)
+            For Each side In {"111:D", "131:C"}
+                Dim line As CYTERIA.BO.LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), CYTERIA.BO.LA.JLine)
+                line.AccntCode = side.Split(":"c)(0)
+                line.Period = SmartPeriod.CurrentPeriod().Text
+                line.TransDate = New SmartDate(Today).Text
+                line.Treference = "PT0001"
+                line.Descriptn = "Thu học phí"
+                line.D_C = side.Split(":"c)(1)
+                If side.EndsWith("D") Then line.Debit = amount Else line.Credit = amount
+            Next
+            Return journal.Post()
+        End Function
+
+        ''' <summary>The accounts 111 and 131, the journal type and the ledger's open periods that a journal posts into.</summary>
+        Private Shared Sub Books(ByVal type As String)
+            ' The current period, which the program reads from the ledger definition at its start.
+            Csla.ApplicationContext.GlobalContext("CP") = String.Format("{0:yyyy}0{0:MM}", Today)
+            If Not CYTERIA.BO.LA.LD.Exists() Then
+                Dim definition As CYTERIA.BO.LA.LD = CYTERIA.BO.LA.LD.NewLD()
+                definition.MaxPeriod = "12"
+                definition.CurrentPeriod = SmartPeriod.CurrentPeriod().Text
+                definition.Save()
+            End If
             For Each code As String In {"111", "131"}
                 If CYTERIA.BO.LA.CA.KeyDuplicated(code) Then Continue For
                 Dim ca As CYTERIA.BO.LA.CA = CYTERIA.BO.LA.CA.NewCA(code)
@@ -166,19 +195,88 @@ Namespace Screens
                 jd.PettyCashJournal = (type = "PC")
                 jd.Save()
             End If
-            Dim journal As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ(type)
+        End Sub
+
+        ''' <summary>A line of the journal on the screen: Create, its boxes typed as a user types them, OK.</summary>
+        Private Shared Sub EnterLine(ByVal part As UIPart, ByVal account As String, ByVal side As String)
+            UI007.Screens.Route(part, "Create")
+            For Each box As String In {"Treference=PT0009", "Period=" & SmartPeriod.CurrentPeriod().Text, "TransDate=" & New SmartDate(Today).Text,
+                                       "Descriptn=Thu học phí", "AccntCode=" & account, "Amount=300000", "DebitCredit=" & side}
+                Type(part, box.Split("="c)(0), box.Split("="c)(1))
+            Next
+            UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnOK"), Control))
+        End Sub
+
+        ''' <summary>The journal that JE starts for the type typed, entered on JED with two balanced lines.</summary>
+        Private Shared Function EnterJournal(ByVal host As ScreenHost) As UIPart
+            Books("PT")
+            Dim entry As UIPart = host.Open("JE", Nothing)
+            Type(entry, "JournalType", "PT")
+            entry.KeyDownHandler(entry, New KeyEventArgs(Keys.F7))
+            Dim part As UIPart = host.Open("JED", host.Launched.Last())
+            EnterLine(part, "111", "D")
+            EnterLine(part, "131", "C")
+            Return part
+        End Function
+
+        <Fact>
+        Public Sub AJournalOfTwoLinesEnteredOnTheScreenIsPostedAndTheQueryListsBoth()
+            Using host As New ScreenHost
+                UI007.Screens.Route(EnterJournal(host), "Post")
+                Assert.Empty(host.Errors)
+                Dim part As UIPart = host.Open("JQ", New velvatixCmdArgs("JQ", CYTERIA.BO.LA.JInfoTable.HighestJournal.ToString))
+                Dim lines As CYTERIA.BO.LA.LQList = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
+                Assert.Equal({"111", "131"}, lines.Select(Function(l As CYTERIA.BO.LA.LQ) l.AccntCode.Trim).ToArray)
+                Assert.Equal({"D", "C"}, lines.Select(Function(l As CYTERIA.BO.LA.LQ) l.D_C).ToArray)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AJournalTransferredOutIsImportedFromItsFileAndPosted()
+            Books("PT")
+            Dim journal As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ("PT")
             For Each side In {"111:D", "131:C"}
                 Dim line As CYTERIA.BO.LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), CYTERIA.BO.LA.JLine)
                 line.AccntCode = side.Split(":"c)(0)
                 line.Period = SmartPeriod.CurrentPeriod().Text
                 line.TransDate = New SmartDate(Today).Text
-                line.Treference = "PT0001"
-                line.Descriptn = "Thu học phí"
+                line.Treference = "PT0010"
                 line.D_C = side.Split(":"c)(1)
-                If side.EndsWith("D") Then line.Debit = amount Else line.Credit = amount
+                line.Amount = "80000"
             Next
-            Return journal.Post()
-        End Function
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "LAScreenTests.JI.xml")
+            journal.Export(file)
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("JI", Nothing)
+                UI007.SelectorTests.WhenOpen(Of CYTERIA.UI.AskDataSource)(
+                    Sub(dlg)
+                        CType(dlg.Controls.Find("txtImportFile", True).Single(), TextBox).Text = file
+                        CType(dlg.Controls.Find("btnReadFile", True).Single(), Button).PerformClick()
+                    End Sub, Sub() UI007.Screens.Route(part, "Import"))
+                Assert.Equal(2, CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.JI).Count)
+                UI007.Screens.Route(part, "Post")
+                Assert.Empty(host.Errors)
+                Dim posted As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.GetJ(CYTERIA.BO.LA.JInfoTable.HighestJournal, "A"c)
+                Assert.Equal({"PT0010", "PT0010"}, posted.Lines.Select(Function(l As CYTERIA.BO.LA.JLine) l.Treference.Trim).ToArray)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AHeldJournalIsListedOpenedAgainWithItsLinesAndPosted()
+            Using host As New ScreenHost
+                UI007.Screens.Route(EnterJournal(host), "Hold")
+                Dim list As UIPart = host.Open("JH", Nothing)
+                list.RefreshUIPart()
+                UI007.Screens.Route(list, "Amend")
+                Dim part As UIPart = host.Open("JEHOLD", host.Launched.Last())
+                Assert.Equal(2, CType(UI007.Screens.Member(part, "_journal"), CYTERIA.BO.LA.J).Lines.Count)
+                UI007.Screens.Route(part, "Post")
+                list = host.Open("JH", Nothing)
+                list.RefreshUIPart()
+                Assert.Empty(CType(UI007.Screens.Member(list, "_List"), CYTERIA.BO.LA.JInfoList))
+                Assert.Equal(2, CYTERIA.BO.LA.J.GetJ(CYTERIA.BO.LA.JInfoTable.HighestJournal, "A"c).Lines.Count)
+            End Using
+        End Sub
 
         <Fact>
         Public Sub TheJournalQueryListsTheLinesOfTheJournalDrilledToAndStepsToTheNext()

@@ -26,6 +26,20 @@ Namespace UI007
             cmsGridEx.ResetLayout(view)
             Assert.ThrowsAny(Of IO.IOException)(Sub() menu.LoadLayout(view))
         End Sub
+
+        <Fact>
+        Public Sub AnInfoGridHidesCodeLookUpAndDescriptionOnlyBesideOtherColumns()
+            Dim codes As New GridEX With {.DataSource = New List(Of SimpleInfo) From {New SimpleInfo With {._Code = "1"}}}
+            codes.RetrieveStructure()
+            GridExDecor.DecorateInfoGrid(codes)
+            Assert.True(codes.RootTable.Columns("Code").Visible)
+
+            Dim picks As New GridEX With {.DataSource = New List(Of SelectorTests.Pick) From {New SelectorTests.Pick("1")}}
+            picks.RetrieveStructure()
+            GridExDecor.DecorateInfoGrid(picks)
+            Assert.False(picks.RootTable.Columns("Code").Visible)
+            Assert.True(picks.RootTable.Columns("Name").Visible)
+        End Sub
     End Class
 
     <Collection("SqlServer")>

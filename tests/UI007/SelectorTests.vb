@@ -31,7 +31,7 @@ Namespace UI007
         End Function
 
         ''' <summary>Runs act on the dialog of type T that show opens, once it is up.</summary>
-        Private Shared Sub WhenOpen(Of T As Form)(ByVal act As Action(Of T), ByVal show As Action)
+        Friend Shared Sub WhenOpen(Of T As Form)(ByVal act As Action(Of T), ByVal show As Action)
             Dim tick As New Timer With {.Interval = 100}
             AddHandler tick.Tick, Sub()
                                       Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
