@@ -133,6 +133,25 @@ Namespace Screens
         End Sub
 
         <Fact>
+        Public Sub AnAccountIsMadeWithItsTypeAndBalanceAndExaminedAgain()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("CA", Nothing)
+                Run(part, "Create", "AccntCode=112")
+                For Each box As String In {"AccntName=Tiền gửi", "AccntType=B", "BalnceOpn=O"}
+                    Type(part, box.Split("="c)(0), box.Split("="c)(1))
+                Next
+                part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+                Assert.Empty(host.Errors)
+            End Using
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("CA", Nothing)
+                Run(part, "Examine", "AccntCode=112")
+                Assert.Equal("Tiền gửi", CType(UI007.Screens.Member(part, "AccntNameTextBox"), TextBox).Text)
+                Assert.Equal("B", CType(UI007.Screens.Member(part, "AccntTypeTextBox"), TextBox).Text)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub TheAnalysisCodeAndTheInterfaceLineOpenOnTheIdsTheirCallersSend()
             Prerequisites()
             If Not CYTERIA.BO.LA.NC.Exists("T0", "S02") Then
