@@ -822,6 +822,13 @@ Namespace Janus.Windows.GridEX
             If IsCurrentCellDirty AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell Then CommitEdit(DataGridViewDataErrorContexts.Commit)
         End Sub
 
+        ' The focus going to the cell's editor stays inside the grid: no Enter, as on Windows
+        ' (Mono raises it again, and a screen that moves to a cell on Enter lost the edit).
+        Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+            If IsCurrentCellInEditMode Then Return
+            MyBase.OnEnter(e)
+        End Sub
+
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             e.ThrowException = False
             If e.Exception IsNot Nothing Then OnError(e.Exception)
