@@ -80,16 +80,21 @@ Namespace Jobs.Cash
             Return host.Launched.Last
         End Function
 
-        ''' <summary>CED: one line of the fee entered in the grid's new row, then the command of the action bar.</summary>
+        ''' <summary>CED: one line of the fee typed into the grid's new row, then the command of the action bar.</summary>
         Private Shared Function Enter(ByVal host As ScreenHost, ByVal args As velvatixCmdArgs, ByVal quantity As Decimal, ByVal cmd As String) As CJH
             Dim part As UIPart = host.Open("CED", args)
-            Dim journal As CJH = CType(UI007.Screens.Member(part, "_CJ"), CJH)
-            Dim line As CJDLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), CJDLine)
-            line.ItemCode = "HP01"
-            line.Quantity = quantity
+            UI007.Screens.Route(part, "Amend")
+            Dim grid As DataGridView = CType(UI007.Screens.Member(part, "GridEX1"), DataGridView)
+            For Each cell As String In {"ItemCode=HP01", "Quantity=" & quantity}
+                grid.CurrentCell = grid.Rows(0).Cells(cell.Split("="c)(0))
+                Assert.True(grid.BeginEdit(True))
+                grid.EditingControl.Text = cell.Split("="c)(1)
+                Assert.True(grid.EndEdit())
+                Application.DoEvents()
+            Next
             UI007.Screens.Route(part, cmd)
             Assert.Empty(host.Errors)
-            Return journal
+            Return CType(UI007.Screens.Member(part, "_CJ"), CJH)
         End Function
 
         <Fact>
