@@ -113,11 +113,12 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>
         ''' Reads the item properties again. The columns are built anew when none of them is bound to
-        ''' one of these properties (a first binding, or items of another kind); otherwise they stay.
+        ''' one of these properties (a first binding, or items of another kind); otherwise, and while
+        ''' the source has no items' properties at all (its list let go before the next), they stay.
         ''' </summary>
         Private Sub Restructure()
             _props = If(_list Is Nothing, Nothing, ListBindingHelper.GetListItemProperties(_list))
-            If _root Is Nothing OrElse Not _root.Columns.Any(Function(c) FindProperty(c) IsNot Nothing) Then
+            If _root Is Nothing OrElse (_props IsNot Nothing AndAlso _props.Count > 0 AndAlso Not _root.Columns.Any(Function(c) FindProperty(c) IsNot Nothing)) Then
                 RetrieveStructure()
                 Return
             End If
