@@ -73,7 +73,8 @@ Namespace ComponentFactory.Krypton.Toolkit
         End Property
 
         Public Property ToolTipImage As Image
-        Public Property UniqueName As String
+        ''' <summary>Each button is told apart by this name, unique until the designer names it.</summary>
+        Public Property UniqueName As String = Guid.NewGuid().ToString("N")
         Public Property Type As PaletteButtonSpecStyle
         Public Property Style As PaletteButtonStyle
         Public Property Edge As PaletteRelativeEdgeAlign
