@@ -256,7 +256,6 @@ Partial Public Class MEGRUI
                     Cursor = Cursors.Arrow
                 Case "Hold"
                     Cursor = Cursors.WaitCursor
-                    _m.Hold()
                     SendMsg(SatResourceProxy.ResStr("BHELD"), _m.Hold())
                     Me.Close()
                     Cursor = Cursors.Arrow
