@@ -22,7 +22,8 @@ Namespace Janus.Windows.GridEX
                             New XAttribute("Caption", c.Caption), New XAttribute("Width", c.Width),
                             New XAttribute("Visible", c.Visible), New XAttribute("FormatString", c.FormatString),
                             New XAttribute("TotalFormatString", c.TotalFormatString), New XAttribute("TextAlignment", c.TextAlignment),
-                            New XAttribute("AggregateFunction", c.AggregateFunction), New XAttribute("EditType", c.EditType)))))
+                            New XAttribute("AggregateFunction", c.AggregateFunction), New XAttribute("EditType", c.EditType),
+                            New XAttribute("ActAsSelector", c.ActAsSelector)))))
             End If
             Return New XElement("GridEXLayoutData", root,
                                 New XElement("TotalRow", grid.TotalRow),
@@ -54,6 +55,7 @@ Namespace Janus.Windows.GridEX
                 c.TextAlignment = CType([Enum].Parse(GetType(TextAlignment), CStr(ce.Attribute("TextAlignment"))), TextAlignment)
                 c.AggregateFunction = CType([Enum].Parse(GetType(AggregateFunction), CStr(ce.Attribute("AggregateFunction"))), AggregateFunction)
                 c.EditType = CType([Enum].Parse(GetType(EditType), CStr(ce.Attribute("EditType"))), EditType)
+                c.ActAsSelector = If(CType(ce.Attribute("ActAsSelector"), Boolean?), c.ActAsSelector)
                 c.Position = position
                 position += 1
             Next
