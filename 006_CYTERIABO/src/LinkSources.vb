@@ -102,6 +102,9 @@ Public Module LinkSources
                     Dim myLinkSource = SCInfoList.GetSCInfoList
                     If ForcedGetList Then myLinkSource.InvalidateCache()
                     linksource = SCInfoList.GetSCInfoList
+                Case "CL"
+                    If ForcedGetList Then CLInfoList.InvalidateCache()
+                    linksource = CLInfoList.GetCLInfoList
                 Case "CN"
                     Dim myLinkSource = CYTERIA.BO.LA.CNInfoList.GetCNInfoList
                     If ForcedGetList Then myLinkSource.InvalidateCache()
