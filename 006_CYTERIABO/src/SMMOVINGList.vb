@@ -159,12 +159,12 @@ Public Class SMMOVINGList
 
     ''' <summary>
     ''' ApplyEdit commits open edit levels first, since CSLA refuses to save a list that is still
-    ''' being edited. zPostOption is not used. The list returned by Save is the saved copy, not this
-    ''' instance.
+    ''' being edited. zPostOption is not used. Callers get the number of movements saved, as the
+    ''' sheets count what they post.
     ''' </summary>
     Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements IQueryWorkSheet.PostRevision
         ApplyEdit()
-        Return Save()
+        Return Save().Count
     End Function
 
     Public Sub UnlockAll() Implements IQueryWorkSheet.UnlockAll

@@ -194,13 +194,13 @@ Public Class STList
     End Function
 
     ''' <summary>
-    ''' NewSTList checks create permission, so posting also needs it. The list returned by Save is
-    ''' what callers get back.
+    ''' NewSTList checks create permission, so posting also needs it. Callers get the number of
+    ''' students saved, as the sheets count what they post.
     ''' </summary>
     Public Function PostRevision(Optional ByVal zPostOption As Boolean = False) As Object Implements IQueryWorkSheet.PostRevision
         Dim postedList As STList = NewSTList()
         postedList = Save()
-        Return postedList
+        Return postedList.Count
 
 
     End Function
