@@ -346,7 +346,8 @@ Public Class OD
         velvatix.Helper.Str.Fill(_data, 1, 6, STR_ODN & _userId, " "c)
         TableSchema.SetSubData(RES_SchemaOD, "_name", _name, _data)
         TableSchema.SetSubData(RES_SchemaOD, "_roleId", Me._roleId, _data)
-        TableSchema.SetSubData(RES_SchemaOD, "_password", velvatix.Helper.StrUtilities.Hash(Me._password), _data)
+        ' A fetched user holds no password, so an amend keeps the stored one unless a new one is given.
+        If Me.IsNew OrElse Me._password.Length > 0 Then TableSchema.SetSubData(RES_SchemaOD, "_password", velvatix.Helper.StrUtilities.Hash(Me._password), _data)
         TableSchema.SetSubData(RES_SchemaOD, "_transDrv", Me._transDrv, _data)
         TableSchema.SetSubData(RES_SchemaOD, "_printDrv", Me._printDrv, _data)
         TableSchema.SetSubData(RES_SchemaOD, "_workDrv", Me._workDrv, _data)
