@@ -113,7 +113,8 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>
         ''' Reads the item properties again. The columns are built anew when none of them is bound to
-        ''' one of these properties (a first binding, or items of another kind); otherwise they stay.
+        ''' one of these properties (a first binding, or items of another kind); otherwise, and while
+        ''' the source has no items' properties at all (its list let go before the next), they stay.
         ''' </summary>
         Private Sub Restructure()
             _props = If(_list Is Nothing, Nothing, ListBindingHelper.GetListItemProperties(_list))
