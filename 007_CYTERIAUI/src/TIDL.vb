@@ -76,8 +76,8 @@ Partial Public Class TIDL(Of T As Csla.BusinessBase(Of T))
     Private Sub CloseMe()
 
 
-        Me.DestroyHandle()
         Me.Close()
+        Me.DestroyHandle()
 
     End Sub
 
