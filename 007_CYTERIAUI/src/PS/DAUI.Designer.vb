@@ -317,9 +317,8 @@ Partial Class DAUI
         '
         'OgBindingSource
         '
-        Me.OgBindingSource.AllowNew = True
-        Me.OgBindingSource.DataMember = "Og"
-        Me.OgBindingSource.DataSource = Me.DABindingSource
+        Me.OgBindingSource.AllowNew = False
+        Me.OgBindingSource.DataSource = GetType(velvatix.Security.PS.DAOG)
         '
         'DAUI
         '
