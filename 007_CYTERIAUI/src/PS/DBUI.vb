@@ -44,8 +44,7 @@ Public Class DBUI
             End If
         Else
             Execute(cmd)
-            ' Only Create, Delete and Copy clear the DBInfoList cache; a save through the
-            ' DataAccept branch does not.
+            ' Create, Delete and Copy clear the DBInfoList cache here; a save clears it in SaveDB.
             substate = cmd = "Create" Or cmd = "Delete" Or cmd = "Copy"
             If (substate) Then
                 ' invalidate caches...
@@ -146,6 +145,8 @@ Public Class DBUI
             ' ApplyEdit commits the bound edits before Save; CancelEdit reverts them instead.
             Me._DB.ApplyEdit()
             Me._DB.Save()
+            ' DB.Save reads the entities before it writes, so they are read again after it.
+            CYTERIA.BO.PS.DBInfoList.InvalidateCache()
             bSuccess = True
             ' Rebinding is skipped if Save throws, so the form keeps the unsaved object.
             Me.BindBO()
