@@ -37,7 +37,7 @@ Namespace Screens
         End Sub
 
         ''' <summary>Boxes typed as "Name=value;Name=value", each written to the object as leaving the box writes it.</summary>
-        Private Shared Sub Type(ByVal part As UIPart, ByVal typed As String)
+        Friend Shared Sub Type(ByVal part As UIPart, ByVal typed As String)
             For Each pair As String In typed.Split(";"c)
                 Dim tb As TextBox = Box(part, pair.Split("="c)(0))
                 tb.Text = pair.Split("="c)(1)
@@ -45,12 +45,12 @@ Namespace Screens
             Next
         End Sub
 
-        Private Shared Function Box(ByVal part As UIPart, ByVal name As String) As TextBox
+        Friend Shared Function Box(ByVal part As UIPart, ByVal name As String) As TextBox
             Return CType(UI007.Screens.Member(part, name & "TextBox"), TextBox)
         End Function
 
         ''' <summary>A command of the action bar, its keys typed, then the data typed, each confirmed with F7.</summary>
-        Private Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal keys As String, Optional ByVal data As String = "")
+        Friend Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal keys As String, Optional ByVal data As String = "")
             UI007.Screens.Route(part, cmd)
             Type(part, keys)
             part.KeyDownHandler(part, New KeyEventArgs(Windows.Forms.Keys.F7))
