@@ -1,6 +1,6 @@
 ' The screens that UIPartFactory opens and no first-commit file held, outside the ledger (SY, ST,
-' RD, OP, ITV, IR, ME), opened by their codes in a host as the main window opens them, against the
-' SQL Server stand-in.
+' RD, OP, ITV, IR, ME), and the school's editors SC, CL and SQ, opened by their codes in a host as
+' the main window opens them, against the SQL Server stand-in.
 Imports Xunit
 Imports velvatix.Helper
 Imports velvatix.Security
@@ -65,6 +65,9 @@ Namespace Screens
         <InlineData("RD", "ReportDefinition=PHIEUNK", "Descriptn=Phiếu nhập kho;LayoutType=ML", "LayoutType", "ML")>
         <InlineData("OP", "RoleId=KT;Dtb=OTH", "DefaultPermission=N", "DefaultPermission", "N")>
         <InlineData("IR", "ItemCode=VPP01", "Descriptn=Vở học sinh;UnitStock=QUYEN", "UnitStock", "QUYEN")>
+        <InlineData("SC", "SchoolID=03", "Descriptn=Trường Tây Lộc;Address=5 Lê Duẩn", "Address", "5 Lê Duẩn")>
+        <InlineData("CL", "ClassID=2B", "Descriptn=Lớp 2B;SchoolID=03;TeacherID=GV02", "TeacherID", "GV02")>
+        <InlineData("SQ", "Code=BL", "Description=Biên lai;Format=BL{0:0000};Mode=A", "Format", "BL{0:0000}")>
         Public Sub AnEditorCreatesARecordUnderTheKeysTypedAndExaminesItAgain(ByVal code As String, ByVal keys As String, ByVal data As String, ByVal field As String, ByVal value As String)
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open(code, Nothing)

@@ -7,6 +7,8 @@ Namespace UI007
 
         <Fact>
         Public Sub ACodeOpensItsScreenInAnyCaseAndAnUnknownCodeOpensNone()
+            ' The school that the start reads from the general parameters (SQ's new sequence takes it).
+            Csla.ApplicationContext.GlobalContext("SCHOOL") = CYTERIA.BO.GP.BlankGP()
             Assert.IsType(Of CDUI)(UIPartFactory.GetPart("cd", Nothing))
             Assert.IsType(Of CPUI)(UIPartFactory.GetPart("Cp", Nothing))
             Assert.IsType(Of SQNUI)(UIPartFactory.GetPart("SQ", Nothing))
