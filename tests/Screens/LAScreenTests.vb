@@ -23,7 +23,10 @@ Namespace Screens
             part.WireUpTo(Me)
             part.Dock = DockStyle.Fill
             Size = New Size(1000, 700)
-            Controls.Clear()
+            ' The screen opened before goes as the main window's closed pages go, not left to the finalizer.
+            For Each before As Control In Controls.Cast(Of Control)().ToList()
+                before.Dispose()
+            Next
             Controls.Add(part)
             Show()
             Application.DoEvents()
