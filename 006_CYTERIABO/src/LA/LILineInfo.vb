@@ -465,6 +465,15 @@ Namespace LA
             End Get
         End Property
 
+        ''' <summary>
+        ''' The journal type mapping under the name that an "=" expression for it is read by.
+        ''' </summary>
+        Public ReadOnly Property JrnalType() As String
+            Get
+                Return _jrnalType
+            End Get
+        End Property
+
         Private _jrnalSrce As String = String.Empty
 
         Public ReadOnly Property JrnalSrce() As String
