@@ -283,6 +283,85 @@ Namespace Screens
             End Using
         End Sub
 
+        ''' <summary>A receipt of two months' fee, posted, whose journal settings name the accounting rule LIC.</summary>
+        Private Shared Function PostReceipt() As CJH
+            If Not SQN.Exists("PT") Then
+                Dim sequence As SQN = SQN.NewSQN("PT")
+                sequence.Description = "Số phiếu thu"
+                sequence.Format = "PT{0:00000}"
+                sequence.Save()
+            End If
+            If Not JS.Exists("PT") Then
+                Dim type As JS = JS.NewJS("PT")
+                type.JournalName = "Phiếu thu học phí"
+                type.SequenceCode = "PT"
+                type.GlInterface = "LIC"
+                type.Save()
+            End If
+            If Not ST.Exists("HS0201") Then
+                Dim pupil As ST = ST.NewST("HS0201")
+                pupil.StudentName = "Trần Thị"
+                pupil.StudentFirstName = "Mai"
+                pupil.Save()
+            End If
+            If Not PB.IR.Exists("HP01") Then
+                Dim fee As PB.IR = PB.IR.NewIR("HP01")
+                fee.Descriptn = "Học phí tháng"
+                fee.BasePrice1 = 450000D
+                fee.Save()
+            End If
+            JSInfoList.InvalidateCache()
+            STInfoList.InvalidateCache()
+            SQNInfoList.InvalidateCache()
+            PB.IRInfoList.InvalidateCache()
+            Dim receipt As CJH = CJH.NewCJH()
+            receipt.JrnalType = "PT"
+            receipt.Stcode = "HS0201"
+            receipt.Treference = "PT" & receipt.GetHashCode().ToString("00000000").Substring(0, 6)
+            receipt.TransDate = New SmartDate(Today).Text
+            Dim line As CJDLine = CType(CType(receipt.Lines, System.ComponentModel.IBindingList).AddNew(), CJDLine)
+            line.ItemCode = "HP01"
+            line.Quantity = 2D
+            Return receipt.Post()
+        End Function
+
+        <Fact>
+        Public Sub AReceiptIsPostedToTheLedgerByItsAccountingRuleAndLeavesTheInterface()
+            Books("PT")
+            If Not CYTERIA.BO.LA.LI.Exists("LIC") Then
+                Dim li As CYTERIA.BO.LA.LI = CYTERIA.BO.LA.LI.NewLI("LIC")
+                li.LookUp = "CJH"
+                li.Save()
+                CYTERIA.BO.LA.LIInfoList.InvalidateCache()
+                For Each side In {"1:111:D", "2:131:C"}
+                    Dim rule As CYTERIA.BO.LA.LILine = CYTERIA.BO.LA.LILine.NewLILine("LIC", side.Split(":"c)(0))
+                    rule.JrnalType = "='PT'"
+                    rule.Period = "CJH\PERIOD"
+                    rule.TransDate = "CJH\TRANS_DATE"
+                    rule.Treference = "CJH\TREFERENCE"
+                    rule.Descriptn = "='Thu học phí'"
+                    rule.AccntCode = "='" & side.Split(":"c)(1) & "'"
+                    rule.Amount = "CJH\CJD\VALUE_04"
+                    rule.D_C = "='" & side.Split(":"c)(2) & "'"
+                    rule.Save()
+                Next
+            End If
+            Dim receipt As CJH = PostReceipt()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("CJ2LA", Nothing)
+                part.RefreshUIPart()
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                grid.Row = CType(UI007.Screens.Member(part, "_List"), CJInfoList).Cast(Of CJInfo).ToList.FindIndex(Function(i) i.JrnalNo = receipt.JrnalNo)
+                UI007.SelectorTests.WhenOpen(Of CYTERIA.UI.ListSelector)(Sub(dlg) CType(dlg.Controls.Find("btnOK", True).Single(), Button).PerformClick(),
+                                                                        Sub() UI007.Screens.Route(part, "Post"))
+                Assert.Empty(host.Errors)
+                Dim posted As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.GetJ(CYTERIA.BO.LA.JInfoTable.HighestJournal, "A"c)
+                Assert.Equal({"111", "131"}, posted.Lines.Select(Function(l As CYTERIA.BO.LA.JLine) l.AccntCode.Trim).ToArray)
+                Assert.Equal(900000D, posted.Lines(0).Debit)
+                Assert.DoesNotContain(CType(UI007.Screens.Member(part, "_List"), CJInfoList).Cast(Of CJInfo), Function(i) i.JrnalNo = receipt.JrnalNo)
+            End Using
+        End Sub
+
         <Fact>
         Public Sub AHeldJournalIsListedOpenedAgainWithItsLinesAndPosted()
             Using host As New ScreenHost
