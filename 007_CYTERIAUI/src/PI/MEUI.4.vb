@@ -161,6 +161,8 @@ Namespace PI
         End Sub
 
         Private Sub MlinesBindingSource_PositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MlinesBindingSource.PositionChanged
+            ' Mono passes through position -1 when the lines are bound, where there is no current line.
+            If MlinesBindingSource.Position < 0 Then Exit Sub
             Try
                 Me.RefreshUIPart()
             Catch ex As Exception
