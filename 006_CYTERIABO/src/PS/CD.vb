@@ -18,6 +18,10 @@ Public NotInheritable Class CD
         End If
         DBO.Install_Entity_DBOs_If_Needed(info.Code)
         SetGlobalParameters(info.Code)
+        ' The entity's ledger definition gives its number of periods (MNP) and, unless the period
+        ' follows today (AUTOPERIOD), its current period: the start read them before any entity.
+        Dim period As SmartPeriod = LA.LDInfo.CurrentPeriod()
+        If Not period.IsEmpty AndAlso Not "1".Equals(Csla.ApplicationContext.LocalContext("AUTOPERIOD")) Then Csla.ApplicationContext.GlobalContext("CP") = period.toSunPeriod.ToString
     End Sub
 
     ''' <summary>
