@@ -118,10 +118,7 @@ Namespace Janus.Windows.GridEX
         ''' </summary>
         Private Sub Restructure()
             _props = If(_list Is Nothing, Nothing, ListBindingHelper.GetListItemProperties(_list))
-            ' A source emptied before its next list (a BindingSource set to Nothing) keeps the
-            ' columns, the selector and the layout, as Janus keeps its root table.
-            If _root IsNot Nothing AndAlso (_props Is Nothing OrElse _props.Count = 0) Then Refetch() : Return
-            If _root Is Nothing OrElse Not _root.Columns.Any(Function(c) FindProperty(c) IsNot Nothing) Then
+            If _root Is Nothing OrElse (_props IsNot Nothing AndAlso _props.Count > 0 AndAlso Not _root.Columns.Any(Function(c) FindProperty(c) IsNot Nothing)) Then
                 RetrieveStructure()
                 Return
             End If
@@ -824,6 +821,13 @@ Namespace Janus.Windows.GridEX
         Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
             MyBase.OnCurrentCellDirtyStateChanged(e)
             If IsCurrentCellDirty AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell Then CommitEdit(DataGridViewDataErrorContexts.Commit)
+        End Sub
+
+        ' The focus going to the cell's editor stays inside the grid: no Enter, as on Windows
+        ' (Mono raises it again, and a screen that moves to a cell on Enter lost the edit).
+        Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+            If IsCurrentCellInEditMode Then Return
+            MyBase.OnEnter(e)
         End Sub
 
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)

@@ -55,7 +55,7 @@ Namespace Janus.Windows.GridEX
                 c.TextAlignment = CType([Enum].Parse(GetType(TextAlignment), CStr(ce.Attribute("TextAlignment"))), TextAlignment)
                 c.AggregateFunction = CType([Enum].Parse(GetType(AggregateFunction), CStr(ce.Attribute("AggregateFunction"))), AggregateFunction)
                 c.EditType = CType([Enum].Parse(GetType(EditType), CStr(ce.Attribute("EditType"))), EditType)
-                c.ActAsSelector = If(CType(ce.Attribute("ActAsSelector"), Boolean?), c.ActAsSelector)
+                If ce.Attribute("ActAsSelector") IsNot Nothing Then c.ActAsSelector = CBool(ce.Attribute("ActAsSelector"))
                 c.Position = position
                 position += 1
             Next
