@@ -1,6 +1,6 @@
 ' The screens that UIPartFactory opens and no first-commit file held, outside the ledger (SY, ST,
-' RD, OP, ITV, IR, ME), opened by their codes in a host as the main window opens them, against the
-' SQL Server stand-in.
+' RD, OP, ITV, IR, ME), and the school's editors SC, CL and SQ, opened by their codes in a host as
+' the main window opens them, against the SQL Server stand-in.
 Imports Xunit
 Imports velvatix.Helper
 Imports velvatix.Security
@@ -37,7 +37,7 @@ Namespace Screens
         End Sub
 
         ''' <summary>Boxes typed as "Name=value;Name=value", each written to the object as leaving the box writes it.</summary>
-        Private Shared Sub Type(ByVal part As UIPart, ByVal typed As String)
+        Friend Shared Sub Type(ByVal part As UIPart, ByVal typed As String)
             For Each pair As String In typed.Split(";"c)
                 Dim tb As TextBox = Box(part, pair.Split("="c)(0))
                 tb.Text = pair.Split("="c)(1)
@@ -45,12 +45,12 @@ Namespace Screens
             Next
         End Sub
 
-        Private Shared Function Box(ByVal part As UIPart, ByVal name As String) As TextBox
+        Friend Shared Function Box(ByVal part As UIPart, ByVal name As String) As TextBox
             Return CType(UI007.Screens.Member(part, name & "TextBox"), TextBox)
         End Function
 
         ''' <summary>A command of the action bar, its keys typed, then the data typed, each confirmed with F7.</summary>
-        Private Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal keys As String, Optional ByVal data As String = "")
+        Friend Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal keys As String, Optional ByVal data As String = "")
             UI007.Screens.Route(part, cmd)
             Type(part, keys)
             part.KeyDownHandler(part, New KeyEventArgs(Windows.Forms.Keys.F7))
@@ -65,6 +65,9 @@ Namespace Screens
         <InlineData("RD", "ReportDefinition=PHIEUNK", "Descriptn=Phiếu nhập kho;LayoutType=ML", "LayoutType", "ML")>
         <InlineData("OP", "RoleId=KT;Dtb=OTH", "DefaultPermission=N", "DefaultPermission", "N")>
         <InlineData("IR", "ItemCode=VPP01", "Descriptn=Vở học sinh;UnitStock=QUYEN", "UnitStock", "QUYEN")>
+        <InlineData("SC", "SchoolID=03", "Descriptn=Trường Tây Lộc;Address=5 Lê Duẩn", "Address", "5 Lê Duẩn")>
+        <InlineData("CL", "ClassID=2B", "Descriptn=Lớp 2B;SchoolID=03;TeacherID=GV02", "TeacherID", "GV02")>
+        <InlineData("SQ", "Code=BL", "Description=Biên lai;Format=BL{0:0000};Mode=A", "Format", "BL{0:0000}")>
         Public Sub AnEditorCreatesARecordUnderTheKeysTypedAndExaminesItAgain(ByVal code As String, ByVal keys As String, ByVal data As String, ByVal field As String, ByVal value As String)
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open(code, Nothing)
