@@ -2,10 +2,10 @@ Imports velvatix.Helper
 
 Namespace LA
 <System.Serializable()> Public Class Cummulator
-    Private _sumDebitAmount As SmartFloat
-    Private _sumCreditAmount As SmartFloat
-    Private _sumDebitOtherAmt As SmartFloat
-    Private _sumCreditOtherAmt As SmartFloat
+    Private _sumDebitAmount As New SmartFloat(0D)
+    Private _sumCreditAmount As New SmartFloat(0D)
+    Private _sumDebitOtherAmt As New SmartFloat(0D)
+    Private _sumCreditOtherAmt As New SmartFloat(0D)
 
     ReadOnly Property SumDebitAmount() As String
         Get
