@@ -295,6 +295,26 @@ Public Class PDX
 
 #Region " Factory Methods "
 
+    ''' <summary>
+    ''' A new slip of the current business entity, entered by the current user.
+    ''' </summary>
+    Private Sub New()
+        _DTB = velvatixContext.CurrentBECode
+        _pdxNo = String.Empty
+        _schoolID = String.Empty
+        _stcode = String.Empty
+        _title = String.Empty
+        _descriptn = String.Empty
+        _entry = velvatixContext.CurrentUserCode
+        _status = PDXStatus.Create
+        _aprroved = String.Empty
+        _apprComments = String.Empty
+        _reference = String.Empty
+        _serviceType = String.Empty
+        _schoolYear = String.Empty
+        _pdxType = String.Empty
+    End Sub
+
     Public Shared Function BlankPDX() As PDX
         Return New PDX()
     End Function
