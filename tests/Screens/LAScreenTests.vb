@@ -17,9 +17,11 @@ Namespace Screens
         Public ReadOnly Launched As New List(Of velvatixCmdArgs)
         Public ReadOnly Messages As New List(Of String)
         Public ReadOnly Errors As New List(Of Exception)
+        Private ReadOnly _parts As New List(Of UIPart)
 
         Public Function Open(ByVal code As String, ByVal args As velvatixCmdArgs) As UIPart
             Dim part As UIPart = CYTERIA.UI.UIPartFactory.GetPart(code, args)
+            _parts.Add(part)
             part.WireUpTo(Me)
             part.Dock = DockStyle.Fill
             Size = New Size(1000, 700)
@@ -46,6 +48,12 @@ Namespace Screens
         End Sub
 
         Public Sub PartContextMenu() Implements IPartHost.PartContextMenu
+        End Sub
+
+        ''' <summary>Every screen opened goes with the host, as one left to Mono's finalizer ends the run.</summary>
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then _parts.ForEach(Sub(p) p.Dispose())
+            MyBase.Dispose(disposing)
         End Sub
     End Class
 
