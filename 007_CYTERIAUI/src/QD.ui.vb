@@ -340,10 +340,11 @@ Partial Public Class QDUI
 
     Protected Overrides Sub BindBO()
         ' All three sources must be rebound whenever _QD is replaced, or the filter and output
-        ' grids keep showing the old query's lists.
-        QDBindingSource.DataSource = _QD
+        ' grids keep showing the old query's lists. The lists go first: the query's own source
+        ' raises CurrentChanged, whose handler reads the output grid's rows as fields.
         FiltersBindingSource.DataSource = _QD.Filters
         SelectedBindingSource.DataSource = _QD.Selected
+        QDBindingSource.DataSource = _QD
     End Sub
 
     Protected Overrides Sub FocusFirstKey()
