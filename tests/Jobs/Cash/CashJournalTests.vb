@@ -1,7 +1,8 @@
 ' The school's cash journals as a user works them: a receipt started (CE), entered and posted or
-' held (CED), found among the held ones (CH), listed (CJLS, CQ), printed (DGUI) and reversed (CER),
-' each screen opened by its code in a host as the main window opens it, against the SQL Server
-' stand-in.
+' held (CED), found among the held ones (CH), listed (CJLS, CQ), printed (DGUI) and reversed (CER);
+' a student's debts listed (SRQS, SRQ) and received; the service revenue messages to approve
+' (SRAPPR); a payment slip (PDX). Each screen is opened by its code in a host as the main window
+' opens it, against the SQL Server stand-in.
 Imports Xunit
 Imports velvatix.Helper
 Imports velvatix.Security
@@ -16,7 +17,7 @@ Namespace Jobs.Cash
         Implements IDisposable
 
         Private Const Entity As String = "CSH"
-        Private Const Student As String = "HS0101"
+        Private Const Student As String = "C0101"
         Private ReadOnly _cp As Object = Csla.ApplicationContext.GlobalContext("CP")
 
         Public Sub New(ByVal server As SqlServerFixture)
@@ -47,6 +48,7 @@ Namespace Jobs.Cash
                 Dim pupil As ST = ST.NewST(Student)
                 pupil.StudentName = "Lê Văn"
                 pupil.StudentFirstName = "Cường"
+                pupil.CurrentSchoolId = "00"
                 pupil.Save()
             End If
             If Not PB.IR.Exists("HP01") Then
@@ -97,8 +99,30 @@ Namespace Jobs.Cash
             Return CType(UI007.Screens.Member(part, "_CJ"), CJH)
         End Function
 
+        ''' <summary>Boxes typed as "Name=value;Name=value", each written to the object as leaving the box writes it.</summary>
+        Private Shared Sub TypeIn(ByVal part As UIPart, ByVal typed As String)
+            For Each pair As String In typed.Split(";"c)
+                Dim tb As TextBox = CType(UI007.Screens.Member(part, pair.Split("="c)(0) & "TextBox"), TextBox)
+                tb.Text = pair.Split("="c)(1)
+                If tb.DataBindings.Count > 0 AndAlso Not tb.ReadOnly Then tb.DataBindings(0).WriteValue()
+            Next
+        End Sub
+
+        ''' <summary>The action with every question it asks answered OK, as the user confirms it.</summary>
+        Private Shared Sub Confirming(ByVal action As System.Action)
+            Using answer As New Timer With {.Interval = 200}
+                AddHandler answer.Tick, Sub()
+                                            For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+                                                dialog.DialogResult = DialogResult.OK
+                                            Next
+                                        End Sub
+                answer.Start()
+                action()
+            End Using
+        End Sub
+
         <Fact>
-        Public Sub AReceiptStartedForAStudentIsPostedAndListedAndPrinted()
+        Public Sub AReceiptStartedForAStudentIsPostedListedPrintedAndReversed()
             Using host As New ScreenHost
                 Dim args As velvatixCmdArgs = Start(host)
                 Assert.Equal("CED", args.ShortCut)
@@ -120,6 +144,15 @@ Namespace Jobs.Cash
                 Dim preview As UIPart = host.Open("DGUI", New velvatixCmdArgs("DGUI", CObj(New CYTERIA.UI.RD_ParamsBag With {.RdCode = "PHIEUTHU", .Data = posted})))
                 Assert.NotNull(UI007.Screens.Member(preview, "_xls"))
                 Assert.Empty(host.Errors)
+
+                Dim reversal As UIPart = host.Open("CER", Nothing)
+                For Each box As String In {"txtJrnalType=PT", "txtJrnalNo=" & number, "SchoolIdTextBox=00", "txtTreference=" & posted.Treference}
+                    CType(UI007.Screens.Member(reversal, box.Split("="c)(0)), TextBox).Text = box.Split("="c)(1)
+                Next
+                Confirming(Sub() UI007.Screens.Click(CType(UI007.Screens.Member(reversal, "btnStartJournal"), Control)))
+                Assert.Empty(host.Errors)
+                Assert.Equal("Reversed", CJH.GetCJH(number, "00").Status)
+                Assert.True(CJH.ExistsReference(posted.Treference))
             End Using
         End Sub
 
@@ -137,6 +170,110 @@ Namespace Jobs.Cash
                 UI007.Screens.Route(editor, "Post")
                 Assert.Empty(host.Errors)
                 Assert.DoesNotContain(CJInfoList.GetHoldCJInfoList().Cast(Of CJInfo), Function(j) j.JrnalNo = CType(args.BO, CJH).JrnalNo)
+            End Using
+        End Sub
+        <Fact>
+        Public Sub AStudentsDebtsListedBySRQSBecomeAReceiptOfThem()
+            If Not CYTERIA.BO.LA.LD.Exists() Then
+                Dim definition As CYTERIA.BO.LA.LD = CYTERIA.BO.LA.LD.NewLD()
+                definition.MaxPeriod = "12"
+                definition.CurrentPeriod = "009/2024"
+                definition.Save()
+            End If
+            For Each code As String In {"131", "511"}
+                If CYTERIA.BO.LA.CA.KeyDuplicated(code) Then Continue For
+                Dim ca As CYTERIA.BO.LA.CA = CYTERIA.BO.LA.CA.NewCA(code)
+                ca.AccntName = code
+                ca.AccntType = "B"
+                ca.BalnceOpn = "O"
+                ca.Save()
+            Next
+            If Not CYTERIA.BO.LA.JD.Exists("HP") Then
+                Dim jd As CYTERIA.BO.LA.JD = CYTERIA.BO.LA.JD.NewJD("HP")
+                jd.JournalName = "Học phí"
+                jd.Save()
+            End If
+            ' A receipt of debts is of the journal type CR.
+            If Not JS.Exists("CR") Then
+                Dim type As JS = JS.NewJS("CR")
+                type.JournalName = "Phiếu thu công nợ"
+                type.SequenceCode = "PT"
+                type.Save()
+                JSInfoList.InvalidateCache()
+            End If
+            Dim charge As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ("HP")
+            For Each side In {"131:D", "511:C"}
+                Dim line As CYTERIA.BO.LA.JLine = CType(CType(charge.Lines, System.ComponentModel.IBindingList).AddNew(), CYTERIA.BO.LA.JLine)
+                line.AccntCode = side.Split(":"c)(0)
+                line.Period = SmartPeriod.CurrentPeriod().Text
+                line.TransDate = New SmartDate(Today).Text
+                line.Treference = "HP0001"
+                line.Descriptn = "Học phí tháng 9"
+                line.D_C = side.Split(":"c)(1)
+                line.AnalT6 = Student
+                line.AnalT8 = "HP01"
+                If side.EndsWith("D") Then line.Debit = 450000D Else line.Credit = 450000D
+            Next
+            Dim chargeNo As Integer = charge.Post()
+            Using host As New ScreenHost
+                UI007.Screens.Route(host.Open("SRQS", Nothing), "Extract")
+                Dim debts As UIPart = host.Open("SRQ", Assert.Single(host.Launched))
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(debts, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                Dim debt As Janus.Windows.GridEX.GridEXRow = grid.GetRows().Single(Function(r) CType(r.DataRow, CYTERIA.BO.LA.LQ).JrnalNo = chargeNo)
+                debt.CheckState = Janus.Windows.GridEX.RowCheckState.Checked
+                host.Launched.Clear()
+                UI007.Screens.Route(debts, "CashJournal")
+                Dim receipt As velvatixCmdArgs = Assert.Single(host.Launched)
+                Assert.Equal("CJD", receipt.ShortCut)
+                UI007.Screens.Route(host.Open("CJD", receipt), "Post")
+                Assert.Empty(host.Errors)
+                Dim posted As CJH = CJH.GetCJH(CInt(Text.RegularExpressions.Regex.Match(host.Messages.Last, "[0-9]+").Value), "00")
+                Assert.Equal({"CR", Student}, {posted.JrnalType, posted.Stcode})
+                Assert.Equal(450000D, Assert.Single(posted.Lines).Value04)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AServiceRevenueMessageIsListedForApprovalAndCancelled()
+            Dim message As MSG = MSG.NewMSG()
+            message.Sender = "01"
+            message.Receipient = "00"
+            message.Title = "Thu hộ học phí"
+            message.Message = "Học sinh " & Student & " nộp 300.000"
+            message.MsgType = "CASHJ"
+            message = message.Save()
+            MSGInfoList.InvalidateCache()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("SRAPPR", Nothing)
+                part.RefreshUIPart()
+                Assert.Contains(CType(UI007.Screens.Member(part, "_List"), MSGInfoList).Cast(Of MSGInfo), Function(m) m.MsgId.ToString = message.MsgId)
+                CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX).Row = 0
+                Confirming(Sub() UI007.Screens.Route(part, "StudentCancel"))
+                Assert.Empty(host.Errors)
+            End Using
+            Assert.Equal(MSGStatus.RejectionConfirmed, CType(MSG.GetMSG(New Guid(message.MsgId)).Status, MSGStatus))
+        End Sub
+
+        <Fact>
+        Public Sub APaymentSlipIsSavedFoundAgainAndPrinted()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("PDX", Nothing)
+                UI007.Screens.Route(part, "Create")
+                TypeIn(part, "PdxNo=PD001;Schoolid=00")
+                part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+                TypeIn(part, "Stcode=" & Student & ";Amount=300000;Descriptn=Đề xuất miễn giảm;PdxType=MG;ServiceType=HP")
+                part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+            End Using
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("PDX", Nothing)
+                UI007.Screens.Route(part, "Examine")
+                TypeIn(part, "PdxNo=PD001;Schoolid=00")
+                part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
+                Assert.Equal("Đề xuất miễn giảm", CType(UI007.Screens.Member(part, "DescriptnTextBox"), TextBox).Text)
+                UI007.Screens.Route(part, "Print")
+                Assert.NotNull(UI007.Screens.Member(host.Open("DGUI", Assert.Single(host.Launched)), "_xls"))
+                Assert.Empty(host.Errors)
             End Using
         End Sub
     End Class
