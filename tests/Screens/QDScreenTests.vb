@@ -1,6 +1,7 @@
 ' The query screens, opened by their codes as the main window opens them, against the SQL Server
 ' stand-in: an add-in table described (QDADD), a query designed on it and saved (QD), its extract
-' (QDEX) exported, and the saved query run from the list of saved queries (QDR, QDSUI).
+' (QDEX) and its report (Excel, print preview) exported, and the saved query run from the list of
+' saved queries (QDR, QDSUI).
 Imports System.IO
 Imports NPOI.SS.UserModel
 Imports Xunit
@@ -127,7 +128,7 @@ Namespace Screens
             Dim expected As New Dictionary(Of String, Decimal) From {{"A1", 150D}, {"B2", 70D}}
             DescribeFees()
             DesignFees()
-            Dim extractArgs As velvatixCmdArgs
+            Dim extractArgs, previewArgs As velvatixCmdArgs
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("QD", Nothing)
                 UI007.Screens.Route(part, "Examine")
@@ -151,6 +152,18 @@ Namespace Screens
                 Assert.Equal("CLASS", sheet.GetRow(2).GetCell(0).StringCellValue)
                 Assert.Equal(expected, Enumerable.Range(3, 2).ToDictionary(Function(i) sheet.GetRow(i).GetCell(0).StringCellValue.Trim, Function(i) CDec(sheet.GetRow(i).GetCell(1).NumericCellValue)))
                 Assert.Equal("A1", wb.GetSheet("Parameters").GetRow(7).GetCell(2).StringCellValue)
+
+                ' Report: the same report in the print preview.
+                host.Launched.Clear()
+                UI007.Screens.Route(part, "Report")
+                previewArgs = Assert.Single(host.Launched)
+                Assert.Equal("DGUI", previewArgs.ShortCut)
+            End Using
+            Using host As New ScreenHost
+                Dim xls = CType(UI007.Screens.Member(host.Open("DGUI", previewArgs), "_xls"), FlexCel.XlsAdapter.XlsFile)
+                xls.ActiveSheetByName = "QFEE"
+                Assert.Equal("B2", CStr(xls.GetCellValue(5, 1)).Trim)
+                Assert.Empty(host.Errors)
             End Using
             Using host As New ScreenHost
                 Dim extract As UIPart = host.Open("QDEX", extractArgs)
