@@ -217,6 +217,8 @@ Partial Public Class JEUI : Inherits UIPart
     ''' line can differ.
     ''' </summary>
     Private Sub linesBindingSource_PositionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LinesBindingSource.PositionChanged
+        ' Mono passes through position -1 when the lines are bound, where there is no current line.
+        If LinesBindingSource.Position < 0 Then Exit Sub
         Try
 
 
