@@ -380,6 +380,7 @@ Namespace Screens
                 Dim part As UIPart = host.Open("JEHOLD", host.Launched.Last())
                 Assert.Equal(2, CType(UI007.Screens.Member(part, "_journal"), CYTERIA.BO.LA.J).Lines.Count)
                 UI007.Screens.Route(part, "Post")
+                Assert.Empty(host.Errors)
                 list = host.Open("JH", Nothing)
                 list.RefreshUIPart()
                 Assert.Empty(CType(UI007.Screens.Member(list, "_List"), CYTERIA.BO.LA.JInfoList))
