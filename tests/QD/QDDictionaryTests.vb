@@ -68,7 +68,7 @@ Namespace QueryDesigner
         End Function
 
         ''' <summary>A receipt of two lines of an item, its type sending it to the interface given.</summary>
-        Private Shared Function PostReceipt(ByVal type As String, ByVal item As String, ByVal glInterface As String) As String
+        Friend Shared Function PostReceipt(ByVal type As String, ByVal item As String, ByVal glInterface As String) As String
             If Not PI.BD.Exists() Then
                 Dim definition As PI.BD = PI.BD.NewBD()
                 definition.MaxPeriod = "12"

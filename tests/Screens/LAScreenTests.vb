@@ -371,6 +371,41 @@ Namespace Screens
         End Sub
 
         <Fact>
+        Public Sub AStockReceiptIsPostedToTheLedgerByItsAccountingRuleAndLeavesTheInterface()
+            Books("PT")
+            If Not CYTERIA.BO.LA.LI.Exists("LIS") Then
+                Dim li As CYTERIA.BO.LA.LI = CYTERIA.BO.LA.LI.NewLI("LIS")
+                li.LookUp = "_ME"
+                li.Save()
+                CYTERIA.BO.LA.LIInfoList.InvalidateCache()
+                For Each side In {"1:111:D", "2:131:C"}
+                    Dim rule As CYTERIA.BO.LA.LILine = CYTERIA.BO.LA.LILine.NewLILine("LIS", side.Split(":"c)(0))
+                    rule.JrnalType = "='PT'"
+                    rule.Period = "_ME\PERIOD"
+                    rule.TransDate = "_ME\MVMNT_DATE"
+                    rule.Treference = "_ME\MVMNT_REF"
+                    rule.AccntCode = "='" & side.Split(":"c)(1) & "'"
+                    rule.Amount = "_ME\LAT_VALUE"
+                    rule.D_C = "='" & side.Split(":"c)(2) & "'"
+                    rule.Save()
+                Next
+            End If
+            Dim batch As String = QueryDesigner.QDDictionaryTests.PostReceipt("NKS", "IT9", "LIS")
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("IC2LA", Nothing)
+                part.RefreshUIPart()
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                grid.Row = CType(UI007.Screens.Member(part, "_List"), PI.MInfoList).Cast(Of PI.MInfo).ToList.FindIndex(Function(i) CInt(i.BatchNo) = CInt(batch))
+                UI007.SelectorTests.WhenOpen(Of CYTERIA.UI.ListSelector)(Sub(dlg) CType(dlg.Controls.Find("btnOK", True).Single(), Button).PerformClick(),
+                                                                        Sub() UI007.Screens.Route(part, "Post"))
+                Assert.Empty(host.Errors)
+                Dim posted As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.GetJ(CYTERIA.BO.LA.JInfoTable.HighestJournal, "A"c)
+                Assert.Equal(50D, posted.Lines.Where(Function(l As CYTERIA.BO.LA.JLine) l.AccntCode.Trim = "111").Sum(Function(l As CYTERIA.BO.LA.JLine) l.Debit))
+                Assert.DoesNotContain(CType(UI007.Screens.Member(part, "_List"), PI.MInfoList).Cast(Of PI.MInfo), Function(i) CInt(i.BatchNo) = CInt(batch))
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub AHeldJournalIsListedOpenedAgainWithItsLinesAndPosted()
             Using host As New ScreenHost
                 UI007.Screens.Route(EnterJournal(host), "Hold")
