@@ -460,7 +460,6 @@ Public Module GridExDecor
         End Try
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub Add_FreeInventoryFilter(ByRef Gridex1 As GridEX)
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing Then Exit Sub
 
@@ -486,7 +485,6 @@ Public Module GridExDecor
     ''' ViewAll has an empty condition. ViewUnAllocated (NotIn) and ViewAllocated (In) split
     ''' rows on the same list A, P, C.
     ''' </summary>
-    <Runtime.CompilerServices.Extension()> _
     Public Sub Add_ViewlAllStoredFilters(ByRef Gridex1 As GridEX)
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing OrElse Not Gridex1.RootTable.Columns.Contains("Allocation") Then
             Exit Sub
@@ -630,7 +628,6 @@ Public Module GridExDecor
         End Try
 
     End Sub
-    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_IQ(ByRef GridEx1 As GridEX)
         If GridEx1 Is Nothing Then Exit Sub
 
@@ -670,7 +667,6 @@ Public Module GridExDecor
         End Try
 
     End Sub
-    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_MH(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
 
@@ -703,7 +699,6 @@ Public Module GridExDecor
 
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub Decor_JH(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
 
@@ -835,7 +830,6 @@ Public Module GridExDecor
 #Region " BO UI Mode "
 
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub LQGridAAUIMode(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
 
         If GridEx1 Is Nothing Then Exit Sub
@@ -867,7 +861,6 @@ Public Module GridExDecor
 
 
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub LQGridUIGenerating(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -896,7 +889,6 @@ Public Module GridExDecor
 
 
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub LQGridUIAmend(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -949,7 +941,6 @@ Public Module GridExDecor
 
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub IQGridUIAmend(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -1066,7 +1057,6 @@ Public Module GridExDecor
         End Try
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub MakeColumnEditable(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal Key As String)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing Then Exit Sub
         Try
@@ -1086,7 +1076,6 @@ Public Module GridExDecor
 
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub MakeColumnReadOnly(ByRef GridEx1 As Janus.Windows.GridEX.GridEX, ByVal Key As String)
         If GridEx1 Is Nothing OrElse GridEx1.RootTable Is Nothing Then Exit Sub
         Try
@@ -1101,7 +1090,6 @@ Public Module GridExDecor
 
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub UISheet_InsertDelete(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)
         If GridEx1 Is Nothing Then Exit Sub
         Try
@@ -1220,7 +1208,6 @@ Public Module GridExDecor
 
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateCurrencyColumnFormat(ByVal Gridex1 As GridEX)
         If Gridex1.RootTable Is Nothing OrElse Gridex1.RootTable.Columns.Count <= 0 Then
             Exit Sub
@@ -1253,7 +1240,6 @@ Public Module GridExDecor
         Next
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateDoubleColumnFormat(ByVal Gridex1 As GridEX)
         If Gridex1.RootTable Is Nothing OrElse Gridex1.RootTable.Columns.Count <= 0 Then
             Exit Sub
@@ -1288,7 +1274,6 @@ Public Module GridExDecor
     ''' GridEx1 and its root table must exist and must have Code, LookUp and Description
     ''' columns. No failure here is caught.
     ''' </summary>
-    <Runtime.CompilerServices.Extension()> _
     Public Sub DecorateReportGrid(ByRef GridEx1 As GridEX)
         GridEx1.FilterMode = FilterMode.Automatic
         GridEx1.Focus()
@@ -1496,7 +1481,6 @@ Public Module GridExDecor
 
     End Sub
 
-    <Runtime.CompilerServices.Extension()> _
     Public Sub ShowMeAsSelfReference(ByVal Gridex1 As GridEX)
         If Gridex1 Is Nothing OrElse Gridex1.RootTable Is Nothing Then Exit Sub
         Dim colNamesEx As List(Of String) = Gridex1.RootTable.Columns.Cast(Of GridEXColumn).Select(Function(col) col.Key).ToList
