@@ -128,14 +128,6 @@ Namespace Csla
       Next
     End Sub
 
-    Public Sub BeginEdit()
-      CopyState()
-    End Sub
-
-    Public Sub CancelEdit()
-      UndoChanges()
-    End Sub
-
     Public Sub ApplyEdit()
       AcceptChanges()
     End Sub
@@ -243,17 +235,8 @@ Namespace Csla
     <Serializable()> _
     Protected Class Criteria
 
-      Private ReadOnly _collectionType As Type
-
       Public Sub New(ByVal collectionType As Type)
-        _collectionType = collectionType
       End Sub
-
-      Public ReadOnly Property CollectionType() As Type
-        Get
-          Return _collectionType
-        End Get
-      End Property
 
     End Class
 

@@ -10,12 +10,8 @@ Namespace Csla
     End Function
 
     ''' <summary>No caller declares authorization rules, so every property may be read.</summary>
-    Public Function CanReadProperty(ByVal propertyName As String) As Boolean
-      Return True
-    End Function
-
     Public Function CanReadProperty(ByVal propertyName As String, ByVal throwOnFalse As Boolean) As Boolean
-      Return CanReadProperty(propertyName)
+      Return True
     End Function
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
