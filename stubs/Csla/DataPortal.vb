@@ -21,10 +21,6 @@ Namespace Csla
       MyBase.New(message, innerException)
     End Sub
 
-    Protected Sub New(ByVal info As Runtime.Serialization.SerializationInfo, ByVal context As Runtime.Serialization.StreamingContext)
-      MyBase.New(info, context)
-    End Sub
-
   End Class
 
   ''' <summary>

@@ -32,12 +32,6 @@ Namespace Csla
         End Get
       End Property
 
-      Public ReadOnly Property IsEmpty() As Boolean
-        Get
-          Return Not _hasDate
-        End Get
-      End Property
-
       Public ReadOnly Property [Date]() As Date
         Get
           If _hasDate Then Return _date
@@ -59,10 +53,6 @@ Namespace Csla
           Return DBNull.Value
         End Get
       End Property
-
-      Public Overrides Function ToString() As String
-        Return Text
-      End Function
 
     End Structure
 

@@ -7,7 +7,6 @@ Namespace Csla.Validation
   Public Enum RuleSeverity
     [Error]
     Warning
-    Information
   End Enum
 
   ''' <summary>A rule method: True when the rule holds for the property named in e.</summary>
@@ -152,10 +151,6 @@ Namespace Csla.Validation
 
     Public Sub New(ByVal message As String, ByVal innerException As Exception)
       MyBase.New(message, innerException)
-    End Sub
-
-    Protected Sub New(ByVal info As Runtime.Serialization.SerializationInfo, ByVal context As Runtime.Serialization.StreamingContext)
-      MyBase.New(info, context)
     End Sub
 
   End Class
