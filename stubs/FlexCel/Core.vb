@@ -31,13 +31,12 @@ Namespace FlexCel.Core
 
     ''' <summary>Excel's own error codes.</summary>
     Public Enum TFlxFormulaErrorValue
-        ErrNull = 0
         ErrValue = 15
     End Enum
 
+    ''' <summary>Numbered as NPOI's BorderStyle.</summary>
     Public Enum TFlxBorderStyle
-        None
-        Thin
+        Thin = 1
     End Enum
 
     Public Enum TFlxPatternStyle
@@ -52,12 +51,9 @@ Namespace FlexCel.Core
         Italic = 2
     End Enum
 
-    ''' <summary>Same order as NPOI's HorizontalAlignment.</summary>
+    ''' <summary>Numbered as NPOI's HorizontalAlignment.</summary>
     Public Enum THFlxAlignment
-        general
-        left
-        center
-        right
+        center = 2
     End Enum
 
     Public Structure TExcelColor

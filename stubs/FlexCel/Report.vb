@@ -597,24 +597,4 @@ Namespace FlexCel.Report
         ColumnWidth = 15
     End Enum
 
-    Public Enum FldMsg
-        strConfig
-        strExtras
-        strUserDefined
-        strReportVars
-        strReportExpressions
-    End Enum
-
-    Public NotInheritable Class FldMessages
-        Public Shared Function GetString(ByVal msg As FldMsg) As String
-            Select Case msg
-                Case FldMsg.strConfig : Return "Config"
-                Case FldMsg.strExtras : Return "Extras"
-                Case FldMsg.strUserDefined : Return "User defined tables"
-                Case FldMsg.strReportVars : Return "Report variables"
-                Case Else : Return "Report expressions"
-            End Select
-        End Function
-    End Class
-
 End Namespace
