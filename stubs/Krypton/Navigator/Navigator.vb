@@ -45,12 +45,6 @@ Namespace ComponentFactory.Krypton.Navigator
 
     Public Class CloseActionEventArgs
         Inherits EventArgs
-        Public Sub New(item As KryptonPage, action As CloseButtonAction)
-            Me.Item = item
-            Me.Action = action
-        End Sub
-        Public ReadOnly Property Item As KryptonPage
-        Public Property Action As CloseButtonAction
     End Class
 
     Public Class NavigatorHeaderValues
@@ -192,9 +186,6 @@ Namespace ComponentFactory.Krypton.Navigator
         End Sub
 
         Public Property TextTitle As String = ""
-        Public Property TextDescription As String = ""
-        Public Property ImageMedium As Image
-        Public Property ImageLarge As Image
         Public Property UniqueName As String
         Public Property ToolTipTitle As String
         Public ReadOnly Property StateCommon As New PaletteNavigatorState
@@ -236,7 +227,7 @@ Namespace ComponentFactory.Krypton.Navigator
         Inherits Control
         Implements ISupportInitialize
 
-                Private ReadOnly _strip As New HeaderStrip(New HeaderValues())
+        Private ReadOnly _strip As New HeaderStrip(New HeaderValues())
         Private ReadOnly _stack As New System.Windows.Forms.Panel With {.Dock = DockStyle.Bottom}
         Private _mode As NavigatorMode
         Private _selected As KryptonPage
@@ -249,7 +240,7 @@ Namespace ComponentFactory.Krypton.Navigator
             Pages = New KryptonPageCollection(Me)
             Bar = New NavigatorBar(Me)
             Button = New NavigatorButton(Me, _strip)
-            AddHandler Button.CloseButton.Click, Sub() RaiseEvent CloseAction(Me, New CloseActionEventArgs(_selected, Button.CloseButtonAction))
+            AddHandler Button.CloseButton.Click, Sub() RaiseEvent CloseAction(Me, New CloseActionEventArgs())
             AddHandler Button.ContextButton.Click, Sub() PerformContextAction()
             Controls.Add(Panel)
             Controls.Add(_strip)

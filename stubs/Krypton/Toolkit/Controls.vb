@@ -36,8 +36,6 @@ Namespace ComponentFactory.Krypton.Toolkit
 
         Private _panelBackStyle As PaletteBackStyle = PaletteBackStyle.PanelClient
 
-        Public Property PaletteMode As PaletteMode
-
         Public Property PanelBackStyle As PaletteBackStyle
             Get
                 Return _panelBackStyle
@@ -383,7 +381,6 @@ Namespace ComponentFactory.Krypton.Toolkit
 
         Public ReadOnly Property GridStyles As New DataGridViewStyles
         Public ReadOnly Property StateCommon As New PaletteGridState
-        Public Property PaletteMode As PaletteMode
 
         Public Property HideOuterBorders As Boolean
             Get
@@ -434,7 +431,6 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public Shadows ReadOnly Property Panel2 As KryptonSplitterPanel
         Public Property SeparatorStyle As SeparatorStyle
         Public Property ContainerBackStyle As PaletteBackStyle
-        Public Property PaletteMode As PaletteMode
 
         Friend Sub ApplyPalette() Implements IPaletteUser.ApplyPalette
             BackColor = KryptonManager.CurrentGlobalPalette.GetBackColor1(PaletteBackStyle.HeaderForm, PaletteState.Normal)

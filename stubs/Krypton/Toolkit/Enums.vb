@@ -91,7 +91,6 @@ Namespace ComponentFactory.Krypton.Toolkit
     Public Enum InheritBool
         Inherit
         [True]
-        [False]
     End Enum
 
     Public Enum LabelStyle

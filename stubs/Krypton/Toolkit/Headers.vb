@@ -15,7 +15,6 @@ Namespace ComponentFactory.Krypton.Toolkit
         Private _extraText As String = ""
         Private _image As Image
         Private _visible As Boolean = True
-        Private _enabled As Boolean = True
         Friend Owner As Control
         Friend Checked As Boolean
         Friend Bounds As Rectangle
@@ -58,16 +57,6 @@ Namespace ComponentFactory.Krypton.Toolkit
             End Get
             Set(value As Boolean)
                 _visible = value
-                Owner?.Invalidate()
-            End Set
-        End Property
-
-        Public Property Enabled As Boolean
-            Get
-                Return _enabled
-            End Get
-            Set(value As Boolean)
-                _enabled = value
                 Owner?.Invalidate()
             End Set
         End Property
@@ -239,7 +228,7 @@ Namespace ComponentFactory.Krypton.Toolkit
 
         Private Sub DrawSpec(g As Graphics, spec As ButtonSpec, fore As Color, palette As IPalette)
             Dim r = spec.Bounds
-            If spec.Checked OrElse (spec Is _hot AndAlso spec.Enabled) Then
+            If spec.Checked OrElse spec Is _hot Then
                 Using b As New SolidBrush(If(spec.Checked, palette.GetBackColor1(PaletteBackStyle.PanelClient, PaletteState.Normal), palette.ColorTable.ButtonSelectedHighlight))
                     g.FillRectangle(b, r)
                 End Using
@@ -249,14 +238,10 @@ Namespace ComponentFactory.Krypton.Toolkit
             End If
             Dim x = r.X + 4
             If spec.Image IsNot Nothing Then
-                If spec.Enabled Then
-                    g.DrawImage(spec.Image, New Rectangle(x, r.Y + (r.Height - 16) \ 2, 16, 16))
-                Else
-                    ControlPaint.DrawImageDisabled(g, New Bitmap(spec.Image, 16, 16), x, r.Y + (r.Height - 16) \ 2, Color.Transparent)
-                End If
+                g.DrawImage(spec.Image, New Rectangle(x, r.Y + (r.Height - 16) \ 2, 16, 16))
                 x += 18
             End If
-            Dim textColor = If(spec.Enabled, If(spec.Checked, Color.Black, fore), SystemColors.GrayText)
+            Dim textColor = If(spec.Checked, Color.Black, fore)
             TextRenderer.DrawText(g, spec.Caption, _host.Font, New Rectangle(x, r.Y, r.Right - x, r.Height), textColor,
                                   TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
         End Sub
@@ -273,11 +258,11 @@ Namespace ComponentFactory.Krypton.Toolkit
             End If
         End Sub
 
-        ''' <summary>Clicks the enabled button at the point; True when the point is on a button.</summary>
+        ''' <summary>Clicks the button at the point; True when the point is on a button.</summary>
         Friend Function Click(p As Point) As Boolean
             If Not Bounds.Contains(p) Then Return False
             Dim spec = HitTest(p)
-            If spec IsNot Nothing AndAlso spec.Enabled Then spec.PerformClick()
+            If spec IsNot Nothing Then spec.PerformClick()
             Return spec IsNot Nothing
         End Function
     End Class

@@ -94,9 +94,6 @@ Namespace ComponentFactory.Krypton.Toolkit
             {PaletteModeManager.SparkleOrange, New SchemePalette(Color.FromArgb(247, 240, 230), Color.FromArgb(214, 120, 38), Color.Black, Color.FromArgb(140, 70, 20), Color.FromArgb(255, 190, 110))},
             {PaletteModeManager.SparklePurple, New SchemePalette(Color.FromArgb(241, 235, 247), Color.FromArgb(116, 72, 160), Color.Black, Color.FromArgb(70, 40, 100), Color.FromArgb(190, 150, 235))}}
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(container As IContainer)
             container.Add(Me)
         End Sub
@@ -157,9 +154,6 @@ Namespace ComponentFactory.Krypton.Toolkit
         Private _ribbon As New PaletteRibbon
         Private _dragDrop As New PaletteDragDrop
         Private _gridStyles As New PaletteGridStyles
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(container As IContainer)
             container.Add(Me)
