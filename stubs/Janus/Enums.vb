@@ -174,7 +174,6 @@ Namespace Janus.Windows.GridEX
 
     Public Enum ButtonAppearance
         Regular
-        Flat
     End Enum
 
     ''' <summary>Parts of the grid drawn with the theme; a set of flags.</summary>
@@ -205,9 +204,6 @@ Namespace Janus.Windows.GridEX
 
     Public Enum Office2007ColorScheme
         [Default]
-        Blue
-        Silver
-        Black
         Custom
     End Enum
 

@@ -494,7 +494,7 @@ Namespace Janus.Windows.GridEX
                 WriteValue(r.DataRow, c, value)
                 r.Formatted = False
                 Invalidate()
-                RaiseEvent CellUpdated(Me, New ColumnActionEventArgs(c))
+                RaiseEvent CellUpdated(Me, New ColumnActionEventArgs())
             Catch ex As Exception
                 OnError(ex)
             End Try
@@ -773,7 +773,7 @@ Namespace Janus.Windows.GridEX
             Dim r As GridEXRow = DisplayRow(e.RowIndex), c As GridEXColumn = ColumnAt(e.ColumnIndex)
             e.Cancel = Not CanEdit(r, c)
             If Not e.Cancel AndAlso r.RowType = RowType.Record AndAlso Not c.ActAsSelector Then
-                Dim a As New EditingCellEventArgs(c, r.Cells(c).Value)
+                Dim a As New EditingCellEventArgs()
                 RaiseEvent EditingCell(Me, a)
                 e.Cancel = a.Cancel
             End If
@@ -839,7 +839,7 @@ Namespace Janus.Windows.GridEX
         Protected Overrides Sub OnCellMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             MyBase.OnCellMouseClick(e)
             Dim r As GridEXRow = DisplayRow(e.RowIndex), c As GridEXColumn = ColumnAt(e.ColumnIndex)
-            If e.Button = MouseButtons.Left AndAlso r IsNot Nothing AndAlso c IsNot Nothing AndAlso c.ActAsSelector AndAlso r.RowType = RowType.Record Then r.IsChecked = Not r.IsChecked
+            If e.Button = MouseButtons.Left AndAlso r IsNot Nothing AndAlso c IsNot Nothing AndAlso c.ActAsSelector AndAlso r.RowType = RowType.Record Then SetChecked(r, Not IsChecked(r))
         End Sub
 
         ' A right click makes the clicked cell current, so the context menu acts on it.

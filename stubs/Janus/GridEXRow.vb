@@ -78,15 +78,6 @@ Namespace Janus.Windows.GridEX
         Public Sub EndEdit()
             GridEX.EndRowEdit(Me)
         End Sub
-
-        Public Property IsChecked As Boolean
-            Get
-                Return CheckState = RowCheckState.Checked
-            End Get
-            Set(ByVal value As Boolean)
-                CheckState = If(value, RowCheckState.Checked, RowCheckState.Unchecked)
-            End Set
-        End Property
     End Class
 
     Public Class GridEXCellCollection
@@ -113,12 +104,6 @@ Namespace Janus.Windows.GridEX
         Default Public ReadOnly Property Item(ByVal column As GridEXColumn) As GridEXCell
             Get
                 Return _row.Cell(column)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _row.Table.Columns.Count
             End Get
         End Property
 
@@ -212,20 +197,10 @@ Namespace Janus.Windows.GridEX
 
     Public Class ColumnActionEventArgs
         Inherits EventArgs
-        Public Sub New(ByVal column As GridEXColumn)
-            Me.Column = column
-        End Sub
-        Public ReadOnly Property Column As GridEXColumn
     End Class
 
     Public Class EditingCellEventArgs
         Inherits CancelEventArgs
-        Public Sub New(ByVal column As GridEXColumn, ByVal value As Object)
-            Me.Column = column
-            Me.Value = value
-        End Sub
-        Public ReadOnly Property Column As GridEXColumn
-        Public ReadOnly Property Value As Object
     End Class
 
     Public Class RowCheckStateChangeEventArgs

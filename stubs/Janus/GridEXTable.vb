@@ -90,7 +90,6 @@ Namespace Janus.Windows.GridEX
 
     ''' <summary>A block of columns in a custom cell layout; no layout in the program defines one.</summary>
     Public Class GridEXColumnSet
-        Public Property Key As String = String.Empty
         Public Property Caption As String = String.Empty
         Public Property Visible As Boolean = True
         Public Property Position As Integer
