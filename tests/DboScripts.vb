@@ -11,7 +11,7 @@ Friend Module DboScripts
         Using cn As New SqlConnection(velvatix.Helper.Database.LanletecConnection)
             cn.Open()
             For Each name As String In names
-                Using cm As New SqlCommand("SELECT COUNT(*) FROM sys.objects WHERE name = @name", cn)
+                Using cm As New SqlCommand("SELECT COUNT(*) FROM sysobjects WHERE name = @name", cn)
                     cm.Parameters.AddWithValue("@name", name)
                     If CInt(cm.ExecuteScalar()) > 0 Then Continue For
                 End Using

@@ -1,12 +1,11 @@
 ' Stand-in for SQL Server: runs T-SQL batches and procedures for one session. Control flow
-' (DECLARE, SET, IF/ELSE, WHILE, BEGIN/END, RETURN, EXEC) runs here; each query or change is
+' (DECLARE, SET, IF/ELSE, BEGIN/END, RETURN, EXEC) runs here; each query or change is
 ' translated and handed to SQLite with the variables it uses bound as parameters.
 
 Public Class Batch
     Private ReadOnly _store As Store
     Private _noCount As Boolean
     Private _tranCount As Integer
-    Private _rowCount As Long
 
     ''' <summary>What a batch or call sent back: result sets and row counts in order, and its end.</summary>
     Public Class Outcome
@@ -37,12 +36,11 @@ Public Class Batch
         Public Outcome As Outcome
         Public Returned As Boolean
         Public ReturnStatus As Integer
-        Public Breaking As Boolean
         Public Procedure As String
     End Class
 
-    ' Statement kinds. A block holds Children; IF and WHILE hold Condition, Children(0) and for
-    ' IF an optional Children(1) (ELSE).
+    ' Statement kinds. A block holds Children; IF holds Condition, Children(0) and an optional
+    ' Children(1) (ELSE).
     Private Class Stmt
         Public Tokens As List(Of Token)
         Public Kind As String
@@ -52,7 +50,7 @@ Public Class Batch
 
     Private Shared ReadOnly StatementWords As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
         "SELECT", "INSERT", "UPDATE", "DELETE", "DECLARE", "SET", "IF", "ELSE", "BEGIN", "END", "RETURN", "EXEC", "EXECUTE",
-        "CREATE", "ALTER", "DROP", "TRUNCATE", "WHILE", "PRINT", "COMMIT", "ROLLBACK", "RAISERROR", "USE", "BREAK", "CONTINUE", "GO"}
+        "CREATE", "ALTER", "DROP", "COMMIT", "ROLLBACK"}
 
     Public Sub New(ByVal store As Store)
         _store = store
@@ -104,7 +102,7 @@ Public Class Batch
         Dim list As New List(Of Stmt)
         Dim pos As Integer = 0
         While pos < tokens.Count
-            If tokens(pos).Is_(";") OrElse tokens(pos).Is_("GO") Then
+            If tokens(pos).Is_(";") Then
                 pos += 1
             Else
                 list.Add(ParseStatement(tokens, pos))
@@ -129,25 +127,23 @@ Public Class Batch
             pos += 1
             Return s
         End If
-        If first.Is_("IF", "WHILE") Then
+        If first.Is_("IF") Then
             pos += 1
             s.Condition = Collect(t, pos, Nothing)
             s.Children.Add(ParseStatement(t, pos))
             While pos < t.Count AndAlso t(pos).Is_(";")
                 pos += 1
             End While
-            If first.Is_("IF") AndAlso pos < t.Count AndAlso t(pos).Is_("ELSE") Then
+            If pos < t.Count AndAlso t(pos).Is_("ELSE") Then
                 pos += 1
                 s.Children.Add(ParseStatement(t, pos))
             End If
             Return s
         End If
-        If first.Is_("CREATE", "ALTER") AndAlso pos + 1 < t.Count AndAlso t(pos + 1).Is_("PROC", "PROCEDURE", "VIEW", "FUNCTION", "TRIGGER") Then
-            ' The rest of the batch, up to GO, is the body.
-            Dim go As Integer = t.FindIndex(pos, Function(k) k.Kind = TokenKind.Word AndAlso k.Is_("GO"))
-            If go < 0 Then go = t.Count
-            s.Tokens = t.GetRange(pos, go - pos)
-            pos = go
+        If first.Is_("CREATE") AndAlso pos + 1 < t.Count AndAlso t(pos + 1).Is_("PROCEDURE") Then
+            ' The rest of the batch is the body.
+            s.Tokens = t.GetRange(pos, t.Count - pos)
+            pos = t.Count
             Return s
         End If
         s.Tokens = Collect(t, pos, first)
@@ -172,7 +168,7 @@ Public Class Batch
                 If k.Kind = TokenKind.Word AndAlso StatementWords.Contains(k.Text) Then
                     Dim goesOn As Boolean = False
                     If k.Is_("SELECT") AndAlso first IsNot Nothing AndAlso first.Is_("INSERT") AndAlso Not seenSelect AndAlso Not seenValues Then goesOn = True
-                    If k.Is_("SELECT") AndAlso list.Count > 0 AndAlso list(list.Count - 1).Is_("UNION", "ALL", "EXCEPT", "INTERSECT") Then goesOn = True
+                    If k.Is_("SELECT") AndAlso list.Count > 0 AndAlso list(list.Count - 1).Is_("UNION", "ALL") Then goesOn = True
                     If k.Is_("SET") AndAlso first IsNot Nothing AndAlso first.Is_("UPDATE") AndAlso Not seenSet Then goesOn = True
                     If k.Is_("DROP") AndAlso first IsNot Nothing AndAlso first.Is_("ALTER") Then goesOn = True
                     If Not goesOn Then Exit While
@@ -197,7 +193,7 @@ Public Class Batch
 
     Private Sub Run(ByVal list As List(Of Stmt), ByVal scope As Scope)
         For Each s As Stmt In list
-            If scope.Returned OrElse scope.Breaking Then Return
+            If scope.Returned Then Return
             RunStatement(s, scope)
         Next
     End Sub
@@ -211,22 +207,12 @@ Public Class Batch
                 ElseIf s.Children.Count > 1 Then
                     RunStatement(s.Children(1), scope)
                 End If
-            Case "WHILE"
-                Dim guard As Integer = 0
-                While Not scope.Returned AndAlso Truth(s.Condition, scope)
-                    RunStatement(s.Children(0), scope)
-                    If scope.Breaking Then scope.Breaking = False : Exit While
-                    guard += 1
-                    If guard > 1000000 Then Throw New TsqlException("WHILE loop ran past one million turns.")
-                End While
-            Case "BREAK" : scope.Breaking = True
-            Case "CONTINUE", "PRINT", "USE", "GO"
             Case "SELECT" : RunSelect(s.Tokens, scope)
-            Case "INSERT", "UPDATE", "DELETE", "TRUNCATE"
-                _rowCount = _store.Execute(Sql(s.Tokens, scope), Bind(scope))
-                If Not _noCount Then scope.Outcome.Items.Add(_rowCount)
+            Case "INSERT", "UPDATE", "DELETE"
+                Dim rows As Long = _store.Execute(Sql(s.Tokens, scope), Bind(scope))
+                If Not _noCount Then scope.Outcome.Items.Add(rows)
             Case "DECLARE" : DeclareVariables(s.Tokens, scope)
-            Case "SET" : RunSet(s.Tokens, scope)
+            Case "SET" : RunSet(s.Tokens)
             Case "RETURN"
                 If s.Tokens.Count > 1 Then scope.ReturnStatus = CInt(Values.Number(Eval(s.Tokens.GetRange(1, s.Tokens.Count - 1), scope)).GetValueOrDefault)
                 scope.Returned = True
@@ -242,11 +228,7 @@ Public Class Batch
                 If _tranCount = 0 Then Throw New TsqlException("The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.")
                 _tranCount = 0
                 _store.Execute("ROLLBACK", Nothing)
-            Case "RAISERROR"
-                Dim open As Integer = If(s.Tokens(1).Is_("("), 2, 1)
-                Dim message As String = Values.Text(Eval(s.Tokens.GetRange(open, 1), scope))
-                Throw New TsqlException(message)
-            Case "CREATE", "ALTER", "DROP" : Ddl.Run(s.Tokens, Me, scope.Outcome)
+            Case "CREATE", "ALTER", "DROP" : Ddl.Run(s.Tokens, _store)
             Case Else
                 Throw New TsqlException("Incorrect syntax near '" & s.Tokens(0).Text & "'.")
         End Select
@@ -265,14 +247,7 @@ Public Class Batch
     Private Function Bind(ByVal scope As Scope) As Dictionary(Of String, Object)
         Dim d As New Dictionary(Of String, Object)
         For Each name As String In _lastUsed
-            If name.StartsWith("@__") Then
-                Select Case name
-                    Case "@__rowcount" : d(name) = _rowCount
-                    Case "@__trancount" : d(name) = CLng(_tranCount)
-                    Case "@__version" : d(name) = "Microsoft SQL Server 2012 (stand-in over SQLite)"
-                    Case Else : d(name) = 0L
-                End Select
-            ElseIf scope.Vars.ContainsKey(name) Then
+            If scope.Vars.ContainsKey(name) Then
                 d(name) = scope.Vars(name).Value
             Else
                 Throw New TsqlException("Must declare the scalar variable """ & name & """.")
@@ -325,11 +300,9 @@ Public Class Batch
                     Assign(scope, targets(n), rs.Rows(rs.Rows.Count - 1)(n))
                 Next
             End If
-            _rowCount = rs.Rows.Count
             Return
         End If
         Dim result As ResultSet = _store.Query(Sql(tokens, scope), Bind(scope))
-        _rowCount = result.Rows.Count
         InferTypes(tokens, start, result)
         scope.Outcome.Items.Add(result)
     End Sub
@@ -365,32 +338,16 @@ Public Class Batch
         v.Value = Values.ConvertTo(value, v.Type)
     End Sub
 
-    ''' <summary>DECLARE @a type [= expr], @b type ...</summary>
+    ''' <summary>DECLARE @a type, @b type ...</summary>
     Private Sub DeclareVariables(ByVal tokens As List(Of Token), ByVal scope As Scope)
         For Each part As List(Of Token) In SplitTopLevel(tokens, 1, tokens.Count)
-            Dim name As String = part(0).Text
-            Dim eq As Integer = part.FindIndex(Function(k) k.Is_("="))
-            Dim typeTokens As List(Of Token) = part.GetRange(1, If(eq < 0, part.Count, eq) - 1)
-            If typeTokens.Count > 0 AndAlso typeTokens(0).Is_("AS") Then typeTokens.RemoveAt(0)
-            scope.Vars(name) = New Variable With {.Type = SqlType.Parse(String.Concat(typeTokens.Select(Function(k) k.Text)))}
-            If eq > 0 Then Assign(scope, name, Eval(part.GetRange(eq + 1, part.Count - eq - 1), scope))
+            scope.Vars(part(0).Text) = New Variable With {.Type = SqlType.Parse(String.Concat(part.Skip(1).Select(Function(k) k.Text)))}
         Next
     End Sub
 
-    ''' <summary>SET @v = expr; SET NOCOUNT ON|OFF; other SET options are taken and ignored.</summary>
-    Private Sub RunSet(ByVal tokens As List(Of Token), ByVal scope As Scope)
-        If tokens.Count > 1 AndAlso tokens(1).Kind = TokenKind.Var Then
-            Dim op As Token = tokens(2)
-            Dim value As Object = Eval(tokens.GetRange(3, tokens.Count - 3), scope)
-            If op.Is_("+=", "-=") Then
-                Dim t As List(Of Token) = Lexer.Tokenize(tokens(1).Text & " " & op.Text.Substring(0, 1) & " ")
-                t.AddRange(tokens.GetRange(3, tokens.Count - 3))
-                value = Eval(t, scope)
-            End If
-            Assign(scope, tokens(1).Text, value)
-        ElseIf tokens.Count > 2 AndAlso tokens(1).Is_("NOCOUNT") Then
-            _noCount = tokens(2).Is_("ON")
-        End If
+    ''' <summary>SET NOCOUNT ON|OFF; other SET options are taken and ignored.</summary>
+    Private Sub RunSet(ByVal tokens As List(Of Token))
+        If tokens.Count > 2 AndAlso tokens(1).Is_("NOCOUNT") Then _noCount = tokens(2).Is_("ON")
     End Sub
 
     ''' <summary>Splits [from, to) at commas outside parentheses.</summary>
@@ -412,15 +369,9 @@ Public Class Batch
         Return parts
     End Function
 
-    ''' <summary>EXEC [@r =] proc [@p =] value [OUTPUT], ...; EXEC (string) runs dynamic SQL.</summary>
+    ''' <summary>EXEC [@r =] proc [@p =] value [OUTPUT], ...</summary>
     Private Sub RunExec(ByVal tokens As List(Of Token), ByVal scope As Scope)
         Dim i As Integer = 1
-        If tokens(i).Is_("(") Then
-            Dim text As String = Values.Text(Eval(tokens.GetRange(i, tokens.Count - i), scope))
-            Dim inner As New Scope With {.Outcome = scope.Outcome, .Procedure = scope.Procedure}
-            Run(Parse(Lexer.Tokenize(text)), inner)
-            Return
-        End If
         Dim result As String = Nothing
         If tokens(i).Kind = TokenKind.Var AndAlso tokens(i + 1).Is_("=") Then
             result = tokens(i).Text
@@ -533,14 +484,4 @@ Public Class Batch
 
 #End Region
 
-    ''' <summary>Lets DDL run translated statements and queries with this session's translator.</summary>
-    Friend Function Translate(ByVal tokens As List(Of Token)) As String
-        Return New Translator(Function(v) False).Translate(tokens)
-    End Function
-
-    Friend ReadOnly Property Store As Store
-        Get
-            Return _store
-        End Get
-    End Property
 End Class

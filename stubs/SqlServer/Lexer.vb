@@ -2,11 +2,10 @@
 
 Public Enum TokenKind
     Word        ' keyword or plain name
-    Name        ' [bracketed] or "quoted" name
+    Name        ' [bracketed] name
     Str         ' 'text' or N'text'
     Num
     Var         ' @name
-    SysVar      ' @@name
     Sym         ' punctuation and operators
 End Enum
 
@@ -58,8 +57,6 @@ Public Module Lexer
                 list.Add(New Token(TokenKind.Str, Quoted(sql, i, "'"c)))
             ElseIf c = "["c Then
                 list.Add(New Token(TokenKind.Name, Quoted(sql, i, "]"c)))
-            ElseIf c = """"c Then
-                list.Add(New Token(TokenKind.Name, Quoted(sql, i, """"c)))
             ElseIf Char.IsDigit(c) OrElse (c = "."c AndAlso i + 1 < n AndAlso Char.IsDigit(sql(i + 1))) Then
                 Dim s As Integer = i
                 While i < n AndAlso (Char.IsDigit(sql(i)) OrElse sql(i) = "."c OrElse
@@ -75,10 +72,10 @@ Public Module Lexer
                     i += 1
                 End While
                 Dim w As String = sql.Substring(s, i - s)
-                list.Add(New Token(If(w.StartsWith("@@"), TokenKind.SysVar, If(w.StartsWith("@"), TokenKind.Var, TokenKind.Word)), w))
+                list.Add(New Token(If(w.StartsWith("@"), TokenKind.Var, TokenKind.Word), w))
             Else
                 Dim two As String = If(i + 1 < n, sql.Substring(i, 2), String.Empty)
-                If Array.IndexOf({"<>", "<=", ">=", "!=", "!<", "!>", "||", "+=", "-="}, two) >= 0 Then
+                If Array.IndexOf({"<>", "<=", ">=", "!="}, two) >= 0 Then
                     list.Add(New Token(TokenKind.Sym, two))
                     i += 2
                 Else

@@ -18,7 +18,7 @@ Public Class Store
     Public ReadOnly Lock As New Object
 
     ' Stored procedures and key constraints; their names start with "__" and stay out of the catalog.
-    ' Object ids tell the kind: tables below 1000000, procedures from 1000000, views from 2000000.
+    ' Object ids keep tables, procedures (from 1000000) and views (from 2000000) apart.
     ' Automatic indexes stay off: SQLite's partial ones compare a constant without the column's
     ' TSQL collation, so a join would miss padded char values.
     Private Const Schema As String = "
@@ -27,18 +27,9 @@ PRAGMA automatic_index = OFF;
 CREATE TABLE IF NOT EXISTS __procs (name TEXT PRIMARY KEY COLLATE NOCASE, params TEXT, body TEXT, created TEXT);
 CREATE TABLE IF NOT EXISTS __keys (CONSTRAINT_NAME TEXT PRIMARY KEY COLLATE NOCASE, TABLE_NAME TEXT COLLATE NOCASE, CONSTRAINT_TYPE TEXT);
 CREATE TEMP VIEW sysobjects AS
-  SELECT name, CASE type WHEN 'table' THEN rowid ELSE 2000000 + rowid END AS id, CASE type WHEN 'table' THEN rowid ELSE 2000000 + rowid END AS object_id, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS type, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS xtype,
-         1 AS uid, strftime('%Y-%m-%d %H:%M:%f', 'now') AS crdate
+  SELECT name, CASE type WHEN 'table' THEN rowid ELSE 2000000 + rowid END AS id, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS type
   FROM main.sqlite_master WHERE type IN ('table', 'view') AND name NOT GLOB '__*' AND name NOT GLOB 'sqlite_*'
-  UNION ALL SELECT name, 1000000 + rowid, 1000000 + rowid, 'P', 'P', 1, created FROM main.__procs;
-CREATE TEMP VIEW INFORMATION_SCHEMA_TABLES AS
-  SELECT 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, CASE type WHEN 'U' THEN 'BASE TABLE' ELSE 'VIEW' END AS TABLE_TYPE
-  FROM sysobjects WHERE type IN ('U', 'V');
-CREATE TEMP VIEW INFORMATION_SCHEMA_VIEWS AS
-  SELECT 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, sql AS VIEW_DEFINITION FROM main.sqlite_master WHERE type = 'view';
-CREATE TEMP VIEW INFORMATION_SCHEMA_ROUTINES AS
-  SELECT 'Lanletec' AS SPECIFIC_CATALOG, 'dbo' AS SPECIFIC_SCHEMA, name AS SPECIFIC_NAME, 'Lanletec' AS ROUTINE_CATALOG, 'dbo' AS ROUTINE_SCHEMA,
-         name AS ROUTINE_NAME, 'PROCEDURE' AS ROUTINE_TYPE, body AS ROUTINE_DEFINITION FROM main.__procs;
+  UNION ALL SELECT name, 1000000 + rowid, 'P' FROM main.__procs;
 CREATE TEMP VIEW INFORMATION_SCHEMA_COLUMNS AS
   SELECT 'Lanletec' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, o.name AS TABLE_NAME, c.name AS COLUMN_NAME, c.cid + 1 AS ORDINAL_POSITION,
          c.dflt_value AS COLUMN_DEFAULT, CASE c.""notnull"" WHEN 1 THEN 'NO' ELSE 'YES' END AS IS_NULLABLE,
@@ -199,7 +190,7 @@ Public Module Values
     End Function
 
     ''' <summary>A value converted to a T-SQL type, as CONVERT, CAST and typed variables do.</summary>
-    Public Function ConvertTo(ByVal v As Object, ByVal t As SqlType, Optional ByVal style As Integer = 0) As Object
+    Public Function ConvertTo(ByVal v As Object, ByVal t As SqlType) As Object
         If v Is Nothing OrElse IsDBNull(v) Then Return DBNull.Value
         Select Case t.Name
             Case "int", "bigint", "smallint", "tinyint", "bit", "decimal", "numeric", "money", "smallmoney", "float", "real"
@@ -220,7 +211,6 @@ Public Module Values
             Case "datetime", "smalldatetime", "date", "datetime2"
                 Dim d As DateTime
                 Dim s As String = Text(v)
-                If style = 103 AndAlso DateTime.TryParseExact(s, {"dd/MM/yyyy", "d/M/yyyy", "dd/MM/yyyy HH:mm:ss"}, Invariant, DateTimeStyles.None, d) Then Return ToStore(d)
                 If TryDate(v, d) Then Return ToStore(If(t.Name = "date", d.Date, d))
                 ' T-SQL reads a blank string as 1900-01-01.
                 If s.Trim = "" Then Return ToStore(New DateTime(1900, 1, 1))
@@ -231,10 +221,6 @@ Public Module Values
         End Select
         If t.IsBinary Then Return v
         Dim str As String = Text(v)
-        Dim d2 As DateTime
-        If style > 0 AndAlso TryDate(v, d2) Then
-            str = d2.ToString(If(style = 103, "dd/MM/yyyy", If(style = 101, "MM/dd/yyyy", If(style = 112, "yyyyMMdd", If(style = 108, "HH:mm:ss", "yyyy-MM-dd HH:mm:ss")))), Invariant)
-        End If
         If t.Size > 0 AndAlso str.Length > t.Size Then str = str.Substring(0, t.Size)
         Return t.Padded(str)
     End Function
@@ -286,7 +272,7 @@ Public Class TsqlFunction
                 ' A text type without a length converts to 30 characters.
                 Dim t As SqlType = SqlType.Parse(CStr(a(0)))
                 If t.IsText AndAlso Not CStr(a(0)).Contains("(") Then t.Size = 30
-                Return ConvertTo(a(1), t, If(a.Length > 2, CInt(Number(a(2)).GetValueOrDefault), 0))
+                Return ConvertTo(a(1), t)
             Case "TYPENAME" : Return SqlType.Parse(CStr(a(0))).Name
             Case "TYPELENGTH"
                 Dim t As SqlType = SqlType.Parse(CStr(a(0)))
@@ -302,84 +288,10 @@ Public Class TsqlFunction
             Case "LEN" : Return CLng(s.TrimEnd(" "c).Length)
             Case "LEFT" : Return s.Substring(0, Math.Max(0, Math.Min(s.Length, CInt(Number(a(1))))))
             Case "RIGHT" : Dim n As Integer = Math.Max(0, Math.Min(s.Length, CInt(Number(a(1))))) : Return s.Substring(s.Length - n)
-            Case "CHARINDEX"
-                Dim start As Integer = If(a.Length > 2, Math.Max(1, CInt(Number(a(2)))), 1)
-                If a(1) Is Nothing OrElse IsDBNull(a(1)) OrElse start > Text(a(1)).Length + 1 Then Return 0L
-                Return CLng(Text(a(1)).IndexOf(s, start - 1, StringComparison.OrdinalIgnoreCase) + 1)
             Case "SPACE" : Return New String(" "c, CInt(Number(a(0))))
-            Case "REPLICATE" : Return String.Concat(Enumerable.Repeat(s, CInt(Number(a(1)))))
-            Case "ISNUMERIC" : Return If(Number(a(0)).HasValue, 1L, 0L)
-            Case "FLOOR" : Return Math.Floor(Number(a(0)).Value)
-            Case "CEILING" : Return Math.Ceiling(Number(a(0)).Value)
-            Case "STR"
-                Dim len As Integer = If(a.Length > 1, CInt(Number(a(1))), 10)
-                Return Number(a(0)).Value.ToString("F" & If(a.Length > 2, CInt(Number(a(2))), 0), Invariant).PadLeft(len)
-        End Select
-        ' Date functions: YEAR, MONTH, DAY, DATEPART, DATEADD, DATEDIFF.
-        Dim d As DateTime
-        Select Case name
-            Case "YEAR", "MONTH", "DAY"
-                If Not TryDate(a(0), d) Then Return DBNull.Value
-                Return CLng(If(name = "YEAR", d.Year, If(name = "MONTH", d.Month, d.Day)))
-            Case "DATEPART"
-                If Not TryDate(a(1), d) Then Return DBNull.Value
-                Select Case Part(s)
-                    Case "year" : Return CLng(d.Year)
-                    Case "quarter" : Return CLng((d.Month + 2) \ 3)
-                    Case "month" : Return CLng(d.Month)
-                    Case "dayofyear" : Return CLng(d.DayOfYear)
-                    Case "day" : Return CLng(d.Day)
-                    Case "week" : Return CLng(Globalization.CultureInfo.InvariantCulture.Calendar.GetWeekOfYear(d, CalendarWeekRule.FirstDay, DayOfWeek.Sunday))
-                    Case "weekday" : Return CLng(d.DayOfWeek) + 1
-                    Case "hour" : Return CLng(d.Hour)
-                    Case "minute" : Return CLng(d.Minute)
-                    Case "second" : Return CLng(d.Second)
-                End Select
-            Case "DATEADD"
-                If Not TryDate(a(2), d) Then Return DBNull.Value
-                Dim n As Integer = CInt(Number(a(1)))
-                Select Case Part(s)
-                    Case "year" : d = d.AddYears(n)
-                    Case "quarter" : d = d.AddMonths(3 * n)
-                    Case "month" : d = d.AddMonths(n)
-                    Case "week" : d = d.AddDays(7 * n)
-                    Case "hour" : d = d.AddHours(n)
-                    Case "minute" : d = d.AddMinutes(n)
-                    Case "second" : d = d.AddSeconds(n)
-                    Case Else : d = d.AddDays(n)
-                End Select
-                Return ToStore(d)
-            Case "DATEDIFF"
-                Dim d2 As DateTime
-                If Not TryDate(a(1), d) OrElse Not TryDate(a(2), d2) Then Return DBNull.Value
-                Select Case Part(s)
-                    Case "year" : Return CLng(d2.Year - d.Year)
-                    Case "quarter" : Return CLng((d2.Year - d.Year) * 4 + (d2.Month - 1) \ 3 - (d.Month - 1) \ 3)
-                    Case "month" : Return CLng((d2.Year - d.Year) * 12 + d2.Month - d.Month)
-                    Case "week" : Return CLng(Math.Floor((d2.Date - d.Date).TotalDays / 7))
-                    Case "hour" : Return CLng(Math.Floor((d2 - d).TotalHours))
-                    Case "minute" : Return CLng(Math.Floor((d2 - d).TotalMinutes))
-                    Case "second" : Return CLng(Math.Floor((d2 - d).TotalSeconds))
-                End Select
-                Return CLng((d2.Date - d.Date).TotalDays)
+            Case "STR" : Return Number(a(0)).Value.ToString("F0", Invariant).PadLeft(10)
         End Select
         Throw New TsqlException("'" & name & "' is not a recognized built-in function name.")
-    End Function
-
-    ''' <summary>The date part's full name from its abbreviations (yy, mm, dd ...).</summary>
-    Private Shared Function Part(ByVal s As String) As String
-        Select Case s.ToLowerInvariant
-            Case "yy", "yyyy", "year" : Return "year"
-            Case "qq", "q", "quarter" : Return "quarter"
-            Case "mm", "m", "month" : Return "month"
-            Case "dy", "y", "dayofyear" : Return "dayofyear"
-            Case "wk", "ww", "week" : Return "week"
-            Case "dw", "weekday" : Return "weekday"
-            Case "hh", "hour" : Return "hour"
-            Case "mi", "n", "minute" : Return "minute"
-            Case "ss", "s", "second" : Return "second"
-        End Select
-        Return "day"
     End Function
 End Class
 

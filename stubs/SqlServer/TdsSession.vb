@@ -5,14 +5,12 @@ Imports System.Net.Sockets
 Public Class TdsSession
     Private ReadOnly _client As TcpClient
     Private ReadOnly _stream As NetworkStream
-    Private ReadOnly _store As Store
     Private ReadOnly _batch As Batch
     Private _packetSize As Integer = 4096
 
     Public Sub New(ByVal client As TcpClient, ByVal store As Store)
         _client = client
         _stream = client.GetStream
-        _store = store
         _batch = New Batch(store)
     End Sub
 
@@ -127,7 +125,7 @@ Public Class TdsSession
             Dim procName As String
             If nameLength = &HFFFF Then
                 Dim id As Integer = r.UShort2()
-                procName = If(id = 10, "sp_executesql", If(id = 11, "sp_prepare", If(id = 12, "sp_execute", If(id = 13, "sp_prepexec", If(id = 15, "sp_unprepare", "proc#" & id)))))
+                procName = If(id = 10, "sp_executesql", "proc#" & id)
             Else
                 procName = r.Chars(nameLength)
             End If

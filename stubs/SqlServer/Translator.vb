@@ -1,7 +1,7 @@
 ' Stand-in for SQL Server: turns one T-SQL statement or expression into SQLite text. Only what
 ' the program and its database scripts use is translated: bracketed names, dbo. prefixes, N'',
 ' TOP n, string +, the T-SQL functions (a SUBSTRING compares as T-SQL text does, trailing blanks
-' aside), catalog names, DELETE/INSERT without FROM/INTO and UPDATE ... FROM.
+' aside), catalog names, DELETE without FROM and UPDATE ... FROM.
 
 Public Class Translator
     ''' <summary>Variables (lower case, with @) that the text binds as parameters.</summary>
@@ -16,12 +16,11 @@ Public Class Translator
 
     ' Functions whose result is text, so that "+" next to them joins strings.
     Private Shared ReadOnly TextFunctions As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
-        "LEFT", "RIGHT", "SUBSTRING", "UPPER", "LOWER", "LTRIM", "RTRIM", "REPLACE", "STR", "SPACE", "REPLICATE", "CHAR", "NCHAR", "NEWID"}
+        "LEFT", "RIGHT", "SUBSTRING", "LTRIM", "RTRIM", "REPLACE", "STR", "SPACE"}
 
     ' T-SQL functions handed to tsql('NAME', ...).
     Private Shared ReadOnly OwnFunctions As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
-        "LEN", "LEFT", "RIGHT", "CHARINDEX", "NEWID", "YEAR", "MONTH", "DAY", "ISNUMERIC", "STR", "FLOOR", "CEILING", "SPACE",
-        "REPLICATE", "DATEADD", "DATEDIFF", "DATEPART"}
+        "LEN", "LEFT", "RIGHT", "NEWID", "STR", "SPACE"}
 
     Public Sub New(ByVal isTextVar As Func(Of String, Boolean))
         _isTextVar = isTextVar
@@ -32,18 +31,12 @@ Public Class Translator
         Return String.Join(" ", Range(t, 0, t.Count))
     End Function
 
-    ''' <summary>Statement-level changes: DELETE t → DELETE FROM t, INSERT t → INSERT INTO t,
-    ''' TRUNCATE TABLE t → DELETE FROM t, and UPDATE ... FROM joined to the target by rowid.</summary>
+    ''' <summary>Statement-level changes: DELETE t → DELETE FROM t, and UPDATE ... FROM joined to the target.</summary>
     Private Function Statement(ByVal tokens As List(Of Token)) As List(Of Token)
         Dim t As New List(Of Token)(tokens)
         If t.Count = 0 Then Return t
-        If t(0).Is_("TRUNCATE") AndAlso t.Count > 2 Then
-            t.RemoveRange(0, 2)
-            t.InsertRange(0, {New Token(TokenKind.Word, "DELETE"), New Token(TokenKind.Word, "FROM")})
-        ElseIf t(0).Is_("DELETE") AndAlso t.Count > 1 AndAlso Not t(1).Is_("FROM") Then
+        If t(0).Is_("DELETE") AndAlso t.Count > 1 AndAlso Not t(1).Is_("FROM") Then
             t.Insert(1, New Token(TokenKind.Word, "FROM"))
-        ElseIf t(0).Is_("INSERT") AndAlso t.Count > 1 AndAlso Not t(1).Is_("INTO") Then
-            t.Insert(1, New Token(TokenKind.Word, "INTO"))
         ElseIf t(0).Is_("UPDATE") Then
             UpdateFrom(t)
         End If
@@ -138,12 +131,11 @@ Public Class Translator
             Dim k As Token = t(i)
             Dim nextIsParen As Boolean = i + 1 < [to] AndAlso t(i + 1).Is_("(")
             If k.Kind = TokenKind.Word OrElse k.Kind = TokenKind.Name Then
-                ' dbo.name → name; INFORMATION_SCHEMA.X → INFORMATION_SCHEMA_X; sys.objects → sysobjects
+                ' dbo.name → name; INFORMATION_SCHEMA.X → INFORMATION_SCHEMA_X
                 If i + 2 < [to] AndAlso t(i + 1).Is_(".") Then
                     Dim prefix As String = k.Text.ToUpperInvariant
                     If prefix = "DBO" Then i += 2 : Continue While
                     If prefix = "INFORMATION_SCHEMA" Then out.Add("INFORMATION_SCHEMA_" & t(i + 2).Text.ToUpperInvariant) : i += 3 : Continue While
-                    If prefix = "SYS" AndAlso t(i + 2).Text.Equals("objects", StringComparison.OrdinalIgnoreCase) Then out.Add("sysobjects") : i += 3 : Continue While
                 End If
             End If
             If k.Kind = TokenKind.Word AndAlso nextIsParen Then
@@ -164,7 +156,6 @@ Public Class Translator
                     limit = t(i + 1).Text
                     i += 2
                 End If
-                If i < [to] AndAlso t(i).Is_("PERCENT") Then i += 1
                 Continue While
             End If
             Select Case k.Kind
@@ -176,14 +167,6 @@ Public Class Translator
                     Dim name As String = k.Text.ToLowerInvariant
                     Used.Add(name)
                     out.Add(name)
-                Case TokenKind.SysVar
-                    Select Case k.Text.ToUpperInvariant
-                        Case "@@IDENTITY" : out.Add("last_insert_rowid()")
-                        Case Else
-                            Dim name As String = "@__" & k.Text.Substring(2).ToLowerInvariant
-                            Used.Add(name)
-                            out.Add(name)
-                    End Select
                 Case TokenKind.Sym
                     If k.Is_("(") Then
                         Dim close As Integer = Closing(t, i)
@@ -191,15 +174,7 @@ Public Class Translator
                         i = close + 1
                         Continue While
                     End If
-                    If k.Is_("+") AndAlso concat.Contains(i) Then
-                        out.Add("||")
-                    ElseIf k.Is_("!<") Then
-                        out.Add(">=")
-                    ElseIf k.Is_("!>") Then
-                        out.Add("<=")
-                    Else
-                        out.Add(k.Text)
-                    End If
+                    out.Add(If(k.Is_("+") AndAlso concat.Contains(i), "||", k.Text))
                 Case TokenKind.Num
                     ' T-SQL compares a number with text as numbers ('00001' = 1); SQLite would
                     ' compare the number as text unless it has numeric affinity.
@@ -223,27 +198,17 @@ Public Class Translator
         Dim args As List(Of Tuple(Of Integer, Integer)) = Arguments(t, i + 1, close)
         Dim arg As Func(Of Integer, String) = Function(n) String.Join(" ", Range(t, args(n).Item1, args(n).Item2))
         Select Case name
-            Case "GETDATE", "CURRENT_TIMESTAMP", "SYSDATETIME" : Return "strftime('%Y-%m-%d %H:%M:%f', 'now', 'localtime')"
-            Case "GETUTCDATE" : Return "strftime('%Y-%m-%d %H:%M:%f', 'now')"
-            Case "SCOPE_IDENTITY" : Return "last_insert_rowid()"
             Case "ISNULL" : Return "IFNULL(" & arg(0) & ", " & arg(1) & ")"
             Case "SUBSTRING" : Return "(substr(" & arg(0) & ", " & arg(1) & ", " & arg(2) & ") COLLATE TSQL)"
             Case "CONVERT"
                 Dim type As String = Lexer.Join(t.GetRange(args(0).Item1, args(0).Item2 - args(0).Item1))
-                Return "tsql('CONVERT', '" & type & "', " & arg(1) & If(args.Count > 2, ", " & arg(2), "") & ")"
+                Return "tsql('CONVERT', '" & type & "', " & arg(1) & ")"
             Case "CAST"
                 Dim asAt As Integer = TopLevelIndex(t, i + 2, "AS")
                 Dim type As String = Lexer.Join(t.GetRange(asAt + 1, close - asAt - 1))
                 Return "tsql('CONVERT', '" & type & "', " & String.Join(" ", Range(t, i + 2, asAt)) & ")"
             Case "OBJECT_ID"
                 Return "(SELECT id FROM sysobjects WHERE name = tsql('OBJNAME', " & arg(0) & "))"
-            Case "OBJECTPROPERTY"
-                ' Object ids tell the kind (see Store): tables below 1000000, procedures, then views.
-                Dim prop As String = t(args(1).Item1).Text.ToUpperInvariant
-                Dim range As String = If(prop = "ISPROCEDURE", "BETWEEN 1000000 AND 1999999", If(prop = "ISVIEW", ">= 2000000", "< 1000000"))
-                Return "(CASE WHEN (" & arg(0) & ") " & range & " THEN 1 ELSE 0 END)"
-            Case "DATEADD", "DATEDIFF", "DATEPART"
-                Return "tsql('" & name & "', '" & t(args(0).Item1).Text & "'" & String.Concat(Enumerable.Range(1, args.Count - 1).Select(Function(n) ", " & arg(n))) & ")"
         End Select
         If OwnFunctions.Contains(name) Then
             Return "tsql('" & name & "'" & String.Concat(Enumerable.Range(0, args.Count).Select(Function(n) ", " & arg(n))) & ")"

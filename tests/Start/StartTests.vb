@@ -88,7 +88,7 @@ Namespace Start
 
             Assert.Equal(3, _answered.Count) ' the login twice, then the program's word that it has no serial
             Assert.Equal("VELVATIX", Csla.ApplicationContext.User.Identity.Name)
-            Assert.Equal(1, SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM sys.objects WHERE name = 'SSINSTAL'", ""))
+            Assert.Equal(1, SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM sysobjects WHERE name = 'SSINSTAL'", ""))
             Dim navigator = CType(Item("Navigator"), KryptonNavigator)
             Assert.Equal(New String() {"modCC", "modIC", "modPS"}, navigator.Pages.Select(Function(p) p.Name))
             Dim tree = CType(navigator.Pages(0).Controls(0), TreeView)

@@ -30,7 +30,7 @@ Namespace PSBO
         <Fact>
         Public Sub ANewBusinessEntityGetsItsTablesAndBecomesCurrentWithItsSeparators()
             SaveEntity("XY1")
-            Assert.Equal(1, SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM sys.objects WHERE name = 'psmSTMOVXY1'", ""))
+            Assert.Equal(1, SQLCommander.GetScalarInteger("SELECT COUNT(*) FROM sysobjects WHERE name = 'psmSTMOVXY1'", ""))
 
             CD.ChangeDB("XY1")
             Assert.Equal("XY1", Context.velvatixContext.CurrentBECode())
