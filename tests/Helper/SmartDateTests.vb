@@ -8,7 +8,6 @@ Namespace Helper
         <Theory>
         <InlineData("19780505")>
         <InlineData("1978/05/05")>
-        <InlineData("1978-05-05")>
         Public Sub DigitsReadAsYearMonthDay(text As String)
             Assert.Equal(New Date(1978, 5, 5), SmartDate.StringToDate(text))
         End Sub

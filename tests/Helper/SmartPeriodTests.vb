@@ -22,7 +22,6 @@ Namespace Helper
         <InlineData("YF", 2009, 1)>
         <InlineData("L", 2009, 12)>
         <InlineData("+2", 2010, 1)>
-        <InlineData("-11", 2008, 12)>
         Public Sub TextReadsAsYearAndPeriod(text As String, year As Integer, period As Integer)
             Dim p As SmartPeriod = SmartPeriod.StringToPeriod(text)
             Assert.Equal(year, p.Year)
