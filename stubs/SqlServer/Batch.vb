@@ -1,5 +1,5 @@
 ' Stand-in for SQL Server: runs T-SQL batches and procedures for one session. Control flow
-' (DECLARE, SET, IF/ELSE, BEGIN/END, RETURN, EXEC) runs here; each query or change is
+' (DECLARE, SET, IF/ELSE, BEGIN/END, EXEC) runs here; each query or change is
 ' translated and handed to SQLite with the variables it uses bound as parameters.
 
 Public Class Batch
@@ -10,7 +10,6 @@ Public Class Batch
     ''' <summary>What a batch or call sent back: result sets and row counts in order, and its end.</summary>
     Public Class Outcome
         Public Items As New List(Of Object)
-        Public ReturnStatus As Integer
         Public ErrorText As String
         Public ErrorProcedure As String
     End Class
@@ -30,12 +29,10 @@ Public Class Batch
         Public Value As Object = DBNull.Value
     End Class
 
-    ''' <summary>One procedure's or batch's variables, its results and where RETURN left it.</summary>
+    ''' <summary>One procedure's or batch's variables and its results.</summary>
     Private Class Scope
         Public Vars As New Dictionary(Of String, Variable)(StringComparer.OrdinalIgnoreCase)
         Public Outcome As Outcome
-        Public Returned As Boolean
-        Public ReturnStatus As Integer
         Public Procedure As String
     End Class
 
@@ -49,7 +46,7 @@ Public Class Batch
     End Class
 
     Private Shared ReadOnly StatementWords As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
-        "SELECT", "INSERT", "UPDATE", "DELETE", "DECLARE", "SET", "IF", "ELSE", "BEGIN", "END", "RETURN", "EXEC", "EXECUTE",
+        "SELECT", "INSERT", "UPDATE", "DELETE", "DECLARE", "SET", "IF", "ELSE", "BEGIN", "END", "EXEC", "EXECUTE",
         "CREATE", "ALTER", "DROP", "COMMIT", "ROLLBACK"}
 
     Public Sub New(ByVal store As Store)
@@ -81,7 +78,7 @@ Public Class Batch
         Dim scope As New Scope With {.Outcome = New Outcome}
         SyncLock _store.Lock
             Try
-                scope.Outcome.ReturnStatus = CallProcedure(name, args, scope.Outcome)
+                CallProcedure(name, args, scope.Outcome)
             Catch ex As Exception
                 Fail(scope, ex)
             End Try
@@ -193,7 +190,6 @@ Public Class Batch
 
     Private Sub Run(ByVal list As List(Of Stmt), ByVal scope As Scope)
         For Each s As Stmt In list
-            If scope.Returned Then Return
             RunStatement(s, scope)
         Next
     End Sub
@@ -213,9 +209,6 @@ Public Class Batch
                 If Not _noCount Then scope.Outcome.Items.Add(rows)
             Case "DECLARE" : DeclareVariables(s.Tokens, scope)
             Case "SET" : RunSet(s.Tokens)
-            Case "RETURN"
-                If s.Tokens.Count > 1 Then scope.ReturnStatus = CInt(Values.Number(Eval(s.Tokens.GetRange(1, s.Tokens.Count - 1), scope)).GetValueOrDefault)
-                scope.Returned = True
             Case "EXEC", "EXECUTE" : RunExec(s.Tokens, scope)
             Case "BEGIN"
                 If _tranCount = 0 Then _store.Execute("BEGIN", Nothing)
@@ -404,16 +397,17 @@ Public Class Batch
             args.Add(a)
             targets.Add(If(a.IsOutput AndAlso valueTokens(0).Kind = TokenKind.Var, valueTokens(0).Text, Nothing))
         Next
-        Dim status As Integer = CallProcedure(name, args, scope.Outcome)
+        CallProcedure(name, args, scope.Outcome)
         For n As Integer = 0 To args.Count - 1
             If targets(n) IsNot Nothing Then Assign(scope, targets(n), args(n).Value)
         Next
-        If result IsNot Nothing Then Assign(scope, result, CLng(status))
+        ' No procedure here returns a status, so it is 0.
+        If result IsNot Nothing Then Assign(scope, result, 0L)
     End Sub
 
     ''' <summary>Runs sp_executesql or a stored procedure with its parameters bound; OUTPUT
-    ''' arguments get the values the parameters hold at the end. Returns the return status.</summary>
-    Private Function CallProcedure(ByVal name As String, ByVal args As List(Of Argument), ByVal outcome As Outcome) As Integer
+    ''' arguments get the values the parameters hold at the end.</summary>
+    Private Sub CallProcedure(ByVal name As String, ByVal args As List(Of Argument), ByVal outcome As Outcome)
         Dim scope As New Scope With {.Outcome = outcome, .Procedure = name}
         Dim body As String
         Dim declared As List(Of List(Of Token))
@@ -472,8 +466,7 @@ Public Class Batch
         For Each b As Tuple(Of Argument, String) In bound
             b.Item1.Value = scope.Vars(b.Item2).Value
         Next
-        Return scope.ReturnStatus
-    End Function
+    End Sub
 
     ''' <summary>A parameter list, "(@a int, @b nvarchar(10) = 'x' OUTPUT)", one token list each.</summary>
     Private Shared Function Formals(ByVal text As String) As List(Of List(Of Token))

@@ -18,7 +18,7 @@ Public Module Ddl
                 If store.Query("SELECT 1 FROM __procs WHERE name = @n", New Dictionary(Of String, Object) From {{"@n", name}}).Rows.Count > 0 Then
                     Throw New TsqlException("There is already an object named '" & name & "' in the database.")
                 End If
-                store.Execute("INSERT INTO __procs (name, params, body, created) VALUES (@n, @p, @b, strftime('%Y-%m-%d %H:%M:%f', 'now'))",
+                store.Execute("INSERT INTO __procs (name, params, body) VALUES (@n, @p, @b)",
                               New Dictionary(Of String, Object) From {{"@n", name}, {"@p", params}, {"@b", Lexer.Join(t.Skip(asAt + 1))}})
             Case "TABLE"
                 If verb = "CREATE" Then

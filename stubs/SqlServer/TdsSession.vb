@@ -147,7 +147,7 @@ Public Class TdsSession
             Dim outcome As Batch.Outcome = _batch.RunProcedure(procName, args)
             WriteResults(w, outcome, True)
             If outcome.ErrorText Is Nothing Then
-                w.Byte1(&H79) : w.Int4(outcome.ReturnStatus)
+                w.Byte1(&H79) : w.Int4(0)
                 Dim ordinal As Integer = 0
                 For Each a As Batch.Argument In args
                     If a.IsOutput Then w.ReturnValue(ordinal, a.Name, a.Type, a.Value)
