@@ -119,11 +119,12 @@ ALTER TABLE [dbo].[velvatix_DOCLINK] ADD CONSTRAINT [PK_velvatix_DOCLINK] PRIMAR
                 Dim dboname As String = _DBO.@name
                 Dim scope As String = _DBO.Parent.Name.ToString
                 ' The scope is the parent element's name: Ledger templates are installed for
-                ' ledgers A, H and every BD code of the entity, others once with an empty ledger
-                ' code.
+                ' ledgers A, H, C (where petty-cash journals post) and every BD code of the
+                ' entity, others once with an empty ledger code.
                 If scope.Trim = "Ledger" Then
                     Install_Entity_DBO(EntityCode, "A", _DBO, trace, existingDBOs)
                     Install_Entity_DBO(EntityCode, "H", _DBO, trace, existingDBOs)
+                    Install_Entity_DBO(EntityCode, "C", _DBO, trace, existingDBOs)
                     For Each bDI As BO.LA.BDInfo In BO.LA.BDInfoList.GetBDInfoListOfEntity(EntityCode)
                         Install_Entity_DBO(EntityCode, bDI.Code.Trim, _DBO, trace, existingDBOs)
                     Next

@@ -443,13 +443,7 @@ Namespace Screens
 
         <Fact>
         Public Sub ThePettyCashJournalQueryListsTheJournalPostedToLedgerC()
-            ' Ledger C is one of the entity's ledger definitions (BD), whose tables the entity's install makes.
-            If Not CYTERIA.BO.LA.BD.Exists("C") Then
-                Dim ledger As CYTERIA.BO.LA.BD = CYTERIA.BO.LA.BD.NewBD("C")
-                ledger.Descriptn = "Quỹ tiền mặt"
-                ledger.Save()
-                DBO.Install_Entity_DBOs_If_Needed(Entity)
-            End If
+            ' Ledger C's tables come with the entity's install, as A's and H's do.
             Dim number As Integer = PostJournal("PC", 40D)
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("PCJQ", New velvatixCmdArgs("PCJQ", number.ToString))
