@@ -47,6 +47,18 @@ Namespace BO
             Dim sums = q.Extract().Rows.Cast(Of DataRow).ToDictionary(Function(r) CStr(r("REGION")), Function(r) CDec(r("AMOUNT")))
             Assert.Equal(New Dictionary(Of String, Decimal) From {{"N", 3D}, {"S", 4D}}, sums)
         End Sub
+
+        ''' <summary>The report of a query with no filters still has the filter list's columns.</summary>
+        <Fact>
+        Public Sub AQueryWithoutFiltersGivesTheReportAnEmptyParametersTable()
+            Dim q As QD = QD.NewQD("Q2")
+            q.AddSelectedField("SALE\REGION")
+            Dim parameters As DataTable = CYTERIA.BO.FlexelReporter.QD2Parameters(q)
+            Assert.Equal("Parameters", parameters.TableName)
+            Assert.Equal(0, parameters.Rows.Count)
+            Assert.True(parameters.Columns.Contains("MyCode") AndAlso parameters.Columns.Contains("FilterTo"))
+            Assert.False(parameters.Columns.Contains("IsValid"))
+        End Sub
     End Class
 
 End Namespace
