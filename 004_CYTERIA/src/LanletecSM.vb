@@ -524,7 +524,7 @@ Public Class LanletecSM
                 Case "ChangeNavigatorStyle"
                     KryptonNavigatorProxy.SetNextWorkSpaceStyle(WorkSpaceNavigator)
 
-                Case "SS", "PS", "CC"
+                Case "SS", "PS", "CC", "IC"
                     SwitchNavigatorToModule(cmdShortCut)
                 Case "Reload", "RELOAD"
                     MakeUpLanletec()

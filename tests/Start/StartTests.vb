@@ -158,6 +158,14 @@ Namespace Start
         End Sub
 
         <Fact>
+        Public Sub TheSystemsMenusICItemShowsTheInventoryNavigator()
+            Run("AddNewNavigatorModule", "CC")
+            Run("AddNewNavigatorModule", "IC")
+            Run("MenuItems_Click", Item("IC"), EventArgs.Empty)
+            Assert.Equal("modIC", CType(Item("Navigator"), KryptonNavigator).SelectedPage.Name)
+        End Sub
+
+        <Fact>
         Public Sub F9OpensTheInfoDialog()
             Answering(Function() Run("LanletecGround_KeyDown", _form, New KeyEventArgs(Keys.F9)), Close)
             Assert.IsType(Of infoDialog)(Assert.Single(_answered))

@@ -45,6 +45,9 @@ Public Class DAUI
             End If
         Else
             Execute(CType(sKey, String))
+            ' Create, Delete and Copy change which groups exist, so the cached group list that
+            ' Exists reads is cleared.
+            If sKey = "Create" Or sKey = "Delete" Or sKey = "Copy" Then velvatix.Security.PS.DAInfoList.InvalidateCache()
         End If
     End Sub
 

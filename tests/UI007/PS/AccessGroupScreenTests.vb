@@ -47,6 +47,17 @@ Namespace UI007.PS
                 Assert.Equal("CLK", Assert.Single(group.Og).RoleId)
             End Using
         End Sub
+
+        <Fact>
+        Public Sub AGroupCreatedIsExaminedAtOnce()
+            Using host As New Global.CYTERIA.Tests.Screens.ScreenHost
+                Dim part As UIPart = host.Open("DA", Nothing)
+                Global.CYTERIA.Tests.Screens.OtherScreenTests.Run(part, "Create", "DagId=G1", "Name=NHOM 1")
+                Global.CYTERIA.Tests.Screens.OtherScreenTests.Run(part, "Examine", "DagId=G1")
+                Assert.Empty(host.Messages.Where(Function(m) m.Contains("not exist")))
+                Assert.Equal("NHOM 1", Global.CYTERIA.Tests.Screens.OtherScreenTests.Box(part, "Name").Text.Trim)
+            End Using
+        End Sub
     End Class
 
 End Namespace
