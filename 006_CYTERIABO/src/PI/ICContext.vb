@@ -14,9 +14,10 @@ Public Class ICContext
         Try
             _ev.AddEnvironmentFunctions(line)
             getValue = CDec(_ev.Parse(ValCode).value)
-            _ev.RemoveEnvironmentFunctions(line)
         Catch ex As Exception
             getValue = 0
+        Finally
+            _ev.RemoveEnvironmentFunctions(line)
         End Try
     End Function
 

@@ -154,6 +154,15 @@ Namespace Stock
             Assert.True(import(0).IsValid)
             Assert.False(import(1).IsValid)
         End Sub
+
+        ''' <summary>A line's value formula that fails (an empty Value3) leaves that line unbound, so the next line's C1 is its own.</summary>
+        <Fact>
+        Public Sub AFailedFormulaLeavesNoLineBoundForTheNext()
+            Dim first As MLine = NewMovement("NK", "IT6", 10D, 5D).Mlines(0)
+            Dim second As MLine = NewMovement("NK", "IT6", 10D, 7D).Mlines(0)
+            Assert.Equal(0D, ICContext.getValue(String.Empty, first))
+            Assert.Equal(70D, ICContext.getValue("C1", second))
+        End Sub
     End Class
 
 End Namespace
