@@ -386,12 +386,13 @@ Public Class LD
     Public Overrides Function Save() As LD
         If Not Me.IsDirty Then Throw New Validation.ValidationException(SatResourceProxy.ResStr("NOTDIRTY"))
         If Not Me.IsSavable Then Throw New Validation.ValidationException(String.Format(SatResourceProxy.ResStr("INVALID"), SatResourceProxy.ResStr("LD")))
-        ' The next read of the definition, and the current period that the program counts in,
-        ' follow the saved values.
-        LDInfo.InvalidateCache()
+        ' The current period that the program counts in, and the next read of the definition once
+        ' the row is written, follow the saved values.
         ApplicationContext.GlobalContext("CP") = _currentPeriod.DBValue
         ApplyEdit()
-        Return MyBase.Save()
+        Dim saved As LD = MyBase.Save()
+        LDInfo.InvalidateCache()
+        Return saved
     End Function
 
     ''' <summary>

@@ -86,6 +86,20 @@ Namespace Ledger
         End Sub
 
         <Fact>
+        Public Sub ASavedDefinitionIsReadBackAtOnce()
+            Dim definition As LA.LD = LA.LD.GetLD()
+            definition.ToPeriod = "012/2025"
+            definition.Save()
+            Try
+                Assert.True(LA.LDInfo.ContainsValidPeriod(New SmartPeriod("006/2025")))
+            Finally
+                definition = LA.LD.GetLD()
+                definition.ToPeriod = "012/2024"
+                definition.Save()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub AJournalOutOfBalanceIsRefusedAndOneOutOfBalanceByReferenceWhenTheLedgerAsksForIt()
             Assert.Throws(Of Exception)(Function() NewJournal("PT1", "111", 250D, "331", -200D).Post())
 
