@@ -100,6 +100,25 @@ Namespace Screens
         End Sub
 
         <Fact>
+        Public Sub AnItemValueKeepsTheSignOfItsValuesThroughItsBoxes()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("ITV", Nothing)
+                Run(part, "Create", "ValueId=0")
+                Type(part, "ItemCode=HP92;FromDate=20261201;ToDate=20261231;Value1=5.5;Value2=7;Value3=-3")
+                ' The boxes are left a second time, as tabbing back through them leaves them.
+                Type(part, String.Join(";", {"Value1", "Value2", "Value3"}.Select(Function(n) n & "=" & Box(part, n).Text)))
+                part.KeyDownHandler(part, New KeyEventArgs(Windows.Forms.Keys.F7))
+                Assert.Empty(host.Errors)
+            End Using
+            Dim saved As PB.ITVInfo = PB.ITVInfoList.GetITVInfoList.Cast(Of PB.ITVInfo).Single(Function(v) v.ItemCode = "HP92")
+            Assert.Equal({5.5D, 7D, -3D}, {saved.Value1, saved.Value2, saved.Value3})
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("ITV", New velvatixCmdArgs("ITV", saved.ValueId))
+                Assert.Equal({"5.5", "7", "-3"}, {Box(part, "Value1").Text, Box(part, "Value2").Text, Box(part, "Value3").Text})
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub AStudentsCommandsOpenTheSheetsOfThatStudent()
             If Not ST.Exists("HS0002") Then
                 Dim student As ST = ST.NewST("HS0002")

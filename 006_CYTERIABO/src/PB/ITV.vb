@@ -89,7 +89,7 @@ Partial Public Class ITV
     Private _value1 As SmartFloat
     Public Property Value1() As String
         Get
-            Return _value1.Text
+            Return SmartFloat.FloatToString(_value1.Float, Context.velvatixContext.FormatStr_BusinessValue)
         End Get
         Set(ByVal Value As String)
             CanWriteProperty("Value1", True)
@@ -103,7 +103,7 @@ Partial Public Class ITV
     Private _value2 As SmartFloat
     Public Property Value2() As String
         Get
-            Return _value2.Text
+            Return SmartFloat.FloatToString(_value2.Float, Context.velvatixContext.FormatStr_BusinessValue)
         End Get
         Set(ByVal Value As String)
             CanWriteProperty("Value2", True)
@@ -117,7 +117,7 @@ Partial Public Class ITV
     Private _value3 As SmartFloat
     Public Property Value3() As String
         Get
-            Return _value3.Text
+            Return SmartFloat.FloatToString(_value3.Float, Context.velvatixContext.FormatStr_BusinessValue)
         End Get
         Set(ByVal Value As String)
             CanWriteProperty("Value3", True)
@@ -131,7 +131,7 @@ Partial Public Class ITV
     Private _value4 As SmartFloat
     Public Property Value4() As String
         Get
-            Return _value4.Text
+            Return SmartFloat.FloatToString(_value4.Float, Context.velvatixContext.FormatStr_BusinessValue)
         End Get
         Set(ByVal Value As String)
             CanWriteProperty("Value4", True)
@@ -145,7 +145,7 @@ Partial Public Class ITV
     Private _value5 As SmartFloat
     Public Property Value5() As String
         Get
-            Return _value5.Text
+            Return SmartFloat.FloatToString(_value5.Float, Context.velvatixContext.FormatStr_BusinessValue)
         End Get
         Set(ByVal Value As String)
             CanWriteProperty("Value5", True)
