@@ -77,6 +77,7 @@ CREATE TEMP VIEW INFORMATION_SCHEMA_KEY_COLUMN_USAGE AS
                 For i As Integer = 0 To row.Length - 1
                     Try
                         row(i) = reader.GetValue(i)
+                        If TypeOf row(i) Is String Then row(i) = CStr(row(i)).Replace(Values.StoredNul, ChrW(0))
                     Catch ex As FormatException
                         row(i) = DBNull.Value
                     End Try
@@ -142,9 +143,14 @@ Public Module Values
     Public ReadOnly Invariant As CultureInfo = CultureInfo.InvariantCulture
     Public Const DateFormat As String = "yyyy-MM-dd HH:mm:ss.fff"
 
+    ' A U+0000 in text is kept as U+FFFF, a noncharacter: Mono's SQLite reads a text, and hands it
+    ' to SQLite's and our functions, cut at its first U+0000, where T-SQL keeps the character.
+    Public Const StoredNul As Char = ChrW(&HFFFF)
+
     ''' <summary>SQLite keeps integers, reals, text and blobs; dates go as sortable text.</summary>
     Public Function ToStore(ByVal v As Object) As Object
         If v Is Nothing OrElse IsDBNull(v) Then Return DBNull.Value
+        If TypeOf v Is String Then Return CStr(v).Replace(ChrW(0), StoredNul)
         If TypeOf v Is DateTime Then Return CDate(v).ToString(DateFormat, Invariant)
         If TypeOf v Is Boolean Then Return If(CBool(v), 1L, 0L)
         If TypeOf v Is Guid Then Return v.ToString.ToUpperInvariant

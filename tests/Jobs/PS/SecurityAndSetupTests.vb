@@ -57,7 +57,8 @@ Namespace Jobs.PS
             Assert.True(velvatixPrincipal.Login("U05", ""))
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("CP", Nothing)
-                Fill(part, "txtOldPass=;txtNewPass=tq2024;txtNewPass2=tq2024")
+                ' The SHA-1 of bob2026 holds a 00 byte, so its stored hash holds a U+0000.
+                Fill(part, "txtOldPass=;txtNewPass=bob2026;txtNewPass2=bob2026")
                 Click(part, "btnChangePassword")
                 Assert.Empty(host.Errors)
             End Using
@@ -73,7 +74,7 @@ Namespace Jobs.PS
             End Using
             velvatixPrincipal.Logout()
             Assert.False(velvatixPrincipal.Login("U05", ""))
-            Assert.True(velvatixPrincipal.Login("U05", "tq2024"))
+            Assert.True(velvatixPrincipal.Login("U05", "bob2026"))
             Assert.Equal("VI", velvatix.Security.PS.OD.GetOD("U05").Lang)
         End Sub
 
