@@ -326,6 +326,15 @@ Namespace Janus.Windows.GridEX
             EnsureColumns()
             If rowIndex < 0 OrElse rowIndex >= MyBase.RowCount OrElse MyBase.Columns.Count = 0 Then Return
             Dim col As Integer = Math.Max(0, Math.Min(columnIndex, MyBase.Columns.Count - 1))
+            If DisplayedRowCount(False) = 0 Then
+                ' Mono's DataGridView fails to scroll to a row while it has no room for one (a page
+                ' not laid out yet): the cell becomes current and selected without the scroll.
+                If SetCurrentCellAddressCore(col, rowIndex, True, False, False) Then
+                    ClearSelection()
+                    MyBase.Rows(rowIndex).Selected = True
+                End If
+                Return
+            End If
             CurrentCell = MyBase.Rows(rowIndex).Cells(col)
         End Sub
 

@@ -172,6 +172,47 @@ Namespace Jobs.Cash
                 Assert.DoesNotContain(CJInfoList.GetHoldCJInfoList().Cast(Of CJInfo), Function(j) j.JrnalNo = CType(args.BO, CJH).JrnalNo)
             End Using
         End Sub
+
+        ''' <summary>
+        ''' CE in a new page of the work space, as the main window adds a screen: its load decorates
+        ''' the students' grid while the page is not laid out yet and the grid has no room for a row.
+        ''' </summary>
+        <Fact>
+        Public Sub CEOpensInANewPageOfTheWorkSpaceOnItsFirstStudent()
+            If Not ST.Exists("C0102") Then
+                Dim pupil As ST = ST.NewST("C0102")
+                pupil.StudentName = "Trần Thị"
+                pupil.StudentFirstName = "Bình"
+                pupil.CurrentSchoolId = "00"
+                pupil.Save()
+                STInfoList.InvalidateCache()
+            End If
+            Using host As New ScreenHost, space As New ComponentFactory.Krypton.Navigator.KryptonNavigator With {.Dock = DockStyle.Fill}
+                host.Size = New Size(1000, 700)
+                host.Controls.Add(space)
+                host.Show()
+                Dim part As UIPart = CYTERIA.UI.UIPartFactory.GetPart("CE", Nothing)
+                part.WireUpTo(host)
+                Dim page As New ComponentFactory.Krypton.Navigator.KryptonPage
+                page.Controls.Add(part)
+                part.Dock = DockStyle.Fill
+                ' The load runs as the page is shown; what it throws goes to the message loop's handler.
+                Dim failed As Threading.ThreadExceptionEventHandler = Sub(sender, e) host.Errors.Add(e.Exception)
+                AddHandler Application.ThreadException, failed
+                Try
+                    space.Pages.Add(page)
+                    space.SelectedPage = page
+                    Application.DoEvents()
+                Finally
+                    RemoveHandler Application.ThreadException, failed
+                End Try
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                Assert.True(grid.GetDataRows.Length >= 2)
+                Assert.Same(grid.GetRow(0).DataRow, grid.GetRow().DataRow)
+                Assert.Empty(host.Errors)
+            End Using
+        End Sub
+
         <Fact>
         Public Sub AStudentsDebtsListedBySRQSBecomeAReceiptOfThem()
             If Not CYTERIA.BO.LA.LD.Exists() Then
