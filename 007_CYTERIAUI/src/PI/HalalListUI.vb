@@ -393,6 +393,34 @@ Public Class MQUI
         Cursor = Cursors.Arrow
     End Sub
 
+    ''' <summary>
+    ''' The movements that MQSelector lists, one entry a movement, by its reference. The table is
+    ''' built anew, so movements posted since the last pick are listed.
+    ''' </summary>
+    Private Shared Function MovementsOfLedger() As List(Of SimpleInfo)
+        MQSelector.InvalidateCache()
+        Return (From r As DataRow In MQSelector.GetMQSelector().Rows
+                Select New SimpleInfo With {._Code = r("MVMNT_REF").ToString.Trim, ._LookUp = r("BATCH_NO").ToString.Trim,
+                                            ._Description = String.Format("{0} {1} {2}", r("PERIOD"), r("MVMNT_TYPE"), r("LOCATION")).Trim}).ToList
+    End Function
+
+    Protected Overrides Sub RouteCommand(ByVal cmd As String)
+        Try
+            Select Case cmd
+                Case "Query"
+                    Dim picked As String = ValueSelector.SelectValue(MovementsOfLedger(), PartTitle, "")
+                    ' Cancelling keeps the current movement and its lines.
+                    If String.IsNullOrEmpty(picked) Then Exit Select
+                    _movRef = picked
+                    RefreshUIPart()
+                Case Else
+                    MyBase.RouteCommand(cmd)
+            End Select
+        Catch ex As Exception
+            SendMsg(ex)
+        End Try
+    End Sub
+
 #End Region
 End Class
 

@@ -108,6 +108,38 @@ Namespace UI007.PI
 
             Assert.Equal(-32D, IAList.GetIAListByBatchNo(issued).Sum(Function(l As IA) l.SValue2()))
         End Sub
+
+        ''' <summary>The movement posted under the reference, its lines carrying the same.</summary>
+        Private Shared Sub PostAs(ByVal ref As String, ByVal m As M)
+            m.MvmntRef = ref
+            For Each line As MLine In m.Mlines
+                line.MvmntRef = ref
+            Next
+            m.Post()
+        End Sub
+
+        <Fact>
+        Public Sub TheMovementQueryShowsTheLinesOfEachMovementPickedInTurn()
+            PostAs("MQ01", NewMovement("NK", "IU3", 2D, 4D))
+            PostAs("MQ02", NewMovement("NK", "IU4", 5D, 1D, 6D, 1D))
+            Using host As New UI.PartHostForm
+                Dim part As UIPart = Screens.Open(host, "MQ", Nothing)
+
+                For Each picked In {"MQ02:IU4,IU4", "MQ01:IU3"}
+                    Dim ref As String = picked.Split(":"c)(0)
+                    SelectorTests.WhenOpen(Of CYTERIA.UI.ValueSelector)(
+                        Sub(dlg)
+                            Dim g As Janus.Windows.GridEX.GridEX = CType(dlg.Controls.Find("GridEX1", True).Single(), Janus.Windows.GridEX.GridEX)
+                            g.Row = Array.FindIndex(g.GetRows(), Function(r) CType(r.DataRow, IInfo).Code = ref)
+                            g.Rows(g.CurrentCellAddress.Y).Selected = True
+                            CType(dlg.Controls.Find("btnOK", True).Single(), Button).PerformClick()
+                        End Sub, Sub() Screens.Route(part, "Query"))
+
+                    Dim lines As IAList = CType(Screens.Member(part, "_List"), IAList)
+                    Assert.Equal(picked.Split(":"c)(1), String.Join(",", lines.Select(Function(l As IA) l.ItemCode.Trim)))
+                Next
+            End Using
+        End Sub
     End Class
 
 End Namespace
