@@ -420,8 +420,9 @@ Public Class LanletecSM
 
     Private Sub FillListWithEmptyHeaderNode(ByVal n As TreeNode, ByRef RemoveList As List(Of TreeNode))
         ' A node counts as an empty header when its Tag is empty or "Heading" and it has no
-        ' children.
-        If (String.IsNullOrEmpty(n.Tag) OrElse n.Tag = "Heading") AndAlso n.Nodes.Count = 0 Then
+        ' children and no command. A command's node without a Tag stays as pass one judged it: its
+        ' screen checks no key of its own, only the role's default permission.
+        If (String.IsNullOrEmpty(n.Tag) OrElse n.Tag = "Heading") AndAlso n.Nodes.Count = 0 AndAlso String.IsNullOrEmpty(n.Name) Then
             RemoveList.Add(n)
         Else
             For Each cn As TreeNode In n.Nodes

@@ -111,17 +111,32 @@ Namespace Start
             End Try
         End Sub
 
+        ''' <summary>Every node of a tree, headings and screens.</summary>
+        Private Shared Iterator Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
+            For Each n As TreeNode In nodes
+                Yield n
+                For Each c As TreeNode In AllNodes(n.Nodes)
+                    Yield c
+                Next
+            Next
+        End Function
+
         <Fact>
-        Public Sub TheNavigatorShowsARoleOnlyTheScreensOfTheFamiliesItMayOpen()
+        Public Sub TheNavigatorShowsARoleOnlyTheScreensThatOpenForIt()
             CYTERIA.BO.DBO.VeryfyingAndRepair_All_DBOs()
             Assert.True(velvatixPrincipal.Login("VELVATIX", "SUPERUSER_PASSWORD"))
+            Csla.ApplicationContext.GlobalContext("DTB") = "ST1"
+            CYTERIA.BO.DBO.Install_Entity_DBOs_If_Needed("ST1")
+            CYTERIA.BO.CD.SetGlobalParameters("ST1")
+            Csla.ApplicationContext.GlobalContext("SCHOOL") = CYTERIA.BO.GP.BlankGP()
             Dim og As PS.OG = PS.OG.NewOG("R04")
             og.RoleName = "Kế toán"
             og.Save()
             PS.OGInfoList.InvalidateCache()
             Dim op As PS.OP = PS.OP.NewOP("R04", "ST1")
-            op.DefaultPermission = "N"
+            op.DefaultPermission = "Y" ' the screens that check no key of their own
             op.OPDList(0).Permission = "Y" ' CYTERIA.BO.LA
+            op.OPDList(2).Permission = "Y" ' CYTERIA.BO.PB
             op.Save()
             Dim od As PS.OD = PS.OD.NewOD("U04")
             od.Name = "Lê Thị Hoa"
@@ -129,21 +144,28 @@ Namespace Start
             od.Password = "pw4"
             od.Save()
             velvatixPrincipal.Logout()
-            Dim tv As New TreeView
+            Dim shown As New List(Of TreeNode)
             Try
                 Assert.True(velvatixPrincipal.Login("U04", "pw4"))
                 Csla.ApplicationContext.GlobalContext("DTB") = "ST1"
                 Permission.InvalidateCache()
-                Tree.LoadTreeXMLText(tv, New Resources.ResourceManager("CYTERIA.Resources", GetType(CYTERIA.LanletecSM).Assembly).GetString("CC"))
-                Run("AuthorizeTreeNodes", tv)
+                For Each code As String In {"CC", "IC", "PS"}
+                    Dim tv As New TreeView
+                    Tree.LoadTreeXMLText(tv, New Resources.ResourceManager("CYTERIA.Resources", GetType(CYTERIA.LanletecSM).Assembly).GetString(code))
+                    Run("AuthorizeTreeNodes", tv)
+                    shown.AddRange(AllNodes(tv.Nodes).Where(Function(n) n.Name <> ""))
+                Next
+                For Each n As TreeNode In shown
+                    Using part As UIPart = CYTERIA.UI.UIPartFactory.GetPart(n.Name, Nothing)
+                        Assert.True(part.isPermited(), n.Name)
+                    End Using
+                Next
             Finally
                 SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] = 'U04' OR [INS_TB] = 'POG' AND [INS_KEY] = 'R04' OR [INS_TB] = 'POP' AND [INS_KEY] = 'R04  ST1'", "")
             End Try
 
-            Assert.Equal(New String() {"Receipts", "Ledger"}, tv.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
-            Assert.NotEmpty(tv.Nodes.Find("CA", True))
-            Assert.NotEmpty(tv.Nodes.Find("GR", True))
-            Assert.Empty(tv.Nodes.Find("CE", True))
+            Assert.Contains("NA", shown.Select(Function(n) n.Name))
+            Assert.Contains("D2W", shown.Select(Function(n) n.Name))
         End Sub
 
         <Fact>
