@@ -46,9 +46,9 @@ Namespace PB
     Private _stLastDt As Integer
     Private _stCurrNo As Integer
     Private _stCurrDt As String = String.Empty
-    Private _stdCost As SmartFloat
-    Private _latCost As SmartFloat
-    Private _aveCost As SmartFloat
+    Private _stdCost As New SmartFloat(0D)
+    Private _latCost As New SmartFloat(0D)
+    Private _aveCost As New SmartFloat(0D)
 
 #End Region
 #Region " Business Properties and Methods "
@@ -475,8 +475,7 @@ Namespace PB
     ''' <remarks></remarks>
     <Csla.RunLocal()> _
     Private Sub DataPortal_Create(ByVal criteria As Criteria)
-        ' No database access here. Quantities and costs keep their type defaults until they are
-        ' edited.
+        ' No database access here. Quantities and costs stay at 0 until they are edited.
         _itemCode = criteria.ItemCode
         _location = criteria.Location
 

@@ -44,6 +44,7 @@ Namespace Stock
                 Dim lo As PB.LO = PB.LO.NewLO(Store)
                 lo.Descriptn = "Kho chính"
                 lo.Save()
+                PB.LOInfoList.InvalidateCache()
             End If
         End Sub
 
@@ -87,6 +88,12 @@ Namespace Stock
             Return PB.IBDynamicInfo.GetIBDynamicInfo(item, Store, True).Physical
         End Function
 
+        ''' <summary>What the program has written to today's log, where TextLogger writes it.</summary>
+        Private Shared Function LogText() As String
+            Dim file As String = IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "LanletecCSM", "Log", Today.ToSunDate & "_Log.txt")
+            Return If(IO.File.Exists(file), IO.File.ReadAllText(file), String.Empty)
+        End Function
+
         <Fact>
         Public Sub ALineTakesTheSignOfItsMovementTypeAndSplitsItsValueInProportion()
             Dim receipt As MLine = NewMovement("NK", "IT1", 10D, 3D).Mlines(0)
@@ -112,6 +119,16 @@ Namespace Stock
             Assert.Equal(80D, lines.Sum(Function(l As IA) l.SValue2()))
             Assert.Contains(MInfoList.GetInterfaceableMovements(), Function(i As MInfo) CInt(i.BatchNo) = CInt(batchNo))
             Assert.Equal(20D, Physical("IT2"))
+        End Sub
+
+        <Fact>
+        Public Sub AReceiptAndAnIssueLeaveTheBalanceRecordAtTheirDifferenceAndLogNothing()
+            Dim logged As Integer = LogText().Length
+            NewMovement("NK", "IT6", 10D, 5D).Post()
+            NewMovement("XK", "IT6", 4D, 0D).Post()
+
+            Assert.Equal(6D, PB.IB.GetIB("IT6", Store).Physical)
+            Assert.Equal(String.Empty, LogText().Substring(logged))
         End Sub
 
         <Fact>
