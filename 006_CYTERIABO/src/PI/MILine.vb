@@ -651,6 +651,9 @@ Namespace PI
     Friend Sub prepareDBValues(ByVal parent As MI)
         Dim mvmntConvention As MDInfo = MvmntTypeInfo
         _riInd = mvmntConvention.Rit
+        DecorateValueSign(_stdValue)
+        DecorateValueSign(_latValue)
+        DecorateValueSign(_aveValue)
         _updtePhys = mvmntConvention.PhBalanceYN
         _updteOrdr = mvmntConvention.OrderBalanceYN
         _status = ICContext.GetStatus(Me)

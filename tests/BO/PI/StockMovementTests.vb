@@ -171,6 +171,20 @@ Namespace Stock
             Assert.True(import(0).IsValid)
             Assert.False(import(1).IsValid)
         End Sub
+
+        <Fact>
+        Public Sub AnImportedIssueIsStoredWithANegativeValue()
+            NewMovement("NK", "IT7", 5D, 2D).Post()
+            Dim table As New DataTable()
+            For Each column In {"MvmntType", "Period", "MvmntRef", "MvmntDate", "ItemCode", "Location", "Quantity", "StdValue"}
+                table.Columns.Add(column)
+            Next
+            table.Rows.Add("XK", Period, "XK07", New SmartDate(New Date(2024, 1, 20)).Text, "IT7", Store, "2", "10")
+
+            MI.Import(table).PostRevision()
+
+            Assert.Equal(-10D, velvatix.BO.SQLCommander.GetScalarDecimal("SELECT STD_VALUE FROM SMMFMOVMVT WHERE MVMNT_REF = 'XK07'", ""))
+        End Sub
     End Class
 
 End Namespace
