@@ -416,6 +416,9 @@ Public Class UIGenPart
                     UIDefineCriteria()
                 Case "Amend"
                     Dim lockedBy As String = String.Empty
+                    ' The record the keys name is loaded first, as Examine and Delete load it, so
+                    ' Amend after Create's "already exists" edits that record.
+                    GetBO()
                     ' When record locking is off, Amend opens the fields without taking a lock;
                     ' otherwise LockObject fills lockedBy with the current holder when it refuses.
                     If jalratoExtensions.LockRefRec = False Then

@@ -84,6 +84,26 @@ Namespace Screens
         End Sub
 
         <Fact>
+        Public Sub AnItemKeyedAgainOnCreateIsAmendedAsTheRecordItsKeyNames()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("IR", Nothing)
+                Run(part, "Create", "ItemCode=VPP02", "Descriptn=Bút bi;UnitStock=CAY")
+                Assert.Equal("0", Box(part, "OverDueRate").Text)
+            End Using
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("IR", Nothing)
+                Run(part, "Create", "ItemCode=VPP02")
+                UI007.Screens.Route(part, "Amend")
+                Type(part, "Descriptn=Bút bi xanh")
+                part.KeyDownHandler(part, New KeyEventArgs(Windows.Forms.Keys.F7))
+                Assert.Empty(host.Errors)
+            End Using
+            Dim back As PB.IR = PB.IR.GetIR("VPP02")
+            Assert.Equal("Bút bi xanh", back.Descriptn)
+            Assert.Equal("CAY", back.UnitStock)
+        End Sub
+
+        <Fact>
         Public Sub AnItemValueTakesTheNextNumberAndOpensOnTheNumberItsCallerSends()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("ITV", Nothing)

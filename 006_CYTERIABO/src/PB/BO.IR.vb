@@ -30,7 +30,7 @@ Namespace PB
         Private _basePrice2 As Decimal
         Private _basePrice3 As Decimal
         Private _basePrice4 As Decimal
-        Private _nextPrice1 As SmartFloat
+        Private _nextPrice1 As New SmartFloat(0D)
         Private _nextPrice2 As SmartFloat
         Private _nextPrice3 As SmartFloat
         Private _nextPrice4 As SmartFloat
