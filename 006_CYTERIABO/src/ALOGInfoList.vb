@@ -92,14 +92,17 @@ Imports velvatix.Helper
   End Function
 
   ''' <summary>
-  ''' The audit report's tables: its Parameters (the category and the entity), then the log entries
-  ''' when there are any.
+  ''' The audit report's tables: its Parameters, as the reporter's filter list (the category and the
+  ''' entity the log was read for), then the log entries when there are any.
   ''' </summary>
   Public Function GetMyReportDataset() As List(Of DataTable)
     Dim prm As New DataTable("Parameters")
-    prm.Columns.Add("Source")
-    prm.Columns.Add("DTB")
-    prm.Rows.Add(If(Count > 0, Me(0).Source, String.Empty), _DTB)
+    For Each col As String In {"MyCode", "Description", "FilterFrom", "FilterTo"}
+      prm.Columns.Add(col)
+    Next
+    Dim src As String = If(Count > 0, Me(0).Source, String.Empty)
+    prm.Rows.Add("SOURCE", "Source", src, src)
+    prm.Rows.Add("DTB", "Database", _DTB, _DTB)
     Dim dtList As New List(Of DataTable) From {prm}
     If Count > 0 Then dtList.Add(New ObjectShredder(Of ALOGInfo)().Shred(Me, Nothing, LoadOption.OverwriteChanges))
     Return dtList

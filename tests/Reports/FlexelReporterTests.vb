@@ -53,6 +53,34 @@ Namespace Reports
             End Try
         End Sub
 
+        ''' <summary>
+        ''' ReportAudit's tables (a Parameters filter list, then the log) run through the reporter's
+        ''' own template, which reads Parameters.MyCode, Description, FilterFrom and FilterTo.
+        ''' </summary>
+        <Fact>
+        Public Sub CreateReport_FromAuditLog_ListsTheLoggedRecordAndItsAction()
+            Dim source As String = "CYTERIA.BO.LA.CA"
+            CYTERIA.BO.ALOG.DeleteALOG(source)
+            CYTERIA.BO.ALOG.Log(source, "7100", "7100 Sales", "Insert")
+            Dim rpName As String = "AuditReport_" & source
+            Dim reportFile As String = CYTERIA.BO.FlexelReporter.GetReportFileName(rpName)
+            Try
+                CYTERIA.BO.FlexelReporter.CreateReport(CYTERIA.BO.ALOGInfoList.GetLogForCategory(source).GetMyReportDataset(), rpName)
+
+                Dim wb As IWorkbook
+                Using fs As FileStream = File.OpenRead(reportFile)
+                    wb = WorkbookFactory.Create(fs)
+                End Using
+                Dim logged = From c As ICell In wb.GetSheet("ALOGInfo").GetRow(3) Select text = c.ToString()
+                Assert.Contains("7100", logged)
+                Assert.Contains("Insert", logged)
+                Assert.Equal(source, wb.GetSheet("Parameters").GetRow(7).GetCell(2).StringCellValue)
+            Finally
+                File.Delete(reportFile)
+                File.Delete(CYTERIA.BO.FlexelReporter.GetTemplateName(rpName))
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
