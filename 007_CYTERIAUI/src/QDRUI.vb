@@ -49,7 +49,7 @@ Public Class QDRUI
     End Property
 
     Public Sub New()
-        SecurityKey = CStr(SecurityKey = "pms.BO.SQLBuilder.QDR")
+        SecurityKey = "psm.BO.SQLBuilder.QDR"
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 

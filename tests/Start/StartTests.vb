@@ -169,6 +169,54 @@ Namespace Start
         End Sub
 
         <Fact>
+        Public Sub AScreenOutsideTheModuleFamiliesOpensAndShowsItsNodeByItsOwnRowOfTheRole()
+            CYTERIA.BO.DBO.VeryfyingAndRepair_All_DBOs()
+            Assert.True(velvatixPrincipal.Login("VELVATIX", "SUPERUSER_PASSWORD"))
+            Csla.ApplicationContext.GlobalContext("DTB") = "ST1"
+            CYTERIA.BO.DBO.Install_Entity_DBOs_If_Needed("ST1")
+            CYTERIA.BO.CD.SetGlobalParameters("ST1")
+            Csla.ApplicationContext.GlobalContext("SCHOOL") = CYTERIA.BO.GP.BlankGP()
+            Dim og As PS.OG = PS.OG.NewOG("R05")
+            og.RoleName = "Giáo vụ"
+            og.Save()
+            PS.OGInfoList.InvalidateCache()
+            Dim op As PS.OP = PS.OP.NewOP("R05", "ST1")
+            op.DefaultPermission = "Y"
+            For Each row As PS.OPD In op.OPDList
+                If {"CYTERIA.BO.ST", "CYTERIA.BO.GP", "psm.BO.SQLBuilder.QDR"}.Contains(row.Id) Then row.Permission = "Y"
+                If row.Id = "PSM.BO.CJ" Then row.Permission = "N"
+            Next
+            op.Save()
+            Dim od As PS.OD = PS.OD.NewOD("U05")
+            od.Name = "Trần Văn Minh"
+            od.RoleId = "R05"
+            od.Password = "pw5"
+            od.Save()
+            velvatixPrincipal.Logout()
+            Dim shown As New List(Of String)
+            Try
+                Assert.True(velvatixPrincipal.Login("U05", "pw5"))
+                Csla.ApplicationContext.GlobalContext("DTB") = "ST1"
+                Permission.InvalidateCache()
+                For Each code As String In {"CC", "PS"}
+                    Dim tv As New TreeView
+                    Tree.LoadTreeXMLText(tv, New Resources.ResourceManager("CYTERIA.Resources", GetType(CYTERIA.LanletecSM).Assembly).GetString(code))
+                    Run("AuthorizeTreeNodes", tv)
+                    shown.AddRange(AllNodes(tv.Nodes).Select(Function(n) n.Name))
+                Next
+                For Each code As String In {"ST", "GP", "QDR"}
+                    Assert.Contains(code, shown)
+                    Assert.True(CYTERIA.UI.UIPartFactory.GetPart(code, Nothing).isPermited(), code)
+                Next
+                Assert.DoesNotContain("CE", shown)
+                Run("DisplayUIPart", CYTERIA.UI.UIPartFactory.GetPart("CE", Nothing))
+                Assert.Equal("Function is protected", CType(Item("txtStatus"), ToolStripItem).Tag)
+            Finally
+                SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] = 'U05' OR [INS_TB] = 'POG' AND [INS_KEY] = 'R05' OR [INS_TB] = 'POP' AND [INS_KEY] = 'R05  ST1'", "")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub F3FoldsTheNavigatorAndUnfoldsItAgain()
             Dim navigator = CType(Item("Navigator"), KryptonNavigator)
             Run("LanletecGround_KeyDown", _form, New KeyEventArgs(Keys.F3))
