@@ -134,6 +134,7 @@ Partial Public Class SRAPPRUI
                             If mi.Status = MSGStatus.AnswerConfirmed Or mi.Status = MSGStatus.RejectionConfirmed Then
                             Else
                                 Dim m As MSG = MSG.GetMSG(mi.MsgId)
+                                m.Approve()
                                 RefreshUIPart()
                             End If
                         End If

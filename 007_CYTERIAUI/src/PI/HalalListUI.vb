@@ -413,12 +413,15 @@ Public Class MQUI
                     If String.IsNullOrEmpty(picked) Then Exit Select
                     _movRef = picked
                     RefreshUIPart()
+                Case "Report", "Excel"
+                    FlexcelOuput(cmd)
                 Case Else
                     MyBase.RouteCommand(cmd)
             End Select
         Catch ex As Exception
             SendMsg(ex)
         End Try
+        Cursor = Cursors.Arrow
     End Sub
 
 #End Region

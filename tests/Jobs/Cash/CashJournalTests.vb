@@ -288,11 +288,40 @@ Namespace Jobs.Cash
                 Dim part As UIPart = host.Open("SRAPPR", Nothing)
                 part.RefreshUIPart()
                 Assert.Contains(CType(UI007.Screens.Member(part, "_List"), MSGInfoList).Cast(Of MSGInfo), Function(m) m.MsgId.ToString = message.MsgId)
-                CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX).Row = 0
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                grid.Row = Array.FindIndex(grid.GetRows(), Function(r) CType(r.DataRow, MSGInfo).MsgId.ToString = message.MsgId)
                 Confirming(Sub() UI007.Screens.Route(part, "StudentCancel"))
                 Assert.Empty(host.Errors)
             End Using
             Assert.Equal(MSGStatus.RejectionConfirmed, CType(MSG.GetMSG(New Guid(message.MsgId)).Status, MSGStatus))
+        End Sub
+
+        <Fact>
+        Public Sub AServiceRevenueMessageApprovedAtItsSchoolIsConfirmedTodayAndLeavesTheList()
+            CType(Csla.ApplicationContext.GlobalContext("SCHOOL"), GP).MySchoolID = "01"
+            Dim message As MSG = MSG.NewMSG()
+            message.Sender = "00"
+            message.Receipient = "01"
+            message.Title = "Thu hộ học phí"
+            message.MsgType = "CASHJ"
+            message = message.Save()
+            MSGInfoList.InvalidateCache()
+            Try
+                Using host As New ScreenHost
+                    Dim part As UIPart = host.Open("SRAPPR", Nothing)
+                    part.RefreshUIPart()
+                    Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                    grid.Row = Array.FindIndex(grid.GetRows(), Function(r) CType(r.DataRow, MSGInfo).MsgId.ToString = message.MsgId)
+                    UI007.Screens.Route(part, "Approval")
+                    Assert.Empty(host.Errors)
+                    Assert.DoesNotContain(CType(UI007.Screens.Member(part, "_List"), MSGInfoList).Cast(Of MSGInfo), Function(m) m.MsgId.ToString = message.MsgId)
+                End Using
+            Finally
+                CType(Csla.ApplicationContext.GlobalContext("SCHOOL"), GP).MySchoolID = "00"
+            End Try
+            Dim stored As MSG = MSG.GetMSG(New Guid(message.MsgId))
+            Assert.Equal(MSGStatus.AnswerConfirmed, CType(stored.Status, MSGStatus))
+            Assert.Equal(Today, New SmartDate(stored.ResponseDate).Date)
         End Sub
 
         <Fact>

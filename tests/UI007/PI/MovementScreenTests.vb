@@ -52,10 +52,11 @@ Namespace UI007.PI
             Csla.ApplicationContext.GlobalContext("CP") = _cp
         End Sub
 
-        Private Shared Sub SaveType(ByVal code As String, ByVal rit As String, ByVal purchase As Boolean)
+        Private Shared Sub SaveType(ByVal code As String, ByVal rit As String, ByVal purchase As Boolean, Optional ByVal docFormat As String = "")
             If MD.Exists(code) Then Return
             Dim type As MD = MD.NewMD(code)
             type.Descriptn = code
+            type.DocFormat = docFormat
             type.Rit = rit
             type.PhBalance = True
             If rit = "R" Then type.Cost1Ctrl = "Y"
@@ -138,6 +139,26 @@ Namespace UI007.PI
                     Dim lines As IAList = CType(Screens.Member(part, "_List"), IAList)
                     Assert.Equal(picked.Split(":"c)(1), String.Join(",", lines.Select(Function(l As IA) l.ItemCode.Trim)))
                 Next
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ReportPreviewsTheMovementInItsTypesLayoutAndACancelledLayoutChoiceSaysSo()
+            SaveType("NT", "R", True, "MQDOC")
+            PostAs("MQ03", NewMovement("NT", "IU5", 3D, 2D))
+            PostAs("MQ04", NewMovement("NK", "IU5", 1D, 2D))
+            Using host As New Global.CYTERIA.Tests.Screens.ScreenHost
+                Screens.Route(host.Open("MQ", New velvatixCmdArgs("MQ", "MQ03")), "Report")
+                Dim preview As CYTERIA.UI.RD_ParamsBag = CType(Assert.Single(host.Launched, Function(a) a.ShortCut = "DGUI").BO, CYTERIA.UI.RD_ParamsBag)
+                Assert.Equal("MQDOC", preview.RdCode)
+                Assert.Equal({"MQ03"}, CType(preview.Data, List(Of DataTable))(0).Rows.Cast(Of DataRow).Select(Function(r) r("MVMNT_REF").ToString.Trim).ToArray)
+
+                Dim part As UIPart = host.Open("MQ", New velvatixCmdArgs("MQ", "MQ04"))
+                SelectorTests.WhenOpen(Of CYTERIA.UI.ValueSelector)(
+                    Sub(dlg) CType(dlg.Controls.Find("btnCancel", True).Single(), Button).PerformClick(), Sub() Screens.Route(part, "Report"))
+                Assert.Equal("Hủy tác vụ", host.Messages.Last)
+                Assert.Single(host.Launched)
+                Assert.Empty(host.Errors)
             End Using
         End Sub
     End Class
