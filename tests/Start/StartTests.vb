@@ -121,99 +121,80 @@ Namespace Start
             Next
         End Function
 
-        <Fact>
-        Public Sub TheNavigatorShowsARoleOnlyTheScreensThatOpenForIt()
+        ''' <summary>Stores role R0n with the rows that grant sets, user U0n with it, logs U0n in to ST1 and checks the nodes that the trees show it.</summary>
+        Private Sub AsUserOfRole(ByVal n As Integer, ByVal grant As Action(Of PS.OP), ByVal check As Action(Of List(Of TreeNode)))
             CYTERIA.BO.DBO.VeryfyingAndRepair_All_DBOs()
             Assert.True(velvatixPrincipal.Login("VELVATIX", "SUPERUSER_PASSWORD"))
             Csla.ApplicationContext.GlobalContext("DTB") = "ST1"
             CYTERIA.BO.DBO.Install_Entity_DBOs_If_Needed("ST1")
             CYTERIA.BO.CD.SetGlobalParameters("ST1")
             Csla.ApplicationContext.GlobalContext("SCHOOL") = CYTERIA.BO.GP.BlankGP()
-            Dim og As PS.OG = PS.OG.NewOG("R04")
+            Dim og As PS.OG = PS.OG.NewOG("R0" & n)
             og.RoleName = "Kế toán"
             og.Save()
             PS.OGInfoList.InvalidateCache()
-            Dim op As PS.OP = PS.OP.NewOP("R04", "ST1")
+            Dim op As PS.OP = PS.OP.NewOP("R0" & n, "ST1")
             op.DefaultPermission = "Y" ' the screens that check no key of their own
-            op.OPDList(0).Permission = "Y" ' CYTERIA.BO.LA
-            op.OPDList(2).Permission = "Y" ' CYTERIA.BO.PB
+            grant(op)
             op.Save()
-            Dim od As PS.OD = PS.OD.NewOD("U04")
+            Dim od As PS.OD = PS.OD.NewOD("U0" & n)
             od.Name = "Lê Thị Hoa"
-            od.RoleId = "R04"
-            od.Password = "pw4"
+            od.RoleId = "R0" & n
+            od.Password = "pw" & n
             od.Save()
             velvatixPrincipal.Logout()
             Dim shown As New List(Of TreeNode)
             Try
-                Assert.True(velvatixPrincipal.Login("U04", "pw4"))
+                Assert.True(velvatixPrincipal.Login("U0" & n, "pw" & n))
                 Csla.ApplicationContext.GlobalContext("DTB") = "ST1"
                 Permission.InvalidateCache()
                 For Each code As String In {"CC", "IC", "PS"}
                     Dim tv As New TreeView
                     Tree.LoadTreeXMLText(tv, New Resources.ResourceManager("CYTERIA.Resources", GetType(CYTERIA.LanletecSM).Assembly).GetString(code))
                     Run("AuthorizeTreeNodes", tv)
-                    shown.AddRange(AllNodes(tv.Nodes).Where(Function(n) n.Name <> ""))
+                    shown.AddRange(AllNodes(tv.Nodes).Where(Function(t) t.Name <> ""))
                 Next
-                For Each n As TreeNode In shown
-                    Using part As UIPart = CYTERIA.UI.UIPartFactory.GetPart(n.Name, Nothing)
-                        Assert.True(part.isPermited(), n.Name)
-                    End Using
-                Next
+                check(shown)
             Finally
-                SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] = 'U04' OR [INS_TB] = 'POG' AND [INS_KEY] = 'R04' OR [INS_TB] = 'POP' AND [INS_KEY] = 'R04  ST1'", "")
+                SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] = 'U0" & n & "' OR [INS_TB] = 'POG' AND [INS_KEY] = 'R0" & n & "' OR [INS_TB] = 'POP' AND [INS_KEY] = 'R0" & n & "  ST1'", "")
             End Try
+        End Sub
 
-            Assert.Contains("NA", shown.Select(Function(n) n.Name))
-            Assert.Contains("D2W", shown.Select(Function(n) n.Name))
+        <Fact>
+        Public Sub TheNavigatorShowsARoleOnlyTheScreensThatOpenForIt()
+            AsUserOfRole(4, Sub(op)
+                                op.OPDList(0).Permission = "Y" ' CYTERIA.BO.LA
+                                op.OPDList(2).Permission = "Y" ' CYTERIA.BO.PB
+                            End Sub,
+                         Sub(shown)
+                             For Each n As TreeNode In shown
+                                 Using part As UIPart = CYTERIA.UI.UIPartFactory.GetPart(n.Name, Nothing)
+                                     Assert.True(part.isPermited(), n.Name)
+                                 End Using
+                             Next
+                             Assert.Contains("NA", shown.Select(Function(n) n.Name))
+                             Assert.Contains("D2W", shown.Select(Function(n) n.Name))
+                         End Sub)
         End Sub
 
         <Fact>
         Public Sub AScreenOutsideTheModuleFamiliesOpensAndShowsItsNodeByItsOwnRowOfTheRole()
-            CYTERIA.BO.DBO.VeryfyingAndRepair_All_DBOs()
-            Assert.True(velvatixPrincipal.Login("VELVATIX", "SUPERUSER_PASSWORD"))
-            Csla.ApplicationContext.GlobalContext("DTB") = "ST1"
-            CYTERIA.BO.DBO.Install_Entity_DBOs_If_Needed("ST1")
-            CYTERIA.BO.CD.SetGlobalParameters("ST1")
-            Csla.ApplicationContext.GlobalContext("SCHOOL") = CYTERIA.BO.GP.BlankGP()
-            Dim og As PS.OG = PS.OG.NewOG("R05")
-            og.RoleName = "Giáo vụ"
-            og.Save()
-            PS.OGInfoList.InvalidateCache()
-            Dim op As PS.OP = PS.OP.NewOP("R05", "ST1")
-            op.DefaultPermission = "Y"
-            For Each row As PS.OPD In op.OPDList
-                If {"CYTERIA.BO.ST", "CYTERIA.BO.GP", "psm.BO.SQLBuilder.QDR"}.Contains(row.Id) Then row.Permission = "Y"
-                If row.Id = "PSM.BO.CJ" Then row.Permission = "N"
-            Next
-            op.Save()
-            Dim od As PS.OD = PS.OD.NewOD("U05")
-            od.Name = "Trần Văn Minh"
-            od.RoleId = "R05"
-            od.Password = "pw5"
-            od.Save()
-            velvatixPrincipal.Logout()
-            Dim shown As New List(Of String)
-            Try
-                Assert.True(velvatixPrincipal.Login("U05", "pw5"))
-                Csla.ApplicationContext.GlobalContext("DTB") = "ST1"
-                Permission.InvalidateCache()
-                For Each code As String In {"CC", "PS"}
-                    Dim tv As New TreeView
-                    Tree.LoadTreeXMLText(tv, New Resources.ResourceManager("CYTERIA.Resources", GetType(CYTERIA.LanletecSM).Assembly).GetString(code))
-                    Run("AuthorizeTreeNodes", tv)
-                    shown.AddRange(AllNodes(tv.Nodes).Select(Function(n) n.Name))
-                Next
-                For Each code As String In {"ST", "GP", "QDR"}
-                    Assert.Contains(code, shown)
-                    Assert.True(CYTERIA.UI.UIPartFactory.GetPart(code, Nothing).isPermited(), code)
-                Next
-                Assert.DoesNotContain("CE", shown)
-                Run("DisplayUIPart", CYTERIA.UI.UIPartFactory.GetPart("CE", Nothing))
-                Assert.Equal("Function is protected", CType(Item("txtStatus"), ToolStripItem).Tag)
-            Finally
-                SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] = 'U05' OR [INS_TB] = 'POG' AND [INS_KEY] = 'R05' OR [INS_TB] = 'POP' AND [INS_KEY] = 'R05  ST1'", "")
-            End Try
+            AsUserOfRole(5, Sub(op)
+                                For Each row As PS.OPD In op.OPDList
+                                    If {"CYTERIA.BO.ST", "CYTERIA.BO.GP", "psm.BO.SQLBuilder.QDR"}.Contains(row.Id) Then row.Permission = "Y"
+                                    If row.Id = "PSM.BO.CJ" Then row.Permission = "N"
+                                Next
+                            End Sub,
+                         Sub(nodes)
+                             Dim shown As List(Of String) = nodes.Select(Function(n) n.Name).ToList
+                             For Each code As String In {"ST", "GP", "QDR"}
+                                 Assert.Contains(code, shown)
+                                 Assert.True(CYTERIA.UI.UIPartFactory.GetPart(code, Nothing).isPermited(), code)
+                             Next
+                             Assert.DoesNotContain("CE", shown)
+                             Run("DisplayUIPart", CYTERIA.UI.UIPartFactory.GetPart("CE", Nothing))
+                             Assert.Equal("Function is protected", CType(Item("txtStatus"), ToolStripItem).Tag)
+                         End Sub)
         End Sub
 
         <Fact>
