@@ -134,6 +134,12 @@ Public Class UIPartFactory
 				Return New LA.JQUI(CmdArgs)
 			Case "PCJQ"
 				Return New LA.PCJQUI(CmdArgs)
+			Case "ESR", "ESRUI"
+				Return New LA.ESRUI(CmdArgs)
+			Case "SDD", "SDDUI"
+				Return New LA.SDDUI(CmdArgs)
+			Case "JCA", "JCAUI"
+				Return New LA.JCAUI()
 			Case "RD"
 				Return New RDUI()
 			Case "DGUI"

@@ -107,7 +107,7 @@ Namespace Jobs.School
         End Sub
 
         ''' <summary>Runs a step while each dialog it opens gets the next answer in turn.</summary>
-        Private Shared Sub Answering(ByVal stepToRun As System.Action, ByVal ParamArray answers() As System.Action(Of Form))
+        Friend Shared Sub Answering(ByVal stepToRun As System.Action, ByVal ParamArray answers() As System.Action(Of Form))
             Dim answered As New List(Of Form)
             Dim tm As New Timer With {.Interval = 200}
             AddHandler tm.Tick, Sub()
@@ -125,7 +125,7 @@ Namespace Jobs.School
             Assert.Equal(answers.Length, answered.Count)
         End Sub
 
-        Private Shared ReadOnly OK As System.Action(Of Form) = Sub(dlg) dlg.DialogResult = DialogResult.OK
+        Friend Shared ReadOnly OK As System.Action(Of Form) = Sub(dlg) dlg.DialogResult = DialogResult.OK
 
         ''' <summary>The code picked in a selector's list and taken with its OK button.</summary>
         Private Shared Function Pick(ByVal code As String) As System.Action(Of Form)
