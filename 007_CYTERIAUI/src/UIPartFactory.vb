@@ -156,6 +156,8 @@ Public Class UIPartFactory
 				Return New PI.MEUI(CmdArgs)
 			Case "MH"
 				Return New PI.MHUI()
+			Case "MHCR", "MHCRUI"
+				Return New PI.MHCRUI()
 
 			Case "ML"
 				Return New PI.MLSUI()
