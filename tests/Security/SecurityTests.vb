@@ -85,9 +85,29 @@ Namespace Security
             Assert.False(Permission.isPermited(String.Empty))
         End Sub
 
+        <Fact>
+        Public Sub TheCostKeysOfIQAndMQAndTheHelpWriterTakeTheRolesCharacterForTheirOwnRows()
+            Dim op As PS.OP = PS.OP.NewOP("R2", "T1")
+            op.DefaultPermission = "N"
+            For Each row As PS.OPD In op.OPDList
+                If {"velvatix.BO.PI.IQ.AmendSTD", "velvatix.BO.PI.MQ.SetLATCost", "HelpWriter"}.Contains(row.Id) Then row.Permission = "Y"
+                If row.Id = "velvatix.BO.PI.IQ.AmendLAT" Then row.Permission = "N"
+            Next
+            op.Save()
+            AddUser("T04", "R2", "pw")
+            Assert.True(velvatixPrincipal.Login("T04", "pw"))
+            Csla.ApplicationContext.GlobalContext("DTB") = "T1"
+            Permission.InvalidateCache()
+
+            Assert.True(Permission.isPermited("velvatix.BO.PI.IQ.AmendSTD"))
+            Assert.False(Permission.isPermited("velvatix.BO.PI.IQ.AmendLAT"))
+            Assert.True(Permission.isPermited("velvatix.BO.PI.MQ.SetLATCost"))
+            Assert.True(CYTERIA.UI.HelpWriter.isPermited())
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
             velvatixPrincipal.Logout()
-            SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] IN ('VELVATIX', 'T01', 'T02', 'T03') OR [INS_TB] = 'POP' AND [INS_KEY] = 'R1   T1'", "")
+            SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] IN ('VELVATIX', 'T01', 'T02', 'T03', 'T04') OR [INS_TB] = 'POP' AND [INS_KEY] IN ('R1   T1', 'R2   T1')", "")
         End Sub
     End Class
 
