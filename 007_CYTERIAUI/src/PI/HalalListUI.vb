@@ -415,6 +415,10 @@ Public Class MQUI
                     RefreshUIPart()
                 Case "Report", "Excel"
                     FlexcelOuput(cmd)
+                Case "Amend"
+                    ' The sheet's Amend opens the columns, then the role's rights lock them again.
+                    MyBase.RouteCommand(cmd)
+                    ApplyMQAmendingPermission()
                 Case Else
                     MyBase.RouteCommand(cmd)
             End Select

@@ -3,6 +3,7 @@
 Imports Xunit
 Imports velvatix.Helper
 Imports velvatix.UI
+Imports velvatix.Security
 Imports CYTERIA.BO
 Imports CYTERIA.BO.PI
 
@@ -140,6 +141,43 @@ Namespace UI007.PI
                     Assert.Equal(picked.Split(":"c)(1), String.Join(",", lines.Select(Function(l As IA) l.ItemCode.Trim)))
                 Next
             End Using
+        End Sub
+
+        <Fact>
+        Public Sub AmendOnTheMovementQueryLeavesTheCostColumnLockedThatTheRoleRefuses()
+            PostAs("MQ05", NewMovement("NK", "IU6", 2D, 3D))
+            Assert.True(velvatixPrincipal.Login("VELVATIX", "SUPERUSER_PASSWORD"))
+            Csla.ApplicationContext.GlobalContext("DTB") = Entity
+            Dim og As velvatix.Security.PS.OG = velvatix.Security.PS.OG.NewOG("RMQ")
+            og.RoleName = "Thủ kho"
+            og.Save()
+            velvatix.Security.PS.OGInfoList.InvalidateCache()
+            Dim op As velvatix.Security.PS.OP = velvatix.Security.PS.OP.NewOP("RMQ", Entity)
+            op.DefaultPermission = "Y"
+            op.OPDList.Single(Function(row) row.Id = "velvatix.BO.PI.MQ.SetLATCost").Permission = "N"
+            op.Save()
+            Dim od As velvatix.Security.PS.OD = velvatix.Security.PS.OD.NewOD("UMQ")
+            od.Name = "Trần Văn Kho"
+            od.RoleId = "RMQ"
+            od.Password = "pw"
+            od.Save()
+            velvatixPrincipal.Logout()
+            Try
+                Assert.True(velvatixPrincipal.Login("UMQ", "pw"))
+                Csla.ApplicationContext.GlobalContext("DTB") = Entity
+                Permission.InvalidateCache()
+                Using host As New UI.PartHostForm
+                    Dim part As UIPart = Screens.Open(host, "MQ", New velvatixCmdArgs("MQ", "MQ05"))
+                    Screens.Route(part, "Amend")
+
+                    Dim grid As Janus.Windows.GridEX.GridEX = CType(Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                    Assert.Equal(Janus.Windows.GridEX.EditType.NoEdit, grid.RootTable.Columns("LatCost").EditType)
+                    Assert.Equal(Janus.Windows.GridEX.EditType.TextBox, grid.RootTable.Columns("RecptRef").EditType)
+                End Using
+            Finally
+                velvatixPrincipal.Logout()
+                velvatix.BO.SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] = 'UMQ' OR [INS_TB] = 'POG' AND [INS_KEY] = 'RMQ' OR [INS_TB] = 'POP' AND [INS_KEY] = 'RMQ  " & Entity & "'", "")
+            End Try
         End Sub
 
         <Fact>
