@@ -50,7 +50,7 @@ System.ComponentModel.Browsable(True)> _
             End Try
             Return
         End If
-        Dim fd As New System.Windows.Forms.FolderBrowserDialog
+        Using fd As New System.Windows.Forms.FolderBrowserDialog
         ' The dialog opens at the folder already in the box.
         fd.SelectedPath = FolderTextBox.Text
         fd.ShowNewFolderButton = True
@@ -59,6 +59,7 @@ System.ComponentModel.Browsable(True)> _
         If res = Windows.Forms.DialogResult.OK Then
             FolderTextBox.Text = fd.SelectedPath
         End If
+        End Using
         ' Focus returns to the box whether or not a folder was picked.
         FolderTextBox.Focus()
 
