@@ -12,12 +12,13 @@ Public Class PropertiesDialog
    Public Shared Sub ShowPropertiesOf(ByRef _object As Object, ByVal Header As String)
       If _object Is Nothing Then Exit Sub
 
-      Dim frm As New PropertiesDialog
+      Using frm As New PropertiesDialog
       frm.Text = Header
       frm.PropertyGrid1.SelectedObject = _object
       frm.PropertyGrid1.CollapseAllGridItems()
 
       frm.ShowDialog()
+      End Using
 
    End Sub
 End Class
