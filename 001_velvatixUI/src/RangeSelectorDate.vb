@@ -34,15 +34,16 @@ Public Class RangeSelectorDate
     ''' The ByRef arguments are written only on OK; otherwise they keep the caller's values.
     ''' </summary>
     Public Shared Sub SelectValue(ByRef FromValue As String, ByRef toValue As String, Optional ByVal prompt As String = "", Optional ByVal defaultDate As String = "")
-        Dim dlg As New RangeSelectorDate(defaultDate, prompt)
-        Select Case dlg.ShowDialog()
-            Case Windows.Forms.DialogResult.OK
-                ' Returns DBValue's storage form, not the displayed text.
-                FromValue = CStr(dlg._fromDate.DBValue)
-                toValue = CStr(dlg._toDate.DBValue)
-            Case Windows.Forms.DialogResult.Retry
-                'do nothing
-        End Select
+        Using dlg As New RangeSelectorDate(defaultDate, prompt)
+            Select Case dlg.ShowDialog()
+                Case Windows.Forms.DialogResult.OK
+                    ' Returns DBValue's storage form, not the displayed text.
+                    FromValue = CStr(dlg._fromDate.DBValue)
+                    toValue = CStr(dlg._toDate.DBValue)
+                Case Windows.Forms.DialogResult.Retry
+                    'do nothing
+            End Select
+        End Using
     End Sub
 
     Private Sub RangeSelectorDate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
