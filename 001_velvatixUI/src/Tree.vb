@@ -78,7 +78,7 @@ Public Module Tree
 
         If _XmlNode.HasChildNodes Then
             For Each N As Xml.XmlNode In _XmlNode.ChildNodes
-                AddNode(N, NewTreeNode)
+                If N.NodeType = Xml.XmlNodeType.Element Then AddNode(N, NewTreeNode)
             Next
 
             ' Unlike the root, a missing or "False" value collapses and any other value expands.
