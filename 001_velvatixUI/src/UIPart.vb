@@ -49,7 +49,7 @@ Partial Public Class UIPart
             Return MyBase.Equals(obj)
         End If
         Dim id As Object = GetIdValue()
-        If Me.GetType.Equals(obj.GetType) AndAlso Not id Is Nothing Then
+        If Not obj Is Nothing AndAlso Me.GetType.Equals(obj.GetType) AndAlso Not id Is Nothing Then
             Return CType(obj, UIPart).GetIdValue().Equals(id)
         End If
         Return False
