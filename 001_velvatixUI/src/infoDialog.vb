@@ -97,6 +97,7 @@ Public NotInheritable Class infoDialog
    ''' until the server answers.
    ''' </summary>
    Private Sub infoDialog_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+      Dim priorText As String = rtbUpdate.Text
       Dim info As UpdateCheckInfo = CheckNewVersion()
       Dim newinfo As New Text.StringBuilder
       If Not info Is Nothing AndAlso info.UpdateAvailable Then
@@ -112,8 +113,8 @@ Public NotInheritable Class infoDialog
       Else
          newinfo.AppendFormat("Lanletec have no new update available")
       End If
-      ' Replaces any error text CheckNewVersion appended.
-      rtbUpdate.Text = newinfo.ToString
+      ' Keeps any error text CheckNewVersion appended; otherwise shows the check result.
+      If rtbUpdate.Text = priorText Then rtbUpdate.Text = newinfo.ToString
    End Sub
    Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
       ' Checks the server again rather than reusing the result from Shown.
