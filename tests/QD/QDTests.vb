@@ -48,6 +48,16 @@ Namespace BO
             Assert.Equal(New Dictionary(Of String, Decimal) From {{"N", 3D}, {"S", 4D}}, sums)
         End Sub
 
+        ''' <summary>A query run again keeps the comparison typed into its criterion.</summary>
+        <Fact>
+        Public Sub ACriterionWithAComparisonKeepsItWhenTheQueryIsBuiltAgain()
+            Dim q As QD = QD.NewQD("Q3")
+            q.AddFilter("SALE\AMOUNT", "N", ">1")
+            Dim clause As String = q.BuildWhere()
+            Assert.Contains("([SALE].[AMOUNT] > 1)", clause)
+            Assert.Equal(clause, q.BuildWhere())
+        End Sub
+
         ''' <summary>The report of a query with no filters still has the filter list's columns.</summary>
         <Fact>
         Public Sub AQueryWithoutFiltersGivesTheReportAnEmptyParametersTable()

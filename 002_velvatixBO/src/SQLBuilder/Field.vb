@@ -233,7 +233,7 @@ Public Class Field
         ElseIf _descriptn.Equals(Nz(decoText, String.Empty)) Then
             'nothing to change
         Else
-            _descriptn = decoText
+            _descriptn = Nz(decoText, String.Empty)
             MarkDirty()
         End If
     End Sub
@@ -365,8 +365,8 @@ Public Class Field
 
         If Me._filterFrom.MatchesRegExp("^<>|^<=|^>=|^<|^>", False) Then
             myOp = Regex.Match(Me._filterFrom, "^<>|^<=|^>=|^<|^>").Value
-            _filterFrom = Regex.Replace(Me._filterFrom, "^<>|^<=|^>=|^<|^>", "")
-            Return [String].Format("({0} {1} {2})", Me.FormatMe(), myOp, FormatMyParameter(_filterFrom))
+            Dim opValue As String = Regex.Replace(Me._filterFrom, "^<>|^<=|^>=|^<|^>", "")
+            Return [String].Format("({0} {1} {2})", Me.FormatMe(), myOp, FormatMyParameter(opValue))
 
         ElseIf Regex.IsMatch(_filterFrom, "^[\*][=]|^[\^][=]") Then
             Dim s1 As String = _filterFrom
