@@ -274,7 +274,7 @@ Namespace SQLBuilder
             Dim fieldOnQuestion As String = filtersListOrdered(ctr).MyWhereClause
             If Not String.IsNullOrEmpty(fieldOnQuestion) Then
                If Not (previousLogicWord = filtersListOrdered(ctr).ToString() AndAlso (filtersListOrdered(ctr)._forcedAND = False)) Then
-                  If ctr = 0 Then
+                  If sbfWhere.Length = 0 Then
                      sbfWhere.Append("  " & fieldOnQuestion & Environment.NewLine)
                   Else
                      sbfWhere.Append("  " & ")" & Environment.NewLine &
