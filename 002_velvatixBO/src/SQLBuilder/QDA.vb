@@ -369,7 +369,9 @@ Public Class QDA
         cm.Parameters.AddWithValue("@SCHEMA_ID", If(criteria._schemaId, String.Empty))
 
         Using dr As New SafeDataReader(cm.ExecuteReader)
-          dr.Read()
+          If Not dr.Read() Then
+            Throw New ApplicationException(String.Format(SatResourceProxy.ResStr("NOSUCHITEM"), SatResourceProxy.ResStr("QDA"), criteria._schemaId))
+          End If
           _schemaId = dr.GetString("SCHEMA_ID").Trim
           _lookUp = dr.GetString("LOOK_UP").Trim
           _descriptn = dr.GetString("DESCRIPTN").Trim
@@ -733,6 +735,8 @@ Public Class QDAInfoList
   ' way to check
 
   Private Shared _DTB As String = String.Empty
+  Private Shared _user As String = String.Empty
+  Private Shared ReadOnly _cacheLock As New Object
 
   Public Shared Function TransferOut(ByVal Code_From As String, ByVal Code_To As String, ByVal FileName As String) As Integer
     Dim dt As New DataTable(GetType(QDA).ToString)
@@ -806,12 +810,20 @@ Public Class QDAInfoList
   ' To return an immutable list
   Public Shared Function GetQDAInfoList() As QDAInfoList
     ' Reloads when there is no list yet, after invalidation, or when the current company code
-    ' differs from the one the list was loaded for.
-    If _list Is Nothing OrElse _DTB <> Helper.Context.velvatixContext.CurrentBECode Then
-      _DTB = Helper.Context.velvatixContext.CurrentBECode
-      _list = DataPortal.Fetch(Of QDAInfoList)(New FilterCriteria())
-    End If
-    Return _list
+    ' or user differs from the one the list was loaded for.
+    Dim code As String = Helper.Context.velvatixContext.CurrentBECode
+    Dim user As String = Helper.Context.velvatixContext.CurrentUserCode
+    Dim result As QDAInfoList
+    SyncLock _cacheLock
+      result = _list
+      If result Is Nothing OrElse _DTB <> code OrElse _user <> user Then
+        result = DataPortal.Fetch(Of QDAInfoList)(New FilterCriteria())
+        _list = result
+        _DTB = code
+        _user = user
+      End If
+    End SyncLock
+    Return result
   End Function
 
   ' Function use to check the code is existed or not
