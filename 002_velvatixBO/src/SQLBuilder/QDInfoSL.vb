@@ -212,10 +212,11 @@ Namespace SQLBuilder
                                   UPDATE velvatix_QD SET SHARED=]]><%= If(share, 1, 0) %><![CDATA[ WHERE DTB=']]><%= velvatix.Helper.Context.velvatixContext.CurrentBECode %><![CDATA[' AND QD_ID=']]><%= If(mQdId, String.Empty).Replace("'", "''") %><![CDATA['
                               ]]>
                           </Script>.Value.Trim
-                ' Errors are only logged, so the caller cannot tell whether the row changed.
+                ' Errors are logged and then passed on to the caller.
                 SQLCommander.RunInsertUpdate(sql, "")
             Catch ex As Exception
                 TextLogger.Log(ex)
+                Throw
             End Try
         End Sub
 
@@ -319,7 +320,8 @@ Namespace SQLBuilder
 
         Private Sub New()
             ' Every instance, including those created by the data portal, overwrites the shared
-            ' _DTB with the current BE code.
+            ' _DTB with the current BE code, dropping the cached list when the code differs.
+            If Not _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode Then _list = Nothing
             _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode
             ' require use of factory methods
         End Sub
@@ -332,13 +334,16 @@ Namespace SQLBuilder
         ''' </summary>
         Private Shared _list As QDInfoList
         Private Shared _DTB As String = String.Empty
+        Private Shared _User As String = String.Empty
 
         Public Shared Function GetQDInfoList() As QDInfoList
-            ' Reloads only when nothing is cached or the BE code changed. Rows are filtered for
-            ' the user current at load time, so a change of user alone does not reload.
+            ' Reloads only when nothing is cached or the BE code or user changed. Rows are filtered for
+            ' the user current at load time, so a change of user also reloads.
             If _list Is Nothing OrElse
-               Not _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode Then
+               Not _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode OrElse
+               Not _User = velvatix.Helper.Context.velvatixContext.CurrentUserCode Then
                 _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode
+                _User = velvatix.Helper.Context.velvatixContext.CurrentUserCode
 
                 Dim sqlText = <script><![CDATA[SELECT * FROM velvatix_QD WHERE DTB=']]><%= _DTB %><![CDATA[']]></script>.Value
 
