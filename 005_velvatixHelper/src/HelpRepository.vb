@@ -105,6 +105,7 @@ Public Class HelpRepository
             My.Computer.FileSystem.WriteAllText(_FileName, _help.ToString, False, Encoding.ASCII)
         Catch ex As Exception
             TextLogger.Log(ex)
+            Throw
         End Try
     End Sub
 
