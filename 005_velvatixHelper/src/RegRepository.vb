@@ -27,12 +27,13 @@ Public Class RegRepository
     Public Function LoadFromRepository(ByVal key As String, Optional Decrypt As Boolean = False) As String Implements IRepository.LoadFromRepository
         Dim sXmlReader As String = String.Empty
         Try
-            Dim reg = My.Computer.Registry.CurrentUser.OpenSubKey(_regHive & ProductCode, False)
+            Using reg = My.Computer.Registry.CurrentUser.OpenSubKey(_regHive & ProductCode, False)
             If Decrypt Then
                 sXmlReader = StrUtilities.DecryptBytes(reg.GetValue(key))
             Else
                 sXmlReader = reg.GetValue(key).ToString
             End If
+            End Using
         Catch ex As Exception
             Throw New System.Exception(String.Format("Can not load object by key {0}", key))
         End Try
