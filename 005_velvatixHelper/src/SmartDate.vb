@@ -215,6 +215,8 @@ Public Structure SmartDate
     End Function
 
     Public Overrides Function GetHashCode() As Integer
+        ' Both sentinels share one hash so that empty values in either mode hash alike.
+        If Me.Date = Date.MinValue OrElse Me.Date = Date.MaxValue Then Return 0
         Return Me.Date.GetHashCode()
     End Function
 
@@ -411,8 +413,8 @@ Public Structure SmartDate
             End If
         Catch ex As Exception
             ' Any exception while parsing, such as a failed integer conversion or Date.Parse,
-            ' returns Date.MinValue instead of propagating.
-            returnDate = Date.MinValue
+            ' returns the empty sentinel for emptyValue instead of propagating.
+            If emptyValue = EmptyValue.MinDate Then returnDate = Date.MinValue Else returnDate = Date.MaxValue
         End Try
         Return returnDate
     End Function
