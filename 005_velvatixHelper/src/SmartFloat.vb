@@ -215,6 +215,8 @@ Public Structure SmartFloat
     End Function
 
     Public Overrides Function GetHashCode() As Integer
+        ' Both empty sentinels share one hash, since an empty value equals the other empty value.
+        If Me.IsEmpty Then Return Decimal.MinValue.GetHashCode
         Return Me.Float.GetHashCode
     End Function
 
@@ -286,7 +288,7 @@ Public Structure SmartFloat
                 Return 0
             End If
 
-            If value.MatchesRegExp("[-,\.]", False) Then
+            If value.MatchesRegExp("^[-,\.]$", False) Then
                 Return 0
             End If
 
@@ -352,9 +354,8 @@ Public Structure SmartFloat
         If Me.IsEmpty Then
             Return Me.Float
         Else
-            ' CSng routes the sum through Single, which keeps about 7 significant digits:
-            ' 1234567.89 + 0 comes back as 1234568.
-            Return CSng(Decimal.Add(Me.Float, value))
+            ' The sum keeps full Decimal precision.
+            Return Decimal.Add(Me.Float, value)
         End If
     End Function
 
@@ -362,7 +363,7 @@ Public Structure SmartFloat
         If Me.IsEmpty Then
             Return Me.Float
         Else
-            Return CSng(Decimal.Subtract(Me.Float, value))
+            Return Decimal.Subtract(Me.Float, value)
         End If
     End Function
 

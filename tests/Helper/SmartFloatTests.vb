@@ -13,6 +13,18 @@ Namespace Helper
         End Sub
 
         <Fact>
+        Public Sub AFormulaMayHoldADecimalPointOrAMinus()
+            Assert.Equal(3D, SmartFloat.StringToFloat("1.5*2"))
+            Assert.Equal(7D, SmartFloat.StringToFloat("10-3"))
+        End Sub
+
+        <Fact>
+        Public Sub AddingOrSubtractingKeepsEveryDigitOfAnAmount()
+            Assert.Equal(1234567.9D, (New SmartFloat(1234567.89D) + 0.01D).Float)
+            Assert.Equal(1234567.88D, (New SmartFloat(1234567.89D) - 0.01D).Float)
+        End Sub
+
+        <Fact>
         Public Sub TextThatIsNoNumberIsRefused()
             Assert.Throws(Of ArgumentException)(Function() SmartFloat.StringToFloat("abc"))
         End Sub
