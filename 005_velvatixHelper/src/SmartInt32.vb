@@ -205,7 +205,11 @@ Public Structure SmartInt32
   ''' </summary>
   ''' <returns>hash code dari nilai integer</returns>
   Public Overrides Function GetHashCode() As Integer
-    ' The hash uses Int alone; FormatString and the empty flag do not enter it.
+    ' The hash uses Int alone; FormatString and the empty flag do not enter it. Both extremes
+    ' share one hash, since an empty value equals the other empty value and its own extreme.
+    If Int = Int32.MinValue OrElse Int = Int32.MaxValue Then
+      Return Int32.MinValue.GetHashCode()
+    End If
     Return Int.GetHashCode()
   End Function
 
