@@ -211,7 +211,7 @@ Public Class SmartPeriod
   ''' <summary>
   ''' menampilkan string dari periode ini
   ''' </summary>
-  Public Overloads Function ToString() As String
+  Public Overloads Overrides Function ToString() As String
     Return ToString(mDefaultFormat)
 
   End Function

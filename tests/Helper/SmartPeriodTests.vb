@@ -49,6 +49,11 @@ Namespace Helper
         End Sub
 
         <Fact>
+        Public Sub APeriodShownAsAnObjectShowsItsText()
+            Assert.Equal("003/2009", String.Format("{0}", New SmartPeriod("2009/3")))
+        End Sub
+
+        <Fact>
         Public Sub ComparisonOrdersAcrossTheYear()
             Assert.True(New SmartPeriod("2009/12") < New SmartPeriod("2010/1"))
             Assert.True(New SmartPeriod("2009/3") = New SmartPeriod("3/2009"))
