@@ -34,7 +34,7 @@ Public Module Str
     Public Function GuessNextString(CurrentStr As String) As String
         Dim MatchedStr As Match = Regex.Match(CurrentStr, "[0-9]+", RegexOptions.RightToLeft)
         If MatchedStr.Success Then
-            Dim value As Integer = CInt(MatchedStr.Value) + 1
+            Dim value As Decimal = CDec(MatchedStr.Value) + 1D
             Dim toLen As Integer = Math.Max(MatchedStr.Value.Length, value.ToString.Length)
             Dim nextStr As String = String.Format("{0:" & "0".FitLeft(toLen, "0"c) & "}", value)
             Return CurrentStr.Remove(MatchedStr.Index, MatchedStr.Length).Insert(MatchedStr.Index, nextStr)
