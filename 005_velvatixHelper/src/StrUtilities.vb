@@ -130,7 +130,8 @@ Public Module StrUtilities
                 Dim rm As Security.Cryptography.RijndaelManaged = Security.Cryptography.Rijndael.Create()
                 Using rijndaelDecrypter As Security.Cryptography.CryptoStream = New Security.Cryptography.CryptoStream(memStr, rm.CreateDecryptor(saltValueBytes, inVectorBytes), Security.Cryptography.CryptoStreamMode.Read)
                     Using sw As IO.StreamReader = New IO.StreamReader(rijndaelDecrypter)
-                        sourceStr = sw.ReadLine
+                        sourceStr = sw.ReadToEnd
+                        If sourceStr.EndsWith(Environment.NewLine) Then sourceStr = sourceStr.Substring(0, sourceStr.Length - Environment.NewLine.Length)
                     End Using
                 End Using
             End Using
