@@ -22,6 +22,7 @@ Public Class XMLWriter
         Dim xmlTextWriter As New XmlTextWriter(Xfile, Nothing)
 
         With xmlTextWriter
+          Try
             .Formatting = Formatting.Indented
             .WriteStartDocument(False)
             ' The DOCTYPE takes the table's TableName, so rename the table to change it.
@@ -44,8 +45,8 @@ Public Class XMLWriter
                         If Not (String.IsNullOrEmpty(r(C).ToString())) Then
 
                             ' Reached only when ToString is non-empty, so DBNull never reaches
-                            ' CStr.
-                            .WriteAttributeString(table.Columns(C).ColumnName, CStr(r(C)))
+                            ' this call.
+                            .WriteAttributeString(table.Columns(C).ColumnName, r(C).ToString())
 
                         End If
                     End If
@@ -59,7 +60,9 @@ Public Class XMLWriter
             .WriteEndElement()
             ' Close releases the file handle; without it the file stays locked.
             .Flush()
+          Finally
             .Close()
+          End Try
         End With
 
 
