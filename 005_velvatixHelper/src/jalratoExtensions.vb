@@ -121,7 +121,7 @@ Public Module jalratoExtensions
 
     <Runtime.CompilerServices.Extension()> _
     Public Function ToDecimal5(dec As Decimal) As String
-        Return String.Format("{0:#,###.#####;-###.#####;}", dec)
+        Return String.Format("{0:#,###.#####;-#,###.#####;}", dec)
     End Function
 
 
@@ -179,9 +179,8 @@ Public Module jalratoExtensions
     <Runtime.CompilerServices.Extension()> _
     Public Function ToImg(ImageBase64Str As String) As System.Drawing.Image
         Try
-            Using memStr As MemoryStream = New MemoryStream(Convert.FromBase64String(ImageBase64Str))
-                Return Image.FromStream(memStr)
-            End Using
+            Dim memStr As MemoryStream = New MemoryStream(Convert.FromBase64String(ImageBase64Str))
+            Return Image.FromStream(memStr)
         Catch ex As Exception
             Return Nothing
         End Try
