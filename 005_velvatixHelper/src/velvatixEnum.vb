@@ -82,7 +82,7 @@ Public Module Number2Word
                                 flg = Left(tp, 1)
                                 tensDigit = Mid(tp, 2, 1)
                                 unitDigit = Right(tp, 1)
-                                bi = Val(Left(tp, 1))
+                                bi = Val(Left(tr, 12))
                                 ch = " "
                                 For j = 1 To 3
                                     gh = ""
@@ -182,7 +182,7 @@ Public Module Number2Word
 
         ' "#.##" rounds to two decimals and adds no group separators. Zero formats as an empty
         ' string, so the function then returns just ".". For 1234.5 the text is "1234.5".
-        fixedLenNumber = String.Format("{0:#.##}", Number)
+        fixedLenNumber = String.Format("{0:#.##}", Math.Abs(Number))
         decimpoint = InStr(fixedLenNumber, ".")
         If decimpoint > 0 Then
             ' The fraction is padded with "00" and cut to two digits, so ".5" is read as fifty,
@@ -230,7 +230,7 @@ Public Module Number2Word
                 decimnumeric = "."
             Case "One"
 
-                decimnumeric = " and One " + SubUnit + "."
+                decimnumeric = If(Result = "", "", " and ") + "One " + SubUnit + "."
             Case Else
 
                 ' With no integer part, the fraction starts the sentence and keeps its capital.
@@ -239,10 +239,11 @@ Public Module Number2Word
                     decimnumeric = Microsoft.VisualBasic.Mid(decimnumeric, 1, 1) & Microsoft.VisualBasic.LCase(Microsoft.VisualBasic.Mid(decimnumeric, 2, Microsoft.VisualBasic.Len(decimnumeric) - 1)) & " " + SubUnit + "."
                 Else
                     decimnumeric = " and " & Microsoft.VisualBasic.LCase(decimnumeric) & " " & SubUnit
-                    If Not NoFlural Then decimnumeric = decimnumeric & "s."
+                    decimnumeric = decimnumeric & If(NoFlural, ".", "s.")
                 End If
         End Select
 
+        If Number < 0 Then Return "Minus " & Result & decimnumeric
         Return Result & decimnumeric
 
     End Function
