@@ -57,7 +57,7 @@ Public Class velvatixRegex
     ''' "12,125". A bare integer or an empty string also passes.
     ''' </summary>
     Public Const ConvTolerance As String = "^[0-9]{0,2}[\.\,][0-9]{1,3}$|^[0-9]{0,2}$|^$"
-    Public Const ConsolidateRate As String = "[0-9,\.,\,]$|^$"
+    Public Const ConsolidateRate As String = "^[0-9,\.,\,]+$|^$"
 
     Public Const Telephone As String = "^[0-9,\-,\(,\),\s,\.]*$"
     Public Const BudgetCode As String = "^[B-K]$"
