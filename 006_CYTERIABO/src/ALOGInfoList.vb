@@ -58,7 +58,7 @@ Imports velvatix.Helper
   Public Shared Function GetLogForRecord(ByVal Source As String, ByVal pKey As String) As ALOGInfoList
 
     Dim sqlText As String = <Script>
-                         SELECT * FROM velvatix_AUDLOG WHERE [SOURCE] = '<%= SqlLiteral(Source) %>' AND [DATA_KEY] = '<%= SqlLiteral(pKey) %>' AND DTB='<%= SqlLiteral(_DTB) %>'
+                         SELECT * FROM velvatix_AUDLOG WHERE [SOURCE] = '<%= SqlLiteral(Source) %>' AND [DATA_KEY] = '<%= SqlLiteral(pKey) %>' AND DTB='<%= SqlLiteral(velvatix.Helper.Context.velvatixContext.CurrentBECode) %>'
                      </Script>.Value
 
     Return GetLog(sqlText)
