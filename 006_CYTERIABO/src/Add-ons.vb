@@ -229,7 +229,7 @@ Public Class TT_XLB_EB
                     For i As Integer = 1 To c - 1
                         Dim r2 As TXls3DRange = Nothing
                         TryGetCellRange(parameters(parameters.Count - i), r2, FormulaError)
-                        arguments.Xls.SetCellValue(r2.Top, r2.Left, datatable.Rows(0)(c - i))
+                        arguments.Xls.SetCellValue(r2.Sheet1, r2.Top, r2.Left, datatable.Rows(0)(c - i), -1)
                     Next
                     Return DNz(datatable.Rows(0)(0), String.Empty)
 

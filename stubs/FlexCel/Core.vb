@@ -485,6 +485,10 @@ Namespace FlexCel.Core
             WriteCell(Cell(Sheet, row, col, True), value)
         End Sub
 
+        Public Sub SetCellValue(ByVal sheet As Integer, ByVal row As Integer, ByVal col As Integer, ByVal value As Object, ByVal XF As Integer)
+            WriteCell(Cell(Workbook.GetSheetAt(sheet - 1), row, col, True), value)
+        End Sub
+
         Public Function ColCountInRow(ByVal row As Integer) As Integer
             Dim r As SS.IRow = Sheet.GetRow(row - 1)
             Return If(r Is Nothing, 0, r.Cells.Count)
