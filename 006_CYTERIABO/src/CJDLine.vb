@@ -1126,7 +1126,7 @@ Partial Public Class CJDLine
             Using cm As SqlClient.SqlCommand = cn.CreateCommand
                 With cm
                     .CommandType = CommandType.StoredProcedure
-                    .CommandText = "psm_CJD{XXX}_Delete"
+                    .CommandText = "psm_CJD{XXX}HOLD_Delete"
                     .CommandText = .CommandText.Replace("{XXX}", Context.velvatixContext.CurrentBECode)
                     .Parameters.AddWithValue("@JRNAL_NO", parent.JrnalNo)
                     .Parameters.AddWithValue("@LINE_NO", _lineNo)

@@ -173,6 +173,23 @@ Namespace Jobs.Cash
             End Using
         End Sub
 
+        <Fact>
+        Public Sub ALineRemovedFromAHeldReceiptStaysRemovedWhenItIsHeldAgain()
+            Using host As New ScreenHost
+                Dim number As Integer = Enter(host, Start(host), 1D, "Hold").JrnalNo
+                Dim held As CJH = CJH.GetHoldCJH(number)
+                Dim second As CJDLine = held.Lines.AddNewCJDLine()
+                second.ItemCode = "HP01"
+                second.Quantity = 1D
+                held.Hold()
+                held = CJH.GetHoldCJH(number)
+                Assert.Equal(2, held.Lines.Count)
+                held.Lines.RemoveAt(1)
+                held.Hold()
+                Assert.Single(CJH.GetHoldCJH(number).Lines)
+            End Using
+        End Sub
+
         ''' <summary>
         ''' CE in a new page of the work space, as the main window adds a screen: its load decorates
         ''' the students' grid while the page is not laid out yet and the grid has no room for a row.
