@@ -388,10 +388,11 @@ UPDATE ")
 
         If remainder = Decimal.Zero Then Return Decimal.Zero
 
-        ' CLng rounds Value to a whole number before the integer division. For a negative
+        ' The remainder is taken off Value before dividing, so the factor counts whole steps
+        ' only. For a negative
         ' total the remainder is negative and never reaches half, so the value moves toward
         ' zero: -1600 gives +600, which lands on -1000.
-        multiFactor = CLng(Value) \ CLng(RoundToValue)
+        multiFactor = CLng((Value - remainder) / RoundToValue)
 
         If remainder >= RoundToValue / 2 Then
             multiFactor += 1
@@ -552,9 +553,9 @@ WHERE     (JRNAL_NO = ")
         sc.Add("
 UPDATE psmCJH")
         sc.Add(velvatixContext.CurrentBECode)
-        sc.Add(" SET PRINTED_TIME=")
-        sc.Add(Now)
-        sc.Add(",PRINTED_BY='")
+        sc.Add(" SET PRINTED_TIME='")
+        sc.Add(Now.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+        sc.Add("',PRINTED_BY='")
         sc.Add(SqlText(velvatixContext.CurrentUserCode))
         sc.Add("'  WHERE JRNAL_NO=")
         sc.Add(_cj.JrnalNo)
@@ -1188,6 +1189,7 @@ UPDATE psmCJH")
         If _generatedTreference = _treference Then
             _generatedTreference = JrnalTypeInfo.SequenceInfo.TakeNumber(True)
             _treference = StrUtilities.Nz(_generatedTreference, _treference)
+            _generatedTreference = Nothing
         End If
         Dim rtn = MyBase.Save()
 
@@ -1327,10 +1329,10 @@ UPDATE psmCJH")
         Using cn As New SqlConnection(Database.LanletecConnection)
             cn.Open()
 
-            ' Only holdCJ takes its number from the hold sequence. Any other action, newCJ
-            ' included, takes the main journal maximum plus one, while ExecuteInsert sends
-            ' both newCJ and holdCJ to the HOLD insert procedure.
-            If toDo = CJAction.holdCJ Then
+            ' newCJ and holdCJ take their number from the hold sequence, matching
+            ' ExecuteInsert, which sends both to the HOLD insert procedure. Later actions
+            ' take the main journal maximum plus one.
+            If toDo <= CJAction.holdCJ Then
                 GetHoldNumber(cn)
             Else
                 GetJournalNumber(cn)

@@ -190,6 +190,17 @@ Namespace Jobs.Cash
             End Using
         End Sub
 
+        <Fact>
+        Public Sub APrintedReceiptIsMarkedAsPrinted()
+            Using host As New ScreenHost
+                Enter(host, Start(host), 1D, "Post")
+                Dim number As Integer = CInt(Text.RegularExpressions.Regex.Match(Assert.Single(host.Messages), "[0-9]+").Value)
+                Dim preview As UIPart = host.Open("DGUI", New velvatixCmdArgs("DGUI", CObj(New CYTERIA.UI.RD_ParamsBag With {.RdCode = "PHIEUTHU", .Data = CJH.GetCJH(number, "00")})))
+                UI007.Screens.Route(preview, "Complete")
+                Assert.Equal(Today, CJH.GetCJH(number, "00").PrintedTime.Date)
+            End Using
+        End Sub
+
         ''' <summary>
         ''' CE in a new page of the work space, as the main window adds a screen: its load decorates
         ''' the students' grid while the page is not laid out yet and the grid has no room for a row.
