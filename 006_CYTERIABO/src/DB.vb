@@ -144,7 +144,7 @@ Public Class DBItemList
     Private Shared Function Fetch(ByVal FileName As String) As DBItemList
         Dim result As New DBItemList
         Try
-            Using stream As New System.IO.FileStream(FileName, IO.FileMode.Open)
+            Using stream As New System.IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
 
                 Using xr As New System.Xml.XmlTextReader(stream)
                     Do While xr.Read()
