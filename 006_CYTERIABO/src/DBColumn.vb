@@ -22,7 +22,7 @@ Public Class DBColumn
         Get
             Dim ctyp As String = _colType.ToLower
             Select Case ctyp
-                Case "char", "text", "varchar"
+                Case "char", "varchar"
                     Return "strin"
                 Case "text"
                     Return "txt"
