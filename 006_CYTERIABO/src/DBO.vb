@@ -81,6 +81,9 @@ ALTER TABLE [dbo].[velvatix_DOCLINK] ADD CONSTRAINT [PK_velvatix_DOCLINK] PRIMAR
                 trace.AppendLine(ex.Message)
             End Try
         Next
+        If lBatchDBO.Count > 0 Then
+            InvalidateCache()
+        End If
 
         Return trace.ToString
     End Function
