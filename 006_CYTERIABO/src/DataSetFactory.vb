@@ -173,14 +173,14 @@ Public Class DataSetFactory
         Dim _sf As New Field("", "LEDGER")
 
         ' Held and new journals show their status text in LEDGER instead of a ledger code. Any
-        ' other status uses the journal's own myLDG value as the expression.
+        ' other status uses the journal's own myLDG value as a quoted string constant.
         If (pJ._status = CYTERIA.BO.LA.JStatus.Hold) Then
             _sf.Expression = "'HOLD'"
         Else
             If (pJ._status = CYTERIA.BO.LA.JStatus.NewJ) Then
                 _sf.Expression = "'NEW,EDITING'"
             Else
-                _sf.Expression = pJ.myLDG
+                _sf.Expression = String.Format("'{0}'", pJ.myLDG)
             End If
         End If
         _qdpf.AddSelectedField(_sf)
