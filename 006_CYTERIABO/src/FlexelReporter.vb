@@ -622,7 +622,7 @@ Public Class FlexelReporter
     End Sub
     Public Sub RuntoFile()
         ArrangeDataBeforeRun()
-        _report.Run(GetTemplateName(ReportName), GetReportFileName(ReportName))
+        _report.Run(GetTemplateName(_templateID), GetReportFileName(ReportName))
         Try
             If _formular2Value Then
                 Dim m As New XlsFile(True)
