@@ -261,7 +261,7 @@ Public Class JS
         End Get
         Set(ByVal Value As Boolean)
             CanWriteProperty("Reversal", True)
-            If (_reversal = "Y") <> Value Then
+            If _reversal <> If(Value, "Y", String.Empty) Then
                 If Value Then
                     _reversal = "Y"
                 Else
