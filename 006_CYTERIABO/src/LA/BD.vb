@@ -176,7 +176,7 @@ Public Class BD
     End Function
     Public Shared Sub DeleteBD(ByVal Code As String)
         ' Checked first, before ContainsData runs a count query.
-        If Code = "BUDGET" Then
+        If Code = "H" Then
             ExceptionThower.BusinessRuleStop("Deleting Hold Ledger is not allowed")
             Exit Sub
         End If
