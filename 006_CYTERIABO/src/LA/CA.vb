@@ -638,8 +638,8 @@ Public Class CA
 
   Private _data1 As String = String.Empty
   ''' <summary>
-  ''' Backed by _data1 and the DATA_1 column. Write permission and change notification use the name
-  ''' "Data1".
+  ''' Backed by _data1 and the DATA_1 column. Write permission uses the name "Data1" and change
+  ''' notification uses "DataAccessGroup".
   ''' </summary>
   Public Property DataAccessGroup() As String
     Get
@@ -650,7 +650,7 @@ Public Class CA
       If value Is Nothing Then value = String.Empty
       If Not _data1.Equals(value) Then
         _data1 = value
-        PropertyHasChanged("Data1")
+        PropertyHasChanged("DataAccessGroup")
       End If
     End Set
   End Property
@@ -749,19 +749,19 @@ Public Class CA
     ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringMaxLength, New Csla.Validation.CommonRules.MaxLengthRuleArgs("AccntCode", 10))
     ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringMaxLength, New Csla.Validation.CommonRules.MaxLengthRuleArgs("AccntName", 30))
     ' Exactly one character from the bracketed class is required, so an empty type fails.
-    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("AccntType", "^[B,P,C,D,T,M]$"))
+    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("AccntType", "^[BPCDTM]$"))
     ' Exactly O or B. An empty value fails.
     ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("BalnceOpn", "^[OB]$"))
     ' Accepts one C, one S or one whitespace character, or an empty value.
     ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("Suspend", "^[CS\s]$|^$"))
-    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("SuppReval", "[Y,y,\s]*"))
-    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("CommitAcc", "[Y,y,\s]*"))
+    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("SuppReval", "^[Yy\s]*$"))
+    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("CommitAcc", "^[Yy\s]*$"))
     ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringMaxLength, New Csla.Validation.CommonRules.MaxLengthRuleArgs("Comments", 20))
-    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("SuppReval", "[Y,y,\s]*"))
-    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("DirectDb", "[Y,y,\s]*"))
-    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("Priority", "[A-Z,a-z,0-9]*"))
+    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("SuppReval", "^[Yy\s]*$"))
+    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("DirectDb", "^[Yy\s]*$"))
+    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("Priority", "^[A-Za-z0-9]*$"))
     ' Accepts one B, one C, one S or one whitespace character, or an empty value.
-    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("PayMethod", "^[B,C,S,\s]$|^$"))
+    ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("PayMethod", "^[BCS\s]$|^$"))
     ' Accepts zero to three digits. For example, "", "7" and "030" pass, while "1000" and "30d"
     ' fail.
     ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New Csla.Validation.CommonRules.RegExRuleArgs("PaymntTrm", "^[0-9]{0,3}$"))
@@ -866,6 +866,7 @@ Public Class CA
                                         velvatix.Helper.SatResourceProxy.ResStr("CA")))
     End If
     Csla.DataPortal.Delete(New Criteria(accntCode))
+    CAInfoList.InvalidateCache()
   End Sub
 
   ''' <summary>
