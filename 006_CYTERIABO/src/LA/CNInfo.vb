@@ -50,7 +50,7 @@ Namespace LA
         ''' <remarks>Trim right, optional</remarks>
         Public ReadOnly Property LookUp() As String
             Get
-                Return Me._currName
+                Return Me._lookup
             End Get
         End Property
         Private _convName As String = String.Empty
@@ -496,14 +496,15 @@ Namespace LA
                     oa.Fill(ds, GetType(CN).ToString(), CN.GetBO(obj.Code))
                 End If
             Next
-            ' Unlike in TransferOut, these removals are not guarded, so any exception they raise
-            ' reaches the caller.
-            ds.Tables(0).Columns.Remove("IsNew")
-            ds.Tables(0).Columns.Remove("IsValid")
-            ds.Tables(0).Columns.Remove("IsSavable")
-            ds.Tables(0).Columns.Remove("IsDeleted")
-            ds.Tables(0).Columns.Remove("IsDirty")
-            ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+            ' Tables(0) exists only after at least one currency in the range has been filled.
+            If ds.Tables.Count > 0 Then
+                ds.Tables(0).Columns.Remove("IsNew")
+                ds.Tables(0).Columns.Remove("IsValid")
+                ds.Tables(0).Columns.Remove("IsSavable")
+                ds.Tables(0).Columns.Remove("IsDeleted")
+                ds.Tables(0).Columns.Remove("IsDirty")
+                ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+            End If
             doc = New XmlDataDocument(ds)
             ' CreateText overwrites an existing file of the same name.
             objStreamWriter = File.CreateText(FileName)
