@@ -69,16 +69,18 @@ Namespace LA
         Dim da As New ObjectAdapter
         For Each m As DCInfo In lst
             If m.Code >= Code_From And m.Code <= Code_To Then
-                da.Fill(dt, GetType(DC).ToString, DC.GetBO(m.Code))
+                da.Fill(dt, GetType(DC).ToString, DC.GetBO(m.ToString))
             End If
         Next
         ' Tables(0) exists only after at least one rate in the range has been filled.
-        dt.Tables(0).Columns.Remove("IsNew")
-        dt.Tables(0).Columns.Remove("IsValid")
-        dt.Tables(0).Columns.Remove("IsSavable")
-        dt.Tables(0).Columns.Remove("IsDeleted")
-        dt.Tables(0).Columns.Remove("IsDirty")
-        dt.Tables(0).Columns.Remove("BrokenRulesCollection")
+        If dt.Tables.Count > 0 Then
+            dt.Tables(0).Columns.Remove("IsNew")
+            dt.Tables(0).Columns.Remove("IsValid")
+            dt.Tables(0).Columns.Remove("IsSavable")
+            dt.Tables(0).Columns.Remove("IsDeleted")
+            dt.Tables(0).Columns.Remove("IsDirty")
+            dt.Tables(0).Columns.Remove("BrokenRulesCollection")
+        End If
         myXPathDoc = New XmlDataDocument(dt)
         myWriter = File.CreateText(FileName)
         Using myWriter
