@@ -96,6 +96,10 @@ Public Class Batch
 #Region " Parsing "
 
     Private Function Parse(ByVal tokens As List(Of Token)) As List(Of Stmt)
+        ' A table hint, WITH (UPDLOCK, HOLDLOCK), only orders SQL Server's locks: here one batch runs at a time.
+        For i As Integer = tokens.Count - 3 To 0 Step -1
+            If tokens(i).Is_("WITH") AndAlso tokens(i + 1).Is_("(") AndAlso tokens(i + 2).Is_("UPDLOCK") Then tokens.RemoveRange(i, Translator.Closing(tokens, i + 1) - i + 1)
+        Next
         Dim list As New List(Of Stmt)
         Dim pos As Integer = 0
         While pos < tokens.Count

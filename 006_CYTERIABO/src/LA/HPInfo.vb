@@ -203,8 +203,16 @@ Namespace LA
             Dim Script As String
             ' &lt;&gt; is the SQL <> operator inside the XML literal. Quotes in the user code are
             ' doubled so the SQL string literal stays intact.
+            ' The count and the write run in one transaction holding update locks on the journal
+            ' rows, so a second caller waits and then sees this hold.
             _Script = <Script>
-                          SELECT COUNT(*) FROM  <%= SAML_table %> WHERE [JRNAL_NO] = <%= _jrnalNo %>  AND [IN_USE_FLAG] = 'Y' AND [HOLD_OP_ID] &lt;&gt; '<%= velvatix.Helper.Context.velvatixContext.CurrentUserCode().Replace("'", "''") %>'
+                          SET NOCOUNT ON
+                          BEGIN TRAN
+                          DECLARE @held INT
+                          SELECT @held = COUNT(CASE WHEN [IN_USE_FLAG] = 'Y' AND [HOLD_OP_ID] &lt;&gt; '<%= velvatix.Helper.Context.velvatixContext.CurrentUserCode().Replace("'", "''") %>' THEN 1 END) FROM  <%= SAML_table %> WITH (UPDLOCK, HOLDLOCK) WHERE [JRNAL_NO] = <%= _jrnalNo %>
+                          IF @held = 0 UPDATE  <%= SAML_table %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= velvatix.Helper.Context.velvatixContext.CurrentUserCode().Replace("'", "''") %>' WHERE [JRNAL_NO] = <%= _jrnalNo %>
+                          COMMIT TRAN
+                          SELECT @held
                            </Script>
             ' Value returns the element text with the entity decoded, which is the SQL to run.
             Script = _Script.Value
