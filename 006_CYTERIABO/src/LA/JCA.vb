@@ -48,7 +48,7 @@ Namespace LA
                 ' The comparison ignores case, so entering "t3" while "T3" is staged changes
                 ' nothing.
                 If Not _newAccountHolder.Equals(value, StringComparison.OrdinalIgnoreCase) Then
-                    If value.MatchesRegExp("T[0-9]|^\s*$", False) Then
+                    If value.MatchesRegExp("^T[0-9]$|^\s*$", False) Then
                         _newAccountHolder = value
                     Else
                         ExceptionThower.BusinessRuleStop("Holder for correspondent account must be in range T0->T9")
@@ -194,7 +194,7 @@ Namespace LA
                 ' Clearing with ClearOldValue empties the field but marks the line touched. That
                 ' is why _Touched has to be reset afterwards, or Step 1 and Step 2 would see every
                 ' line as already paired.
-                SetJCA(ln, String.Empty, True)
+                If ResetOldValueFirst Then SetJCA(ln, String.Empty, True)
                 ln._Touched = False
             Next
             Dim prds As List(Of String) = lqs.Periods
