@@ -909,10 +909,10 @@ Public Class JD
         ' string. For example, "YY" breaks the rule.
         ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("DescriptionPerLine", "^[Y\-\s]$|^$"))
 
-        ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("CreateWithoutPause", "[Y,y,\s]*"))
-        ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("SuppressJournalEntry", "[Y,y,\s]*"))
-        ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("SuppressJournalImport", "[Y,y,\s]*"))
-        ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("SuppressAccountAllocation", "[Y,y,\s]*"))
+        ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("CreateWithoutPause", "^[Yy\s]*$"))
+        ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("SuppressJournalEntry", "^[Yy\s]*$"))
+        ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("SuppressJournalImport", "^[Yy\s]*$"))
+        ValidationRules.AddRule(AddressOf RegExMatch, New RegExRuleArgs("SuppressAccountAllocation", "^[Yy\s]*$"))
 
 
         ValidationRules.AddRule(AddressOf RDInfoList.LiveOrEmptyCode, "ReportDefinition")
