@@ -72,12 +72,12 @@ Public Class JDInfoList
     End Function
 
     Public Shared Function GetJDInfoListForJE() As JDInfoList
+        Dim ds = From info In GetJDInfoList() Where Not info.SuppressJournalEntry
+
         Dim jdlist As New JDInfoList()
         jdlist.RaiseListChangedEvents = False
         ' A fresh list must be unlocked to add items and locked again afterwards.
         jdlist.IsReadOnly = False
-
-        Dim ds = From info In GetJDInfoList() Where Not info.SuppressJournalEntry
 
         For Each info In ds
             jdlist.Add(info)
@@ -89,11 +89,11 @@ Public Class JDInfoList
     End Function
 
     Public Shared Function GetJDInfoListForAA() As JDInfoList
+        Dim ds = From info In GetJDInfoList() Where Not info.SuppressAccountAllocation
+
         Dim jdlist As New JDInfoList()
         jdlist.RaiseListChangedEvents = False
         jdlist.IsReadOnly = False
-
-        Dim ds = From info In GetJDInfoList() Where Not info.SuppressAccountAllocation
 
         For Each info In ds
             jdlist.Add(info)
@@ -111,9 +111,11 @@ Public Class JDInfoList
     End Sub
 
     Private Shared _jdDic As Dictionary(Of String, JDInfo)
+    Private Shared _jdDicDTB As String = String.Empty
 
     Private Shared Function GetJDDic() As Dictionary(Of String, JDInfo)
-        If _jdDic Is Nothing OrElse _DTB <> velvatixContext.CurrentBECode Then
+        If _jdDic Is Nothing OrElse _jdDicDTB <> velvatixContext.CurrentBECode Then
+            _jdDicDTB = velvatixContext.CurrentBECode
             _jdDic = New Dictionary(Of String, JDInfo)
             For Each info As JDInfo In GetJDInfoList()
                 ' Keyed by JournalType; a duplicate JournalType throws on Add.
@@ -145,7 +147,7 @@ Public Class JDInfoList
 
     Public Shared Function ContainsCode(ByVal Target As Object, ByVal e As Validation.RuleArgs) As Boolean
         Dim Code As String = CallByName(Target, e.PropertyName, CallType.Get)
-        If ContainsCode(Code) Then
+        If ContainsCode(If(Code, String.Empty)) Then
             Return True
         Else
             e.Description = String.Format(SATResourceProxy.ResStr("NOSUCHITEM"), SATResourceProxy.ResStr("JD"), Code)

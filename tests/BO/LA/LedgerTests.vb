@@ -213,6 +213,17 @@ Namespace Ledger
         End Sub
 
         <Fact>
+        Public Sub TheJournalTypesForEntryAreTheNewEntitysOnceTheEntityChanges()
+            Assert.Contains(LA.JDInfoList.GetJDInfoList().Cast(Of LA.JDInfo), Function(j) j.JournalType = "PT")
+            Csla.ApplicationContext.GlobalContext("DTB") = "LAU"
+            Try
+                Assert.DoesNotContain(LA.JDInfoList.GetJDInfoListForJE().Cast(Of LA.JDInfo), Function(j) j.JournalType = "PT")
+            Finally
+                Csla.ApplicationContext.GlobalContext("DTB") = Entity
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub EachAllocationTakesTheNextReference()
             Dim first As Integer = LA.LD.GetNextAllocationReference()
             LA.LD.SetNextAllocationReference()
