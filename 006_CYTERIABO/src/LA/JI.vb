@@ -300,15 +300,15 @@ Namespace LA
 
         End If
         ' Due date failures are logged and ignored, so posting goes on without them.
-        Try
-            For Each _line As JILine In Me
+        For Each _line As JILine In Me
+            Try
                 _line.CalculateDueDate()
-            Next
-        Catch ex As Exception
-            TextLogger.Log(ex)
-            TextLogger.Flush("LanletecCSM")
+            Catch ex As Exception
+                TextLogger.Log(ex)
+                TextLogger.Flush("LanletecCSM")
 
-        End Try
+            End Try
+        Next
 
     End Sub
     Private Sub AfterPostingTask()
