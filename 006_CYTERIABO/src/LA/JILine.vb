@@ -27,7 +27,7 @@ Namespace LA
         If value Is Nothing Then value = String.Empty
         ' A value that differs only by surrounding spaces counts as unchanged and is not stored.
         If Not _accntCode = value.Trim Then
-          _accntCode = value
+          _accntCode = value.Trim
           PropertyHasChanged("AccntCode")
         End If
       End Set
@@ -879,7 +879,7 @@ Namespace LA
       Return NewJILine
     End Function
     Public Shared Function NewJILine(ByVal pJrnalType As String, Optional ByVal SuppressValidation As Boolean = False) As JILine
-      Return New JILine(pJrnalType, False)
+      Return New JILine(pJrnalType, SuppressValidation)
     End Function
 
     Friend Shared Function GetJILine(ByVal xele As XElement) As JILine
