@@ -109,7 +109,7 @@ Namespace LA
                 If Not _accntCode.Equals(value.Trim) Then
                     ' The new account is stored before CalculateDueDate so the calculation uses
                     ' it.
-                    _accntCode = value
+                    _accntCode = value.Trim
                     'due date calculate with terms applied depend on accntCode and TransDate
                     CalculateDueDate()
                     PropertyHasChanged("AccntCode")
@@ -1552,7 +1552,7 @@ Namespace LA
         '----------------------------------------------------
 
         Private Sub Fetch(ByVal xele As XElement)
-            ' Attributes absent from the XML come in as empty text, and amounts as "0".
+            ' Attributes absent from the XML come in as empty text, and amounts and the rate as "0".
             Dim dcwant As String
             Try
                 _jrnalType = StrUtilities.Nz(xele.@JrnalType, String.Empty).Trim()
@@ -1566,7 +1566,7 @@ Namespace LA
                 _assetInd = StrUtilities.Nz(xele.@AssetInd, String.Empty).Trim()
                 _assetSub = StrUtilities.Nz(xele.@AssetSub, String.Empty).Trim()
                 _convCode = StrUtilities.Nz(xele.@ConvCode, String.Empty).Trim()
-                _convRate = StrUtilities.Nz(xele.@ConvRate, String.Empty).Trim()
+                _convRate = StrUtilities.Nz(xele.@ConvRate, "0").Trim()
                 dcwant = StrUtilities.Nz(xele.@D_C, String.Empty).Trim()
 
                 _otherAmt.Text = StrUtilities.Nz(xele.@OtherAmt, "0").Trim()
@@ -1623,6 +1623,7 @@ Namespace LA
                 _memoAmt.Text = StrUtilities.Nz(xele.@_memoAmt, 0).Trim()
 
             Catch ex As Exception
+                Throw
             End Try
             'Mark old, allow to check Rule
             ValidationRules.CheckRules()
