@@ -493,9 +493,9 @@ Namespace LA
 
             If OtherAmt.Contains("..") Then
                 line.OtherAmt = "."
-            ElseIf Amount.MatchesRegExp("^[J,j,T,t,P,p]$") Then
+            ElseIf OtherAmt.MatchesRegExp("^[J,j,T,t,P,p]$") Then
                 line.OtherAmt = OtherAmt
-            ElseIf Amount.MatchesRegExp("[U,u]") Then
+            ElseIf OtherAmt.MatchesRegExp("[U,u]") Then
                 line.OtherAmt = "U"
             ElseIf Regex.IsMatch(OtherAmt, regexDecimalNumber) Then
                 line.OtherAmt = OtherAmt
@@ -587,7 +587,7 @@ Namespace LA
                 If baseLine Is Nothing Then Exit Sub
                 line.Descriptn = baseLine.AccntCode
             ElseIf LineDescription.MatchesRegExp(regexFormular) Then
-                Dim PresetStr As String = Regex.Replace(Description, regexFormular, String.Empty)
+                Dim PresetStr As String = Regex.Replace(LineDescription, regexFormular, String.Empty)
                 line.Descriptn = _ev.Parse(PresetStr).value.ToString
             Else
                 line.Descriptn = TwoDot2OneDot(LineDescription)
@@ -810,7 +810,8 @@ Namespace LA
             End If
 
             If Not String.IsNullOrEmpty(ConvRate) Then
-                line.ConvRate = CDec(TwoDot2OneDot(ConvRate))
+                Dim rate As Decimal
+                If Decimal.TryParse(TwoDot2OneDot(ConvRate), rate) Then line.ConvRate = rate
             End If
             ApplyDCPreset(line)
 

@@ -154,6 +154,22 @@ Namespace Ledger
         End Sub
 
         <Fact>
+        Public Sub APresetLineWhoseRateIsTheTwoDotMarkerStillTakesItsSide()
+            If Not LA.JP.Exists("PT", "3") Then
+                Dim third As LA.JP = LA.JP.NewJP("PT", "3")
+                third.AccntCode = "331"
+                third.ConvRate = ".."
+                third.DC = "C"
+                third.Save()
+            End If
+            Dim line As LA.JLine = CType(CType(NewJournal("PT7").Lines, System.ComponentModel.IBindingList).AddNew(), LA.JLine)
+            LA.JPLInfoList.GetJPLInfo("PT", 3).ApplyPreset(line)
+
+            Assert.Equal("331", line.AccntCode)
+            Assert.Equal("C", line.D_C)
+        End Sub
+
+        <Fact>
         Public Sub ABudgetLedgerIsSavedAndSwitchedToAndATemplateChecksItsDescriptions()
             If Not LA.BD.Exists("B") Then
                 Dim budget As LA.BD = LA.BD.NewBD("B")
