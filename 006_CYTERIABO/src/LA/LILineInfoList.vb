@@ -14,11 +14,12 @@ Public Class LILineInfoList
 
   Friend Shared Function Get_LI_Set_ByCode(ByVal LICode As String) As LILineInfoList
     Dim info As LILineInfo
+    Dim Source As LILineInfoList = GetLILineInfoList()
+    If String.IsNullOrEmpty(LICode) Then Return New LILineInfoList
     Dim List As New LILineInfoList
-    If String.IsNullOrEmpty(LICode) Then Return List
     List.RaiseListChangedEvents = False
     List.IsReadOnly = False
-    For Each info In (From i As LILineInfo In GetLILineInfoList Where i.LiCode.Equals(LICode) Order By i.LineNo Select i)
+    For Each info In (From i As LILineInfo In Source Where i.LiCode.Equals(LICode) Order By i.LineNo Select i)
       List.Add(info)
       ' The source ID comes from the first line in line-number order whose LookUp is not empty.
       If String.IsNullOrEmpty(List._theSourceID) Then List._theSourceID = info.LookUp
