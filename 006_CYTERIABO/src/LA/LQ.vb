@@ -153,7 +153,7 @@ Partial Public Class LQ
                 ob._amount.Float = newba * Sign
                 ob._otherAmt.Float = newOa * Sign
                 _amount.Float = Math.Abs(ba) * Sign
-                _otherAmt.Float = splOtherAmt * Sign
+                _otherAmt.Float = Math.Abs(splOtherAmt) * Sign
                 MarkDirty()
                 CType(Parent, LQList).Add(ob)
 
