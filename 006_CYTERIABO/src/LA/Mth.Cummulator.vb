@@ -86,8 +86,8 @@ Namespace LA
         If _JLine.AccntInfo.AccntType <> "M" Then
             _sumDebitAmount.Float += _JLine.Debit
             _sumCreditAmount.Float += _JLine.Credit
-            _sumDebitOtherAmt.Text += _JLine.oDebit
-            _sumCreditOtherAmt.Text += _JLine.oCredit
+            _sumDebitOtherAmt.Float += _JLine.oDebit
+            _sumCreditOtherAmt.Float += _JLine.oCredit
         End If
     End Sub
     Public Sub Decummulate(ByRef _JLine As JLine)
@@ -99,8 +99,8 @@ Namespace LA
         If _JLine.AccntInfo.AccntType <> "M" Then
             _sumDebitAmount.Float -= _JLine.Debit
             _sumCreditAmount.Float -= _JLine.Credit
-            _sumDebitOtherAmt.Text -= _JLine.oDebit
-            _sumCreditOtherAmt.Text -= _JLine.oCredit
+            _sumDebitOtherAmt.Float -= _JLine.oDebit
+            _sumCreditOtherAmt.Float -= _JLine.oCredit
         End If
     End Sub
     Public Sub ResetCummulativeSummary()
