@@ -55,7 +55,7 @@ Namespace LA
     End Property
     Public ReadOnly Property Address2() As String
         Get
-            Return _address2
+            Return StrUtilities.VNI2UniCode(_address2)
         End Get
     End Property
     Public ReadOnly Property Address3() As String
