@@ -167,7 +167,7 @@ Namespace LA
                 If value Is Nothing Then value = String.Empty
                 If Not _data1.Equals(value) Then
                     _data1 = value
-                    PropertyHasChanged("Data1")
+                    PropertyHasChanged("DataAccessGroup")
                 End If
             End Set
         End Property
@@ -188,7 +188,7 @@ Namespace LA
             ' Code may hold at most 15 characters.
             ValidationRules.AddRule(AddressOf CommonRules.StringMaxLength, New CommonRules.MaxLengthRuleArgs("Code", 15))
             ValidationRules.AddRule(AddressOf CommonRules.StringRequired, "Name")
-            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("BudgetCheck", "[YNC\s]|^$"))
+            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("BudgetCheck", "^[YNC\s]$|^$"))
             ' Category must also be accepted by NDInfoList.ContainsCode.
             ValidationRules.AddRule(AddressOf NDInfoList.ContainsCode, "Category")
         End Sub
