@@ -68,13 +68,15 @@ Public Class NCInfoList
                 da.Fill(dsXML, GetType(NC).ToString, NC.GetNC(info.Category, info.Code))
             End If
         Next
-        ' At least one code must fall in range, because only Fill creates Tables(0).
+        ' Tables(0) exists only when a code falls in range, because only Fill creates it.
+        If dsXML.Tables.Count > 0 Then
         dsXML.Tables(0).Columns.Remove("IsNew")
         dsXML.Tables(0).Columns.Remove("IsValid")
         dsXML.Tables(0).Columns.Remove("IsSavable")
         dsXML.Tables(0).Columns.Remove("IsDeleted")
         dsXML.Tables(0).Columns.Remove("IsDirty")
         dsXML.Tables(0).Columns.Remove("BrokenRulesCollection")
+        End If
 
         xmlDoc = New XmlDataDocument(dsXML)
 
@@ -94,6 +96,7 @@ Public Class NCInfoList
         ' differs from the one it was loaded for.
         If _list Is Nothing OrElse _DTB <> velvatix.Helper.Context.velvatixContext.CurrentBECode Then
             _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode
+            _ncDic = Nothing
             _list = DataPortal.Fetch(Of NCInfoList)(New FilterCriteria())
         End If
         Return _list
