@@ -77,13 +77,15 @@ Public Class NDInfoList
             End If
         Next
 
-        ' Needs at least one code in range. Otherwise no table is created and Tables(0) throws.
-        ds.Tables(0).Columns.Remove("IsNew")
-        ds.Tables(0).Columns.Remove("IsValid")
-        ds.Tables(0).Columns.Remove("IsSavable")
-        ds.Tables(0).Columns.Remove("IsDeleted")
-        ds.Tables(0).Columns.Remove("IsDirty")
-        ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+        ' Tables(0) exists only when a code falls in the range.
+        If ds.Tables.Count > 0 Then
+            ds.Tables(0).Columns.Remove("IsNew")
+            ds.Tables(0).Columns.Remove("IsValid")
+            ds.Tables(0).Columns.Remove("IsSavable")
+            ds.Tables(0).Columns.Remove("IsDeleted")
+            ds.Tables(0).Columns.Remove("IsDirty")
+            ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+        End If
 
         Dim xmldoc As New System.Xml.XmlDataDocument(ds)
 
@@ -108,6 +110,7 @@ Public Class NDInfoList
         ' Reloads after InvalidateCache, or when the current business entity has changed.
         If _list Is Nothing OrElse _DTB <> Context.velvatixContext.CurrentBECode Then
             _DTB = Context.velvatixContext.CurrentBECode
+            _ndDic = Nothing
             _list = DataPortal.Fetch(Of NDInfoList)(New FilterCriteria)
         End If
         Return _list
@@ -291,8 +294,9 @@ WHERE (SUN_TB = 'AND') AND (SUN_DB = @DTB)
 
         ' Rebuilt when empty, or when _DTB differs from the current business entity code.
         If _ndDic Is Nothing OrElse _DTB <> Context.velvatixContext.CurrentBECode Then
+            Dim ndList As NDInfoList = GetNDInfoList()
             _ndDic = New Dictionary(Of String, NDInfo)
-            For Each ndInfo As NDInfo In GetNDInfoList()
+            For Each ndInfo As NDInfo In ndList
                 ' Keyed by Category alone. The first row read for a category wins, and its other
                 ' subcategories cannot be reached through this dictionary.
                 If Not _ndDic.ContainsKey(ndInfo.Category) Then
