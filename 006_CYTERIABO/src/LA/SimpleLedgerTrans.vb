@@ -39,10 +39,10 @@ Namespace LA
         Set(ByVal value As String)
             If value Is Nothing Then value = String.Empty
             ' The comparison ignores case and surrounding spaces, so "abc " over "ABC" does not
-            ' count as a change. The value is stored as given, untrimmed. _accntCode must already
+            ' count as a change. The value is stored trimmed. _accntCode must already
             ' be non-Nothing before the first assignment, because ToUpper is called on it.
             If _accntCode.ToUpper <> value.Trim.ToUpper Then
-                _accntCode = value
+                _accntCode = value.Trim
                 PropertyHasChanged("AccntCode")
 
             End If
@@ -334,7 +334,7 @@ Namespace LA
         ValidationRules.AddRule(AddressOf CommonRules.StringRequired, "Amount")
         ' The check runs against the stored upper-cased, trimmed value, so an input of "d " passes
         ' as "D".
-        ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("D_C", "^[D,C]$"))
+        ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("D_C", "^[DC]$"))
 
         ' Each rule pairs a property with its analysis category; the property name is read back by
         ' TValidator.
