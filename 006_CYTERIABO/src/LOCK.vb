@@ -53,6 +53,13 @@ Public Class LOCK
                                 objHash, ",'", Replace(user, "'", "''"), "')").Value.Trim
 
         SQLCommander.RunInsertUpdate(sql, "")
+        ' A user who passed the check above at the same moment as another reads back the first
+        ' holder's row and yields to it, so the lock is granted once.
+        otherUser = String.Empty
+        If IsLockedByID(pObjId, className, otherUser) AndAlso otherUser.TrimEnd <> user Then
+            LockedBy = otherUser
+            Return False
+        End If
         LockedBy = user
         Return True
     End Function
