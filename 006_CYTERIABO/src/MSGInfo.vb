@@ -130,6 +130,7 @@ Public Class MSGInfo
     Public Function CompareTo(ByVal IDObject As Object) As Integer Implements System.IComparable.CompareTo
 
         Dim ID As String = IDObject.ToString
+        If TypeOf IDObject Is MSGInfo Then ID = DirectCast(IDObject, MSGInfo)._sendDate.ToSunDate.ToString
 
         ' Compares as text, not as dates. A Nothing argument throws on ToString.
         If Me._sendDate.ToSunDate.ToString < ID Then Return -1
