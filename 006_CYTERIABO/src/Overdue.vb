@@ -40,6 +40,7 @@ WHERE (M.STCODE = '<%= If(_stCode, String.Empty).Replace("'", "''") %>') AND (D.
             _transactionExist = SQLCommander.GetScalarInteger(scpt, "") > 0
         Catch ex As Exception
             TextLogger.Log(ex)
+            _transactionExist = True
         End Try
 
     End Sub
