@@ -313,7 +313,7 @@ Namespace PB
         ''' </summary>
         Private Sub FetchObject(ByVal dr As Csla.Data.SafeDataReader)
             ' value of properties
-            dr.Read()
+            If Not dr.Read() Then Throw New DataException(String.Format(SatResourceProxy.ResStr("NOSUCHITEM"), SatResourceProxy.ResStr("CD"), String.Empty))
             _calCode = dr.GetString("Cal_Code").TrimEnd
             _lookUp = dr.GetString("LookUp").TrimEnd
             _descriptn = dr.GetString("Descriptn").TrimEnd
