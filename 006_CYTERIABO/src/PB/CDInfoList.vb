@@ -107,6 +107,7 @@ Public Class CDInfoList
     Public Shared Function GetCDInfoList() As CDInfoList
         ' Refetches when nothing is cached or the current entity differs from the one last loaded.
         If _list Is Nothing Or _DTB <> Context.velvatixContext.CurrentBECode() Then
+            _list = Nothing
             _DTB = Context.velvatixContext.CurrentBECode()
             _list = DataPortal.Fetch(Of CDInfoList)(New FilterCriteria())
         End If
