@@ -15,13 +15,12 @@ Namespace PB
 #Region " Attributes & Parameters "
 
     ''' <summary>
-    ''' These fields are Shared. Every instance reports the entity code and keys of the most recent
-    ''' construction or fetch, not the ones it was loaded with.
+    ''' Every instance reports the entity code and keys it was constructed and loaded with.
     ''' </summary>
-    Private Shared _DTB As String = String.Empty
+    Private _DTB As String = String.Empty
     ' Primary Keys
-    Private Shared _itemCode As String = String.Empty
-    Private Shared _location As String = String.Empty
+    Private _itemCode As String = String.Empty
+    Private _location As String = String.Empty
     ' Primary Attributes
     Private _physical As Decimal
     Private _onOrder As Decimal
@@ -156,7 +155,7 @@ Namespace PB
         _stdCost = 0
         _latCost = 0
         _aveCost = 0
-        ' Every construction, including BlankIBDynamicInfo, sets the shared entity code to the
+        ' Every construction, including BlankIBDynamicInfo, sets its own entity code to the
         ' current one.
         _DTB = Context.velvatixContext.CurrentBECode
     End Sub
@@ -192,20 +191,19 @@ Namespace PB
         ' The cache is reused only when it exists, the business entity has not changed and both
         ' keys equal the cached ones. The cached keys are stored trimmed and compared exactly,
         ' including case.
-        If _info Is Nothing OrElse _DTB <> Context.velvatixContext.CurrentBECode Then
+        If _info Is Nothing OrElse _info._DTB <> Context.velvatixContext.CurrentBECode Then
             '' Pick up the recently changed object(s)
             '' Rewrite from the newest 
         Else
             '' Take the existing information set
-            If _itemCode = itemCode AndAlso _location = location Then
+            If _info._itemCode = itemCode AndAlso _info._location = location Then
                 Return _info
             End If
             ' then enough to get infoset back to user
         End If
 
-        ' The entity code is recorded before the fetch, so the stored procedure and the next cache
-        ' check use the same value.
-        _DTB = Context.velvatixContext.CurrentBECode
+        ' The entity code is recorded by the constructor before the fetch, so the stored procedure
+        ' and the next cache check use the same value.
         ' The result replaces the single cached snapshot. Alternating between two records
         ' therefore reads the database every time.
         _info = Csla.DataPortal.Fetch(Of IBDynamicInfo)(New Criteria(itemCode, location))
@@ -258,10 +256,10 @@ Namespace PB
     ''' Row in SQL datareader.
     ''' <param name="dr">DataReader</param>
     Private Sub FetchObject(ByVal dr As SafeDataReader)
-        ' When no row is returned, quantities and costs keep their zero defaults and the shared
-        ' keys stay those of the previous fetch.
+        ' When no row is returned, quantities and costs keep their zero defaults and the
+        ' keys stay empty.
         If dr.Read Then
-            ' Writes the shared keys, which also changes what earlier instances report.
+            ' Writes this instance's keys.
             _itemCode = dr.GetString("ITEM_CODE").Trim
             _location = dr.GetString("LOCATION").Trim
 

@@ -122,6 +122,14 @@ Namespace Stock
         End Sub
 
         <Fact>
+        Public Sub AStockRecordReadAgainAfterAnItemWithoutOneKeepsItsOwnBalance()
+            NewMovement("NK", "IT8", 3D, 2D).Post()
+            Assert.Equal(3D, Physical("IT8"))
+            Assert.Equal(0D, PB.IBDynamicInfo.GetIBDynamicInfo("IT8X", Store).Physical)
+            Assert.Equal(3D, PB.IBDynamicInfo.GetIBDynamicInfo("IT8", Store).Physical)
+        End Sub
+
+        <Fact>
         Public Sub AReceiptAndAnIssueLeaveTheBalanceRecordAtTheirDifferenceAndLogNothing()
             Dim logged As Integer = LogText().Length
             NewMovement("NK", "IT6", 10D, 5D).Post()
