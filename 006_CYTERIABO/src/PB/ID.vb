@@ -145,9 +145,9 @@ Public Class ID
         ' Address code and analysis category must each pass the named list's ContainsCode rule.
         ValidationRules.AddRule(AddressOf CLInfoList.ContainsCode, "AddressCode")
         ValidationRules.AddRule(AddressOf LA.NDInfoList.ContainsCode, "AnalCat")
-        ' The pattern is unanchored, so a value passes if it contains any digit from 1 to 4. "2"
-        ' and "21" pass; "5" and "" fail.
-        ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("RecordNumber", "[1234]"))
+        ' The pattern is anchored, so a value passes only if it is a single digit from 1 to 4. "2"
+        ' passes; "21", "5" and "" fail.
+        ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("RecordNumber", "^[1234]$"))
         ValidationRules.AddRule(AddressOf CommonRules.StringMaxLength, New CommonRules.MaxLengthRuleArgs("Descriptn", 180))
         ValidationRules.AddRule(AddressOf CommonRules.StringMaxLength, New CommonRules.MaxLengthRuleArgs("AdditionalCode", 15))
     End Sub
