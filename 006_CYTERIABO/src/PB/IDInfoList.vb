@@ -28,8 +28,8 @@ Public Class IDInfoList
     Dim SpecialBo As New DataTable(GetType(ID).ToString())
     Dim adapt As New Csla.Data.ObjectAdapter
     For Each Trans In GetIDInfoList
-      ' Inclusive string range on "item:record", so "ABC:2" falls between "ABC" and "ABD".
-      If (Trans.ToString >= Code_From) And (Trans.ToString <= Code_To) Then
+      ' Inclusive string range on the item code; "item:record" is the key to load the record.
+      If (Trans.ItemCode >= Code_From) And (Trans.ItemCode <= Code_To) Then
       ' Each row is a full ID fetched from the database, one query per record.
       adapt.Fill(SpecialBo, ID.GetBO(Trans.ToString))
     End if
@@ -81,17 +81,18 @@ Public Class IDInfoList
         For Each Trans In coll
       ' Inclusive range compared on item code only.
       If (Trans.Code >= Code_From) And (Trans.Code <= Code_To) Then
-          adapt1.Fill(oDs, GetType(ID).ToString(), ID.GetBO(Trans.Code))
+          adapt1.Fill(oDs, GetType(ID).ToString(), ID.GetBO(Trans.ToString))
         End If
         Next
-        ' There is no catch here. If nothing fell in range, the DataSet has no table and this line
-        ' throws.
+        ' If nothing fell in range, the DataSet has no table and the removals are skipped.
+        If oDs.Tables.Count > 0 Then
         oDs.Tables(0).Columns.Remove("IsNew")
         oDs.Tables(0).Columns.Remove("IsValid")
         oDs.Tables(0).Columns.Remove("IsSavable")
         oDs.Tables(0).Columns.Remove("IsDeleted")
         oDs.Tables(0).Columns.Remove("IsDirty")
         oDs.Tables(0).Columns.Remove("BrokenRulesCollection")
+        End If
 
         ' Creates a new XmlDataDocument and populates it with data from the DataSet 
         Dim isoDoc As New System.Xml.XmlDataDocument(oDs)
