@@ -81,7 +81,7 @@ Partial Public Class ITVInfo
         Get
             ' Only "Y" (any case) reads as closed. "N", an empty string and other values read as
             ' open.
-            Return _closed.Equals("Y", StringComparison.OrdinalIgnoreCase)
+            Return String.Equals(_closed, "Y", StringComparison.OrdinalIgnoreCase)
         End Get
     End Property
 
