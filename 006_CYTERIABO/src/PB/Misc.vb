@@ -13,8 +13,8 @@ Public Module Misc
     Public Const COST_C2 As String = "C2"
     Public Const COST_C3 As String = "C3"
     Public Const IR_STD As String = "IRSTD"
-    Public Const IR_AVE As String = "IRLAT"
-    Public Const IR_LAT As String = "IRAVE"
+    Public Const IR_AVE As String = "IRAVE"
+    Public Const IR_LAT As String = "IRLAT"
 
     Public Const M_VALUE1 As String = "V1"
     Public Const M_VALUE2 As String = "V2"
