@@ -307,7 +307,7 @@ Namespace PB
 
             ' Load object
             With dr
-                dr.Read()
+                If Not dr.Read() Then Throw New Exception(String.Format(SatResourceProxy.ResStr("NOSUCHITEM"), SatResourceProxy.ResStr("LO"), String.Empty))
                 ' Values are trimmed, so the Equals checks in the setters do not flag a change
                 ' just for trailing spaces.
                 _locationCode = .GetString("LOCATION_CODE").Trim()
@@ -552,7 +552,7 @@ Namespace PB
         Public ReadOnly Property LookUp() As String
             Get
 
-                Return _suppressstocktaking
+                Return _locationCode
 
             End Get
         End Property
