@@ -59,7 +59,8 @@ Public Class PDXInfoList
         Dim id As String
         Dim info As PDXInfo = PDXInfo.EmptyPDXInfo(pPdxNo, pSchoolid)
         id = info.ToString
-        ContainsID(id, info)
+        Dim found As PDXInfo = Nothing
+        If ContainsID(id, found) Then info = found
         Return info
     End Function
 
