@@ -164,9 +164,10 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL1", True)
-        ' Value must be numeric text or Nothing, because CDec turns Nothing into zero and throws
-        ' on any other non-numeric text, including an empty string.
-        If Not _quantityL1.Equals(Nz(Value, "0")) Then
+        ' Value must be numeric text, empty text or Nothing. Empty text and Nothing are stored as
+        ' zero, and CDec throws on any other non-numeric text.
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL1.Equals(CDec(Value)) Then
           _quantityL1 = CDec(Value)
           PropertyHasChanged("QuantityL1")
         End If
@@ -182,7 +183,8 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL2", True)
-        If Not _quantityL2.Equals(Nz(Value, "0")) Then
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL2.Equals(CDec(Value)) Then
           _quantityL2 = CDec(Value)
           PropertyHasChanged("QuantityL2")
         End If
@@ -198,7 +200,8 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL3", True)
-        If Not _quantityL3.Equals(Nz(Value, "0")) Then
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL3.Equals(CDec(Value)) Then
           _quantityL3 = CDec(Value)
           PropertyHasChanged("QuantityL3")
         End If
@@ -214,7 +217,8 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL4", True)
-        If Not _quantityL4.Equals(Nz(Value, "0")) Then
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL4.Equals(CDec(Value)) Then
           _quantityL4 = CDec(Value)
           PropertyHasChanged("QuantityL4")
         End If
@@ -230,7 +234,8 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL5", True)
-        If Not _quantityL5.Equals(Nz(Value, "0")) Then
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL5.Equals(CDec(Value)) Then
           _quantityL5 = CDec(Value)
           PropertyHasChanged("QuantityL5")
         End If
@@ -246,7 +251,8 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL6", True)
-        If Not _quantityL6.Equals(Nz(Value, "0")) Then
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL6.Equals(CDec(Value)) Then
           _quantityL6 = CDec(Value)
           PropertyHasChanged("QuantityL6")
         End If
@@ -262,7 +268,8 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL7", True)
-        If Not _quantityL7.Equals(Nz(Value, "0")) Then
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL7.Equals(CDec(Value)) Then
           _quantityL7 = CDec(Value)
           PropertyHasChanged("QuantityL7")
         End If
@@ -278,7 +285,8 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL8", True)
-        If Not _quantityL8.Equals(Nz(Value, "0")) Then
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL8.Equals(CDec(Value)) Then
           _quantityL8 = CDec(Value)
           PropertyHasChanged("QuantityL8")
         End If
@@ -294,7 +302,8 @@ Namespace PI
       End Get
       Set(ByVal Value As String)
         CanWriteProperty("QuantityL9", True)
-        If Not _quantityL9.Equals(Nz(Value, "0")) Then
+        If String.IsNullOrEmpty(Value) Then Value = "0"
+        If Not _quantityL9.Equals(CDec(Value)) Then
           _quantityL9 = CDec(Value)
           PropertyHasChanged("QuantityL9")
         End If
