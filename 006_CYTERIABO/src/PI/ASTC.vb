@@ -680,7 +680,7 @@ Public Class ASTC
     ''' from the field: nvarchar for strings, smallint for page, decimal for quantities.
     ''' </summary>
     Private Sub AddInsertParameters(ByVal cm As SqlCommand, ByVal parent As AST)
-        cm.Parameters.AddWithValue("@SUN_DB", _DTB)
+        cm.Parameters.AddWithValue("@SUN_DB", parent._DTB)
         cm.Parameters.AddWithValue("@ITEM_CODE", _itemCode)
         cm.Parameters.AddWithValue("@PAGE", _page)
 
