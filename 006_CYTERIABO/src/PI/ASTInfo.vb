@@ -340,9 +340,9 @@ Public Class ASTInfoList
         Dim _table As New DataTable(GetType(AST).ToString)
         Dim _adapter As New ObjectAdapter
         For Each _info As ASTInfo In _secList
-            ' The inclusive range is tested with text comparison on _info.ToString. The same
-            ' string is used as the key to load the full object.
-            If _info.ToString >= Code_From And _info.ToString <= Code_To Then
+            ' The inclusive range is tested with text comparison on the item code. _info.ToString
+            ' is used as the key to load the full object.
+            If _info.ItemCode >= Code_From And _info.ItemCode <= Code_To Then
                 _adapter.Fill(_table, AST.GetBO(_info.ToString))
             End If
         Next
@@ -590,7 +590,11 @@ Public Class ASTInfoList
     ''' </summary>
     ''' <param name="ASTCode">Code a chercher</param>
     Public Shared Function GetDescription(ByVal ASTCode As String) As String
-        Return CType(IIf(GetASTInfo(ASTCode) Is Nothing, String.Empty, GetASTInfo(ASTCode).Description), String)
+        Dim _info As ASTInfo = GetASTInfo(ASTCode)
+        If _info Is Nothing Then
+            Return String.Empty
+        End If
+        Return _info.Description
     End Function
     ''' <summary>
     ''' Retourne vrai si le Code existe dans la List
@@ -600,7 +604,7 @@ Public Class ASTInfoList
         ' A new wrapper is made on each call, so the filter applied below stays local to this call
         ' and the cached list is left unfiltered.
         Dim _filtered As FilteredBindingList(Of ASTInfo) = GetFilteredASTInfoList()
-        _filtered.ApplyFilter("ItemCode", Code)
+        _filtered.ApplyFilter("ItemCode", Code.Trim)
         ' The loop rechecks exact equality on trimmed codes, so any looser filter match is not
         ' accepted. The first page found in fetch order is returned.
         For Each info As ASTInfo In _filtered
