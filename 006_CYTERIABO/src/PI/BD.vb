@@ -102,10 +102,12 @@ Public Class BD
         End Get
         Set(ByVal value As String)
             CanWriteProperty("MaxPeriod", True)
-            If Not _maxPeriod.Equals(value) Then
-                ' The maximum period is trimmed and zero-padded to three characters, so "12" is
-                ' stored as "012". That form passes the 0-3 digit pattern.
-                _maxPeriod = value.Trim.PadLeft(3, "0"c)
+            If value Is Nothing Then value = String.Empty
+            ' The maximum period is trimmed and zero-padded to three characters, so "12" is
+            ' stored as "012". That form passes the 0-3 digit pattern.
+            value = value.Trim.PadLeft(3, "0"c)
+            If Not String.Equals(_maxPeriod, value) Then
+                _maxPeriod = value
                 PropertyHasChanged("MaxPeriod")
             End If
         End Set
@@ -506,9 +508,15 @@ Public Class BD
         LDInfo.InvalidateCache()
         ' Publish the new current period in the global context before saving, so code that reads
         ' "CP" gets the value being saved.
+        Dim previousCP As Object = ApplicationContext.GlobalContext.Item("CP")
         ApplicationContext.GlobalContext.Item("CP") = _currentPeriod.DBValue
         ApplyEdit()
-        Return MyBase.Save()
+        Try
+            Return MyBase.Save()
+        Catch
+            ApplicationContext.GlobalContext.Item("CP") = previousCP
+            Throw
+        End Try
     End Function
 #End Region
 
