@@ -74,12 +74,12 @@ Namespace PI
 
         Public ReadOnly Property IntegerQty() As Boolean
             Get
-                Return _IntegerQty.Equals("Y", StringComparison.OrdinalIgnoreCase)
+                Return String.Equals(_IntegerQty, "Y", StringComparison.OrdinalIgnoreCase)
             End Get
         End Property
         Public ReadOnly Property LockBalance() As Boolean
             Get
-                Return _LockBalance.Equals("Y", StringComparison.OrdinalIgnoreCase)
+                Return String.Equals(_LockBalance, "Y", StringComparison.OrdinalIgnoreCase)
             End Get
         End Property
 
@@ -123,17 +123,17 @@ Namespace PI
         End Property
         Public ReadOnly Property LedgerPost_Immediately() As Boolean
             Get
-                Return _ledgerPostingMode.Equals("P", StringComparison.OrdinalIgnoreCase)
+                Return String.Equals(_ledgerPostingMode, "P", StringComparison.OrdinalIgnoreCase)
             End Get
         End Property
         Public ReadOnly Property LedgerPostRough_Immediately() As Boolean
             Get
-                Return _ledgerPostingMode.Equals("R", StringComparison.OrdinalIgnoreCase)
+                Return String.Equals(_ledgerPostingMode, "R", StringComparison.OrdinalIgnoreCase)
             End Get
         End Property
         Public ReadOnly Property LedgerHold_Immediately() As Boolean
             Get
-                Return _ledgerPostingMode.Equals("H", StringComparison.OrdinalIgnoreCase)
+                Return String.Equals(_ledgerPostingMode, "H", StringComparison.OrdinalIgnoreCase)
             End Get
         End Property
 
@@ -264,16 +264,17 @@ Namespace PI
                 ' One instance is cached for the process and reloaded when the current database
                 ' code differs from the one it was loaded for, or after InvalidateCache.
                 If _ld Is Nothing Or _sunDB <> velvatixContext.CurrentBECode Then
-                    ' Set before the fetch because DataPortal_Fetch picks the row by the shared
-                    ' _sunDB, not by the criteria it receives.
+                    ' Set before the fetch so the cached instance is tagged with the database
+                    ' code it is loaded for.
                     _sunDB = velvatixContext.CurrentBECode
                     _ld = DataPortal.Fetch(Of BDInfo)(New Criteria())
                 End If
                 Return _ld
             Catch ex As Exception
-                ' On any failure a blank instance is returned without being stored in _ld. Its
-                ' fields are unset, so callers get no periods, dates or modes from it.
-                Return New BDInfo
+                ' On any failure the cached instance is cleared so the next call fetches again,
+                ' and the error is passed on to the caller.
+                _ld = Nothing
+                Throw
 
             End Try
         End Function
@@ -292,8 +293,8 @@ Namespace PI
             Using ctx = ContextManager(Of REF_DATADataContext).GetDataContext
                 Dim query As IQueryable(Of SSRFMSC) = _
                     From row In ctx.DataContext.SSRFMSCs _
-                    Where row.SUN_DB = _sunDB _
-                    And row.KEY_FIELDS = _sunDB _
+                    Where row.SUN_DB = criteria._DTB _
+                    And row.KEY_FIELDS = criteria._DTB _
                         And row.SUN_TB = BDInfo.TBL
 
                 ' Only the first matching row is read. With no matching row every field keeps its
