@@ -727,9 +727,9 @@ Namespace PI
             splLine.MarkNew()
             splLine.MarkAsChild()
             splLine._quantity.Float = newQty
-            splLine._stdValue.Float = (newQty * _stdValue.Float) / Quantity
-            splLine._latValue.Float = (newQty * _latValue.Float) / Quantity
-            splLine._aveValue.Float = (newQty * _aveValue.Float) / Quantity
+            splLine._stdValue.Float = (newQty * _stdValue.Float) / AbsQuantity
+            splLine._latValue.Float = (newQty * _latValue.Float) / AbsQuantity
+            splLine._aveValue.Float = (newQty * _aveValue.Float) / AbsQuantity
 
             ' The remaining quantity is stored unsigned, and its direction still comes from RiInd.
             _quantity.Float = AbsQuantity - newQty
@@ -1275,6 +1275,7 @@ Namespace PI
                 Dim Value1 As String = DNz(rw("VALUE1"), 0)
                 Dim Value2 As String = DNz(rw("VALUE2"), 0)
                 Dim Value3 As String = DNz(rw("VALUE3"), 0)
+                value = 0
 
                 If Qty <> 0 Then
                     If mvi.Value2.MatchesRegExp("C1|LAT", False) Then

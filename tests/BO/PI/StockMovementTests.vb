@@ -202,6 +202,17 @@ Namespace Stock
 
             Assert.Equal(-10D, velvatix.BO.SQLCommander.GetScalarDecimal("SELECT STD_VALUE FROM SMMFMOVMVT WHERE MVMNT_REF = 'XK07'", ""))
         End Sub
+
+        <Fact>
+        Public Sub AnIssueLineSplitForAllocationSharesItsValueBetweenBothParts()
+            NewMovement("NK", "IT9", 10D, 3D).Post()
+            Dim issue As IA = IAList.GetIAListByBatchNo(NewMovement("XK", "IT9", 8D, 0D).Post())(0)
+
+            Dim part As IA = issue.SplitIA(2D)
+
+            Assert.Equal(-6D, part.SValue2())
+            Assert.Equal(-18D, issue.SValue2())
+        End Sub
     End Class
 
 End Namespace
