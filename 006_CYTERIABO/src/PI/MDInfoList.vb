@@ -84,6 +84,7 @@ Namespace PI
             ' has changed since it was loaded.
             If _list Is Nothing Or _DTB <> velvatix.Helper.Context.velvatixContext.CurrentBECode Then
                 _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode
+                _mdDic = Nothing
                 _list = Csla.DataPortal.Fetch(Of MDInfoList)(New FilterCriteria())
             End If
             Return _list
@@ -178,8 +179,9 @@ Namespace PI
             ' The entity is checked here too, so the dictionary is rebuilt when the entity changes
             ' even if _mdDic is not Nothing.
             If _mdDic Is Nothing OrElse _DTB <> velvatix.Helper.Context.velvatixContext.CurrentBECode Then
+                Dim tmpList As MDInfoList = GetMDInfoList()
                 _mdDic = New Dictionary(Of String, MDInfo)
-                For Each tmpMDInfo As MDInfo In GetMDInfoList()
+                For Each tmpMDInfo As MDInfo In tmpList
                     ' Add throws if two rows share the same trimmed movement type.
                     _mdDic.Add(tmpMDInfo.MovementType, tmpMDInfo)
                 Next
