@@ -227,7 +227,7 @@ Public Class MI
     Public Shared Function Import(ByVal dt As DataTable) As MI
         Dim myMI As MI = EmptyMI()
         ' A column missing from the table leaves that property at its MILine default. A DBNull
-        ' cell becomes an empty string, or "0" for Quantity.
+        ' cell becomes an empty string, or "0" for Quantity, Cost1 and the value columns.
         Dim colsIndex As IDictionary(Of String, Integer) = MyColumns(dt)
         For Each r As DataRow In dt.Rows
             Dim newline As New MILine
@@ -260,16 +260,16 @@ Public Class MI
                 newline.Quantity = DNz(r(colsIndex("Quantity")), "0")
             End If
             If colsIndex.ContainsKey("Cost1") Then
-                newline.Cost1 = DNz(r(colsIndex("Cost1")), String.Empty)
+                newline.Cost1 = DNz(r(colsIndex("Cost1")), "0")
             End If
             If colsIndex.ContainsKey("StdValue") Then
-                newline.StdValue = CDec(DNz(r(colsIndex("StdValue")), String.Empty))
+                newline.StdValue = CDec(DNz(r(colsIndex("StdValue")), "0"))
             End If
             If colsIndex.ContainsKey("LatValue") Then
-                newline.LatValue = CDec(DNz(r(colsIndex("LatValue")), String.Empty))
+                newline.LatValue = CDec(DNz(r(colsIndex("LatValue")), "0"))
             End If
             If colsIndex.ContainsKey("AveValue") Then
-                newline.AveValue = CDec(DNz(r(colsIndex("AveValue")), String.Empty))
+                newline.AveValue = CDec(DNz(r(colsIndex("AveValue")), "0"))
             End If
             If colsIndex.ContainsKey("AccntCode") Then
                 newline.AccntCode = DNz(r(colsIndex("AccntCode")), String.Empty).Trim

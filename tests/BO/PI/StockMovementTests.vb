@@ -213,6 +213,17 @@ Namespace Stock
             Assert.Equal(-6D, part.SValue2())
             Assert.Equal(-18D, issue.SValue2())
         End Sub
+
+        <Fact>
+        Public Sub AnImportedLineWithAnEmptyValueCellTakesAZeroValue()
+            Dim table As New DataTable()
+            For Each column In {"MvmntType", "Period", "MvmntRef", "MvmntDate", "ItemCode", "Location", "Quantity", "StdValue"}
+                table.Columns.Add(column)
+            Next
+            table.Rows.Add("NK", Period, "NK08", New SmartDate(New Date(2024, 1, 20)).Text, "IT8", Store, "2", Nothing)
+
+            Assert.Equal(0D, MI.Import(table)(0).StdValue)
+        End Sub
     End Class
 
 End Namespace
