@@ -670,6 +670,7 @@ Namespace PI
         ValidationRules.CheckRules("Period")
         ValidationRules.CheckRules("MvmntDate")
         ValidationRules.CheckRules("MvmntRef")
+        ValidationRules.CheckRules("Location")
         ValidationRules.CheckRules("AssetCode")
         ValidationRules.CheckRules("AccntCode")
         ValidationRules.CheckRules("RecptRef")

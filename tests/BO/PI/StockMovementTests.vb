@@ -224,6 +224,22 @@ Namespace Stock
 
             Assert.Equal(0D, MI.Import(table)(0).StdValue)
         End Sub
+
+        <Fact>
+        Public Sub AnImportedLineAtAnUnknownLocationIsInvalid()
+            SaveItem("IT8")
+            Dim table As New DataTable()
+            For Each column In {"MvmntType", "Period", "MvmntRef", "MvmntDate", "ItemCode", "Location", "Quantity"}
+                table.Columns.Add(column)
+            Next
+            table.Rows.Add("NK", Period, "NK09", New SmartDate(New Date(2024, 1, 20)).Text, "IT8", Store, "1")
+            table.Rows.Add("NK", Period, "NK09", New SmartDate(New Date(2024, 1, 20)).Text, "IT8", "KHO9", "1")
+
+            Dim import As MI = MI.Import(table)
+
+            Assert.True(import(0).IsValid)
+            Assert.False(import(1).IsValid)
+        End Sub
     End Class
 
 End Namespace
