@@ -1841,7 +1841,7 @@ Namespace PI
                     Cost1 = PB.IBDynamicInfo.GetIBDynamicInfo(Me, False).LatCost
             End Select
         Else
-            Select Case MvmntTypeInfo.Cost1Ctrl
+            Select Case MvmntTypeInfo.Cost1Ctrl.Trim
                 Case "Y", "Z", "V"
                 Case "S"
                     Cost1 = ItemInfo.StdCost
