@@ -419,7 +419,7 @@ Namespace PI
                 Try
                     line.Cost1 = ICContext.getValue(strFormular, line).ToString()
                 Catch ex As Exception
-                    line.Cost1 = ex.Message
+                    line.Cost1 = 0
                 End Try
             End If
 
