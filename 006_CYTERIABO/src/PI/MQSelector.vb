@@ -39,9 +39,11 @@ Public Class MQSelector
         OrElse _DTB <> velvatixContext.CurrentBECode() _
         OrElse _LDG <> velvatixContext.CurrentLDG() Then
             ' to force re-evaluating the query
+            Dim newList As DataTable = Nothing
+            FillMQSelector(newList)
             _DTB = velvatixContext.CurrentBECode()
             _LDG = velvatixContext.CurrentLDG()
-            FillMQSelector(_list)
+            _list = newList
         End If
         Return _list
     End Function
