@@ -254,7 +254,8 @@ Public Class MV
 #Region "Clone"
 
 	Public Function CloneMV(ByVal sunDb As String) As MV
-		Dim ret As MV = Me
+		Dim ret As MV = Me.Clone()
+		ret._DTB = sunDb
         Return ret
 	End Function
 
