@@ -35,7 +35,7 @@ Public Class UTRInfo
     End Property
     Public ReadOnly Property LoginTime() As String
         Get
-            Return _loginTime.ToString("yyyy-MM-dd hh:mm:ss")
+            Return _loginTime.ToString("yyyy-MM-dd HH:mm:ss")
         End Get
     End Property
 
