@@ -621,9 +621,9 @@ Public Class QDFactory
         qd.Descriptn = "Asset Selector"
         qd.AnalQ0 = "AR"
 
-        qd.AddSelectedField("AR/ASSET_CODE")
-        qd.AddSelectedField("AR/NAME")
-        qd.AddSelectedField("AR/STATUS")
+        qd.AddSelectedField("AR\ASSET_CODE")
+        qd.AddSelectedField("AR\NAME")
+        qd.AddSelectedField("AR\STATUS")
 
         Return qd
     End Function
