@@ -136,13 +136,15 @@ Public Class RD
     ' The store is separate for each user and assembly. The file name is the trimmed key, so each
     ' key has one cached file.
     Dim isoStore As IsolatedStorageFile = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Assembly, Nothing, Nothing)
-    ' FileMode.Create replaces any earlier cache for the same key.
-    Dim writeStream As IsolatedStorageFileStream = New IsolatedStorageFileStream(_reportDefinition.Trim, FileMode.Create, FileAccess.Write, isoStore)
-    Dim writer As StreamWriter = New StreamWriter(writeStream)
-    ' Disposing the writer flushes the text and closes the isolated storage stream.
-    Using writer
-      ' WriteLine adds a line break after the layout text.
-      writer.WriteLine(_layout)
+    Using isoStore
+      ' FileMode.Create replaces any earlier cache for the same key.
+      Dim writeStream As IsolatedStorageFileStream = New IsolatedStorageFileStream(_reportDefinition.Trim, FileMode.Create, FileAccess.Write, isoStore)
+      Dim writer As StreamWriter = New StreamWriter(writeStream)
+      ' Disposing the writer flushes the text and closes the isolated storage stream.
+      Using writer
+        ' WriteLine adds a line break after the layout text.
+        writer.WriteLine(_layout)
+      End Using
     End Using
   End Sub
 #End Region
