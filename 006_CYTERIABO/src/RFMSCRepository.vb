@@ -59,13 +59,13 @@ SELECT [PSM_DATA] FROM [dbo].velvatix_RFMSC WHERE [VELVATIX_DB] = '<%= SqlSafe(M
     Sub SaveToRepository(Key As String, value As String, Optional Encrypt As Boolean = False) Implements IRepository.SaveToRepository
         Dim strSQL As String = _
 <Script>
-IF EXISTS(SELECT [VELVATIX_DB], [VELVATIX_TB], [KEY_FIELDS] FROM [dbo].[velvatix_RFMSC] WHERE [VELVATIX_DB] = '<%= SqlSafe(Context.velvatixContext.CurrentBECode) %>' AND [VELVATIX_TB] = '<%= SqlSafe(Me._TBL) %>' AND [KEY_FIELDS] = '<%= SqlSafe(Key) %>')
+IF EXISTS(SELECT [VELVATIX_DB], [VELVATIX_TB], [KEY_FIELDS] FROM [dbo].[velvatix_RFMSC] WHERE [VELVATIX_DB] = '<%= SqlSafe(Me._DTB) %>' AND [VELVATIX_TB] = '<%= SqlSafe(Me._TBL) %>' AND [KEY_FIELDS] = '<%= SqlSafe(Key) %>')
 BEGIN
 	UPDATE [dbo].[velvatix_RFMSC] SET
 		[UPDATED] = '<%= Today.ToSunDate %>',
 		[PSM_DATA] = N'<%= SqlSafe(value) %>'
 	WHERE
-		[VELVATIX_DB] = '<%= SqlSafe(Context.velvatixContext.CurrentBECode) %>'
+		[VELVATIX_DB] = '<%= SqlSafe(Me._DTB) %>'
 		AND [VELVATIX_TB] = '<%= SqlSafe(Me._TBL) %>'
 		AND [KEY_FIELDS] = '<%= SqlSafe(Key) %>'
 END
@@ -79,7 +79,7 @@ BEGIN
 		[UPDATED],
 		[PSM_DATA]
 	) VALUES (
-		'<%= SqlSafe(Context.velvatixContext.CurrentBECode) %>',
+		'<%= SqlSafe(Me._DTB) %>',
 	    '<%= SqlSafe(Me._TBL) %>',
 		'<%= SqlSafe(Key) %>',
 		'',
