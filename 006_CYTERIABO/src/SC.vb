@@ -265,6 +265,8 @@ Public Class SC
             _address = dr.GetString("Address").Trim
             _lookup = dr.GetString("LOOKUP").Trim
             _psmData = dr.GetString("PSM_DATA").Trim
+        Else
+            Throw New Exception("SC record not found.")
         End If
     End Sub
 
