@@ -427,7 +427,7 @@ Public Class SM
         Return DataPortal.Fetch(Of SM)(New Criteria(lineNo))
     End Function
     Public Shared Function GetBO(ByVal ID As String) As SM
-        If Not Regex.IsMatch(Nz(ID, 0), "[0-9]+") Then
+        If Not Regex.IsMatch(Nz(ID, 0), "^[0-9]+$") Then
             Throw New Exception("Line number is not valid")
         End If
         Return GetSM(CInt(ID))
@@ -513,7 +513,9 @@ Public Class SM
             sqlCommand.Parameters.AddWithValue("@LINE_NO", criteria._LineNo)
             sqlCommand.Parameters.AddWithValue("@SchoolID", psmContext.SchoolID)
             Using dr As New SafeDataReader(sqlCommand.ExecuteReader())
-                dr.Read()
+                If Not dr.Read() Then
+                    Throw New Exception("Line number not found")
+                End If
                 Me.FetchObject(dr)
                 Me.ValidationRules.CheckRules()
             End Using
