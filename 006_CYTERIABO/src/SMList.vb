@@ -144,7 +144,7 @@ WHERE (MOV.SchoolID = '{@SchoolID}') AND MOV.[REG_DATE] &lt;= '{@ToDate}' AND MO
            Dim sqlText As String
            sqlText = <Script>
                          SELECT *  FROM psmSTMOV<%= Helper.Context.velvatixContext.CurrentBECode() %> MOV LEFT OUTER JOIN psm_ST ON MOV.STCODE = psm_ST.STCODE 
-WHERE (MOV.SchoolID = '<%= psmContext.SchoolID %>') AND MOV.[REG_DATE] &lt;= '<%= pDate.ToSunDate %>'
+WHERE ('<%= psmContext.SchoolID %>' = '00' OR MOV.SchoolID = '<%= psmContext.SchoolID %>') AND MOV.[REG_DATE] &lt;= '<%= pDate.ToSunDate %>'
                        </Script>.Value.Trim()
 
            Return GetSMListByScript(sqlText)

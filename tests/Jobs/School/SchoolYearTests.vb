@@ -235,6 +235,17 @@ Namespace Jobs.School
                 Assert.Equal("Võ Minh", ST.GetST(code).StudentName)
             End Using
         End Sub
+
+        <Fact>
+        Public Sub AtTheHeadOfficeTheMovementsUpToADayAreThoseOfEverySchool()
+            SM.StudentIn("HS9004", New SmartDate(Today), New SmartDate(Today), Year, "Nhập học", 1)
+            AtSchool("00")
+            Try
+                Assert.Contains(SMList.GetSMListByRegDate(New SmartDate(Today)).Cast(Of SM), Function(m) m.Stcode.Trim = "HS9004")
+            Finally
+                AtSchool("01")
+            End Try
+        End Sub
     End Class
 
 End Namespace
