@@ -179,7 +179,7 @@ Public Class SMMOV
             CanWriteProperty("NewSt", True)
             If Not _newSt.Equals(value) Then
                 _newSt = value
-                PropertyHasChanged("NewSt")
+                PropertyHasChanged("isNewStudent")
             End If
         End Set
     End Property
@@ -294,11 +294,11 @@ Public Class SMMOV
         Return DataPortal.Fetch(Of SMMOV)(New Criteria(lineNo))
     End Function
     ''' <summary>
-    ''' The pattern is not anchored, so any ID containing a digit passes, e.g. "12a", and CInt then
-    ''' throws on it.
+    ''' The pattern is anchored, so only an ID made entirely of digits passes; "12a" is rejected
+    ''' with the validation message.
     ''' </summary>
     Public Shared Function GetBO(ByVal ID As String) As SMMOV
-        Dim patt As String = "[0-9]+"
+        Dim patt As String = "^[0-9]+$"
         If Not System.Text.RegularExpressions.Regex.IsMatch(Nz(ID, CStr(0)), patt) Then _
             Throw New Exception("Line number is not valid")
         Return GetSMMOVING(CInt(ID))
@@ -391,7 +391,7 @@ Public Class SMMOV
             cm.Parameters.AddWithValue("@SchoolID", psmContext.SchoolID)
             Using dr As New Csla.Data.SafeDataReader(cm.ExecuteReader())
                 ' Only the first returned row is loaded.
-                dr.Read()
+                If Not dr.Read() Then Throw New Exception("Line number not found")
                 FetchObject(dr)
                 ValidationRules.CheckRules()
             End Using
