@@ -166,6 +166,7 @@ Public Class QDFactory
 
     Public Shared Function BuildJournalInquiry() As velvatix.BO.SQLBuilder.QD
         Dim QD_JQ As velvatix.BO.SQLBuilder.QD = velvatix.BO.SQLBuilder.QD.SysNewQD("SYSJQ")
+        QDFactory.MakeUp_LedgerQuery(QD_JQ)
 
         Dim fP As velvatix.BO.SQLBuilder.Field
         fP = New velvatix.BO.SQLBuilder.Field("", "LA\PERIOD", "", "SP", False)
