@@ -683,6 +683,7 @@ WHERE     (PSM_DB = '<%= Replace(velvatix.Helper.Context.velvatixContext.Current
             aSQN.Save()
         Catch ex As Exception
             velvatix.Helper.TextLogger.Log(ex)
+            Throw
         End Try
     End Sub
 
@@ -763,12 +764,14 @@ Public Class SQNInfoList
         Next
 
         ' remove unwanted fields
-        DS.Tables(0).Columns.Remove("IsNew")
-        DS.Tables(0).Columns.Remove("IsValid")
-        DS.Tables(0).Columns.Remove("IsSavable")
-        DS.Tables(0).Columns.Remove("IsDeleted")
-        DS.Tables(0).Columns.Remove("IsDirty")
-        DS.Tables(0).Columns.Remove("BrokenRulesCollection")
+        If DS.Tables.Count > 0 Then
+            DS.Tables(0).Columns.Remove("IsNew")
+            DS.Tables(0).Columns.Remove("IsValid")
+            DS.Tables(0).Columns.Remove("IsSavable")
+            DS.Tables(0).Columns.Remove("IsDeleted")
+            DS.Tables(0).Columns.Remove("IsDirty")
+            DS.Tables(0).Columns.Remove("BrokenRulesCollection")
+        End If
 
         ' transform output
         Dim outPath As String = FileName
