@@ -16,6 +16,7 @@ Public Class SSInfoList
     Private Sub New()
         ' _DTB is shared, so creating any list, including the filtered ones built below, resets it
         ' to the current company code.
+        If _DTB <> Context.velvatixContext.CurrentBECode Then _list = Nothing
         _DTB = Context.velvatixContext.CurrentBECode
     End Sub
 
@@ -76,7 +77,7 @@ Public Class SSInfoList
     ''' <param name="SSCode">SS code is the unique key to SS Item.</param>
     ''' <returns>String.Empty if SS not found</returns>
     Public Shared Function GetDescription(ByVal SSCode As String) As String
-        Return IIf(GetSSInfo(SSCode) Is Nothing, String.Empty, GetSSInfo(SSCode).ToString)
+        Return If(GetSSInfo(SSCode) Is Nothing, String.Empty, GetSSInfo(SSCode).ToString)
     End Function
 
     ''' <summary>
