@@ -555,8 +555,8 @@ Public Class ST
         ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("CurrentSchoolId", "^[0-9][0-9]$|^[\s]*$"))
         ' Status must be one character from the class or whitespace, or be empty. Gender must be
         ' one of the listed letters, or empty/whitespace.
-        ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("Status", "^[S,C,O,N,\s]$|^\s*$"))
-        ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("Gender", "^[M,F,B,G]$|^\s*$"))
+        ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("Status", "^[SCON\s]$|^\s*$"))
+        ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("Gender", "^[MFBG]$|^\s*$"))
     End Sub
 
     Protected Overrides Sub AddBusinessRules()
@@ -633,6 +633,9 @@ Public Class ST
     End Function
 
     Public Shared Sub DeleteST(ByVal stcode As String)
+        If Not CanDeleteObject() Then
+            Throw New System.Security.SecurityException(String.Format(SatResourceProxy.ResStr("NODELETING"), SatResourceProxy.ResStr("ST")))
+        End If
         DataPortal.Delete(New Criteria(stcode))
     End Sub
 #End Region
@@ -1048,7 +1051,7 @@ Partial Public Class ST
     dt = SQLCommander.Extract(schoolYear, "")
     Dim lst As List(Of String) = New List(Of String)
     For Each dr As DataRow In dt.Rows
-      lst.Add(CStr(dr(0)))
+      lst.Add(CStr(dr(0)).Trim)
     Next
 
     Using db As ContextManager(Of SchoolDataContext) = ContextManager(Of SchoolDataContext).GetDataContext
