@@ -12,6 +12,7 @@ Public Class STInfoList
 #Region " Shared Methods "
     Private Shared _list As STInfoList
     Private Shared _DTB As String = String.Empty
+    Private Shared _listDTB As String = String.Empty
 
     ''' <summary>
     ''' Writes each student whose text lies between Code_From and Code_To, both ends included, to
@@ -54,8 +55,9 @@ Public Class STInfoList
     Public Shared Function GetSTInfoList() As STInfoList
         ' The cache is keyed only by the BE code. Switching database refetches the list and sets
         ' the fee flags again.
-        If (_list Is Nothing OrElse _DTB <> velvatix.Helper.Context.velvatixContext.CurrentBECode()) Then
+        If (_list Is Nothing OrElse _listDTB <> velvatix.Helper.Context.velvatixContext.CurrentBECode()) Then
             _DTB = velvatix.Helper.Context.velvatixContext.CurrentBECode()
+            _listDTB = _DTB
             ' A FilterCriteria without SQL text makes ExecuteFetch select the psm_ST rows for the
             ' current BE code.
             _list = DataPortal.Fetch(Of STInfoList)(New FilterCriteria())
@@ -171,13 +173,16 @@ Public Class STInfoList
 
     End Class
     Private Shared _stDic As Generic.Dictionary(Of String, STInfo)
+    Private Shared _stDicDTB As String = String.Empty
     Private Shared Function GetSTDic() As Generic.Dictionary(Of String, STInfo)
         ' Dictionary.Add throws on a duplicate Stcode, so codes must be unique within one BE code.
-        If (_stDic Is Nothing OrElse _DTB <> velvatix.Helper.Context.velvatixContext.CurrentBECode()) Then
+        If (_stDic Is Nothing OrElse _stDicDTB <> velvatix.Helper.Context.velvatixContext.CurrentBECode()) Then
+            Dim dicCode As String = velvatix.Helper.Context.velvatixContext.CurrentBECode()
             _stDic = New Generic.Dictionary(Of String, STInfo)
             For Each info As STInfo In GetSTInfoList()
                 _stDic.Add(info.Stcode, info)
             Next
+            _stDicDTB = dicCode
         End If
         Return _stDic
     End Function
