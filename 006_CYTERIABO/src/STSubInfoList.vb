@@ -21,7 +21,8 @@ Public Class STSubInfoList
 
     Private Sub New()
         ' Constructing any instance, including a blank list, overwrites the shared entity code
-        ' used by the cache check.
+        ' used by the cache check, dropping the cached list if that code has changed.
+        If _DTB <> velvatix.Helper.context.currentBECode Then _list = Nothing
         _DTB = velvatix.Helper.context.currentBECode
     End Sub
 
@@ -64,11 +65,10 @@ Public Class STSubInfoList
         Dim crit As New FilterCriteria
         crit._sqlText = strSQL
 
-        ' Replaces the shared cached list without changing the cached school year, so later
-        ' GetSTSubInfoList and ContainsCode calls for that year see this student's rows.
-        _list = Csla.DataPortal.Fetch(Of STSubInfoList)(crit)
+        ' Returns this student's rows without touching the shared cached list.
+        Dim ret As STSubInfoList = Csla.DataPortal.Fetch(Of STSubInfoList)(crit)
 
-        Return _list
+        Return ret
     End Function
 
     Public Shared Sub InvalidateCache()
