@@ -181,6 +181,7 @@ Public Class SY
 
     Public Shared Sub DeleteSY(ByVal courseID As String)
         DataPortal.Delete(New Criteria(courseID))
+        SYInfoList.InvalidateCache()
     End Sub
 
     ''' <summary>
@@ -267,6 +268,9 @@ Public Class SY
     End Sub
 
     Protected Overrides Sub DataPortal_Insert()
+        If KeyDuplicated(_code) Then
+            Throw New Validation.ValidationException(String.Format("Code {0} already exists.", _code))
+        End If
         MergerFields()
         Using dataCtx = ContextManager(Of SchoolDataContext).GetDataContext()
             With dataCtx.DataContext
