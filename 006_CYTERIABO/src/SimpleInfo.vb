@@ -81,6 +81,7 @@ Public Class NVL_AM_Combination
         Add(New NameValuePair("8_", AMPairEffect.SollMinus))    'Istmenge wird aus Soll abgezogen
         Add(New NameValuePair("9_", AMPairEffect.SollMinus))    'Istmenge wird aus Soll abgezogen
         Add(New NameValuePair("Y_", AMPairEffect.YearCheck))    'Istmenge wird aus YEar abgezogen
+        Add(New NameValuePair("Y0", AMPairEffect.YearCheck))    'Istmenge wird aus YEar abgezogen
         Add(New NameValuePair("Y1", AMPairEffect.YearCheck))    'Istmenge wird aus YEar abgezogen
         Add(New NameValuePair("Y2", AMPairEffect.YearCheck))    'Istmenge wird aus YEar abgezogen
         Add(New NameValuePair("Y3", AMPairEffect.YearCheck))    'Istmenge wird aus YEar abgezogen
