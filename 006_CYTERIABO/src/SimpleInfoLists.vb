@@ -264,9 +264,11 @@ Public Class SimpleInfoLists
         Return _AT
     End Function
     '--------------------------------------------------------------------------------------------------
+    Private Shared ReadOnly _originalDescriptions As New System.Runtime.CompilerServices.ConditionalWeakTable(Of SimpleInfo, String)
     Private Shared Sub Localize(ByVal thelist As IEnumerable(Of SimpleInfo))
         For Each item As SimpleInfo In thelist
-            item._Description = SatResourceProxy.ResStr(item._Description)
+            Dim original As String = _originalDescriptions.GetValue(item, Function(k) k._Description)
+            item._Description = SatResourceProxy.ResStr(original)
         Next
     End Sub
     '--------------------------------------------------------------------------------------------------
