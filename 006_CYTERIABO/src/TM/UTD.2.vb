@@ -260,6 +260,7 @@ Public Class UTDInfo
 
                 velvatix.Helper.Str.Fill(Result, uf.Start, uf.Len, _fieldValue)
             Catch ex As Exception
+                TextLogger.Log("Packing data field for user table {0} failed", _utdCode & "." & uf._fieldId & ": " & ex.Message)
             End Try
         Next
         Return Result
