@@ -306,6 +306,7 @@ Public Class UTE
     End Class
 
 
+    <Serializable()> _
     Private Class ExistsCommand
         Inherits CommandBase
 
