@@ -88,8 +88,8 @@ Namespace TM
 
         Public Shared Function GetUTEInfo(ByVal pUtdCode As String, ByVal pKeys As String) As UTEInfo
             Dim Result As UTEInfo
-            ' When nothing matches, ContainsID leaves an empty entry with blank code and keys, not
-            ' one that carries pUtdCode and pKeys.
+            ' When nothing matches, ContainsID leaves an empty entry that carries pUtdCode and
+            ' pKeys.
             Result = UTEInfo.EmptyUTEInfo(pUtdCode, pKeys)
             Dim Key As String = Result.ToString
             '		if the object already exists in the collection, return the copy.
@@ -135,7 +135,7 @@ Namespace TM
             ' shorter than 15 characters makes Substring throw.
             Dim Uteid As String = ID.Substring(0, 15).Trim
             Dim KeysOnly As String = Regex.Replace(ID, "^.{15}", String.Empty).Trim
-            Dim Srch As UTEInfo = UTEInfo.EmptyUTEInfo("", "")
+            Dim Srch As UTEInfo = UTEInfo.EmptyUTEInfo(Uteid, KeysOnly)
             ' Getting this table code replaces the shared cache when it holds another table.
             Dim FL As IEnumerable(Of UTEInfo) = From info In GetUTEInfoList(Uteid) Where info.Keys = KeysOnly
             For Each NUTEInfo As UTEInfo In FL
@@ -153,10 +153,11 @@ Namespace TM
             IsReadOnly = False
 
             Using ctx = ContextManager(Of REF_DATADataContext).GetDataContext
-                ' KEY_FIELDS is matched by prefix, so entries whose table code starts with this
-                ' code are loaded too.
+                ' KEY_FIELDS is matched by the table code padded to its full 15 characters, so
+                ' only entries of this table are loaded.
+                Dim codePrefix As String = _utdCode.PadRight(15)
                 Dim lst0 = From info In ctx.DataContext.velvatix_RFMSCs _
-                           Where info.VELVATIX_DB = _DTB AndAlso info.VELVATIX_TB = _SUNTB AndAlso info.KEY_FIELDS.StartsWith(_utdCode)
+                           Where info.VELVATIX_DB = _DTB AndAlso info.VELVATIX_TB = _SUNTB AndAlso info.KEY_FIELDS.StartsWith(codePrefix)
 
                 For Each row As velvatix_RFMSC In lst0
                     Dim c As UTEInfo = UTEInfo.GetUTEInfo(row)

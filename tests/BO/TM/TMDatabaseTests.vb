@@ -63,6 +63,20 @@ Namespace TMBO
             Assert.ThrowsAny(Of Exception)(Sub() entry.Save())
             Assert.False(TM.UTE.KeyDuplicated("PRICES2", info.GetKeys(row)))
         End Sub
+
+        <Fact>
+        Public Sub ATableHoldsNoEntryOfATableWhoseCodeBeginsWithItsCode()
+            PriceTable("RATE")
+            Dim info As TM.UTDInfo = PriceTable("RATES")
+            Dim row As DataRow = TM.UTEInfoList.GetDataTable("RATES").NewRow()
+            row("CODE") = "C1"
+            row("PRICE") = "900"
+            row("FROM") = "20240901"
+            TM.UTE.NewUTE(info, row).Save()
+
+            Assert.Equal(0, TM.UTEInfoList.GetDataTable("RATE").Rows.Count)
+            Assert.Equal(1, TM.UTEInfoList.GetDataTable("RATES").Rows.Count)
+        End Sub
     End Class
 
 End Namespace
