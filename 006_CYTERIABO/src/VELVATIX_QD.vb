@@ -142,7 +142,7 @@ Public Class velvatix_QD
 						= false) Then
 				Me.SendPropertyChanging
 				Me._SHARED = value
-				Me.SendPropertyChanged("[SHARED]")
+				Me.SendPropertyChanged("SHARED")
 			End If
 		End Set
 	End Property
