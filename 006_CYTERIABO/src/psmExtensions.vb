@@ -7,7 +7,7 @@ Public Module psmExtensions
     <Extension()> _
     Public Function WithFee(itemcode As String) As String
         If itemcode Is Nothing OrElse String.IsNullOrEmpty(itemcode.Trim) Then Return String.Empty
-        If itemcode.MatchesRegExp("F$", False) Then Return itemcode
+        If itemcode.Trim.MatchesRegExp("F$", False) Then Return itemcode.Trim
         Return itemcode.Trim & "F"
     End Function
     <Extension()> _
