@@ -203,7 +203,7 @@ Partial Class ASUI
         '
         Me.PageTextBox.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.ASTBindingSource, "Page", True))
         Me.PageTextBox.Location = New System.Drawing.Point(0, 23)
-        Me.PageTextBox.MaxLength = 2
+        Me.PageTextBox.MaxLength = 3
         Me.PageTextBox.Name = "PageTextBox"
         Me.PageTextBox.Size = New System.Drawing.Size(100, 20)
         Me.PageTextBox.TabIndex = 1
