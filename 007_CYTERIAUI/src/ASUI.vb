@@ -142,7 +142,7 @@ Public Class ASUI
             ' ApplyEdit commits the pending edit level before Save, so the saved object holds the
             ' user's changes.
             _AST.ApplyEdit()
-            _AST.Save()
+            _AST = _AST.Save()
             ret = True
             BindBO()
         Catch ex As Exception
