@@ -44,11 +44,6 @@ Partial Public Class CJHoldUI
             GridExDecor.DecorateMeWithLayout(Me.GridEX1, GridExCol_CJH)
 
 
-            'Hiển thị các button lên lưới
-            Me.ActionBar1.BOFullName = Me.SecurityKey
-            Me.ActionBar1.AddCommand("|")
-            Me.ActionBar1.AddCommand("ChangeStudent")
-            Me.ActionBar1.MakeupMyButtons()
         Catch ex As Exception
             ' Any failure in the block above ends up here, including a missing or unreadable saved
             ' layout, so the columns fall back to the fixed GridExCol_CJH settings.
@@ -59,6 +54,12 @@ Partial Public Class CJHoldUI
         ' This runs on both paths, so the theme applies even when the saved layout could not be
         ' loaded.
         GridExDecor.SetKryptonThemes(Me.GridEX1)
+
+        'Hiển thị các button lên lưới
+        Me.ActionBar1.BOFullName = Me.SecurityKey
+        Me.ActionBar1.AddCommand("|")
+        Me.ActionBar1.AddCommand("ChangeStudent")
+        Me.ActionBar1.MakeupMyButtons()
     End Sub
 
     Private Sub Decor_CJ(ByRef GridEx1 As Janus.Windows.GridEX.GridEX)

@@ -374,6 +374,16 @@ Namespace Jobs.Cash
                 Assert.Empty(host.Errors)
             End Using
         End Sub
+
+        ''' <summary>CH on first use, with no grid layout saved: the student of a held receipt can still be changed.</summary>
+        <Fact>
+        Public Sub TheHeldListOffersChangeStudentBeforeAnyLayoutIsSaved()
+            CYTERIA.UI.cmsGridEx.ResetLayout(CJInfoList.GetHoldCJInfoList().IsolatedFileName)
+            Using host As New ScreenHost
+                Dim held As UIPart = host.Open("CH", Nothing)
+                Assert.Contains("ChangeStudent", CType(UI007.Screens.Member(held, "ActionBar1"), ActionBar).Cmds)
+            End Using
+        End Sub
     End Class
 
 End Namespace
