@@ -100,10 +100,10 @@ Partial Class CPUI
         '
         'NEWPASS2
         '
-        Me.NEWPASS2.Location = New System.Drawing.Point(231, 114)
+        Me.NEWPASS2.Location = New System.Drawing.Point(33, 116)
         Me.NEWPASS2.Name = "NEWPASS2"
         Me.NEWPASS2.Size = New System.Drawing.Size(163, 20)
-        Me.NEWPASS2.TabIndex = 5
+        Me.NEWPASS2.TabIndex = 2
         Me.NEWPASS2.Text = "Re-enter new password"
         Me.NEWPASS2.Values.ExtraText = ""
         Me.NEWPASS2.Values.Image = Nothing
