@@ -56,6 +56,7 @@ Public Module ControlExtensions
     Public Sub SetToEditable(ByVal ctrl As KryptonComboBox)
         With ctrl
             .TabStop = True
+            .ComboBox.Enabled = True
             .StateActive.ComboBox.Border.Color1 = Color.OrangeRed
             .StateCommon.ComboBox.Back.Color1 = Nothing
             .AlwaysActive = False
