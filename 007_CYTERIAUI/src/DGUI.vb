@@ -220,7 +220,7 @@ Public Class DGUI
         If String.IsNullOrEmpty(fileNme) Then ExceptionThower.BusinessRuleStop("File name is empty")
 
         Me.Cursor = Cursors.WaitCursor
-        Dim Pdf As New FlexCelPdfExport
+        Using Pdf As New FlexCelPdfExport
         Pdf.Workbook = _xls
         Pdf.AllowOverwritingFiles = True
         Pdf.Properties.Author = velvatix.Security.PS.ODInfoList.GetName(Context.CurrentUserCode)
@@ -235,6 +235,7 @@ Public Class DGUI
             ' across sheets.
             Pdf.ExportAllVisibleSheets(True, fileNme)
             Pdf.EndExport()
+        End Using
         End Using
         SendMsg(SatResourceProxy.ResStr("File {0} has been created| Openning file ..."), fileNme)
         Process.Start(fileNme)
@@ -288,10 +289,12 @@ Public Class DGUI
                             Pdf.ExportAllVisibleSheets(True, "Signed Pdf")
                             Pdf.EndExport()
                         End Using
-                    Catch ex As Exception
+                    Catch ex As System.Security.Cryptography.CryptographicException
                         ExceptionThower.BusinessRuleStop("The password of the signature file is not correct")
                     End Try
                 End Using
+            Else
+                Return
             End If
         End Using
         SendMsg(SatResourceProxy.ResStr("File {0} has been created| Openning file ..."), fileNme)
@@ -346,7 +349,10 @@ Public Class DGUI
                     ActionBar1.DisableCommand("Print")
                     FlexCelPrintDocument1.Workbook = _xls
                     FlexCelPrintDocument1.DocumentName = TemplateID
-                    If Not DoSetup() Then Exit Sub
+                    If Not DoSetup() Then
+                        ActionBar1.EnableCommand("Print")
+                        Exit Sub
+                    End If
                     FlexCelPrintDocument1.Print()
                 Case "Design"
                     ' Decide what is DataTable to be given to Designer
