@@ -81,8 +81,8 @@ Public Class ExpressionBuilder
     ''' _f as Nothing.
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' IsNullOrEmpty, so a name of only spaces passes this check.
-        If (String.IsNullOrEmpty(Me.UDOName.Text)) Then
+        ' The name is trimmed first, so a name of only spaces fails this check.
+        If (String.IsNullOrEmpty(Me.UDOName.Text.Trim)) Then
             ErrorProvider1.SetError(Me.UDOName, velvatix.Helper.SatResourceProxy.ResStr("UDONameCannotbeEmpty"))
             Exit Sub
         Else
@@ -130,7 +130,7 @@ Public Class ExpressionBuilder
     End Sub
 
     Private Sub KryptonDataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KryptonDataGridView1.MouseDown
-        If Me.KryptonDataGridView1.SelectedRows IsNot Nothing AndAlso Me.KryptonDataGridView1.SelectedRows.Count > 0 Then
+        If e.Clicks = 1 AndAlso Me.KryptonDataGridView1.SelectedRows IsNot Nothing AndAlso Me.KryptonDataGridView1.SelectedRows.Count > 0 Then
             Dim rowToDragDrop As velvatix.BO.SQLBuilder.Field = KryptonDataGridView1.SelectedRows(0).DataBoundItem
             ' The dragged data is the Field object itself, which is the type DragEnter accepts.
             KryptonDataGridView1.DoDragDrop(rowToDragDrop, DragDropEffects.Move Or DragDropEffects.Copy)
