@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Each key is stored as one text file named key plus ".PSMConfig" in the ProductCode folder under
-''' the user's Documents.
+''' DefaultFolder, which is the user's Documents unless set otherwise.
 ''' </summary>
 Friend Class FileRepository
 
@@ -31,14 +31,14 @@ Friend Class FileRepository
     End Property
 
     ''' <summary>
-    ''' Returns Documents\ProductCode\key with no extension added, and creates no folder.
+    ''' Returns DefaultFolder\ProductCode\key with no extension added, and creates no folder.
     ''' </summary>
     Friend Function FullFileName(ByVal key As String) As String
 
         Dim _filename As String = String.Empty
         With My.Computer.FileSystem
 
-            _filename = .CombinePath(.SpecialDirectories.MyDocuments, ProductCode)
+            _filename = .CombinePath(DefaultFolder, ProductCode)
             _filename = .CombinePath(_filename, key)
         End With
         Return _filename
@@ -56,7 +56,7 @@ Friend Class FileRepository
         Try
             With My.Computer.FileSystem
 
-                _filename = .CombinePath(.SpecialDirectories.MyDocuments, ProductCode)
+                _filename = .CombinePath(DefaultFolder, ProductCode)
                 _filename = .CombinePath(_filename, key) & ".PSMConfig"
                 ' A missing file, an empty file and a failed read all return an empty string, so
                 ' callers cannot tell them apart.
@@ -85,7 +85,7 @@ Friend Class FileRepository
         Try
             With My.Computer.FileSystem
 
-                _filename = .CombinePath(.SpecialDirectories.MyDocuments, ProductCode)
+                _filename = .CombinePath(DefaultFolder, ProductCode)
                 ' The product folder is created on the first save. Loading never creates it.
                 If Not .DirectoryExists(_filename) Then .CreateDirectory(_filename)
                 _filename = .CombinePath(_filename, Key) & ".PSMConfig"
