@@ -107,7 +107,7 @@ Public Class GPUI
             ' The edit is applied before Save because CSLA will not save an object that is still
             ' being edited.
             _GP.ApplyEdit()
-            _GP.Save()
+            _GP = _GP.Save()
             ret = True
             BindBO()
         Catch ex As Exception
