@@ -313,8 +313,8 @@ Partial Public Class GRUI
                     End If
                 Case btnPeriod.UniqueName
                     Dim sp As String = ValueSelector.SelectValue("Period", "Chọn kỳ để tạo doanh thu", "")
-                    ' Reloads only when the chosen value differs from the current period.
-                    If Not _period.Equals(sp) Then
+                    ' Reloads only when a value is chosen and it differs from the current period.
+                    If Not String.IsNullOrEmpty(sp) AndAlso Not _period.Equals(sp) Then
                         _period.Text = sp
                         Refresh()
                     End If
