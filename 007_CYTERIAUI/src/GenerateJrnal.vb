@@ -68,7 +68,7 @@ Public Class GenerateJrnal
                 ' the dialog stays open.
                 If slt Is Nothing Then
                     slt = New BO.LA.SimpleLedgerTrans
-                    Me.SimpleLedgerTransBindingSource.DataSource = slt
+                    Me.SimpleLedgerTransBindingSource.Position = Me.SimpleLedgerTransBindingSource.Add(slt)
                     JrnalTypeKryptonTextBox.Focus()
                 Else
                     ' An invalid line keeps the dialog open, so OK is set only for a valid line.
@@ -87,7 +87,7 @@ Public Class GenerateJrnal
     ''' order, replacing any earlier _jrnalLine. Cancel or closing returns Nothing.
     ''' </summary>
     Public Shared Function GenaratedSimpleTransaction(Optional ByVal slt As BO.LA.SimpleLedgerTrans = Nothing) As Global.System.ComponentModel.BindingList(Of BO.LA.SimpleLedgerTrans)
-        Dim tmp As New GenerateJrnal(slt)
+        Using tmp As New GenerateJrnal(slt)
 
         If tmp.ShowDialog = Windows.Forms.DialogResult.OK Then
             For i As Integer = 0 To tmp._SLTs.Count - 1
@@ -98,6 +98,7 @@ Public Class GenerateJrnal
         Else
             Return Nothing
         End If
+        End Using
 
     End Function
 
