@@ -116,6 +116,7 @@ Public Class GridEXExporter
             My.Computer.FileSystem.WriteAllText(OutputFile, sb.ToString, False)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
 
         If LaunchBrowser Then
@@ -320,7 +321,7 @@ Public Class GridEXExporter
                         Next
 
                         HTMLStream.Append(GetGroupStyle(row.Group, "&nbsp;", True, True).HTMLOutput)
-                        HTMLStream.Append(GetGroupStyle(row.Group, HttpUtility.HtmlEncode(row.Group.HeaderCaption & ": " & row.GroupCaption), False, False, row.Table.Groups.Count - row.Group.Index + VisibleColumnCount).HTMLOutput)
+                        HTMLStream.Append(GetGroupStyle(row.Group, HttpUtility.HtmlEncode(row.Group.HeaderCaption & ": " & row.GroupCaption), False, False, row.Table.Groups.Count - row.Group.Index - 1 + VisibleColumnCount).HTMLOutput)
                         HTMLStream.Append(CloseRow)
                     Case Janus.Windows.GridEX.RowType.Record
                         HTMLStream.Append(OpenRow)
@@ -611,10 +612,10 @@ Public Class GridEXExporter
 
                                         For l As Integer = 0 To colSet.ColumnCount - 1
                                             col = colSet.item(j, l)
-                                            cel = row.Cells.Item(col)
+                                            If Not IsNothing(col) Then cel = row.Cells.Item(col)
 
 
-                                            If l = 0 OrElse col IsNot colSet.Item(j, l - 1) Then
+                                            If Not IsNothing(col) AndAlso (l = 0 OrElse col IsNot colSet.Item(j, l - 1)) Then
                                                 If j = 0 OrElse col IsNot colSet.Item(j - 1, l) Then
                                                     ' A bottom border goes on a total cell only when the
                                                     ' column stops short of the last column-set row.
@@ -646,9 +647,9 @@ Public Class GridEXExporter
 
                                         For l As Integer = 0 To colSet.ColumnCount - 1
                                             col = colSet.item(j, l)
-                                            cel = row.Cells.Item(col)
+                                            If Not IsNothing(col) Then cel = row.Cells.Item(col)
 
-                                            If l = 0 OrElse col IsNot colSet.Item(j, l - 1) Then
+                                            If Not IsNothing(col) AndAlso (l = 0 OrElse col IsNot colSet.Item(j, l - 1)) Then
                                                 If j = 0 OrElse col IsNot colSet.Item(j - 1, l) Then
                                                     HTMLStream.Append(GetTotalStyle(cel, flagFirstColumnSet).HTMLOutput)
                                                     flagFirstColumnSet = False
@@ -948,7 +949,7 @@ Public Class GridEXExporter
             If cell.Row.Table.RowHeight > -1 Then .Height = cell.Row.Table.RowHeight
             .ColSpan = IIf(cell.Column.ColSpan = -1, 1, cell.Column.ColSpan) + IIf(FirstColumn, cell.Column.Table.Groups.Count, 0)
             .RowSpan = IIf(cell.Column.RowSpan = -1, 1, cell.Column.RowSpan)
-            .NoWrap = cell.Column.WordWrap
+            .NoWrap = Not cell.Column.WordWrap
         End With
 
         Return result
