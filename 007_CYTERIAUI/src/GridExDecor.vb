@@ -449,10 +449,7 @@ Public Module GridExDecor
         End If
         Try
             Dim col As GridEXColumn = Gridex1.RootTable.Columns("Allocation")
-            Dim fc As New GridEXFilterCondition(col, ConditionOperator.EndsWith, "A")
-
-            fc.AddCondition(LogicalOperator.And, New GridEXFilterCondition(col, ConditionOperator.EndsWith, "P"))
-            fc.AddCondition(LogicalOperator.And, New GridEXFilterCondition(col, ConditionOperator.EndsWith, "C"))
+            Dim fc As New GridEXFilterCondition(col, ConditionOperator.NotIn, "A,P,C")
             Gridex1.RootTable.ApplyFilter(fc)
         Catch ex As Exception
             Throw New Exception("Create un allocated filter problem", ex)
@@ -1002,7 +999,7 @@ Public Module GridExDecor
         ' Analysis columns take their edit mode from NDInfo. All other columns take it from
         ' the "EDIT" header tooltip set by DecorateMeWithLayout.
         If Regex.IsMatch(Col.Key, "(?<=ANAL_)[A,T,M,I,C,Q,F,S][0-9]|(?<=ANAL)[A,T,M,I,C,Q,F,S][0-9]|(?<=[^A-Za-z0-9])[A,T,M,I,C,Q,F,S][0-9]|(?<=Anal)[A,T,M,I,C,Q,F,S][0-9]") Then
-            Dim ndlf = CYTERIA.BO.LA.NDInfoList.GetNDInfo(Regex.Match(Col.Key, "[A,C,I,Q,T,M,S][0-9]").Value)
+            Dim ndlf = CYTERIA.BO.LA.NDInfoList.GetNDInfo(Regex.Match(Col.Key, "[A,C,I,Q,T,M,F,S][0-9]").Value)
             If ndlf.Category <> "" Then
                 ' Editable when the code is amendable or non-validated, or when its Category
                 ' holds none of the letters A, C, F, I, Q, S, O. Category "X" is editable.

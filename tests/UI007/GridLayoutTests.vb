@@ -40,6 +40,19 @@ Namespace UI007
             Assert.False(picks.RootTable.Columns("Code").Visible)
             Assert.True(picks.RootTable.Columns("Name").Visible)
         End Sub
+
+        <Fact>
+        Public Sub TheUnallocatedFilterKeepsTheLinesWithNoAllocationMarker()
+            Dim lines As New DataTable
+            lines.Columns.Add("Allocation")
+            For Each marker As String In {"A", "P", "C", " "}
+                lines.Rows.Add(marker)
+            Next
+            Dim g As New GridEX With {.DataSource = lines}
+            g.RetrieveStructure()
+            GridExDecor.Add_UnAllocatedFilter(g)
+            Assert.Single(g.GetDataRows())
+        End Sub
     End Class
 
     <Collection("SqlServer")>
