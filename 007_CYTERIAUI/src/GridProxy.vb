@@ -202,7 +202,7 @@ Public Class GridProxy
     ''' </summary>
     <Browsable(True)> _
     <[ReadOnly](False)> _
-    <DefaultValue("")> _
+    <DefaultValue(False)> _
     <Bindable(False)> _
     <DesignOnly(False)> _
     <Description("AlternatingColors")> _
@@ -268,7 +268,7 @@ Public Class GridProxy
 
     <Browsable(True)> _
         <[ReadOnly](False)> _
-        <DefaultValue("")> _
+        <DefaultValue(False)> _
         <Bindable(False)> _
         <DesignOnly(False)> _
         <Description("Show Empty Rows")> _
@@ -502,7 +502,7 @@ Public Property EnterKeyBehavior() As Janus.Windows.GridEX.EnterKeyBehavior
 
     <Browsable(True)> _
     <[ReadOnly](False)> _
-    <DefaultValue("")> _
+    <DefaultValue(False)> _
     <Bindable(False)> _
     <DesignOnly(False)> _
     <Description("Show record navigator ?")> _
@@ -524,7 +524,7 @@ Public Property RecordNavigator() As Boolean
     ''' </summary>
     <Browsable(True)> _
     <[ReadOnly](False)> _
-    <DefaultValue("")> _
+    <DefaultValue(False)> _
     <Bindable(False)> _
     <DesignOnly(False)> _
     <Description("Expandable Cards")> _
@@ -540,7 +540,7 @@ Public Property RecordNavigator() As Boolean
 
     <Browsable(True)> _
     <[ReadOnly](False)> _
-    <DefaultValue("")> _
+    <DefaultValue(False)> _
     <Bindable(False)> _
     <DesignOnly(False)> _
     <Description("Border")> _
@@ -556,7 +556,7 @@ Public Property CardBorders() As Boolean
 
     <Browsable(True)> _
     <[ReadOnly](False)> _
-    <DefaultValue("")> _
+    <DefaultValue(False)> _
     <Bindable(False)> _
     <DesignOnly(False)> _
     <Description("Header")> _
@@ -572,7 +572,7 @@ Public Property CardHeaders() As Boolean
 
     <Browsable(True)> _
     <[ReadOnly](False)> _
-    <DefaultValue("")> _
+    <DefaultValue(False)> _
     <Bindable(False)> _
     <DesignOnly(False)> _
     <Description("Emty Fields ?")> _
@@ -635,7 +635,7 @@ Public Property CardSpacing() As Integer
     ''' </summary>
     <Browsable(True)> _
 <[ReadOnly](False)> _
-<DefaultValue("")> _
+<DefaultValue(False)> _
 <Bindable(False)> _
 <DesignOnly(False)> _
 <Description("ColumnAutoResize")> _
@@ -651,7 +651,7 @@ Public Property ColumnAutoResize() As Boolean
 
     <Browsable(True)> _
 <[ReadOnly](False)> _
-<DefaultValue("")> _
+<DefaultValue(True)> _
 <Bindable(False)> _
 <DesignOnly(False)> _
 <Description("GroupByBoxVisible")> _
