@@ -981,7 +981,7 @@ Partial Class CAUI
         Me.DALookUp.Location = New System.Drawing.Point(716, 204)
         Me.DALookUp.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.DALookUp.Name = "DALookUp"
-        Me.DALookUp.Prompt = "Select Conversion Code"
+        Me.DALookUp.Prompt = "Select Data Access Group"
         Me.DALookUp.Size = New System.Drawing.Size(29, 26)
         Me.DALookUp.TabIndex = 73
         Me.DALookUp.TabStop = False
@@ -1071,7 +1071,7 @@ Partial Class CAUI
         Me.QueryLink1.Location = New System.Drawing.Point(262, 41)
         Me.QueryLink1.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.QueryLink1.Name = "QueryLink1"
-        Me.QueryLink1.Prompt = "Select Conversion Code"
+        Me.QueryLink1.Prompt = "Select Address Code"
         Me.QueryLink1.Size = New System.Drawing.Size(29, 26)
         Me.QueryLink1.TabIndex = 73
         Me.QueryLink1.TabStop = False
