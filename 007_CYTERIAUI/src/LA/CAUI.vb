@@ -191,7 +191,7 @@ Namespace LA
             Try
                 ' ApplyEdit commits the pending binding edit before Save.
                 _CA.ApplyEdit()
-                _CA.Save()
+                _CA = _CA.Save()
                 blnSuccess = True
                 ' Rebinding happens only after a successful save. On failure, the form keeps
                 ' showing the unsaved object.
