@@ -118,6 +118,7 @@ Public Class ESRUI
 
                 Case "TransferIn"
                     Dim strResult As String = String.Empty
+                    Dim imported As Integer = 0
                     Dim fn As String = FileName.AskImportFileName("Lanletec Extended Description", "*.xml", "Select the file you want to import from", "")
                     ' An empty name means the dialog was cancelled, so nothing is imported.
                     If String.IsNullOrEmpty(fn) Then Exit Select
@@ -134,13 +135,14 @@ Public Class ESRUI
                             If CType(sel, Form).ShowDialog() = Windows.Forms.DialogResult.OK Then
                                 Me.Cursor = Cursors.WaitCursor
                                 For Each accnt As ESR In accnts
-                                    ' A record that throws while saving is only logged and is not
-                                    ' listed in the result text. The loop still goes on to the
+                                    ' A record that throws while saving is logged and listed in
+                                    ' the result text. The loop still goes on to the
                                     ' next record.
                                     Try
                                         If accnt.IsSavable Then
                                             accnt.ApplyEdit()
                                             accnt.Save()
+                                            imported += 1
                                             strResult &= String.Format(SatResourceProxy.ResStr("Ext Description for {0}-{1} has been imported"), accnt.JrnalNo, accnt.JrnalLine) & Environment.NewLine
                                         Else
                                             strResult &= String.Format(SatResourceProxy.ResStr("Cannot save Ext Description {0}-{1} because:"), accnt.JrnalNo, accnt.JrnalLine) & Environment.NewLine
@@ -149,12 +151,14 @@ Public Class ESRUI
                                         End If
                                     Catch ex As Exception
                                         TextLogger.Log(ex)
+                                        strResult &= String.Format(SatResourceProxy.ResStr("Cannot save Ext Description {0}-{1} because:"), accnt.JrnalNo, accnt.JrnalLine) & Environment.NewLine
+                                        strResult &= ex.Message & Environment.NewLine
+                                        strResult &= "-----------------------------------" & Environment.NewLine
                                     End Try
                                 Next
-                                ' The count is every record parsed from the file, including those
-                                ' that failed or were not savable, so it can exceed the number
-                                ' actually saved.
-                                strResult = String.Format(SatResourceProxy.ResStr("{0} records has been transfered in.{1}{2}"), accnts.Count, Environment.NewLine, strResult)
+                                ' The count is only the records actually saved; records that
+                                ' failed or were not savable are excluded.
+                                strResult = String.Format(SatResourceProxy.ResStr("{0} records has been transfered in.{1}{2}"), imported, Environment.NewLine, strResult)
                                 SendMsg(strResult)
                             End If
                         Finally
@@ -250,7 +254,7 @@ Public Class ESRUI
             Me._ESR.ApplyEdit()
 
             '2. Persist the extended description being edited into the database
-            Me._ESR.Save()
+            Me._ESR = Me._ESR.Save()
             IsSuccessful = True
 
             '3. Bind the object to the UI
@@ -306,6 +310,8 @@ Public Class ESRUI
             Form.ShowDialog()
         Catch ex As Exception
             SendMsg(ex)
+        Finally
+            If Form IsNot Nothing Then Form.Dispose()
         End Try
     End Sub
 
