@@ -27,8 +27,11 @@ Public Class JEJD
         ' Access to this part is keyed by the full type name of J.
         SecurityKey = GetType(J).ToString
     End Sub
+    Private _tLinkSources As String()
     Private Sub DecorateTLookup(ByVal jType As String)
         Dim jd As JDInfo = Nothing
+        ' The source codes in place before any switch are kept so an ordinary type can restore them.
+        If _tLinkSources Is Nothing Then _tLinkSources = New String() {T0Link.LinkSourceCode, T1Link.LinkSourceCode, T2Link.LinkSourceCode, T3Link.LinkSourceCode, T4Link.LinkSourceCode, T5Link.LinkSourceCode, T6Link.LinkSourceCode, T7Link.LinkSourceCode, T8Link.LinkSourceCode, T9Link.LinkSourceCode}
         ' The lookup fills jd only when the code is found. An unknown type changes nothing.
         If JDInfoList.ContainsCode(jType, jd) Then
             If jd.PettyCashJournal Then
@@ -44,6 +47,17 @@ Public Class JEJD
                 If NDInfoList.ContainsCode("C7") Then T7Link.LinkSourceCode = "C7" : T7Link.UpdateLabel()
                 If NDInfoList.ContainsCode("C8") Then T8Link.LinkSourceCode = "C8" : T8Link.UpdateLabel()
                 If NDInfoList.ContainsCode("C9") Then T9Link.LinkSourceCode = "C9" : T9Link.UpdateLabel()
+            Else
+                T0Link.LinkSourceCode = _tLinkSources(0) : T0Link.UpdateLabel()
+                T1Link.LinkSourceCode = _tLinkSources(1) : T1Link.UpdateLabel()
+                T2Link.LinkSourceCode = _tLinkSources(2) : T2Link.UpdateLabel()
+                T3Link.LinkSourceCode = _tLinkSources(3) : T3Link.UpdateLabel()
+                T4Link.LinkSourceCode = _tLinkSources(4) : T4Link.UpdateLabel()
+                T5Link.LinkSourceCode = _tLinkSources(5) : T5Link.UpdateLabel()
+                T6Link.LinkSourceCode = _tLinkSources(6) : T6Link.UpdateLabel()
+                T7Link.LinkSourceCode = _tLinkSources(7) : T7Link.UpdateLabel()
+                T8Link.LinkSourceCode = _tLinkSources(8) : T8Link.UpdateLabel()
+                T9Link.LinkSourceCode = _tLinkSources(9) : T9Link.UpdateLabel()
             End If
         End If
     End Sub

@@ -65,6 +65,34 @@ Namespace UI007.LA
             End Using
         End Sub
 
+        ''' <summary>JE: a petty-cash type and then an ordinary one; the analysis lookups go back from the cash codes to T0-T9.</summary>
+        <Fact>
+        Public Sub AnOrdinaryTypeAfterAPettyCashOneLooksUpTheAnalysisCodesAgain()
+            NewJournal()
+            If Not CYTERIA.BO.LA.JD.Exists("PC") Then
+                Dim jd As CYTERIA.BO.LA.JD = CYTERIA.BO.LA.JD.NewJD("PC")
+                jd.JournalName = "Phiếu chi quỹ"
+                jd.PettyCashJournal = True
+                jd.Save()
+            End If
+            If Not CYTERIA.BO.LA.ND.Exists("C0", "") Then
+                Dim nd As CYTERIA.BO.LA.ND = CYTERIA.BO.LA.ND.NewND("C0", "")
+                nd.Description = "Quỹ"
+                nd.ShortDesc = "Q"
+                nd.Save()
+            End If
+            CYTERIA.BO.LA.JDInfoList.InvalidateCache()
+            CYTERIA.BO.LA.NDInfoList.InvalidateCache()
+            Using host As New UI.PartHostForm
+                Dim part As UIPart = Screens.Open(host, "JE", Nothing)
+                For Each type As String In {"PC", "PT"}
+                    CType(Screens.Member(part, "JournalTypeTextBox"), TextBox).Text = type
+                    part.GetType().GetMethod("JournalTypeTextBox_Validated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(part, New Object() {Nothing, Nothing})
+                Next
+                Assert.Equal("T0", CType(Screens.Member(part, "T0Link"), CYTERIA.UI.QueryLink).LinkSourceCode)
+            End Using
+        End Sub
+
         <Fact>
         Public Sub TheAddressPanelShowsOnlyForTradeAccounts()
             Using host As New UI.PartHostForm
