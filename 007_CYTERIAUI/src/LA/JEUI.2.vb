@@ -130,6 +130,8 @@ Partial Public Class JEUI
                             ' edit, resets the screen and reports the deletion.
                             LinesBindingSource.RemoveCurrent()
                             CommitEntry(Nothing, Nothing)
+                        Else
+                            btnOK.Tag = ""
                         End If
                     End If
                 Case "Copy"
