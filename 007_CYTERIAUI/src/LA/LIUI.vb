@@ -70,6 +70,7 @@ Public Class LIUI
         If _state = State.DataAccept Then
             Dim b As Boolean = SaveLI()
             If b Then
+                BO.LA.LIInfoList.InvalidateCache()
                 Complete(mode)
             End If
         Else
@@ -193,7 +194,7 @@ Public Class LIUI
             ' ApplyEdit closes the open CSLA edit before Save. CSLA refuses to save an object that
             ' is still being edited.
             _LI.ApplyEdit()
-            _LI.Save()
+            _LI = _LI.Save()
             result = True
             BindBO()
         Catch ex As Exception
@@ -256,11 +257,12 @@ Public Class LIUI
             ' Drops the cached list before importing, so later lookups see the imported
             ' definitions.
             BO.LA.LIInfoList.InvalidateCache()
-            Dim dlg As New TIDL(Of BO.LA.LI)("LiCode", _
+            Using dlg As New TIDL(Of BO.LA.LI)("LiCode", _
                                  BO.LA.LI.BlankLI, _
                                   Helper.SatResourceProxy.ResStr("TransferIn_Prompt"))
 
             dlg.ShowDialog()
+            End Using
 
 
         Catch ex As Exception
