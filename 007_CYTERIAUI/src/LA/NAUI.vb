@@ -127,7 +127,7 @@ Public Class NAUI
             ' Pending edits are applied before saving so the values typed into the bound fields
             ' are included.
             _NA.ApplyEdit()
-            _NA.Save()
+            _NA = _NA.Save()
             bRet = True
             BindBO()
         Catch ex As Exception
@@ -164,8 +164,9 @@ Public Class NAUI
 
     Protected Overrides Sub TransferIn()
         Try
-            Dim tidl As New TIDL(Of BO.LA.NA)("AddCode", BO.LA.NA.BlankNA(), SatResourceProxy.ResStr("TransferIn_Prompt"))
-            tidl.ShowDialog()
+            Using tidl As New TIDL(Of BO.LA.NA)("AddCode", BO.LA.NA.BlankNA(), SatResourceProxy.ResStr("TransferIn_Prompt"))
+                tidl.ShowDialog()
+            End Using
         Catch ex As Exception
             SendMsg(ex)
         End Try
