@@ -101,7 +101,7 @@ Public Class NDUI
             ' ApplyEdit comes first because CSLA refuses to save an object that still has an open
             ' edit level.
             _ND.ApplyEdit()
-            _ND.Save()
+            _ND = _ND.Save()
             ok = True
             BindBO()
         Catch ex As Exception
@@ -148,6 +148,7 @@ Public Class NDUI
             Dim fm As TIDL(Of BO.LA.ND) = _
             New TIDL(Of BO.LA.ND)("Category", "SubCategory", BO.LA.ND.BlankND, velvatix.Helper.SatResourceProxy.ResStr("TransferIn_Prompt"))
             fm.ShowDialog()
+            fm.Dispose()
 
         Catch ex As Exception
             Me.SendMsg(ex)
