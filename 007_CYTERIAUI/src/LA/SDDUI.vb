@@ -131,7 +131,7 @@ Public Class SDDUI
             ' The pending edit is committed before saving so the save works on the accepted
             ' values.
             _SDD.ApplyEdit()
-            _SDD.Save()
+            _SDD = _SDD.Save()
             SaveSDD = True
             BindBO()
         Catch ex As Exception
@@ -174,8 +174,9 @@ Public Class SDDUI
         Try
             ' The cache is dropped before import so later lookups see the imported codes.
             BO.LA.SDDInfoList.InvalidateCache()
-            Dim frm As New TIDL(Of BO.LA.SDD)("SdCode", BO.LA.SDD.BlankSDD, velvatix.Helper.SatResourceProxy.ResStr("TransferIn_Prompt"))
-            frm.ShowDialog()
+            Using frm As New TIDL(Of BO.LA.SDD)("SdCode", BO.LA.SDD.BlankSDD, velvatix.Helper.SatResourceProxy.ResStr("TransferIn_Prompt"))
+                frm.ShowDialog()
+            End Using
         Catch ex As Exception
             SendMsg(ex)
         End Try
