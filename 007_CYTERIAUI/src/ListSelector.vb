@@ -124,11 +124,11 @@ Public Class ListSelector
                     If _refreshDelegate IsNot Nothing Then
                         Try
                             _refreshDelegate.Invoke()
-                            ' Any error from the delegate or the reload is swallowed. If the
+                            ' Any error from the delegate or the reload is shown to the user. If the
                             ' delegate throws, the grid is not rebound.
                             ListSelector_Load(Nothing, Nothing)
                         Catch ex As Exception
-                            'bypass error
+                            ConfirmDialog.Confirm(ex.Message)
                         End Try
                     End If
                 Case "Select"
