@@ -101,7 +101,7 @@ Public Class MEGRID
         Try
             Me.CmsGridEx1.LoadLayout("MEGRID")
         Catch ex As Exception
-            velvatix.UI.Localization.Localize(Me)
         End Try
+        velvatix.UI.Localization.Localize(Me)
     End Sub
 End Class
