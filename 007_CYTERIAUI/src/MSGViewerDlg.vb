@@ -66,14 +66,16 @@ Public Class MSGViewerDlg
         Try
             Select Case cmd
                 Case "OK"
-                    Me.DialogResult = Windows.Forms.DialogResult.OK
                     _msg.Approve()
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
                     Me.Close()
                 Case "Cancel"
                     Me.DialogResult = Windows.Forms.DialogResult.Cancel
                     Me.Close()
             End Select
         Catch ex
+            ' The OK button has already set the result; clearing it keeps the dialog open.
+            Me.DialogResult = Windows.Forms.DialogResult.None
             velvatix.Helper.ConfirmDialog.ShowError(ex)
         End Try
     End Sub
