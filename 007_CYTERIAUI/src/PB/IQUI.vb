@@ -87,6 +87,7 @@ Partial Public Class IQUI
     Public Overrides Sub RefreshUIPart()
 
         Me.Cursor = Cursors.WaitCursor
+        Try
 
         ' Replaces the list with a fresh load, so unsaved edits in the previous list are not kept.
         ' With no item code the screen shows an empty list.
@@ -98,7 +99,9 @@ Partial Public Class IQUI
 
 
         BindBO()
-        Me.Cursor = Cursors.Arrow
+        Finally
+            Me.Cursor = Cursors.Arrow
+        End Try
     End Sub
 
     Private Sub IQUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
