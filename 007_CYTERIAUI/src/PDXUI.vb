@@ -135,6 +135,7 @@ Public Class PDXUI
                         ' Nothing is saved here. The approval fields only reach the database when
                         ' the commit command runs SavePDX.
                         UIAmend()
+                        If _PDX.Schoolid <> psmContext.SchoolID AndAlso psmContext.SchoolID <> "00" Then Exit Sub
                         _PDX.ApprDate = Today.ToSunDate
                         _PDX.Aprroved = velvatixContext.CurrentUserCode
                         _PDX.Approval()
@@ -207,7 +208,7 @@ Public Class PDXUI
             ' ApplyEdit closes the CSLA edit level before Save. The form is rebound only after a
             ' successful save.
             _PDX.ApplyEdit()
-            _PDX.Save()
+            _PDX = _PDX.Save()
             result = True
             BindBO()
         Catch ex As Exception
