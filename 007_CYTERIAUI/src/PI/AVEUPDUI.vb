@@ -195,7 +195,7 @@ Public Class AVEUPDUI
             Dim tmp As IAList = IAList.GetMvmntByPeriod(_period.toSunPeriod, _mvmntTypes)
             _navList = (From itm In tmp
                        Order By itm.ItemCode
-                       Where itm.ItemCode > _itemCode
+                       Where itm.ItemCode > String.Empty
                        Select itm.ItemCode).Distinct.ToList
         End If
         Return _navList
@@ -339,13 +339,15 @@ Public Class AVEUPDUI
                         For Each itm As MDInfo In itms
                             _mvmntTypes.Add(itm.MovementType)
                         Next
+                        _navList = Nothing
                         RefreshUIPart()
                     End If
                 Case btnPeriod.UniqueName
                     Dim selectedItem = ValueSelector.SelectValue("Period", "Chọn kỳ để tạo doanh thu", "")
-                    ' The sheet reloads only when the chosen period differs from the current one.
-                    If Not _period.Equals(selectedItem) Then
+                    ' The sheet reloads only when a period is chosen and it differs from the current one.
+                    If Not String.IsNullOrEmpty(selectedItem) AndAlso Not _period.Equals(selectedItem) Then
                         _period.Text = selectedItem
+                        _navList = Nothing
                         RefreshUIPart()
                     End If
                 Case btnNextItem.UniqueName 'ID

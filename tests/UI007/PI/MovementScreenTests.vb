@@ -111,6 +111,19 @@ Namespace UI007.PI
             Assert.Equal(-32D, IAList.GetIAListByBatchNo(issued).Sum(Function(l As IA) l.SValue2()))
         End Sub
 
+        <Fact>
+        Public Sub PreviousOnTheSheetOfAnItemMovesToTheItemBeforeIt()
+            NewMovement("NK", "IU7", 1D, 2D).Post()
+            NewMovement("NK", "IU8", 1D, 2D).Post()
+            Using host As New UI.PartHostForm
+                Dim part As UIPart = Screens.Open(host, "AVE", New velvatixCmdArgs("AVE", "IU8"))
+
+                CType(Screens.Member(part, "btnPrevItem"), ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup).PerformClick()
+
+                Assert.Equal("IU7", CStr(Screens.Member(part, "_itemCode")).Trim)
+            End Using
+        End Sub
+
         ''' <summary>The movement posted under the reference, its lines carrying the same.</summary>
         Private Shared Sub PostAs(ByVal ref As String, ByVal m As M)
             m.MvmntRef = ref
