@@ -62,8 +62,6 @@ Partial Public Class IC2LAUI
     Private Sub IC2LAUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Me.DesignMode Then Return
 
-        ' If anything in this block fails, the default columns are arranged instead of the saved
-        ' layout. A failure there is ignored so the screen still opens.
         Try
             ActionBar1.Cmds = New String() {"Preview", "|", "MarkAsInterfaced", "|", "Hold"}
 
@@ -80,7 +78,13 @@ Partial Public Class IC2LAUI
             End Select
 
             ActionBar1.MakeupMyButtons()
+        Catch ex As Exception
+            SendMsg(ex)
+        End Try
 
+        ' If the saved layout fails to load, the default columns are arranged instead. A failure
+        ' there is ignored so the screen still opens.
+        Try
             CmsGridEx1.LoadLayout(IsolatedFileName)
         Catch ex As Exception
             Try
