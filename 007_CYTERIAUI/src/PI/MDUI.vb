@@ -110,7 +110,7 @@ Public Class MDUI
             ' ApplyEdit commits the pending binding edit so the CSLA Save does not reject the
             ' object as still being edited.
             Me._MD.ApplyEdit()
-            Me._MD.Save()
+            Me._MD = Me._MD.Save()
             ret = True
             Me.BindBO()
 
@@ -152,8 +152,9 @@ Public Class MDUI
         Try
             ' Dropped so lookups after the import see the imported definitions.
             CYTERIA.BO.PI.MDInfoList.InvalidateCache()
-            Dim frm As New TIDL(Of CYTERIA.BO.PI.MD)("MovementType", CYTERIA.BO.PI.MD.BlankMD, velvatix.Helper.SatResourceProxy.ResStr("TransferIn_Prompt"))
-            frm.ShowDialog()
+            Using frm As New TIDL(Of CYTERIA.BO.PI.MD)("MovementType", CYTERIA.BO.PI.MD.BlankMD, velvatix.Helper.SatResourceProxy.ResStr("TransferIn_Prompt"))
+                frm.ShowDialog()
+            End Using
 
         Catch ex As Exception
             SendMsg(ex)
