@@ -156,7 +156,8 @@ Partial Public Class MEUI
             FlexelReporter.CreateReport(reportData, rd)
             ' The generated workbook is opened with whatever program is associated with its file
             ' type.
-            Process.Start(FlexelReporter.GetReportFileName(rd))
+            Using proc As Process = Process.Start(FlexelReporter.GetReportFileName(rd))
+            End Using
             SendMsg(SatResourceProxy.ResStr("Movement data has been report to the Excel file {0}.xls. Openning {0}.xls ..."), rd)
         End If
     End Sub
