@@ -151,6 +151,7 @@ Public Class MIUI
             Select Case command
                 Case "Import" '=========================================================
                     Dim _IFileName As String = String.Empty
+                    Dim _prevMI As BO.PI.MI = _MI
 
                     Dim fm As New AskDataSource()
                     Try
@@ -186,8 +187,9 @@ Public Class MIUI
                         For i As Integer = 0 To _idList.Count - 1
                             _idListSt &= String.Format("{2} {0}-{1},", i + 1, _idList(i), Environment.NewLine)
                         Next
-                        ' Declining only skips BindBO. _MI already holds the imported data.
+                        ' Declining skips BindBO and restores the data held before the import.
                         If ConfirmDialog.Confirm("Bạn muốn ghi thêm dòng vào phiếu kho số {0} ?", _idListSt) <> Windows.Forms.DialogResult.OK Then
+                            _MI = _prevMI
                             SendMsg("Hủy tải nhập vì số phiếu bị trùng lặp {0}", _idListSt)
                             Exit Select
                         End If
@@ -206,7 +208,7 @@ Public Class MIUI
 
                     Cursor = Cursors.WaitCursor
                     ' Negative stock is posted only when overriding is allowed and the user
-                    ' confirms. Without that permission nothing is posted and no message is shown.
+                    ' confirms. Without that permission nothing is posted and the sheet stays open.
                     If _MI.isNegativeQuantity() Then
                         If BO.PI.MI.CanOverrideInsufficientStock Then
                             If ConfirmDialog.Confirm("Những nghiệp vụ bạn tải nhập sẽ làm số lượng kho bị âm sau khi lưu sổ.{0} Bạn muốn lưu sổ ?", vbCrLf) = DialogResult.OK Then
@@ -214,12 +216,15 @@ Public Class MIUI
                             Else
                                 SendMsg("Hủy lưu sổ")
                             End If
+                        Else
+                            SendMsg("Những nghiệp vụ bạn tải nhập sẽ làm số lượng kho bị âm. Bạn không có quyền lưu sổ.")
+                            Exit Select
                         End If
                     Else
                         Posting()
                     End If
 
-                    ' Reached in every branch above, so the sheet closes whether or not anything
+                    ' Reached after posting or declining, so the sheet closes whether or not anything
                     ' was posted. An exception skips it and leaves the sheet open.
                     Me.Close()
                     Cursor = Cursors.Arrow
