@@ -77,6 +77,7 @@ Public Class NQUI
 
     Public Overrides Sub RefreshUIPart()
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+        Try
         ' Without a query the list is empty rather than unfiltered.
         If Not Me._QD Is Nothing Then
             Me._List = CYTERIA.BO.PI.IAList.GetIAListByQD(Me._QD)
@@ -84,7 +85,9 @@ Public Class NQUI
             Me._List = CYTERIA.BO.PI.IAList.NewIAList
         End If
         Me.BindBO()
+        Finally
         Me.Cursor = System.Windows.Forms.Cursors.Arrow
+        End Try
     End Sub
 
     Private Sub NQUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
