@@ -8,6 +8,7 @@ Public Class PeriodSelector
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
+        Me.KeyPreview = True
         Me.Text = prompt
         TextExtra = velvatix.Helper.Context.velvatixContext.CurrentBECode
         _List = BO.NVL_Period.GetNVL_Period
