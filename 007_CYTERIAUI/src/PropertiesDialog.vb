@@ -10,12 +10,13 @@ Public Class PropertiesDialog
     Public Shared Sub ShowPropertiesOf(ByRef _object As Object, ByVal Header As String)
         ' A null object shows no dialog.
         If _object Is Nothing Then Exit Sub
-        Dim frm As New PropertiesDialog
+        Using frm As New PropertiesDialog
 
-        frm.Text = Header
-        frm.PropertyGrid1.SelectedObject = _object
-        frm.PropertyGrid1.CollapseAllGridItems()
-        frm.ShowDialog()
+            frm.Text = Header
+            frm.PropertyGrid1.SelectedObject = _object
+            frm.PropertyGrid1.CollapseAllGridItems()
+            frm.ShowDialog()
+        End Using
     End Sub
 
 
