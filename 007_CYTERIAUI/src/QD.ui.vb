@@ -328,7 +328,7 @@ Partial Public Class QDUI
     Private Function SaveQD() As Boolean
         Dim valid As Boolean = False
         Try
-            _QD.Save()
+            _QD = _QD.Save()
             valid = True
             ' Rebinding refreshes the header, filter and output grids after the save.
             BindBO()
