@@ -104,11 +104,11 @@ Public Class QDEX
             Try
                 printButton.UniqueName = "btnPrint"
                 printButton.Image = SatResourceProxy.ResImg("Print")
-                Part.ButtonSpecs.Insert(0, printButton)
+                If Not Part.ButtonSpecs.Contains(printButton) Then Part.ButtonSpecs.Insert(0, printButton)
 
                 reloadButton.UniqueName = "btnReload"
                 reloadButton.Image = SatResourceProxy.ResImg("Refresh")
-                Part.ButtonSpecs.Insert(1, reloadButton)
+                If Not Part.ButtonSpecs.Contains(reloadButton) Then Part.ButtonSpecs.Insert(1, reloadButton)
 
                 Me.btnFirst.Visible = False
                 Me.btnLast.Visible = False
