@@ -304,7 +304,7 @@ Partial Public Class QDUI
         Dim dlg As New OpenFileDialog()
         If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             HeaderHTML.Url = New Uri(dlg.FileName)
-            _QD.HeaderText = HeaderHTML.DocumentText
+            _QD.HeaderText = System.IO.File.ReadAllText(dlg.FileName)
         End If
 
     End Sub
@@ -314,7 +314,7 @@ Partial Public Class QDUI
         Dim dlg As New OpenFileDialog()
         If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             FooterHTML.Url = New Uri(dlg.FileName)
-            _QD.FooterText = FooterHTML.DocumentText
+            _QD.FooterText = System.IO.File.ReadAllText(dlg.FileName)
         End If
 
     End Sub
@@ -329,7 +329,7 @@ Partial Public Class QDUI
 
 
     Private Sub btnClearF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearF.Click
-        HeaderHTML.Select()
+        FooterHTML.Select()
         Dim r = ConfirmDialog.Confirm(SatResourceProxy.ResStr("ClearFooter"))
         If r = System.Windows.Forms.DialogResult.OK Then
             _QD.FooterText = String.Empty
