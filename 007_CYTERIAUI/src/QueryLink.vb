@@ -156,7 +156,7 @@ Public Class QueryLink
                         Else
                             ' The supplied list is searched only when it is non-empty and its
                             ' first item is an IInfo; otherwise the label falls back to "...".
-                            If CType(_linkSource, IList).Count > 0 AndAlso TypeOf _linkSource(0) Is IInfo Then
+                            If CType(_linkSource, IList).Count > 0 AndAlso TypeOf CType(_linkSource, IList)(0) Is IInfo Then
                                 'find in the list
                                 For Each item As IInfo In _linkSource
                                     If item.Code.Equals(code.TrimEnd) Then
