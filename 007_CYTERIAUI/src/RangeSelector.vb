@@ -158,10 +158,12 @@ Public Class RangeSelector
     ''' </summary>
     Private Sub GridEX1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEX1.DoubleClick
         If GridEX1.GetRow() IsNot Nothing AndAlso GridEX1.GetRow().DataRow IsNot Nothing Then
+            Dim dataRow As Object = GridEX1.GetRow().DataRow
+            Dim code As String = If(TypeOf dataRow Is Helper.IInfo, DirectCast(dataRow, Helper.IInfo).Code, dataRow.ToString())
             If (_FillFromTextBox) Then
-                txtFrom.Text = GridEX1.GetRow().DataRow.Code
+                txtFrom.Text = code
             Else
-                txtTo.Text = GridEX1.GetRow().DataRow.Code
+                txtTo.Text = code
             End If
             _FillFromTextBox = Not _FillFromTextBox
         End If
@@ -229,6 +231,7 @@ Public Class RangeSelector
                 Try
                     _invalidateSub.Invoke()
                 Catch
+                    Throw
                 End Try
             ElseIf GridEX1.GetRows.Count > 0 AndAlso GridEX1.GetRow(0).DataRow IsNot Nothing AndAlso TypeOf GridEX1.GetRow(0).DataRow Is Helper.IInfo Then 'if the grid is normal
                 DirectCast(GridEX1.GetRow(0).DataRow, Helper.IInfo).InvalidateCache()
