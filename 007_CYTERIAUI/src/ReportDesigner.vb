@@ -569,9 +569,9 @@ Public Class ReportDesigner
             ' they cannot be dragged or copied.
             Select Case aNode.ImageIndex
                 Case imgColumn, imgUserDefinedColumn
-                    ' Builds the field from the third Tag element, which AddDsNode fills with the
-                    ' column caption. For the four pseudo-columns the caption equals the name.
-                    Cmd = ReportTag.StrOpen & sTag(0) & ReportTag.DbSeparator & sTag(2) & ReportTag.StrClose
+                    ' Builds the field from the second Tag element, which AddDsNode fills with the
+                    ' column name. For the four pseudo-columns the caption equals the name.
+                    Cmd = ReportTag.StrOpen & sTag(0) & ReportTag.DbSeparator & sTag(1) & ReportTag.StrClose
                     ' Holding Alt while dragging puts the caption on a line above the tag, giving
                     ' a header cell plus a value cell.
                     If (ModifierKeys And Keys.Alt) <> 0 Then
