@@ -14,11 +14,12 @@ Friend Class velvatixSettings
     ''' </summary>
     Shared Sub New()
         Try
-            Dim reg = My.Computer.Registry.CurrentUser.OpenSubKey("Software\SPC-Technology\Lanletec", False)
+            Using reg = My.Computer.Registry.CurrentUser.OpenSubKey("Software\SPC-Technology\Lanletec", False)
             Dim obConStr = reg.GetValue("C1PSM")
             If obConStr Is Nothing Then obConStr = reg.GetValue("C1")
 
             _ConStr = StrUtilities.DecryptBytes(obConStr)
+            End Using
             _server = Regex.Match(_ConStr, "(?<=Data Source=|Server=)[^;,^\s]+", RegexOptions.IgnoreCase).Value
             ' Drops everything from the first backslash on, so a named instance such as "HOST\SQL"
             ' leaves "HOST".
