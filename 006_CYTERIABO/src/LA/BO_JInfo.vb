@@ -208,8 +208,16 @@ Partial Public Class JInfo
         Dim sql As XElement
 
         '' Check if it is not already locked by someone else
+        ' The count and the write run in one transaction holding update locks on the journal rows,
+        ' so a second caller waits and then sees this hold.
         sql = <Script>
-SELECT COUNT(*) FROM  <%= DBName %> WHERE [JRNAL_NO] = <%= _jrnalNo %>  AND [IN_USE_FLAG] = 'Y' AND [HOLD_OP_ID] &lt;&gt; '<%= Replace(Context.velvatixContext.CurrentUserCode(), "'", "''") %>'
+SET NOCOUNT ON
+BEGIN TRAN
+DECLARE @held INT
+SELECT @held = COUNT(CASE WHEN [IN_USE_FLAG] = 'Y' AND [HOLD_OP_ID] &lt;&gt; '<%= Replace(Context.velvatixContext.CurrentUserCode(), "'", "''") %>' THEN 1 END) FROM  <%= DBName %> WITH (UPDLOCK, HOLDLOCK) WHERE [JRNAL_NO] = <%= _jrnalNo %>
+IF @held = 0 UPDATE  <%= DBName %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Replace(Context.velvatixContext.CurrentUserCode(), "'", "''") %>' WHERE [JRNAL_NO] = <%= _jrnalNo %>
+COMMIT TRAN
+SELECT @held
                            </Script>
         ' .Value returns the script text with &lt;&gt; decoded to <>, so the query counts rows for
         ' this journal that are flagged in use and held by a different user.
@@ -309,14 +317,15 @@ Public Class JInfoList
                 oa.Fill(ds, GetType(JInfo).ToString, item)
             End If
         Next
-        ' If no journal falls in the range, the dataset gets no table and Tables(0) throws. Unlike
-        ' TransferOut, these removals are not guarded.
-        ds.Tables(0).Columns.Remove("IsNew")
-        ds.Tables(0).Columns.Remove("IsValid")
-        ds.Tables(0).Columns.Remove("IsSavable")
-        ds.Tables(0).Columns.Remove("IsDeleted")
-        ds.Tables(0).Columns.Remove("IsDirty")
-        ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+        ' Tables(0) exists only when a journal falls in the range.
+        If ds.Tables.Count > 0 Then
+            ds.Tables(0).Columns.Remove("IsNew")
+            ds.Tables(0).Columns.Remove("IsValid")
+            ds.Tables(0).Columns.Remove("IsSavable")
+            ds.Tables(0).Columns.Remove("IsDeleted")
+            ds.Tables(0).Columns.Remove("IsDirty")
+            ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+        End If
 
         ' The root is DocumentElement, so the stylesheet must match that element name.
         Dim xDoc As New System.Xml.XmlDataDocument(ds)
