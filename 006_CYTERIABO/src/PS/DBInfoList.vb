@@ -75,12 +75,14 @@ Namespace PS
 
             ' Same status columns as in TransferOut, removed so the stylesheet sees only data
             ' fields.
-            Ds.Tables(0).Columns.Remove("IsNew")
-            Ds.Tables(0).Columns.Remove("IsValid")
-            Ds.Tables(0).Columns.Remove("IsSavable")
-            Ds.Tables(0).Columns.Remove("IsDeleted")
-            Ds.Tables(0).Columns.Remove("IsDirty")
-            Ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+            If Ds.Tables.Count > 0 Then
+                Ds.Tables(0).Columns.Remove("IsNew")
+                Ds.Tables(0).Columns.Remove("IsValid")
+                Ds.Tables(0).Columns.Remove("IsSavable")
+                Ds.Tables(0).Columns.Remove("IsDeleted")
+                Ds.Tables(0).Columns.Remove("IsDirty")
+                Ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+            End If
 
             Dim xmlDoc As New Xml.XmlDataDocument(Ds)
             Dim f As IO.StreamWriter
