@@ -76,12 +76,14 @@ Namespace PS
                     adp.Fill(ds, GetType(Security.PS.OG).ToString, Security.PS.OG.GetBO(temInfo.Code))
                 End If
             Next
-            ds.Tables(0).Columns.Remove("IsNew")
-            ds.Tables(0).Columns.Remove("IsValid")          'current value
-            ds.Tables(0).Columns.Remove("IsSavable")          'current value
-            ds.Tables(0).Columns.Remove("IsDeleted")
-            ds.Tables(0).Columns.Remove("IsDirty")
-            ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+            If ds.Tables.Count > 0 Then
+                ds.Tables(0).Columns.Remove("IsNew")
+                ds.Tables(0).Columns.Remove("IsValid")          'current value
+                ds.Tables(0).Columns.Remove("IsSavable")          'current value
+                ds.Tables(0).Columns.Remove("IsDeleted")
+                ds.Tables(0).Columns.Remove("IsDirty")
+                ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+            End If
             xmlDataDocument = New System.Xml.XmlDataDocument(ds)
             ' File.CreateText overwrites any existing file of this name.
             Dim removeOrder As StreamWriter = File.CreateText(FileName)
