@@ -61,12 +61,14 @@ Namespace PS
                     o.Fill(ds, GetType(DA).ToString(), DA.GetBO(obj.Code))
                 End If
             Next
-            ds.Tables(0).Columns.Remove("IsNew")
-            ds.Tables(0).Columns.Remove("IsValid")
-            ds.Tables(0).Columns.Remove("IsSavable")
-            ds.Tables(0).Columns.Remove("IsDeleted")
-            ds.Tables(0).Columns.Remove("IsDirty")
-            ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+            If ds.Tables.Count > 0 Then
+                ds.Tables(0).Columns.Remove("IsNew")
+                ds.Tables(0).Columns.Remove("IsValid")
+                ds.Tables(0).Columns.Remove("IsSavable")
+                ds.Tables(0).Columns.Remove("IsDeleted")
+                ds.Tables(0).Columns.Remove("IsDirty")
+                ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+            End If
             Dim dt As XmlDataDocument = New XmlDataDocument(ds)
 
             ' The output file is created or overwritten.
