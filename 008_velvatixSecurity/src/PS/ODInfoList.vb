@@ -52,12 +52,14 @@ Public Class ODInfoList
                 oa.Fill(ds, GetType(OD).ToString, OD.GetOD(info.Code))
             End If
         Next
-        ds.Tables(0).Columns.Remove("IsNew")
-        ds.Tables(0).Columns.Remove("IsValid")
-        ds.Tables(0).Columns.Remove("IsSavable")
-        ds.Tables(0).Columns.Remove("IsDeleted")
-        ds.Tables(0).Columns.Remove("IsDirty")
-        ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+        If ds.Tables.Count > 0 Then
+            ds.Tables(0).Columns.Remove("IsNew")
+            ds.Tables(0).Columns.Remove("IsValid")
+            ds.Tables(0).Columns.Remove("IsSavable")
+            ds.Tables(0).Columns.Remove("IsDeleted")
+            ds.Tables(0).Columns.Remove("IsDirty")
+            ds.Tables(0).Columns.Remove("BrokenRulesCollection")
+        End If
         xmlDoc = New System.Xml.XmlDataDocument(ds)
         writer = IO.File.CreateText(FileName)
         Using writer
