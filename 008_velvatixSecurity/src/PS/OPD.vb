@@ -100,7 +100,7 @@ Public Class OPD
     '  <remarks>  Severity can have values such as Info, Pass, Warning or Error.</remarks>
 
     Private Sub AddSharedCommonRules()
-        ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("Permission", "[Y,y,N,n,\s]*"))
+        ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("Permission", "^[YyNn\s]*$"))
     End Sub
     Protected Overrides Sub AddBusinessRules()
         AddSharedCommonRules()
