@@ -1146,7 +1146,7 @@ Namespace PB
             ValidationRules.AddRule(AddressOf CommonRules.StringRequired, "ItemCode")
             ValidationRules.AddRule(AddressOf CommonRules.StringRequired, "Descriptn")
             'AllocMeth
-            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("AllocMeth", "^[F,E,L,M,B,O,S,\s]$|^$"))
+            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("AllocMeth", "^[FELMBOS\s]$|^$"))
 
             'SalesAcc
             ValidationRules.AddRule(AddressOf CAInfoList.ContainsLiveCode, "SalesAcc")
@@ -1157,10 +1157,10 @@ Namespace PB
             ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("StFreq", "^[0-9]*$|^$"))
 
             'AssemblyLevel
-            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("AssemblyLevel", "^[0-9,\s]$|^$"))
+            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("AssemblyLevel", "^[0-9\s]$|^$"))
 
             'ProcessComp
-            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("ProcessComp", "^[D,P,F]$|^$|^[\s]*$"))
+            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("ProcessComp", "^[DPF]$|^$|^[\s]*$"))
 
             'GliAccount1
             ValidationRules.AddRule(AddressOf CAInfoList.ContainsLiveCode, "GliAccount1")
