@@ -518,31 +518,31 @@ Namespace PS
 
             ' The second alternative lets blank or whitespace-only values pass.
             ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, _
-                New CommonRules.RegExRuleArgs("DateFormat", "[A,B,C]{1}|^\s*$"))
+                New CommonRules.RegExRuleArgs("DateFormat", "^[ABC]$|^\s*$"))
 
             ' Blank passes. The DecimalPlaces getter then reads it as 2.
             ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, _
-                New CommonRules.RegExRuleArgs("DecimalPlaces", "[0-9]{1}|^\s*$"))
+                New CommonRules.RegExRuleArgs("DecimalPlaces", "^[0-9]$|^\s*$"))
 
             ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, _
-                New CommonRules.RegExRuleArgs("DecimalSeparator", "[\,,\.]{1}|^\s*$"))
+                New CommonRules.RegExRuleArgs("DecimalSeparator", "^[\,\.]$|^\s*$"))
 
             ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, _
-                New CommonRules.RegExRuleArgs("ThousandSeparator", "[\,,\.]{1}|^\s*$"))
+                New CommonRules.RegExRuleArgs("ThousandSeparator", "^[\,\.]$|^\s*$"))
 
             ' Blank passes as well as a value matching the letter range.
             ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, _
-                New CommonRules.RegExRuleArgs("PrimaryBudget", "[B-K]{1}|^\s*$"))
+                New CommonRules.RegExRuleArgs("PrimaryBudget", "^[B-K]$|^\s*$"))
 
             ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, _
-                New CommonRules.RegExRuleArgs("CommitmentLedger", "[B-K]{1}|^\s*$"))
+                New CommonRules.RegExRuleArgs("CommitmentLedger", "^[B-K]$|^\s*$"))
 
             ' The limit 5 matches the 5-character slot at position 463.
             ValidationRules.AddRule(AddressOf CommonRules.StringMaxLength, _
                 New CommonRules.MaxLengthRuleArgs("DataAccessGroup", 5))
 
             ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, _
-                New CommonRules.RegExRuleArgs("SunbusinessDecimalPlaces", "[0-9]{1}|^\s*$"))
+                New CommonRules.RegExRuleArgs("SunbusinessDecimalPlaces", "^[0-9]$|^\s*$"))
 
 
         End Sub
