@@ -585,10 +585,13 @@ Public Class JInfoTable
         ' This cache is keyed on both business unit and ledger, unlike JInfoList, which checks
         ' only the unit.
         If _list Is Nothing OrElse (Not _DTB = Context.velvatixContext.CurrentBECode) OrElse (Not _LDG = Context.velvatixContext.CurrentLDG) Then
+            ' Filled into a local table first, so a failed fill leaves the cache and its keys as
+            ' they were.
+            Dim newList As DataTable = Nothing
+            FillJInfoTable(newList)
             _DTB = Context.velvatixContext.CurrentBECode
             _LDG = Context.velvatixContext.CurrentLDG
-            ' Passed ByRef so the shared _list is replaced with the new table.
-            FillJInfoTable(_list)
+            _list = newList
         End If
         Return _list
     End Function
