@@ -28,7 +28,7 @@ Public Class IBInfoList
         Dim oAdp As New ObjectAdapter
 
         For Each itm As IBInfo In IBInfoList.GetIBInfoList
-            If itm.ToString >= Code_From And itm.ToString <= Code_To Then
+            If itm.Code >= Code_From And itm.Code <= Code_To Then
                 oAdp.Fill(dt, IB.GetBO(itm.ToString))
             End If
         Next
