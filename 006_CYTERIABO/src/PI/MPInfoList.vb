@@ -102,7 +102,7 @@ Public Class MPInfoList
 
         Dim lst As Csla.FilteredBindingList(Of MPInfo) = _
                 GetFilteredMPInfoList()
-        lst.ApplyFilter("Code", Code)
+        lst.ApplyFilter("Code", Code.Trim)
         For Each mpinfo As MPInfo In lst
 			' The filter only narrows the list. Only an exact match after trimming both sides
 			' counts.
