@@ -281,7 +281,7 @@ Partial Class UTDUI
         Me.DALookUp.Location = New System.Drawing.Point(840, 67)
         Me.DALookUp.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.DALookUp.Name = "DALookUp"
-        Me.DALookUp.Prompt = "Select Conversion Code"
+        Me.DALookUp.Prompt = "Select Data Access Group"
         Me.DALookUp.Size = New System.Drawing.Size(29, 26)
         Me.DALookUp.TabIndex = 74
         Me.DALookUp.TabStop = False
