@@ -133,7 +133,7 @@ Public Class UIQueryPart
                             RefreshUIPart()
                         End If
                     ElseIf _QD.IsDirty Then
-                        _QD.Save()
+                        _QD = _QD.Save()
                     End If
                     ' Reloaded in every case so a newly saved query shows in the list.
                     LoadUserQDList()
