@@ -112,7 +112,7 @@ Public Class LOUI
             ' ApplyEdit commits the pending field edits before Save; rebinding afterwards
             ' refreshes the form.
             Me._LO.ApplyEdit()
-            Me._LO.Save()
+            Me._LO = Me._LO.Save()
             flag = True
             Me.BindBO()
         Catch ex As Exception
