@@ -119,7 +119,7 @@ Public Class ODUI
             ' Pending edits are committed before saving; any exception returns False and is
             ' reported.
             _OD.ApplyEdit()
-            _OD.Save()
+            _OD = _OD.Save()
             ret = True
             BindBO()
         Catch ex As Exception
