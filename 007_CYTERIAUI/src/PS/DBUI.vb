@@ -144,7 +144,7 @@ Public Class DBUI
         Try
             ' ApplyEdit commits the bound edits before Save; CancelEdit reverts them instead.
             Me._DB.ApplyEdit()
-            Me._DB.Save()
+            Me._DB = Me._DB.Save()
             ' DB.Save reads the entities before it writes, so they are read again after it.
             CYTERIA.BO.PS.DBInfoList.InvalidateCache()
             bSuccess = True
