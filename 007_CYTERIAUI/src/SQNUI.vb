@@ -87,7 +87,7 @@ Public Class SQNUI
         Try
             ' CSLA needs the open edit level committed before Save.
             _SQN.ApplyEdit()
-            _SQN.Save()
+            _SQN = _SQN.Save()
             SaveSQ = True
             BindBO()
         Catch ex As Exception
