@@ -136,7 +136,7 @@ Public Class UTDUI
         Try
             ' Closes the pending edit before saving.
             _UTD.ApplyEdit()
-            _UTD.Save()
+            _UTD = _UTD.Save()
             b = True
             BindBO()
         Catch ex As Exception
