@@ -91,7 +91,7 @@ Public Class MVUI
     Private Function SaveMV() As Boolean
         Dim blnSuccess As Boolean = False
         Try
-            _MV.Save()
+            _MV = _MV.Save()
             blnSuccess = True
 
             BindBO()
