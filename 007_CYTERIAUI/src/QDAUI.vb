@@ -183,7 +183,7 @@ Public Class QDAUI
             ' ApplyEdit commits the pending edit level before Save, and the object is rebound
             ' afterwards.
             _QDA.ApplyEdit()
-            _QDA.Save()
+            _QDA = _QDA.Save()
             _result = True
             BindBO()
         Catch ex As Exception
