@@ -142,7 +142,7 @@ Public Class CLUI
         Try
             ' ApplyEdit commits the pending bound edits before Save.
             _CL.ApplyEdit()
-            _CL.Save()
+            _CL = _CL.Save()
             ok = True
             MyClass.BindBO()
         Catch ex As Exception
