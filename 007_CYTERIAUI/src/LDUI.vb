@@ -110,7 +110,7 @@ Public Class LDUI
     Private Function SaveLD() As Boolean
         Dim rslt As Boolean = False
         Try
-            _LD.Save()
+            _LD = _LD.Save()
             rslt = True
             BindBO()
         Catch ex As Exception
