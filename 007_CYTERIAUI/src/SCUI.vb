@@ -127,7 +127,7 @@ Public Class SCUI
             ' ApplyEdit closes the open edit level first, since CSLA will not save a root object
             ' while an edit is still in progress.
             _SC.ApplyEdit()
-            _SC.Save()
+            _SC = _SC.Save()
             blnSucess = True
             BindBO()
 
