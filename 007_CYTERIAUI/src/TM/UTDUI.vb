@@ -168,8 +168,9 @@ Public Class UTDUI
     End Function
     Protected Overrides Sub TransferIn()
         Try
-            Dim tin As New TIDL(Of UTD)("UtdCode", UTD.BlankUTD, velvatix.Helper.SatResourceProxy.ResStr("TransferIn_Prompt"))
-            tin.ShowDialog()
+            Using tin As New TIDL(Of UTD)("UtdCode", UTD.BlankUTD, velvatix.Helper.SatResourceProxy.ResStr("TransferIn_Prompt"))
+                tin.ShowDialog()
+            End Using
         Catch ex As Exception
             SendMsg(ex)
         End Try
