@@ -214,8 +214,9 @@ Public Class QDAUI
 
     Protected Overrides Sub TransferIn()
         Try
-            Dim _TrfInData As TIDL(Of QDA) = New TIDL(Of QDA)("SchemaId", QDA.BlankQDA, ResStr("TransferIn_Prompt"))
-            _TrfInData.ShowDialog()
+            Using _TrfInData As TIDL(Of QDA) = New TIDL(Of QDA)("SchemaId", QDA.BlankQDA, ResStr("TransferIn_Prompt"))
+                _TrfInData.ShowDialog()
+            End Using
         Catch ex As Exception
             SendMsg(ex)
         End Try
