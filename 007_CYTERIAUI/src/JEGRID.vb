@@ -192,11 +192,10 @@ Public Class JEGRID
 
     Private Sub JEGRID_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            ' Localization runs only when loading the saved layout throws.
             CmsGridEx1.LoadLayout("JEGRID")
         Catch ex As Exception
-            velvatix.UI.Localization.Localize(Me)
         End Try
+        velvatix.UI.Localization.Localize(Me)
 
     End Sub
 End Class
