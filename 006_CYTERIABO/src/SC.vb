@@ -266,7 +266,7 @@ Public Class SC
             _lookup = dr.GetString("LOOKUP").Trim
             _psmData = dr.GetString("PSM_DATA").Trim
         Else
-            Throw New Exception("SC record not found.")
+            Throw New Exception(String.Format(SatResourceProxy.ResStr("NOSUCHITEM"), SatResourceProxy.ResStr("SC"), String.Empty))
         End If
     End Sub
 

@@ -269,7 +269,7 @@ Public Class SY
 
     Protected Overrides Sub DataPortal_Insert()
         If KeyDuplicated(_code) Then
-            Throw New Validation.ValidationException(String.Format("Code {0} already exists.", _code))
+            Throw New Validation.ValidationException(String.Format(SatResourceProxy.ResStr("Create_AlreadyExists"), _code))
         End If
         MergerFields()
         Using dataCtx = ContextManager(Of SchoolDataContext).GetDataContext()

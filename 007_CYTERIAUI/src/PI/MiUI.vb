@@ -218,6 +218,7 @@ Public Class MIUI
                             End If
                         Else
                             SendMsg("Những nghiệp vụ bạn tải nhập sẽ làm số lượng kho bị âm. Bạn không có quyền lưu sổ.")
+                            Cursor = Cursors.Arrow
                             Exit Select
                         End If
                     Else
