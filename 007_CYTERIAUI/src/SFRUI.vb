@@ -129,7 +129,7 @@ Public Class SFRUI
                     Dim movement = SM.NewSM
                     movement.Stcode = savedST.Stcode
                     movement.RegDate = SmartDate.Parse(RegDateTextBox.Text.Trim).ToSunDate
-                    movement.StartDate = SmartDate.Parse(RegDateTextBox.Text.Trim).ToSunDate
+                    movement.StartDate = SmartDate.Parse(StartingDate.Text.Trim).ToSunDate
                     movement.SchoolYear = SchoolYearTextBox.Text.Trim
                     movement.MvmntType = "I"
                     movement.Qty = 1
@@ -208,7 +208,7 @@ Public Class SFRUI
     ''' </summary>
     Private Sub STCodeTextBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles STCodeTextBox.Validated
 
-        If Not STCodeTextBox.Text.Trim.MatchesRegExp("C[0-9]{9}", False) Then
+        If Not STCodeTextBox.Text.Trim.MatchesRegExp("^C[0-9]{9}$", False) Then
             ErrorProvider1.SetError(STCodeTextBox, SatResourceProxy.ResStr("Mã học sinh phải theo dạng : Cxxxxxxxxx"))
             _stCodeValid = False
             Return
@@ -263,10 +263,18 @@ Public Class SFRUI
     Private Sub RegDateTextBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles RegDateTextBox.Validated
         ' Rewrites the typed date in SmartDate's text form so later SmartDate.Parse calls read a
         ' consistent value.
-        RegDateTextBox.Text = SmartDate.Parse(RegDateTextBox.Text).Text
+        Try
+            RegDateTextBox.Text = SmartDate.Parse(RegDateTextBox.Text).Text
+        Catch ex As Exception
+            SendMsg(ex)
+        End Try
     End Sub
     Private Sub StartingDate_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartingDate.Validated
-        StartingDate.Text = SmartDate.Parse(StartingDate.Text).Text
+        Try
+            StartingDate.Text = SmartDate.Parse(StartingDate.Text).Text
+        Catch ex As Exception
+            SendMsg(ex)
+        End Try
     End Sub
     
 

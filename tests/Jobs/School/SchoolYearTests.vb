@@ -237,6 +237,26 @@ Namespace Jobs.School
         End Sub
 
         <Fact>
+        Public Sub AFastRegistrationWithACashJournalStartsOnTheStartingDate()
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("SFR", Nothing)
+                CType(UI007.Screens.Member(part, "ClassLevelTextBox"), TextBox).Text = "04"
+                part.GetType().GetMethod("ClassLevelTextBox_Validated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(part, New Object() {Nothing, Nothing})
+                UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnGenerate"), Control))
+                For Each box As String In {"StudentNameTextBox", "StudentFirstNameTextBox"}
+                    Dim name As TextBox = CType(UI007.Screens.Member(part, box), TextBox)
+                    name.Text = "Lê Anh"
+                    name.DataBindings(0).WriteValue()
+                Next
+                Dim starting As String = New SmartDate(Today.AddDays(7)).Text
+                CType(UI007.Screens.Member(part, "StartingDate"), TextBox).Text = starting
+                UI007.Screens.Click(CType(UI007.Screens.Member(part, "SaveAndStartCJ"), Control))
+                Assert.Empty(host.Errors)
+                Assert.Equal(starting, CType(host.Launched.Single(Function(a) a.ShortCut = "CED").BO, CYTERIA.UI.SM_CR_Bag)._SM.StartDate)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub AtTheHeadOfficeTheMovementsUpToADayAreThoseOfEverySchool()
             SM.StudentIn("HS9004", New SmartDate(Today), New SmartDate(Today), Year, "Nhập học", 1)
             AtSchool("00")
