@@ -35,7 +35,7 @@ Public Class SMAPPRDialog
             ' ToList materializes the query, since the grid binds to a list rather than a lazy
             ' query.
             Me.gridFinData.DataSource = data.ToList
-        Else
+        ElseIf _SM IsNot Nothing Then
             txtMsg.Text = _SM.Descriptn
         End If
         ' Runs after binding so the columns generated from MsgFinInfo are present.
