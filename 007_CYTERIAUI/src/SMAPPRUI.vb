@@ -129,17 +129,18 @@ Public Partial Class SMAPPRUI: Inherits UISheet
             ' A student already registered for this school year gets the existing registration
             ' updated instead of a second StudentIn.
             If SM.Exists(current.Stcode, current.SchoolYear) Then
-              ConfirmDialog.Confirm("Học sinh {0} đã được đăng ký vào trường {1} từ trước. Thay đổi thông tin đăng ký:{2}, +Nội dung: {3}{2} +Ngày : {4}", _
-                                    current.Stcode, psmContext.SchoolID, Environment.NewLine, current.Descriptn, current._regDate)
-              SM.UpdateNewStudentInInfo(current.SchoolYear, current.Stcode, current.Descriptn, current._regDate.DBValue.ToString)
-              s.AppendFormat("Học sinh {0} được phê duyệt chuyển vào trường ngày {1}", current.Stcode, current.RegDate)
+              If ConfirmDialog.Confirm("Học sinh {0} đã được đăng ký vào trường {1} từ trước. Thay đổi thông tin đăng ký:{2}, +Nội dung: {3}{2} +Ngày : {4}", _
+                                    current.Stcode, psmContext.SchoolID, Environment.NewLine, current.Descriptn, current._regDate) = Windows.Forms.DialogResult.OK Then
+                SM.UpdateNewStudentInInfo(current.SchoolYear, current.Stcode, current.Descriptn, current._regDate.DBValue.ToString)
+                s.AppendFormat("Học sinh {0} được phê duyệt chuyển vào trường ngày {1}", current.Stcode, current.RegDate)
+              End If
             Else
               SM.StudentIn(current.Stcode, current._regDate, current._startDate, current.SchoolYear, current.Descriptn, 1)
               s.AppendFormat("Học sinh {0} được phê duyệt chuyển vào trường ngày {1}", current.Stcode, current.RegDate)
               s.AppendLine()
             End If
           Catch ex As Exception
-            s.AppendFormat(ex.Message)
+            s.Append(ex.Message)
             s.AppendLine()
           End Try
           Try
@@ -150,7 +151,7 @@ Public Partial Class SMAPPRUI: Inherits UISheet
             stu.Save()
             s.AppendFormat("Hs {0}-{1} {2} hiện thuộc trường {3}", stu.Stcode, stu.StudentName, stu.StudentFirstName, stu.CurrentSchoolId)
           Catch ex As Exception
-            s.AppendFormat(ex.Message)
+            s.Append(ex.Message)
             TextLogger.Log(ex)
           End Try
           SendMsg(s.ToString)

@@ -50,7 +50,7 @@ Namespace Jobs.School
                 group.SchoolID = "01"
                 group.Save()
             End If
-            For Each code As String In {"HS9001", "HS9002", "HS9003"}
+            For Each code As String In {"HS9001", "HS9002", "HS9003", "HS9005"}
                 If ST.Exists(code) Then Continue For
                 Dim pupil As ST = ST.NewST(code)
                 pupil.StudentName = "Phạm Thị"
@@ -197,6 +197,30 @@ Namespace Jobs.School
                     Assert.DoesNotContain(CType(UI007.Screens.Member(approving, "_List"), SMList).Cast(Of SM), Function(m) m.Stcode.Trim = "HS9002")
                     Assert.Equal(1, Movements("HS9002").Sum(Function(m) m.Qty))
                     Assert.Equal("02", ST.GetST("HS9002").CurrentSchoolId)
+                End Using
+            Finally
+                AtSchool("01")
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub AnApprovalDeclinedForAStudentRegisteredThereKeepsTheRegistration()
+            AtSchool("02")
+            Try
+                If Not SM.Exists("HS9005", Year) Then SM.StudentIn("HS9005", New SmartDate(Today), New SmartDate(Today), Year, "Nhập học", 1)
+            Finally
+                AtSchool("01")
+            End Try
+            SM.StudentMove("HS9005", "02", Year, New SmartDate(Today), "(FROM:01)Chuyển")
+            AtSchool("02")
+            Try
+                Using host As New ScreenHost
+                    Dim approving As UIPart = Show(host, "SMAPPR", Nothing)
+                    Dim grid As GridEX = CType(UI007.Screens.Member(approving, "GridEX1"), GridEX)
+                    grid.Row = Array.FindIndex(grid.GetRows(), Function(r) CType(r.DataRow, SM).Stcode.Trim = "HS9005")
+                    Answering(Sub() UI007.Screens.Route(approving, "Approval"), OK, Sub(dlg) dlg.DialogResult = DialogResult.Cancel)
+                    Assert.Empty(host.Errors)
+                    Assert.Contains(Movements("HS9005"), Function(m) m.Qty = 1 AndAlso m.Descriptn.Trim = "Nhập học")
                 End Using
             Finally
                 AtSchool("01")
