@@ -96,12 +96,12 @@ Public Class SMINUI
 
     Private Sub txtSchoolYear_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSchoolYear.Validated
         Dim m As System.Text.RegularExpressions.Match
-        ' The pattern is not anchored, so any text containing two digits, a dash and two digits
-        ' passes.
-        m = System.Text.RegularExpressions.Regex.Match(txtSchoolYear.Text.Trim, "[0-9]{2}-[0-9]{2}")
+        ' The pattern is anchored, so only two digits, a dash and two digits pass.
+        m = System.Text.RegularExpressions.Regex.Match(txtSchoolYear.Text.Trim, "^[0-9]{2}-[0-9]{2}$")
         If m.Success Then
             ErrorProvider1.SetError(txtSchoolYear, "")
-            _SYCode = txtSchoolYear.Text
+            _SYCode = txtSchoolYear.Text.Trim
+            txtSchoolYear.Text = _SYCode
             Me.RefreshUIPart()
         Else
             ErrorProvider1.SetError(txtSchoolYear, "Niên khóa phải nhập theo dạng NN-NN. ví dụ 08-08, 08-09")
