@@ -93,9 +93,9 @@ Public Class SMOUTUI
     End Sub
 
     Private Sub txtSchoolYear_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSchoolYear.Validated
-        ' The pattern is not anchored, so any text that contains two digits, a dash and two digits
-        ' passes. The untrimmed text is stored.
-        If Regex.IsMatch(txtSchoolYear.Text.Trim(), "[0-9]{2}-[0-9]{2}") Then
+        ' The whole trimmed text must be two digits, a dash and either two digits or two letters.
+        ' The untrimmed text is stored.
+        If Regex.IsMatch(txtSchoolYear.Text.Trim(), "^[0-9]{2}-([0-9]{2}|[A-Za-z]{2})$") Then
             ErrorProvider1.SetError(Me.txtSchoolYear, "")
             _SYCode = txtSchoolYear.Text
             RefreshUIPart()
@@ -179,6 +179,8 @@ Public Class SMOUTUI
                         SendMsg(ErrorProvider1.GetError(Me.txtRegDate))
                     ElseIf (ErrorProvider1.GetError(Me.txtSchoolYear) <> "") Then
                         SendMsg(ErrorProvider1.GetError(Me.txtSchoolYear))
+                    ElseIf (ErrorProvider1.GetError(Me.txtStartDate) <> "") Then
+                        SendMsg(ErrorProvider1.GetError(Me.txtStartDate))
                     Else
                         ' Rows whose data is not an STInfo are skipped.
                         For Each selectedRow As Janus.Windows.GridEX.GridEXRow In GridEX1.GetCheckedRows
@@ -200,12 +202,12 @@ Public Class SMOUTUI
                                     End If
 
                                     ' The -1 quantity is recorded against the school year in the
-                                    ' text box. The checks above only stop this when the reg date
-                                    ' or school year carries an error.
+                                    ' text box. The checks above only stop this when the reg date,
+                                    ' school year or start date carries an error.
                                     BO.SM.StudentOut(selectedST.Stcode, _
                                                      _selectedDate, _
                                                      _startDate, _
-                                                     txtSchoolYear.Text, _
+                                                     txtSchoolYear.Text.Trim(), _
                                                      txtDescription.Text, -1)
                                     msg.AppendFormat("Hoc sinh {0} da dang ky nghi hoc ngay {1}", selectedST.Stcode, _selectedDate.Text)
                                     msg.AppendLine()
