@@ -5,7 +5,7 @@ Public Class SMQUI
 
 	Public Shared GridExCol_SMQ As GridExDecor.GridExCol() = {
 	  New GridExDecor.GridExCol("SchoolYear", False),
-	  New GridExDecor.GridExCol("LineNo", "", "000", Janus.Windows.GridEX.AggregateFunction.Average, False),
+	  New GridExDecor.GridExCol("LineNo", "", "000", Janus.Windows.GridEX.AggregateFunction.Count, False),
 	  New GridExDecor.GridExCol("Stcode", "ST", False),
 	  New GridExDecor.GridExCol("StudentName", False),
 	  New GridExDecor.GridExCol("StudentFirstName", False),
@@ -263,7 +263,7 @@ Public Class SMQUI
 		btnNavPosition.ExtraText = String.Empty
 
 		GridExDecor.UISheet_Reset(GridEX1)
-		GridExDecor.HideSelectColumn(GridEX1)
+		GridExDecor.ShowSelectColumn(GridEX1)
 		GridExDecor.SetFirstCurrentCell(GridEX1)
 
 	End Sub

@@ -228,6 +228,18 @@ Namespace Jobs.School
         End Sub
 
         <Fact>
+        Public Sub AMovementCheckedAfterAQueryIsSent()
+            If Not SM.Exists("HS9006", Year) Then SM.StudentIn("HS9006", New SmartDate(Today), New SmartDate(Today), Year, "Nhập học", 1)
+            Using host As New ScreenHost
+                Dim sheet As UIPart = Show(host, "SMT", Nothing)
+                Tick(sheet, "HS9006")
+                UI007.Screens.Route(sheet, "SendData")
+                Assert.Empty(host.Errors)
+                Assert.Contains("1 lưu chuyển hs của trường ,01 được gửi đi", host.Messages)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub AStudentPutInAClassInTheSelectorIsPosted()
             Using host As New ScreenHost
                 Dim selector As UIPart = Show(host, "ER", Nothing)
