@@ -94,11 +94,11 @@ Public Class SMTRNUI
     End Sub
 
     Private Sub txtSchoolYear_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSchoolYear.Validated
-        If System.Text.RegularExpressions.Regex.IsMatch(Me.txtSchoolYear.Text.Trim, "[0-9]{2}-[0-9]{2}") Then
+        If System.Text.RegularExpressions.Regex.IsMatch(Me.txtSchoolYear.Text.Trim, "^[0-9]{2}-[0-9]{2}$") Then
             Me.ErrorProvider1.SetError(Me.txtSchoolYear, "")
-            ' The text is stored as typed, untrimmed, so the filter in RefreshUIPart trims it
-            ' before comparing.
-            Me._SYCode = Me.txtSchoolYear.Text
+            ' The text is stored trimmed, so it matches the filter in RefreshUIPart and the
+            ' records written by the move.
+            Me._SYCode = Me.txtSchoolYear.Text.Trim
             Me.RefreshUIPart()
         Else
             Me.ErrorProvider1.SetError(Me.txtSchoolYear, "Niên khóa phải nhập theo dạng NN-NN. ví dụ 08-08, 08-09")
@@ -114,7 +114,7 @@ Public Class SMTRNUI
             ' does not, _destinationSchool keeps its previous value, and only the error text stops
             ' the move.
             If SCInfoList.ContainsCode(destSchID, _SCinfo) AndAlso Me.txtDestinationSchool.Text.Trim <> psmContext.SchoolID Then
-                Me._destinationSchool = Me.txtDestinationSchool.Text
+                Me._destinationSchool = Me.txtDestinationSchool.Text.Trim
                 Me.ErrorProvider1.SetError(Me.txtDestinationSchool, "")
             Else
                 Me.ErrorProvider1.SetError(Me.txtDestinationSchool, String.Format("Mã trường chuyển đến phải hợp lệ và khác trường chuyển đi ({0})", psmContext.SchoolID))
@@ -247,7 +247,7 @@ Public Class SMTRNUI
                                     msgSB.AppendLine()
                                 Catch ex As Exception
                                     TextLogger.Log(ex)
-                                    msgSB.AppendFormat(ex.Message)
+                                    msgSB.Append(ex.Message)
                                 End Try
                             Next
 
