@@ -130,6 +130,7 @@ Public Class SSUI
                     Dim q = IRInfoList.GetIRInfoList
                     Dim p = From info As IRInfo In q Where info.IsService
                     Dim services = ValueSelector.SelectValue(p.ToList, "")
+                    If String.IsNullOrEmpty(services) Then Exit Sub
                     ' Distinct ensures a student checked on more than one row is passed once.
                     Dim stcodes = (From si As STSubInfo In lstSTSubInfo Select si.Stcode).Distinct.ToList
                     Dim msg As String = String.Empty
