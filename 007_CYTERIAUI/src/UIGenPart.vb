@@ -794,8 +794,8 @@ child:
                         DisplayInfo(o)
                         Exit Sub
                     End If
-                    SendMsg(ResStr("End of the list, no more record"))
                 Next
+                SendMsg(ResStr("End of the list, no more record"))
 
             Catch ex As Exception
                 SendMsg(ex)
@@ -822,8 +822,8 @@ child:
                         DisplayInfo(o)
                         Exit Sub
                     End If
-                    SendMsg(ResStr("Begin of the list, no more record"))
                 Next
+                SendMsg(ResStr("Begin of the list, no more record"))
             Catch ex As Exception
                 SendMsg(ex)
             End Try

@@ -104,6 +104,27 @@ Namespace Screens
         End Sub
 
         <Fact>
+        Public Sub AnEditorStepsToTheNextAndThePreviousRecordWithNoEndOfListMessage()
+            For Each item As String In {"NAV1", "NAV2"}
+                If PB.IR.Exists(item) Then Continue For
+                Dim ir As PB.IR = PB.IR.NewIR(item)
+                ir.Descriptn = item
+                ir.Save()
+            Next
+            Using host As New ScreenHost
+                Dim part As UIPart = host.Open("IR", Nothing)
+                Run(part, "Examine", "ItemCode=NAV1")
+                UI007.Screens.Route(part, "Next")
+                Assert.Equal("NAV2", Box(part, "ItemCode").Text.Trim)
+                UI007.Screens.Route(part, "Previous")
+                Assert.Equal("NAV1", Box(part, "ItemCode").Text.Trim)
+                Assert.DoesNotContain(SatResourceProxy.ResStr("End of the list, no more record"), host.Messages)
+                Assert.DoesNotContain(SatResourceProxy.ResStr("Begin of the list, no more record"), host.Messages)
+                Assert.Empty(host.Errors)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub AnItemValueTakesTheNextNumberAndOpensOnTheNumberItsCallerSends()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("ITV", Nothing)
