@@ -139,7 +139,7 @@ Public Class UIQueryPart
                     LoadUserQDList()
                 Case "Reset"
                     If _originalQD IsNot Nothing Then
-                        _QD = _originalQD
+                        _QD = _originalQD.Clone()
                         BindQD()
                         Me.RefreshUIPart()
                     End If

@@ -199,7 +199,12 @@ Namespace Screens
                 Assert.Equal("QDSUI", run.ShortCut)
             End Using
             Using host As New ScreenHost
-                UI007.Screens.Route(host.Open("QDSUI", run), "Extract")
+                Dim part As UIPart = host.Open("QDSUI", run)
+                ' A filter edited after a Reset is undone by the next Reset.
+                UI007.Screens.Route(part, "Reset")
+                CType(UI007.Screens.Member(part, "_QD"), QD).Filters(0).FilterFrom = "B2"
+                UI007.Screens.Route(part, "Reset")
+                UI007.Screens.Route(part, "Extract")
                 extractArgs = Assert.Single(host.Launched)
             End Using
             Using host As New ScreenHost
