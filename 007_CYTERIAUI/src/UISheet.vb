@@ -51,7 +51,7 @@ Public Class UISheet
         If Not Me.DesignMode Then
             ' A non-empty SecurityKey replaces the list's full name as the command bar's key.
             If String.IsNullOrEmpty(SecurityKey) Then
-                ActionBar1.BOFullName = _List.myFullName
+                If _List IsNot Nothing Then ActionBar1.BOFullName = _List.myFullName
             Else
                 ActionBar1.BOFullName = SecurityKey
             End If
