@@ -104,7 +104,8 @@ System.ComponentModel.Category("File Link Setup")> _
             ' The dialog starts at the path already in the box.
             fd.FileName = URLTextBox.Text
             fd.Title = _title
-            fd.DefaultExt = _extension
+            Dim defExt As String = If(_extension, String.Empty).TrimStart("*"c, "."c)
+            If defExt.IndexOfAny(New Char() {"*"c, "?"c, ";"c}) < 0 Then fd.DefaultExt = defExt
             ' The filter is "description|pattern", e.g. "All files|*.*". A pattern may list
             ' several masks, like "*.xml;*.ndf". Neither value may contain '|', or setting Filter
             ' throws.
