@@ -145,6 +145,7 @@ Partial Public Class ValueSelector
                 Case "Select"
                     If GridEX1.SelectedItems.Count > 0 Then
                         Dim info As Object = GridEX1.SelectedItems.Item(0).GetRow.DataRow
+                        If info Is Nothing Then Exit Sub
                         ' For a row that is not IInfo, Code and ReturnID are both its ToString.
                         ' RetIndex, LookUp and Description keep their earlier values.
                         If Not info Is Nothing AndAlso TypeOf info Is IInfo Then
@@ -269,6 +270,7 @@ Partial Public Class ValueSelector
         Dim srg = New ValueSelector(lst, prompt, filter)
         Using srg
             srg._filters = filters
+            srg.oldValue = filter
             SelectValue = srg.oldValue
             If srg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 SelectValue = srg.Code
