@@ -54,6 +54,8 @@ Public Class cmsGridEx
 
         cmnDrillToJournal.Visible = False
         cmnDrillToItem.Visible = False
+        cmnStudent.Visible = False
+        cmnStudent.Tag = Nothing
 
         Try
             Dim lcEnu = From col As GridEXColumn In Me._gridEx1.RootTable.Columns Select col.Key
@@ -201,7 +203,7 @@ Public Class cmsGridEx
             goAns(index) = CurrentRow.Table.StoredFilters(index).Key
         Next
         lcKey = Replace(GetUserInput.GetInput(goAns, SatResourceProxy.ResStr("DeleteFilter")), " ", String.Empty)
-        lcKey = lcKey.Replace(" ", String.Empty)
+        If lcKey IsNot Nothing Then lcKey = lcKey.Replace(" ", String.Empty)
         ' Delete the filter using the key.
         If String.IsNullOrEmpty(lcKey) Then Return
         Dim glFilter As List(Of GridEXStoredFilter)
@@ -244,13 +246,13 @@ Public Class cmsGridEx
         End If
     End Sub
     Private Sub LoadLayoutFromIsolateFile(ByVal viewCode As String)
-        Dim iso As System.IO.IsolatedStorage.IsolatedStorageFile
-        iso = System.IO.IsolatedStorage.IsolatedStorageFile.GetStore(System.IO.IsolatedStorage.IsolatedStorageScope.User Or System.IO.IsolatedStorage.IsolatedStorageScope.Assembly, Nothing, Nothing)
-        'The file will be stored in same assembly where it is called
-        Dim grids As New System.IO.IsolatedStorage.IsolatedStorageFileStream(viewCode, IO.FileMode.Open, iso)
-        'The .xml contains information about column 
-        Using grids
-            _gridEx1.LoadLayoutFile(grids)
+        Using iso As System.IO.IsolatedStorage.IsolatedStorageFile = System.IO.IsolatedStorage.IsolatedStorageFile.GetStore(System.IO.IsolatedStorage.IsolatedStorageScope.User Or System.IO.IsolatedStorage.IsolatedStorageScope.Assembly, Nothing, Nothing)
+            'The file will be stored in same assembly where it is called
+            Dim grids As New System.IO.IsolatedStorage.IsolatedStorageFileStream(viewCode, IO.FileMode.Open, iso)
+            'The .xml contains information about column 
+            Using grids
+                _gridEx1.LoadLayoutFile(grids)
+            End Using
         End Using
     End Sub
 
@@ -304,6 +306,7 @@ Public Class cmsGridEx
                 End Using
             End If
         Catch ex As Exception
+            ConfirmDialog.ShowError(ex)
         End Try
     End Sub
 

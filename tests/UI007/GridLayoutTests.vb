@@ -28,6 +28,19 @@ Namespace UI007
         End Sub
 
         <Fact>
+        Public Sub ACancelledDeleteFilterPromptKeepsTheStoredFilters()
+            Dim g As New GridEX With {.DataSource = New List(Of SimpleInfo) From {New SimpleInfo With {._Code = "A"}}}
+            g.RetrieveStructure()
+            Dim menu As New cmsGridEx With {.TargetGrid = g}
+            g.RootTable.StoredFilters.Add(New GridEXStoredFilter With {.Key = "OnlyA"})
+            g.Row = 0
+            GetType(ToolStripDropDown).GetMethod("OnOpened", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g.ContextMenuStrip, New Object() {EventArgs.Empty})
+
+            SelectorTests.WhenOpen(Of GetUserInput)(Sub(dlg) dlg.Close(), Sub() g.ContextMenuStrip.Items("cmnRemoveFilter").PerformClick())
+            Assert.Single(g.RootTable.StoredFilters)
+        End Sub
+
+        <Fact>
         Public Sub AnInfoGridHidesCodeLookUpAndDescriptionOnlyBesideOtherColumns()
             Dim codes As New GridEX With {.DataSource = New List(Of SimpleInfo) From {New SimpleInfo With {._Code = "1"}}}
             codes.RetrieveStructure()
