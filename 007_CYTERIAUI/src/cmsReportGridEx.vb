@@ -94,30 +94,31 @@ Public Class cmsReportGridEx
 
     Private Sub cmnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmnPrint.Click
         Try
-            Dim printDialog As New PrintPreviewDialog
+            Using printDialog As New PrintPreviewDialog
 
-            ' The grid is assigned before PrepareDocument so the document is built from the
-            ' current target grid.
-            GridExDocument.GridEX = _gridEx1
-            GridExDocument.PrepareDocument()
+                ' The grid is assigned before PrepareDocument so the document is built from the
+                ' current target grid.
+                GridExDocument.GridEX = _gridEx1
+                GridExDocument.PrepareDocument()
 
-            GridExDocument.PrintCollapsedRows = False
+                GridExDocument.PrintCollapsedRows = False
 
-            ' This is for illustration purposes. 
-            ' Nice width and margins should be set here.
-            GridExDocument.DefaultPageSettings.Landscape = True
-            ' Margins are in hundredths of an inch, so 20 leaves 0.2 inch on each side. These
-            ' settings are reapplied on every print and replace any margins chosen through paper
-            ' setup.
-            GridExDocument.DefaultPageSettings.Margins.Top = 20
-            GridExDocument.DefaultPageSettings.Margins.Left = 20
-            GridExDocument.DefaultPageSettings.Margins.Right = 20
-            GridExDocument.DefaultPageSettings.Margins.Bottom = 20
-            GridExDocument.DefaultPageSettings.Color = False
+                ' This is for illustration purposes. 
+                ' Nice width and margins should be set here.
+                GridExDocument.DefaultPageSettings.Landscape = True
+                ' Margins are in hundredths of an inch, so 20 leaves 0.2 inch on each side. These
+                ' settings are reapplied on every print and replace any margins chosen through paper
+                ' setup.
+                GridExDocument.DefaultPageSettings.Margins.Top = 20
+                GridExDocument.DefaultPageSettings.Margins.Left = 20
+                GridExDocument.DefaultPageSettings.Margins.Right = 20
+                GridExDocument.DefaultPageSettings.Margins.Bottom = 20
+                GridExDocument.DefaultPageSettings.Color = False
 
-            printDialog.Document = GridExDocument
+                printDialog.Document = GridExDocument
 
-            printDialog.ShowDialog()
+                printDialog.ShowDialog()
+            End Using
         Catch ex As Exception
             MessageBox.Show("Error when trying to print")
         End Try
