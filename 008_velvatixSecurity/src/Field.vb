@@ -113,6 +113,7 @@ Public Class Field
                 _regexPattern = Helper.StrUtilities.Nz(dr.GetAttribute(XML_Regex), String.Empty).Trim
 
             Catch ex As Exception
+                Throw
             End Try
         End If
 
