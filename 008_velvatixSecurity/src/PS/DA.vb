@@ -136,7 +136,7 @@ Namespace PS
             ValidationRules.AddRule(AddressOf CommonRules.StringRequired, "Name")
             ValidationRules.AddRule(AddressOf CommonRules.StringMaxLength, New CommonRules.MaxLengthRuleArgs("Name", 50))
 
-            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("Ei", "[E,I]"))
+            ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs("Ei", "^[EI]$"))
         End Sub
 
         Protected Overrides Sub AddBusinessRules()
