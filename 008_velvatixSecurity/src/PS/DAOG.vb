@@ -139,7 +139,8 @@ Public Class DAOG
 
     Private Sub AddInsertParameters(ByVal cm As SqlClient.SqlCommand, ByVal parent As DA)
         '' add parameters and value 
-        cm.Parameters.AddWithValue("@DAG_ID", parent.DagId)
+        Me._dagId = parent.DagId
+        cm.Parameters.AddWithValue("@DAG_ID", Me._dagId)
         cm.Parameters.AddWithValue("@ROLE_ID", Me._roleId)
     End Sub
 

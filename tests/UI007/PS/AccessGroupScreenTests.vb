@@ -58,6 +58,23 @@ Namespace UI007.PS
                 Assert.Equal("NHOM 1", Global.CYTERIA.Tests.Screens.OtherScreenTests.Box(part, "Name").Text.Trim)
             End Using
         End Sub
+
+        <Fact>
+        Public Sub ARoleTakenOffAGroupJustSavedIsTakenOffTheStoredGroup()
+            If Not velvatix.Security.PS.OG.Exists("CLK") Then
+                Dim og As velvatix.Security.PS.OG = velvatix.Security.PS.OG.NewOG("CLK")
+                og.RoleName = "CLK"
+                og.Save()
+                velvatix.Security.PS.OGInfoList.InvalidateCache()
+            End If
+            Dim group As velvatix.Security.PS.DA = velvatix.Security.PS.DA.NewDA("G02")
+            group.Name = "NHOM 2"
+            group.AddDAOG("CLK")
+            group = group.Save()
+            group.RemoveDAOG("CLK")
+            group.Save()
+            Assert.Empty(velvatix.Security.PS.DA.GetDA("G02").Og)
+        End Sub
     End Class
 
 End Namespace
