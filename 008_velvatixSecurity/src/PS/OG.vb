@@ -258,7 +258,7 @@ Namespace PS
 
         Private Sub FetchObject(ByVal dr As SafeDataReader)
             ' Value properties
-            dr.Read() ' must read
+            If Not dr.Read() Then Throw New DataException(String.Format(SatResourceProxy.ResStr("NOSUCHITEM"), SatResourceProxy.ResStr("OG"), String.Empty)) ' must read
             _roleId = dr.GetString("ROLE_ID").Trim
             _data = dr.GetString("SUN_DATA").Trim
             _roleName = TableSchema.GetSubData(RES_SchemaOG, "_roleName", _data)
