@@ -183,14 +183,18 @@ Public Class SMINUI
 
                 Case "StudentIn"
                     Dim msg As New System.Text.StringBuilder
-                    ' Registration is refused while the reg date or school year still shows a
-                    ' validation error.
+                    ' Registration is refused while the reg date, school year or start date still
+                    ' shows a validation error.
                     If Me.ErrorProvider1.GetError(Me.txtRegDate) <> "" Then
                         Me.SendMsg(Me.ErrorProvider1.GetError(Me.txtRegDate))
                         Exit Sub
                     End If
                     If Me.ErrorProvider1.GetError(Me.txtSchoolYear) <> "" Then
                         Me.SendMsg(Me.ErrorProvider1.GetError(Me.txtSchoolYear))
+                        Exit Sub
+                    End If
+                    If Me.ErrorProvider1.GetError(Me.txtStartDate) <> "" Then
+                        Me.SendMsg(Me.ErrorProvider1.GetError(Me.txtStartDate))
                         Exit Sub
                     End If
                     For Each gridRow As Janus.Windows.GridEX.GridEXRow In GridEX1.GetCheckedRows
