@@ -49,7 +49,7 @@ Public Class TODL
     Private Sub FileLookUp_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileLookup.LinkClicked
         Dim FileLocation As New System.Windows.Forms.SaveFileDialog
         FileLocation.CheckFileExists = False
-        FileLocation.DefaultExt = "*.xml"
+        FileLocation.DefaultExt = "xml"
         FileLocation.Filter = "Lanletec XML | *.xml"
         FileLocation.Title = SatResourceProxy.ResStr("Enter file name for transfer out")
         ' On Cancel the typed file name is kept.
