@@ -52,14 +52,15 @@ Public Class PeriodSelector
     End Function
 
     Private Sub GridEX1_RowDoubleClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX1.RowDoubleClick
+        If e.Row.DataRow Is Nothing Then Exit Sub
         retPeriod.Text = e.Row.DataRow.Key
         btnOK.PerformClick()
     End Sub
 
     Private Sub RangeSelector_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' GetRow is checked because the grid may have no current row, for example when a filter
-        ' hides all rows.
-        If e.KeyCode = Keys.Enter AndAlso Not Me.GridEX1.GetRow Is Nothing Then
+        ' hides all rows; its DataRow, because a group header row has none.
+        If e.KeyCode = Keys.Enter AndAlso Not Me.GridEX1.GetRow Is Nothing AndAlso Not Me.GridEX1.GetRow.DataRow Is Nothing Then
             retPeriod.Text = Me.GridEX1.GetRow.DataRow.Key
             btnOK.PerformClick()
         End If
