@@ -33,12 +33,14 @@ Namespace PS
                 End If
             Next
             ' State columns from the business base are dropped so only data fields reach the file.
-            dt.Columns.Remove("IsNew")
-            dt.Columns.Remove("IsValid")
-            dt.Columns.Remove("IsSavable")
-            dt.Columns.Remove("IsDeleted")
-            dt.Columns.Remove("IsDirty")
-            dt.Columns.Remove("BrokenRulesCollection")
+            If dt.Columns.Count > 0 Then
+                dt.Columns.Remove("IsNew")
+                dt.Columns.Remove("IsValid")
+                dt.Columns.Remove("IsSavable")
+                dt.Columns.Remove("IsDeleted")
+                dt.Columns.Remove("IsDirty")
+                dt.Columns.Remove("BrokenRulesCollection")
+            End If
             dt.WriteXml(FileName)
             Return dt.Rows.Count
         End Function

@@ -75,6 +75,13 @@ Namespace UI007.PS
             group.Save()
             Assert.Empty(velvatix.Security.PS.DA.GetDA("G02").Og)
         End Sub
+
+        <Fact>
+        Public Sub ARangeHoldingNoGroupIsTransferredOutEmpty()
+            Dim file As String = IO.Path.GetTempFileName()
+            Assert.Equal(0, velvatix.Security.PS.DAInfoList.TransferOut("ZZZZ1", "ZZZZ2", file))
+            IO.File.Delete(file)
+        End Sub
     End Class
 
 End Namespace
