@@ -21,12 +21,14 @@ Public Class ODInfoList
                 oa.Fill(tbl, OD.GetOD(info.Code))
             End If
         Next
-        tbl.Columns.Remove("IsNew")
-        tbl.Columns.Remove("IsValid")
-        tbl.Columns.Remove("IsSavable")
-        tbl.Columns.Remove("IsDeleted")
-        tbl.Columns.Remove("IsDirty")
-        tbl.Columns.Remove("BrokenRulesCollection")
+        If tbl.Columns.Count > 0 Then
+            tbl.Columns.Remove("IsNew")
+            tbl.Columns.Remove("IsValid")
+            tbl.Columns.Remove("IsSavable")
+            tbl.Columns.Remove("IsDeleted")
+            tbl.Columns.Remove("IsDirty")
+            tbl.Columns.Remove("BrokenRulesCollection")
+        End If
         tbl.WriteXml(FileName)
         Return tbl.Rows.Count
     End Function
