@@ -37,12 +37,14 @@ Namespace PS
 
             ' ObjectAdapter also copies the CSLA state properties as columns. They are dropped so
             ' the file holds only role data.
-            dt.Columns.Remove("IsNew")
-            dt.Columns.Remove("IsValid")          'current value
-            dt.Columns.Remove("IsSavable")          'current value
-            dt.Columns.Remove("IsDeleted")
-            dt.Columns.Remove("IsDirty")
-            dt.Columns.Remove("BrokenRulesCollection")
+            If dt.Columns.Count > 0 Then
+                dt.Columns.Remove("IsNew")
+                dt.Columns.Remove("IsValid")          'current value
+                dt.Columns.Remove("IsSavable")          'current value
+                dt.Columns.Remove("IsDeleted")
+                dt.Columns.Remove("IsDirty")
+                dt.Columns.Remove("BrokenRulesCollection")
+            End If
             dt.WriteXml(FileName)
             Return dt.Rows.Count
         End Function
