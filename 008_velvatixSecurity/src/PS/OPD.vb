@@ -78,9 +78,9 @@ Public Class OPD
                 Value = String.Empty
             End If
 
-            ' The comparison is made before upper-casing. Setting "y" over a stored "Y" still
-            ' raises PropertyHasChanged, and the value stays "Y".
-            If Not _permission.Equals(Value) _
+            ' The comparison is made after upper-casing. Setting "y" over a stored "Y" does not
+            ' raise PropertyHasChanged, and the value stays "Y".
+            If Not _permission.Equals(Value.ToUpper) _
                 Then
 
                 _permission = Value.ToUpper
