@@ -100,10 +100,9 @@ Namespace LA
         End Get
         Set(ByVal value As String)
             If value Is Nothing Then value = String.Empty
-            ' The stored value is always upper-cased and trimmed, but the comparison uses the raw
-            ' input. So "d" over "D" counts as a change, stores "D" again and still raises
-            ' PropertyHasChanged.
-            If _dc.Equals(Nz(value, String.Empty)) = False Then
+            ' The stored value is always upper-cased and trimmed, and so is the input it is compared
+            ' with. So "d" over "D" is no change and raises no PropertyHasChanged.
+            If _dc.Equals(value.ToUpper.Trim()) = False Then
                 _dc = value.ToUpper.Trim()
                 PropertyHasChanged("D_C")
             End If
