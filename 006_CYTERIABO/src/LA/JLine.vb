@@ -169,7 +169,7 @@ Namespace LA
                 CanWriteProperty("D_C", True)
                 If value Is Nothing Then value = String.Empty
                 If value = "." Then value = CType(Parent, JLines).PrevLine._dc
-                If Not _dc.Equals(value) Then
+                If Not _dc.Equals(value.ToUpper().Trim()) Then
                     _dc = value.ToUpper().Trim()
                     PropertyHasChanged("D_C")
                 End If
