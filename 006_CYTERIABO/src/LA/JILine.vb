@@ -103,7 +103,7 @@ Namespace LA
       End Get
       Set(ByVal value As String)
         If value Is Nothing Then value = String.Empty
-        If Not _dc.Equals(Nz(value, String.Empty)) Then
+        If Not _dc.Equals(value.ToUpper.Trim) Then
           ' Stored trimmed and upper-cased, so "d " becomes "D".
           _dc = value.ToUpper.Trim
           PropertyHasChanged("D_C")
