@@ -340,7 +340,7 @@ Public Class OP
     End Sub
 
     Private Sub FetchObject(ByVal dr As SafeDataReader)
-        dr.Read()
+        If Not dr.Read() Then Throw New DataException(String.Format(ResStr("NOSUCHITEM"), ResStr("OP"), String.Empty))
         ' Keys are trimmed, so padded column values still match the keys built elsewhere.
         _roleId = dr.GetString("ROLE_ID").Trim()
         _dtb = dr.GetString("DB_ID").Trim()
