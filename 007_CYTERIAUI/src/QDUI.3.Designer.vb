@@ -1,4 +1,0 @@
-Partial Class QDUI
-    Inherits UIGenPart
-
-End Class
