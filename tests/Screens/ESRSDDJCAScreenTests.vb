@@ -15,16 +15,16 @@ Namespace Screens
         Public Sub ARecordIsCreatedRefusedTwiceExaminedAmendedAndDeleted(ByVal code As String, ByVal typed As String, ByVal field As String)
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open(code, Nothing)
-                Dim text As Func(Of String) = Function() CType(UI007.Screens.Member(part, field & "TextBox"), TextBox).Text
+                Dim text As Func(Of String) = Function() CType(CYTERIAUI.Screens.Member(part, field & "TextBox"), TextBox).Text
                 Run(part, "Create", typed)
                 Type(part, field, "Tháng 9")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Run(part, "Create", typed)
                 Assert.Contains(String.Format(SatResourceProxy.ResStr("Create_AlreadyExists"), SatResourceProxy.ResStr(code)), host.Messages)
-                UI007.Screens.Route(part, "Escape")
+                CYTERIAUI.Screens.Route(part, "Escape")
                 Run(part, "Examine", typed)
                 Assert.Equal("Tháng 9", text())
-                UI007.Screens.Route(part, "Amend")
+                CYTERIAUI.Screens.Route(part, "Amend")
                 Type(part, field, "Tháng 10")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Run(part, "Examine", typed)
@@ -44,13 +44,13 @@ Namespace Screens
                 Using host As New ScreenHost
                     Dim part As UIPart = host.Open("JCA", Nothing)
                     Type(part, "AccountHolderKrypton", "T5")
-                    SchoolYearTests.Answering(Sub() UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnOK"), Control)), SchoolYearTests.OK)
+                    SchoolYearTests.Answering(Sub() CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnOK"), Control)), SchoolYearTests.OK)
                     Assert.Contains(SatResourceProxy.ResStr("Correspondent Account Settings are saved"), host.Messages)
                     part = host.Open("JCA", Nothing)
-                    SchoolYearTests.Answering(Sub() UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnRun"), Control)),
+                    SchoolYearTests.Answering(Sub() CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnRun"), Control)),
                                               Sub(range)
-                                                  CType(UI007.Screens.Member(range, "_from"), TextBox).Text = first.ToString
-                                                  CType(UI007.Screens.Member(range, "_to"), TextBox).Text = last.ToString
+                                                  CType(CYTERIAUI.Screens.Member(range, "_from"), TextBox).Text = first.ToString
+                                                  CType(CYTERIAUI.Screens.Member(range, "_to"), TextBox).Text = last.ToString
                                                   range.DialogResult = DialogResult.OK
                                               End Sub, SchoolYearTests.OK)
                     Assert.Empty(host.Errors)

@@ -86,14 +86,14 @@ Namespace Screens
 
         ''' <summary>What the user types into a box of the screen, written to the object as leaving the box writes it.</summary>
         Private Shared Sub Type(ByVal part As UIPart, ByVal box As String, ByVal text As String)
-            Dim tb As TextBox = CType(UI007.Screens.Member(part, box & "TextBox"), TextBox)
+            Dim tb As TextBox = CType(CYTERIAUI.Screens.Member(part, box & "TextBox"), TextBox)
             tb.Text = text
             If tb.DataBindings.Count > 0 AndAlso Not tb.ReadOnly Then tb.DataBindings(0).WriteValue()
         End Sub
 
         ''' <summary>A command of the action bar with the keys typed and confirmed (F7), as an editor takes them.</summary>
         Private Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal typed As String)
-            UI007.Screens.Route(part, cmd)
+            CYTERIAUI.Screens.Route(part, cmd)
             For Each key As String In typed.Split(";"c)
                 Type(part, key.Split("="c)(0), key.Split("="c)(1))
             Next
@@ -134,12 +134,12 @@ Namespace Screens
                 Type(part, field, value)
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Assert.Empty(host.Errors)
-                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+                Assert.Equal(PartStages.Ready, CYTERIAUI.Screens.Stage(part))
             End Using
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open(code, Nothing)
                 Run(part, "Examine", typed)
-                Assert.Equal(value, CType(UI007.Screens.Member(part, field & "TextBox"), TextBox).Text)
+                Assert.Equal(value, CType(CYTERIAUI.Screens.Member(part, field & "TextBox"), TextBox).Text)
             End Using
         End Sub
 
@@ -157,8 +157,8 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("CA", Nothing)
                 Run(part, "Examine", "AccntCode=112")
-                Assert.Equal("Tiền gửi", CType(UI007.Screens.Member(part, "AccntNameTextBox"), TextBox).Text)
-                Assert.Equal("B", CType(UI007.Screens.Member(part, "AccntTypeTextBox"), TextBox).Text)
+                Assert.Equal("Tiền gửi", CType(CYTERIAUI.Screens.Member(part, "AccntNameTextBox"), TextBox).Text)
+                Assert.Equal("B", CType(CYTERIAUI.Screens.Member(part, "AccntTypeTextBox"), TextBox).Text)
             End Using
         End Sub
 
@@ -177,9 +177,9 @@ Namespace Screens
             End If
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("NC", New velvatixCmdArgs("NC", "T0:S02"))
-                Assert.Equal("Cơ sở 2", CType(UI007.Screens.Member(part, "NameTextBox"), TextBox).Text)
+                Assert.Equal("Cơ sở 2", CType(CYTERIAUI.Screens.Member(part, "NameTextBox"), TextBox).Text)
                 part = host.Open("LIL", New velvatixCmdArgs("LIL", "LI1:2"))
-                Assert.Equal("='Thu'", CType(UI007.Screens.Member(part, "DescriptnTextBox"), TextBox).Text)
+                Assert.Equal("='Thu'", CType(CYTERIAUI.Screens.Member(part, "DescriptnTextBox"), TextBox).Text)
                 Assert.Empty(host.Errors)
             End Using
         End Sub
@@ -229,12 +229,12 @@ Namespace Screens
 
         ''' <summary>A line of the journal on the screen: Create, its boxes typed as a user types them, OK.</summary>
         Private Shared Sub EnterLine(ByVal part As UIPart, ByVal account As String, ByVal side As String)
-            UI007.Screens.Route(part, "Create")
+            CYTERIAUI.Screens.Route(part, "Create")
             For Each box As String In {"Treference=PT0009", "Period=" & SmartPeriod.CurrentPeriod().Text, "TransDate=" & New SmartDate(Today).Text,
                                        "Descriptn=Thu học phí", "AccntCode=" & account, "Amount=300000", "DebitCredit=" & side}
                 Type(part, box.Split("="c)(0), box.Split("="c)(1))
             Next
-            UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnOK"), Control))
+            CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnOK"), Control))
         End Sub
 
         ''' <summary>The journal that JE starts for the type typed, entered on JED with two balanced lines.</summary>
@@ -252,10 +252,10 @@ Namespace Screens
         <Fact>
         Public Sub AJournalOfTwoLinesEnteredOnTheScreenIsPostedAndTheQueryListsBoth()
             Using host As New ScreenHost
-                UI007.Screens.Route(EnterJournal(host), "Post")
+                CYTERIAUI.Screens.Route(EnterJournal(host), "Post")
                 Assert.Empty(host.Errors)
                 Dim part As UIPart = host.Open("JQ", New velvatixCmdArgs("JQ", CYTERIA.BO.LA.JInfoTable.HighestJournal.ToString))
-                Dim lines As CYTERIA.BO.LA.LQList = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
+                Dim lines As CYTERIA.BO.LA.LQList = CType(CYTERIAUI.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
                 Assert.Equal({"111", "131"}, lines.Select(Function(l As CYTERIA.BO.LA.LQ) l.AccntCode.Trim).ToArray)
                 Assert.Equal({"D", "C"}, lines.Select(Function(l As CYTERIA.BO.LA.LQ) l.D_C).ToArray)
             End Using
@@ -278,13 +278,13 @@ Namespace Screens
             journal.Export(file)
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("JI", Nothing)
-                UI007.SelectorTests.WhenOpen(Of CYTERIA.UI.AskDataSource)(
+                CYTERIAUI.SelectorTests.WhenOpen(Of CYTERIA.UI.AskDataSource)(
                     Sub(dlg)
                         CType(dlg.Controls.Find("txtImportFile", True).Single(), TextBox).Text = file
                         CType(dlg.Controls.Find("btnReadFile", True).Single(), Button).PerformClick()
-                    End Sub, Sub() UI007.Screens.Route(part, "Import"))
-                Assert.Equal(2, CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.JI).Count)
-                UI007.Screens.Route(part, "Post")
+                    End Sub, Sub() CYTERIAUI.Screens.Route(part, "Import"))
+                Assert.Equal(2, CType(CYTERIAUI.Screens.Member(part, "_List"), CYTERIA.BO.LA.JI).Count)
+                CYTERIAUI.Screens.Route(part, "Post")
                 Assert.Empty(host.Errors)
                 Dim posted As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.GetJ(CYTERIA.BO.LA.JInfoTable.HighestJournal, "A"c)
                 Assert.Equal({"PT0010", "PT0010"}, posted.Lines.Select(Function(l As CYTERIA.BO.LA.JLine) l.Treference.Trim).ToArray)
@@ -358,15 +358,15 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("CJ2LA", Nothing)
                 part.RefreshUIPart()
-                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
-                grid.Row = CType(UI007.Screens.Member(part, "_List"), CJInfoList).Cast(Of CJInfo).ToList.FindIndex(Function(i) i.JrnalNo = receipt.JrnalNo)
-                UI007.SelectorTests.WhenOpen(Of CYTERIA.UI.ListSelector)(Sub(dlg) CType(dlg.Controls.Find("btnOK", True).Single(), Button).PerformClick(),
-                                                                        Sub() UI007.Screens.Route(part, "Post"))
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                grid.Row = CType(CYTERIAUI.Screens.Member(part, "_List"), CJInfoList).Cast(Of CJInfo).ToList.FindIndex(Function(i) i.JrnalNo = receipt.JrnalNo)
+                CYTERIAUI.SelectorTests.WhenOpen(Of CYTERIA.UI.ListSelector)(Sub(dlg) CType(dlg.Controls.Find("btnOK", True).Single(), Button).PerformClick(),
+                                                                        Sub() CYTERIAUI.Screens.Route(part, "Post"))
                 Assert.Empty(host.Errors)
                 Dim posted As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.GetJ(CYTERIA.BO.LA.JInfoTable.HighestJournal, "A"c)
                 Assert.Equal({"111", "131"}, posted.Lines.Select(Function(l As CYTERIA.BO.LA.JLine) l.AccntCode.Trim).ToArray)
                 Assert.Equal(900000D, posted.Lines(0).Debit)
-                Assert.DoesNotContain(CType(UI007.Screens.Member(part, "_List"), CJInfoList).Cast(Of CJInfo), Function(i) i.JrnalNo = receipt.JrnalNo)
+                Assert.DoesNotContain(CType(CYTERIAUI.Screens.Member(part, "_List"), CJInfoList).Cast(Of CJInfo), Function(i) i.JrnalNo = receipt.JrnalNo)
             End Using
         End Sub
 
@@ -394,31 +394,31 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("IC2LA", Nothing)
                 part.RefreshUIPart()
-                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
-                grid.Row = CType(UI007.Screens.Member(part, "_List"), PI.MInfoList).Cast(Of PI.MInfo).ToList.FindIndex(Function(i) CInt(i.BatchNo) = CInt(batch))
-                UI007.SelectorTests.WhenOpen(Of CYTERIA.UI.ListSelector)(Sub(dlg) CType(dlg.Controls.Find("btnOK", True).Single(), Button).PerformClick(),
-                                                                        Sub() UI007.Screens.Route(part, "Post"))
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                grid.Row = CType(CYTERIAUI.Screens.Member(part, "_List"), PI.MInfoList).Cast(Of PI.MInfo).ToList.FindIndex(Function(i) CInt(i.BatchNo) = CInt(batch))
+                CYTERIAUI.SelectorTests.WhenOpen(Of CYTERIA.UI.ListSelector)(Sub(dlg) CType(dlg.Controls.Find("btnOK", True).Single(), Button).PerformClick(),
+                                                                        Sub() CYTERIAUI.Screens.Route(part, "Post"))
                 Assert.Empty(host.Errors)
                 Dim posted As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.GetJ(CYTERIA.BO.LA.JInfoTable.HighestJournal, "A"c)
                 Assert.Equal(50D, posted.Lines.Where(Function(l As CYTERIA.BO.LA.JLine) l.AccntCode.Trim = "111").Sum(Function(l As CYTERIA.BO.LA.JLine) l.Debit))
-                Assert.DoesNotContain(CType(UI007.Screens.Member(part, "_List"), PI.MInfoList).Cast(Of PI.MInfo), Function(i) CInt(i.BatchNo) = CInt(batch))
+                Assert.DoesNotContain(CType(CYTERIAUI.Screens.Member(part, "_List"), PI.MInfoList).Cast(Of PI.MInfo), Function(i) CInt(i.BatchNo) = CInt(batch))
             End Using
         End Sub
 
         <Fact>
         Public Sub AHeldJournalIsListedOpenedAgainWithItsLinesAndPosted()
             Using host As New ScreenHost
-                UI007.Screens.Route(EnterJournal(host), "Hold")
+                CYTERIAUI.Screens.Route(EnterJournal(host), "Hold")
                 Dim list As UIPart = host.Open("JH", Nothing)
                 list.RefreshUIPart()
-                UI007.Screens.Route(list, "Amend")
+                CYTERIAUI.Screens.Route(list, "Amend")
                 Dim part As UIPart = host.Open("JEHOLD", host.Launched.Last())
-                Assert.Equal(2, CType(UI007.Screens.Member(part, "_journal"), CYTERIA.BO.LA.J).Lines.Count)
-                UI007.Screens.Route(part, "Post")
+                Assert.Equal(2, CType(CYTERIAUI.Screens.Member(part, "_journal"), CYTERIA.BO.LA.J).Lines.Count)
+                CYTERIAUI.Screens.Route(part, "Post")
                 Assert.Empty(host.Errors)
                 list = host.Open("JH", Nothing)
                 list.RefreshUIPart()
-                Assert.Empty(CType(UI007.Screens.Member(list, "_List"), CYTERIA.BO.LA.JInfoList))
+                Assert.Empty(CType(CYTERIAUI.Screens.Member(list, "_List"), CYTERIA.BO.LA.JInfoList))
                 Assert.Equal(2, CYTERIA.BO.LA.J.GetJ(CYTERIA.BO.LA.JInfoTable.HighestJournal, "A"c).Lines.Count)
             End Using
         End Sub
@@ -429,14 +429,14 @@ Namespace Screens
             Dim second As Integer = PostJournal("PT", 100D)
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("JQ", New velvatixCmdArgs("JQ", first.ToString))
-                Dim lines As CYTERIA.BO.LA.LQList = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
+                Dim lines As CYTERIA.BO.LA.LQList = CType(CYTERIAUI.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
                 Assert.Equal(2, lines.Count)
                 Assert.True(lines.All(Function(l As CYTERIA.BO.LA.LQ) l.JrnalNo = first))
-                Assert.Equal(2, CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX).GetRows().Length)
+                Assert.Equal(2, CType(CYTERIAUI.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX).GetRows().Length)
                 Assert.Empty(host.Errors)
 
-                UI007.Screens.Route(part, "Next")
-                lines = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
+                CYTERIAUI.Screens.Route(part, "Next")
+                lines = CType(CYTERIAUI.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
                 Assert.True(lines.All(Function(l As CYTERIA.BO.LA.LQ) l.JrnalNo = second))
             End Using
         End Sub
@@ -447,7 +447,7 @@ Namespace Screens
             Dim number As Integer = PostJournal("PC", 40D)
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("PCJQ", New velvatixCmdArgs("PCJQ", number.ToString))
-                Dim lines As CYTERIA.BO.LA.LQList = CType(UI007.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
+                Dim lines As CYTERIA.BO.LA.LQList = CType(CYTERIAUI.Screens.Member(part, "_List"), CYTERIA.BO.LA.LQList)
                 Assert.Equal(2, lines.Count)
                 Assert.True(lines.All(Function(l As CYTERIA.BO.LA.LQ) l.JrnalNo = number AndAlso l.JrnalType = "PC"))
                 Assert.Empty(host.Errors)
@@ -458,10 +458,10 @@ Namespace Screens
         Public Sub TheCashJournalSelectionOpensTheListingOnItsJournals()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("CJLS", Nothing)
-                UI007.Screens.Route(part, "Extract")
+                CYTERIAUI.Screens.Route(part, "Extract")
                 Assert.Empty(host.Errors)
                 Dim listing As UIPart = host.Open("CQ", Assert.Single(host.Launched))
-                Assert.IsType(Of DataTable)(CType(UI007.Screens.Member(listing, "BindingSource1"), BindingSource).DataSource)
+                Assert.IsType(Of DataTable)(CType(CYTERIAUI.Screens.Member(listing, "BindingSource1"), BindingSource).DataSource)
                 Assert.Empty(host.Errors)
             End Using
         End Sub

@@ -46,12 +46,12 @@ Namespace Screens
         End Sub
 
         Friend Shared Function Box(ByVal part As UIPart, ByVal name As String) As TextBox
-            Return CType(UI007.Screens.Member(part, name & "TextBox"), TextBox)
+            Return CType(CYTERIAUI.Screens.Member(part, name & "TextBox"), TextBox)
         End Function
 
         ''' <summary>A command of the action bar, its keys typed, then the data typed, each confirmed with F7.</summary>
         Friend Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal keys As String, Optional ByVal data As String = "")
-            UI007.Screens.Route(part, cmd)
+            CYTERIAUI.Screens.Route(part, cmd)
             Type(part, keys)
             part.KeyDownHandler(part, New KeyEventArgs(Windows.Forms.Keys.F7))
             If data = "" Then Return
@@ -73,7 +73,7 @@ Namespace Screens
                 Dim part As UIPart = host.Open(code, Nothing)
                 Run(part, "Create", keys, data)
                 Assert.Empty(host.Errors)
-                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+                Assert.Equal(PartStages.Ready, CYTERIAUI.Screens.Stage(part))
             End Using
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open(code, Nothing)
@@ -93,7 +93,7 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("IR", Nothing)
                 Run(part, "Create", "ItemCode=VPP02")
-                UI007.Screens.Route(part, "Amend")
+                CYTERIAUI.Screens.Route(part, "Amend")
                 Type(part, "Descriptn=Bút bi xanh")
                 part.KeyDownHandler(part, New KeyEventArgs(Windows.Forms.Keys.F7))
                 Assert.Empty(host.Errors)
@@ -114,9 +114,9 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("IR", Nothing)
                 Run(part, "Examine", "ItemCode=NAV1")
-                UI007.Screens.Route(part, "Next")
+                CYTERIAUI.Screens.Route(part, "Next")
                 Assert.Equal("NAV2", Box(part, "ItemCode").Text.Trim)
-                UI007.Screens.Route(part, "Previous")
+                CYTERIAUI.Screens.Route(part, "Previous")
                 Assert.Equal("NAV1", Box(part, "ItemCode").Text.Trim)
                 Assert.DoesNotContain(SatResourceProxy.ResStr("End of the list, no more record"), host.Messages)
                 Assert.DoesNotContain(SatResourceProxy.ResStr("Begin of the list, no more record"), host.Messages)
@@ -171,7 +171,7 @@ Namespace Screens
                 Dim part As UIPart = host.Open("ST", Nothing)
                 Run(part, "Examine", "Stcode=HS0002")
                 For Each cmd As String In {"Movement", "Transaction", "CashReceipt", "Services"}
-                    UI007.Screens.Route(part, cmd)
+                    CYTERIAUI.Screens.Route(part, cmd)
                 Next
                 Assert.Equal({"STMQUI:HS0002", "STLQUI:HS0002", "STCQUI:HS0002", "STSSUI:HS0002"},
                              host.Launched.Select(Function(a) a.ShortCut & ":" & a.ID).ToArray)
@@ -184,8 +184,8 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("OP", Nothing)
                 Run(part, "Create", "RoleId=TV;Dtb=OTH", "DefaultPermission=Y")
-                UI007.Screens.Route(part, "Amend")
-                Dim grid As DataGridView = CType(UI007.Screens.Member(part, "OPDGridView"), DataGridView)
+                CYTERIAUI.Screens.Route(part, "Amend")
+                Dim grid As DataGridView = CType(CYTERIAUI.Screens.Member(part, "OPDGridView"), DataGridView)
                 Assert.True(grid.Rows.Count > 0)
                 grid.CurrentCell = grid.Rows(0).Cells("PermissionColumn")
                 Assert.True(grid.BeginEdit(True))
@@ -214,9 +214,9 @@ Namespace Screens
             End If
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("IR", New velvatixCmdArgs("IR", "ASM1"))
-                Dim tree As TreeView = CType(UI007.Screens.Member(part, "TreeView1"), TreeView)
+                Dim tree As TreeView = CType(CYTERIAUI.Screens.Member(part, "TreeView1"), TreeView)
                 Assert.Equal("PRT1", Assert.Single(Assert.Single(tree.Nodes.Cast(Of TreeNode)).Nodes.Cast(Of TreeNode)).Name)
-                UI007.Screens.Route(part, "IQ")
+                CYTERIAUI.Screens.Route(part, "IQ")
                 Assert.Equal("ASM1", Assert.Single(host.Launched).ID)
                 Assert.Empty(host.Errors)
             End Using
@@ -241,12 +241,12 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("ME", Nothing)
                 Type(part, "MvmntType=NK;Period=" & Period & ";AnalM1=K1")
-                UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnStartMovement"), Control))
+                CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnStartMovement"), Control))
                 Dim started As PI.M = CType(Assert.Single(host.Launched).BO, PI.M)
                 Assert.Equal("MED", host.Launched(0).ShortCut)
                 Assert.Equal({"NK", Period, "K1"}, {started.MvmntType, started.Period, started.AnalM1})
                 Dim editor As UIPart = host.Open("MED", host.Launched(0))
-                Assert.Same(started, UI007.Screens.Member(editor, "_m"))
+                Assert.Same(started, CYTERIAUI.Screens.Member(editor, "_m"))
                 Assert.Empty(host.Errors)
             End Using
         End Sub

@@ -43,7 +43,7 @@ Namespace Screens
 
         ''' <summary>What the user types into a box of the screen, written to the object as leaving the box writes it.</summary>
         Private Shared Sub Enter(ByVal part As UIPart, ByVal box As String, ByVal text As String)
-            Dim c As Control = CType(UI007.Screens.Member(part, box), Control)
+            Dim c As Control = CType(CYTERIAUI.Screens.Member(part, box), Control)
             c.Text = text
             If c.DataBindings.Count > 0 Then c.DataBindings(0).WriteValue()
         End Sub
@@ -57,13 +57,13 @@ Namespace Screens
             If QDA.Exists("FEE") Then QDA.DeleteQDA("FEE")
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("QDADD", Nothing)
-                UI007.Screens.Route(part, "Create")
+                CYTERIAUI.Screens.Route(part, "Create")
                 Enter(part, "SchemaIdKryptonTextBox", "FEE")
                 Confirm(part)
                 Enter(part, "DescriptnKryptonTextBox", "Học phí theo lớp")
                 Enter(part, "FieldTextKryptonRichTextBox", "<Schema table=""T_FEE""><row table=""FEE"" node=""CLASS"" name=""Class"" type="""" /><row table=""FEE"" node=""AMOUNT"" name=""Amount"" type=""N"" /></Schema>")
                 ' The source text sits on the second page of the screen, which the user turns to.
-                CType(UI007.Screens.Member(part, "nav"), ComponentFactory.Krypton.Navigator.KryptonNavigator).SelectedPage = CType(UI007.Screens.Member(part, "navSource"), ComponentFactory.Krypton.Navigator.KryptonPage)
+                CType(CYTERIAUI.Screens.Member(part, "nav"), ComponentFactory.Krypton.Navigator.KryptonNavigator).SelectedPage = CType(CYTERIAUI.Screens.Member(part, "navSource"), ComponentFactory.Krypton.Navigator.KryptonPage)
                 Application.DoEvents()
                 Enter(part, "FromTextKryptonRichTextBox", "<Source><row fromcode=""FEE"" lookup=""[T_FEE]"" /></Source>")
                 Confirm(part)
@@ -78,10 +78,10 @@ Namespace Screens
             DescribeFees()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("QDADD", Nothing)
-                UI007.Screens.Route(part, "Examine")
+                CYTERIAUI.Screens.Route(part, "Examine")
                 Enter(part, "SchemaIdKryptonTextBox", "FEE")
                 Confirm(part)
-                Assert.Equal("Học phí theo lớp", CType(UI007.Screens.Member(part, "DescriptnKryptonTextBox"), Control).Text)
+                Assert.Equal("Học phí theo lớp", CType(CYTERIAUI.Screens.Member(part, "DescriptnKryptonTextBox"), Control).Text)
                 Assert.Empty(host.Errors)
             End Using
             Assert.Contains("lookup=""[T_FEE]""", QDA.GetQDA("FEE").FromText)
@@ -96,15 +96,15 @@ Namespace Screens
             QDInfoList.InvalidateCache()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("QD", Nothing)
-                UI007.Screens.Route(part, "Create")
+                CYTERIAUI.Screens.Route(part, "Create")
                 Enter(part, "QdIdTextBox", "QFEE")
                 Confirm(part)
                 Enter(part, "DescriptnTextBox", "Fees by class")
                 Enter(part, "AnalQ0TextBox", "FEE")
                 part.GetType().GetMethod("Loadtree", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(part, Nothing)
-                Dim tree As TreeView = CType(UI007.Screens.Member(part, "TreeView1"), TreeView)
+                Dim tree As TreeView = CType(CYTERIAUI.Screens.Member(part, "TreeView1"), TreeView)
                 Dim fields As Dictionary(Of String, SQLBuilder.Field) = tree.Nodes.Cast(Of TreeNode).ToDictionary(Function(n) n.Text, Function(n) CType(n.Tag, SQLBuilder.Field))
-                Dim q As QD = CType(UI007.Screens.Member(part, "_obj"), QD)
+                Dim q As QD = CType(CYTERIAUI.Screens.Member(part, "_obj"), QD)
                 q.AddSelectedField(fields("Class"))
                 q.AddSelectedAgregatedField("SUM", fields("Amount").Code)
                 Dim filter As SQLBuilder.Field = fields("Class").CloneFilter
@@ -113,13 +113,13 @@ Namespace Screens
                 q.Filters.AddField(filter)
                 Confirm(part)
                 Assert.Empty(host.Errors)
-                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+                Assert.Equal(PartStages.Ready, CYTERIAUI.Screens.Stage(part))
             End Using
         End Sub
 
         ''' <summary>The classes and sums an extract of QFEE shows.</summary>
         Private Shared Function Sums(ByVal extract As UIPart) As Dictionary(Of String, Decimal)
-            Dim dt As DataTable = CType(CType(UI007.Screens.Member(extract, "BindingSource1"), BindingSource).DataSource, DataTable)
+            Dim dt As DataTable = CType(CType(CYTERIAUI.Screens.Member(extract, "BindingSource1"), BindingSource).DataSource, DataTable)
             Return dt.Rows.Cast(Of DataRow).ToDictionary(Function(r) CStr(r(0)).Trim, Function(r) CDec(r(1)))
         End Function
 
@@ -131,18 +131,18 @@ Namespace Screens
             Dim extractArgs, previewArgs As velvatixCmdArgs
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("QD", Nothing)
-                UI007.Screens.Route(part, "Examine")
+                CYTERIAUI.Screens.Route(part, "Examine")
                 Enter(part, "QdIdTextBox", "QFEE")
                 Confirm(part)
-                Assert.Equal(2, CType(UI007.Screens.Member(part, "OutputGrid"), DataGridView).Rows.Count)
-                Assert.Equal(1, CType(UI007.Screens.Member(part, "FiltersGrid"), DataGridView).Rows.Count)
-                UI007.Screens.Route(part, "Extract")
+                Assert.Equal(2, CType(CYTERIAUI.Screens.Member(part, "OutputGrid"), DataGridView).Rows.Count)
+                Assert.Equal(1, CType(CYTERIAUI.Screens.Member(part, "FiltersGrid"), DataGridView).Rows.Count)
+                CYTERIAUI.Screens.Route(part, "Extract")
                 extractArgs = Assert.Single(host.Launched)
 
                 ' Excel: the query's template report, written as xlsx (opening it needs a desktop).
                 Dim report As String = FlexelReporter.GetReportFileName("QFEE")
                 File.Delete(report)
-                UI007.Screens.Route(part, "Excel")
+                CYTERIAUI.Screens.Route(part, "Excel")
                 Dim wb As IWorkbook
                 Using fs As FileStream = File.OpenRead(report)
                     wb = WorkbookFactory.Create(fs)
@@ -155,12 +155,12 @@ Namespace Screens
 
                 ' Report: the same report in the print preview.
                 host.Launched.Clear()
-                UI007.Screens.Route(part, "Report")
+                CYTERIAUI.Screens.Route(part, "Report")
                 previewArgs = Assert.Single(host.Launched)
                 Assert.Equal("DGUI", previewArgs.ShortCut)
             End Using
             Using host As New ScreenHost
-                Dim xls = CType(UI007.Screens.Member(host.Open("DGUI", previewArgs), "_xls"), FlexCel.XlsAdapter.XlsFile)
+                Dim xls = CType(CYTERIAUI.Screens.Member(host.Open("DGUI", previewArgs), "_xls"), FlexCel.XlsAdapter.XlsFile)
                 xls.ActiveSheetByName = "QFEE"
                 Assert.Equal("B2", CStr(xls.GetCellValue(5, 1)).Trim)
                 Assert.Empty(host.Errors)
@@ -171,7 +171,7 @@ Namespace Screens
                 ' The extract as the grid's own export writes it.
                 Dim page As String = Path.GetTempFileName()
                 Try
-                    Dim grid = CType(UI007.Screens.Member(extract, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                    Dim grid = CType(CYTERIAUI.Screens.Member(extract, "GridEX1"), Janus.Windows.GridEX.GridEX)
                     Call New CYTERIA.UI.GridEXExporter(grid, QD.GetQD("QFEE")).ExportToHTML(page, False)
                     Dim html As String = File.ReadAllText(page)
                     Assert.Contains("Fees by class", html)
@@ -192,19 +192,19 @@ Namespace Screens
             Using host As New ScreenHost
                 Dim list As UIPart = host.Open("QDR", Nothing)
                 list.RefreshUIPart()
-                Dim grid = CType(UI007.Screens.Member(list, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                Dim grid = CType(CYTERIAUI.Screens.Member(list, "GridEX1"), Janus.Windows.GridEX.GridEX)
                 grid.Row = grid.GetRows().ToList().FindIndex(Function(r) CType(r.DataRow, QDinfo).QdId.Trim = "QFEE")
-                UI007.Screens.Route(list, "Extract")
+                CYTERIAUI.Screens.Route(list, "Extract")
                 run = Assert.Single(host.Launched)
                 Assert.Equal("QDSUI", run.ShortCut)
             End Using
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("QDSUI", run)
                 ' A filter edited after a Reset is undone by the next Reset.
-                UI007.Screens.Route(part, "Reset")
-                CType(UI007.Screens.Member(part, "_QD"), QD).Filters(0).FilterFrom = "B2"
-                UI007.Screens.Route(part, "Reset")
-                UI007.Screens.Route(part, "Extract")
+                CYTERIAUI.Screens.Route(part, "Reset")
+                CType(CYTERIAUI.Screens.Member(part, "_QD"), QD).Filters(0).FilterFrom = "B2"
+                CYTERIAUI.Screens.Route(part, "Reset")
+                CYTERIAUI.Screens.Route(part, "Extract")
                 extractArgs = Assert.Single(host.Launched)
             End Using
             Using host As New ScreenHost

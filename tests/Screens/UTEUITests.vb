@@ -45,7 +45,7 @@ Namespace Screens
 
         ''' <summary>A command of the action bar with the table and key typed and confirmed (F7).</summary>
         Private Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal table As String, ByVal code As String)
-            UI007.Screens.Route(part, cmd)
+            CYTERIAUI.Screens.Route(part, cmd)
             Type(part, "UtdCode", table)
             Type(part, "CODE", code)
             part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
@@ -61,7 +61,7 @@ Namespace Screens
                 Type(part, "PRICE", "1500")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Assert.Empty(host.Errors)
-                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+                Assert.Equal(PartStages.Ready, CYTERIAUI.Screens.Stage(part))
             End Using
             Assert.Equal("Học phí".PadRight(20) & "1500", TM.UTE.GetUTE("RATES", "A1").Data)
             Using host As New ScreenHost
@@ -86,7 +86,7 @@ Namespace Screens
             If TM.UTD.KeyDuplicated("FEES") Then TM.UTD.DeleteUTD("FEES")
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("UTD", Nothing)
-                UI007.Screens.Route(part, "Create")
+                CYTERIAUI.Screens.Route(part, "Create")
                 Enter(part, "UtdCodeKryptonTextBox", "FEES")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Enter(part, "DescriptnKryptonTextBox", "Biểu phí")
@@ -96,11 +96,11 @@ Namespace Screens
                 allowInsert.DataBindings(0).WriteValue()
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Assert.Empty(host.Errors)
-                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+                Assert.Equal(PartStages.Ready, CYTERIAUI.Screens.Stage(part))
             End Using
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("UTD", Nothing)
-                UI007.Screens.Route(part, "Examine")
+                CYTERIAUI.Screens.Route(part, "Examine")
                 Enter(part, "UtdCodeKryptonTextBox", "FEES")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Assert.Equal(schema, part.Controls.Find("UtdSchemaKryptonTextBox", True).Single().Text)
@@ -117,7 +117,7 @@ Namespace Screens
                 Dim part As UIPart = host.Open("UTE", Nothing)
                 Run(part, "Create", "FIXED", "B1")
                 Assert.Contains(String.Format(SatResourceProxy.ResStr("CMDISNOTAVAILABLE"), "Create"), host.Messages)
-                Assert.NotEqual(PartStages.Amend, UI007.Screens.Stage(part))
+                Assert.NotEqual(PartStages.Amend, CYTERIAUI.Screens.Stage(part))
             End Using
             Assert.False(TM.UTE.KeyDuplicated("FIXED", "B1"))
         End Sub

@@ -71,13 +71,13 @@ Namespace Jobs.Cash
         ''' <summary>CE: the journal type typed and the student chosen, the start button sends the new receipt to CED.</summary>
         Private Shared Function Start(ByVal host As ScreenHost) As velvatixCmdArgs
             Dim part As UIPart = host.Open("CE", Nothing)
-            Dim type As TextBox = CType(UI007.Screens.Member(part, "JrnalTypeTextBox"), TextBox)
+            Dim type As TextBox = CType(CYTERIAUI.Screens.Member(part, "JrnalTypeTextBox"), TextBox)
             type.Text = "PT"
             type.DataBindings(0).WriteValue()
             part.GetType().GetMethod("JrnalTypeTextBox_Validated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(part, New Object() {Nothing, Nothing})
-            Dim students As BindingSource = CType(UI007.Screens.Member(part, "STInfoListBindingSource"), BindingSource)
+            Dim students As BindingSource = CType(CYTERIAUI.Screens.Member(part, "STInfoListBindingSource"), BindingSource)
             students.Position = students.List.Cast(Of STInfo).ToList.FindIndex(Function(s) s.Stcode = Student)
-            UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnStartJournal"), Control))
+            CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnStartJournal"), Control))
             Assert.Empty(host.Errors)
             Return host.Launched.Last
         End Function
@@ -85,8 +85,8 @@ Namespace Jobs.Cash
         ''' <summary>CED: one line of the fee typed into the grid's new row, then the command of the action bar.</summary>
         Private Shared Function Enter(ByVal host As ScreenHost, ByVal args As velvatixCmdArgs, ByVal quantity As Decimal, ByVal cmd As String) As CJH
             Dim part As UIPart = host.Open("CED", args)
-            UI007.Screens.Route(part, "Amend")
-            Dim grid As DataGridView = CType(UI007.Screens.Member(part, "GridEX1"), DataGridView)
+            CYTERIAUI.Screens.Route(part, "Amend")
+            Dim grid As DataGridView = CType(CYTERIAUI.Screens.Member(part, "GridEX1"), DataGridView)
             For Each cell As String In {"ItemCode=HP01", "Quantity=" & quantity}
                 grid.CurrentCell = grid.Rows(0).Cells(cell.Split("="c)(0))
                 Assert.True(grid.BeginEdit(True))
@@ -94,15 +94,15 @@ Namespace Jobs.Cash
                 Assert.True(grid.EndEdit())
                 Application.DoEvents()
             Next
-            UI007.Screens.Route(part, cmd)
+            CYTERIAUI.Screens.Route(part, cmd)
             Assert.Empty(host.Errors)
-            Return CType(UI007.Screens.Member(part, "_CJ"), CJH)
+            Return CType(CYTERIAUI.Screens.Member(part, "_CJ"), CJH)
         End Function
 
         ''' <summary>Boxes typed as "Name=value;Name=value", each written to the object as leaving the box writes it.</summary>
         Private Shared Sub TypeIn(ByVal part As UIPart, ByVal typed As String)
             For Each pair As String In typed.Split(";"c)
-                Dim tb As TextBox = CType(UI007.Screens.Member(part, pair.Split("="c)(0) & "TextBox"), TextBox)
+                Dim tb As TextBox = CType(CYTERIAUI.Screens.Member(part, pair.Split("="c)(0) & "TextBox"), TextBox)
                 tb.Text = pair.Split("="c)(1)
                 If tb.DataBindings.Count > 0 AndAlso Not tb.ReadOnly Then tb.DataBindings(0).WriteValue()
             Next
@@ -134,22 +134,22 @@ Namespace Jobs.Cash
 
                 host.Launched.Clear()
                 Dim selection As UIPart = host.Open("CJLS", Nothing)
-                UI007.Screens.Route(selection, "Extract")
+                CYTERIAUI.Screens.Route(selection, "Extract")
                 Dim listing As UIPart = host.Open("CQ", Assert.Single(host.Launched))
-                Dim rows As DataTable = CType(CType(UI007.Screens.Member(listing, "BindingSource1"), BindingSource).DataSource, DataTable)
+                Dim rows As DataTable = CType(CType(CYTERIAUI.Screens.Member(listing, "BindingSource1"), BindingSource).DataSource, DataTable)
                 Assert.Contains(rows.Rows.Cast(Of DataRow), Function(r) r("STCODE").ToString.Trim = Student)
                 Assert.Empty(host.Errors)
 
                 host.Launched.Clear()
                 Dim preview As UIPart = host.Open("DGUI", New velvatixCmdArgs("DGUI", CObj(New CYTERIA.UI.RD_ParamsBag With {.RdCode = "PHIEUTHU", .Data = posted})))
-                Assert.NotNull(UI007.Screens.Member(preview, "_xls"))
+                Assert.NotNull(CYTERIAUI.Screens.Member(preview, "_xls"))
                 Assert.Empty(host.Errors)
 
                 Dim reversal As UIPart = host.Open("CER", Nothing)
                 For Each box As String In {"txtJrnalType=PT", "txtJrnalNo=" & number, "SchoolIdTextBox=00", "txtTreference=" & posted.Treference}
-                    CType(UI007.Screens.Member(reversal, box.Split("="c)(0)), TextBox).Text = box.Split("="c)(1)
+                    CType(CYTERIAUI.Screens.Member(reversal, box.Split("="c)(0)), TextBox).Text = box.Split("="c)(1)
                 Next
-                Confirming(Sub() UI007.Screens.Click(CType(UI007.Screens.Member(reversal, "btnStartJournal"), Control)))
+                Confirming(Sub() CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(reversal, "btnStartJournal"), Control)))
                 Assert.Empty(host.Errors)
                 Assert.Equal("Reversed", CJH.GetCJH(number, "00").Status)
                 Assert.True(CJH.ExistsReference(posted.Treference))
@@ -162,12 +162,12 @@ Namespace Jobs.Cash
                 Enter(host, Start(host), 1D, "Hold")
                 host.Launched.Clear()
                 Dim held As UIPart = host.Open("CH", Nothing)
-                Dim list As CJInfoList = CType(UI007.Screens.Member(held, "_List"), CJInfoList)
+                Dim list As CJInfoList = CType(CYTERIAUI.Screens.Member(held, "_List"), CJInfoList)
                 Assert.Contains(list.Cast(Of CJInfo), Function(j) j.Stcode = Student AndAlso j.Total = 450000D)
-                UI007.Screens.Route(held, "Amend")
+                CYTERIAUI.Screens.Route(held, "Amend")
                 Dim args As velvatixCmdArgs = Assert.Single(host.Launched)
                 Dim editor As UIPart = host.Open("CED", args)
-                UI007.Screens.Route(editor, "Post")
+                CYTERIAUI.Screens.Route(editor, "Post")
                 Assert.Empty(host.Errors)
                 Assert.DoesNotContain(CJInfoList.GetHoldCJInfoList().Cast(Of CJInfo), Function(j) j.JrnalNo = CType(args.BO, CJH).JrnalNo)
             End Using
@@ -196,7 +196,7 @@ Namespace Jobs.Cash
                 Enter(host, Start(host), 1D, "Post")
                 Dim number As Integer = CInt(Text.RegularExpressions.Regex.Match(Assert.Single(host.Messages), "[0-9]+").Value)
                 Dim preview As UIPart = host.Open("DGUI", New velvatixCmdArgs("DGUI", CObj(New CYTERIA.UI.RD_ParamsBag With {.RdCode = "PHIEUTHU", .Data = CJH.GetCJH(number, "00")})))
-                UI007.Screens.Route(preview, "Complete")
+                CYTERIAUI.Screens.Route(preview, "Complete")
                 Assert.Equal(Today, CJH.GetCJH(number, "00").PrintedTime.Date)
             End Using
         End Sub
@@ -234,7 +234,7 @@ Namespace Jobs.Cash
                 Finally
                     RemoveHandler Application.ThreadException, failed
                 End Try
-                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
                 Assert.True(grid.GetDataRows.Length >= 2)
                 Assert.Same(grid.GetRow(0).DataRow, grid.GetRow().DataRow)
                 Assert.Empty(host.Errors)
@@ -285,16 +285,16 @@ Namespace Jobs.Cash
             Next
             Dim chargeNo As Integer = charge.Post()
             Using host As New ScreenHost
-                UI007.Screens.Route(host.Open("SRQS", Nothing), "Extract")
+                CYTERIAUI.Screens.Route(host.Open("SRQS", Nothing), "Extract")
                 Dim debts As UIPart = host.Open("SRQ", Assert.Single(host.Launched))
-                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(debts, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(debts, "GridEX1"), Janus.Windows.GridEX.GridEX)
                 Dim debt As Janus.Windows.GridEX.GridEXRow = grid.GetRows().Single(Function(r) CType(r.DataRow, CYTERIA.BO.LA.LQ).JrnalNo = chargeNo)
                 debt.CheckState = Janus.Windows.GridEX.RowCheckState.Checked
                 host.Launched.Clear()
-                UI007.Screens.Route(debts, "CashJournal")
+                CYTERIAUI.Screens.Route(debts, "CashJournal")
                 Dim receipt As velvatixCmdArgs = Assert.Single(host.Launched)
                 Assert.Equal("CJD", receipt.ShortCut)
-                UI007.Screens.Route(host.Open("CJD", receipt), "Post")
+                CYTERIAUI.Screens.Route(host.Open("CJD", receipt), "Post")
                 Assert.Empty(host.Errors)
                 Dim posted As CJH = CJH.GetCJH(CInt(Text.RegularExpressions.Regex.Match(host.Messages.Last, "[0-9]+").Value), "00")
                 Assert.Equal({"CR", Student}, {posted.JrnalType, posted.Stcode})
@@ -315,10 +315,10 @@ Namespace Jobs.Cash
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("SRAPPR", Nothing)
                 part.RefreshUIPart()
-                Assert.Contains(CType(UI007.Screens.Member(part, "_List"), MSGInfoList).Cast(Of MSGInfo), Function(m) m.MsgId.ToString = message.MsgId)
-                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                Assert.Contains(CType(CYTERIAUI.Screens.Member(part, "_List"), MSGInfoList).Cast(Of MSGInfo), Function(m) m.MsgId.ToString = message.MsgId)
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
                 grid.Row = Array.FindIndex(grid.GetRows(), Function(r) CType(r.DataRow, MSGInfo).MsgId.ToString = message.MsgId)
-                Confirming(Sub() UI007.Screens.Route(part, "StudentCancel"))
+                Confirming(Sub() CYTERIAUI.Screens.Route(part, "StudentCancel"))
                 Assert.Empty(host.Errors)
             End Using
             Assert.Equal(MSGStatus.RejectionConfirmed, CType(MSG.GetMSG(New Guid(message.MsgId)).Status, MSGStatus))
@@ -338,11 +338,11 @@ Namespace Jobs.Cash
                 Using host As New ScreenHost
                     Dim part As UIPart = host.Open("SRAPPR", Nothing)
                     part.RefreshUIPart()
-                    Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                    Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(part, "GridEX1"), Janus.Windows.GridEX.GridEX)
                     grid.Row = Array.FindIndex(grid.GetRows(), Function(r) CType(r.DataRow, MSGInfo).MsgId.ToString = message.MsgId)
-                    UI007.Screens.Route(part, "Approval")
+                    CYTERIAUI.Screens.Route(part, "Approval")
                     Assert.Empty(host.Errors)
-                    Assert.DoesNotContain(CType(UI007.Screens.Member(part, "_List"), MSGInfoList).Cast(Of MSGInfo), Function(m) m.MsgId.ToString = message.MsgId)
+                    Assert.DoesNotContain(CType(CYTERIAUI.Screens.Member(part, "_List"), MSGInfoList).Cast(Of MSGInfo), Function(m) m.MsgId.ToString = message.MsgId)
                 End Using
             Finally
                 CType(Csla.ApplicationContext.GlobalContext("SCHOOL"), GP).MySchoolID = "00"
@@ -356,21 +356,21 @@ Namespace Jobs.Cash
         Public Sub APaymentSlipIsSavedFoundAgainAndPrinted()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("PDX", Nothing)
-                UI007.Screens.Route(part, "Create")
+                CYTERIAUI.Screens.Route(part, "Create")
                 TypeIn(part, "PdxNo=PD001;Schoolid=00")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 TypeIn(part, "Stcode=" & Student & ";Amount=300000;Descriptn=Đề xuất miễn giảm;PdxType=MG;ServiceType=HP")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
-                Assert.Equal(PartStages.Ready, UI007.Screens.Stage(part))
+                Assert.Equal(PartStages.Ready, CYTERIAUI.Screens.Stage(part))
             End Using
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("PDX", Nothing)
-                UI007.Screens.Route(part, "Examine")
+                CYTERIAUI.Screens.Route(part, "Examine")
                 TypeIn(part, "PdxNo=PD001;Schoolid=00")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
-                Assert.Equal("Đề xuất miễn giảm", CType(UI007.Screens.Member(part, "DescriptnTextBox"), TextBox).Text)
-                UI007.Screens.Route(part, "Print")
-                Assert.NotNull(UI007.Screens.Member(host.Open("DGUI", Assert.Single(host.Launched)), "_xls"))
+                Assert.Equal("Đề xuất miễn giảm", CType(CYTERIAUI.Screens.Member(part, "DescriptnTextBox"), TextBox).Text)
+                CYTERIAUI.Screens.Route(part, "Print")
+                Assert.NotNull(CYTERIAUI.Screens.Member(host.Open("DGUI", Assert.Single(host.Launched)), "_xls"))
                 Assert.Empty(host.Errors)
             End Using
         End Sub
@@ -381,7 +381,7 @@ Namespace Jobs.Cash
             CYTERIA.UI.cmsGridEx.ResetLayout(CJInfoList.GetHoldCJInfoList().IsolatedFileName)
             Using host As New ScreenHost
                 Dim held As UIPart = host.Open("CH", Nothing)
-                Assert.Contains("ChangeStudent", CType(UI007.Screens.Member(held, "ActionBar1"), ActionBar).Cmds)
+                Assert.Contains("ChangeStudent", CType(CYTERIAUI.Screens.Member(held, "ActionBar1"), ActionBar).Cmds)
             End Using
         End Sub
     End Class

@@ -80,12 +80,12 @@ Namespace Jobs.PI
         End Sub
 
         Private Shared Function Box(ByVal part As UIPart, ByVal name As String) As TextBox
-            Return CType(UI007.Screens.Member(part, name & "TextBox"), TextBox)
+            Return CType(CYTERIAUI.Screens.Member(part, name & "TextBox"), TextBox)
         End Function
 
         ''' <summary>A command of the action bar, then the keys and the data typed, each confirmed with F7.</summary>
         Private Shared Sub Run(ByVal part As UIPart, ByVal cmd As String, ByVal keys As String, ByVal data As String)
-            UI007.Screens.Route(part, cmd)
+            CYTERIAUI.Screens.Route(part, cmd)
             For Each typed As String In {keys, data}.Where(Function(t) t <> "")
                 Type(part, typed)
                 part.KeyDownHandler(part, New KeyEventArgs(Windows.Forms.Keys.F7))
@@ -115,22 +115,22 @@ Namespace Jobs.PI
             Using host As New Screens.ScreenHost
                 Dim memd As UIPart = host.Open("ME", Nothing)
                 Type(memd, "MvmntType=NJ;Period=" & Period)
-                UI007.Screens.Click(CType(UI007.Screens.Member(memd, "btnStartMovement"), Control))
+                CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(memd, "btnStartMovement"), Control))
                 Dim med As UIPart = host.Open("MED", host.Launched(0))
                 For Each line As String In {"ItemCode=JT1;Quantity=10;Cost1=5", "ItemCode=JT2;Quantity=4;Cost1=2"}
-                    UI007.Screens.Route(med, "Create")
+                    CYTERIAUI.Screens.Route(med, "Create")
                     Type(med, "MvmntRef=PJ1;MvmntDate=20240115;Location=KJ1;" & line)
                     ' Tab leaves the cost through the line's value box, which writes back what it shows.
                     Box(med, "Value1").DataBindings(0).WriteValue()
                     med.KeyDownHandler(med, New KeyEventArgs(Keys.F7))
                 Next
-                UI007.Screens.Route(med, "Post")
+                CYTERIAUI.Screens.Route(med, "Post")
                 Assert.Empty(host.Errors)
             End Using
             Using host As New Screens.ScreenHost
-                Dim byReference As IAList = CType(UI007.Screens.Member(host.Open("MQ", New velvatixCmdArgs("MQ", "PJ1")), "_List"), IAList)
+                Dim byReference As IAList = CType(CYTERIAUI.Screens.Member(host.Open("MQ", New velvatixCmdArgs("MQ", "PJ1")), "_List"), IAList)
                 Assert.Equal({"JT1 10 50", "JT2 4 8"}, byReference.Select(Function(l) String.Format("{0} {1:0} {2:0}", l.ItemCode.Trim, l.Received, l.LatValue)).ToArray)
-                Dim byItem As IAList = CType(UI007.Screens.Member(host.Open("IQ", New velvatixCmdArgs("IQ", "JT2")), "_List"), IAList)
+                Dim byItem As IAList = CType(CYTERIAUI.Screens.Member(host.Open("IQ", New velvatixCmdArgs("IQ", "JT2")), "_List"), IAList)
                 Assert.Contains("PJ1", byItem.Select(Function(l) l.MvmntRef.Trim))
                 Assert.Empty(host.Errors)
             End Using
@@ -148,17 +148,17 @@ Namespace Jobs.PI
                 m.Location = "KJ1"
                 m.AddSelectedItems({"JT1", "JT2"})
                 megr.GetType().GetField("_m", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(megr, m)
-                UI007.Screens.Route(megr, "Hold")
+                CYTERIAUI.Screens.Route(megr, "Hold")
                 Assert.Empty(host.Errors)
             End Using
             Using host As New Screens.ScreenHost
                 Dim mh As UIPart = host.Open("MH", Nothing)
-                Dim grid As Janus.Windows.GridEX.GridEX = CType(UI007.Screens.Member(mh, "GridEX1"), Janus.Windows.GridEX.GridEX)
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(mh, "GridEX1"), Janus.Windows.GridEX.GridEX)
                 Dim held As List(Of Janus.Windows.GridEX.GridEXRow) = grid.GetRows().Where(Function(r) TypeOf r.DataRow Is MInfo AndAlso CType(r.DataRow, MInfo).MvmntRef.Trim = "PJ2").ToList
                 grid.Row = Assert.Single(held).RowIndex
-                UI007.Screens.Route(mh, "Amend")
+                CYTERIAUI.Screens.Route(mh, "Amend")
                 Dim editor As UIPart = host.Open("MED", Assert.Single(host.Launched))
-                Assert.Equal(2, CType(UI007.Screens.Member(editor, "_m"), M).Mlines.Count)
+                Assert.Equal(2, CType(CYTERIAUI.Screens.Member(editor, "_m"), M).Mlines.Count)
                 Assert.Empty(host.Errors)
             End Using
         End Sub
@@ -174,10 +174,10 @@ Namespace Jobs.PI
             m.Mlines(0).Quantity = "3"
             m.Post()
             Using host As New Screens.ScreenHost
-                UI007.Screens.Route(host.Open("NQ", Nothing), "Extract")
+                CYTERIAUI.Screens.Route(host.Open("NQ", Nothing), "Extract")
                 Dim inquiry As UIPart = host.Open("NQUI", Assert.Single(host.Launched))
                 inquiry.RefreshUIPart()
-                Assert.Contains("PJ3", CType(UI007.Screens.Member(inquiry, "_List"), IAList).Select(Function(l) l.MvmntRef.Trim))
+                Assert.Contains("PJ3", CType(CYTERIAUI.Screens.Member(inquiry, "_List"), IAList).Select(Function(l) l.MvmntRef.Trim))
                 Assert.Empty(host.Errors)
             End Using
         End Sub

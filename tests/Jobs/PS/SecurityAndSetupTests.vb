@@ -35,12 +35,12 @@ Namespace Jobs.PS
         End Sub
 
         Private Shared Sub Click(ByVal part As UIPart, ByVal button As String)
-            UI007.Screens.Click(CType(UI007.Screens.Member(part, button), Control))
+            CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, button), Control))
         End Sub
 
         Private Shared Sub Fill(ByVal part As UIPart, ByVal typed As String)
             For Each pair As String In typed.Split(";"c)
-                CType(UI007.Screens.Member(part, pair.Split("="c)(0)), TextBox).Text = pair.Split("="c)(1)
+                CType(CYTERIAUI.Screens.Member(part, pair.Split("="c)(0)), TextBox).Text = pair.Split("="c)(1)
             Next
         End Sub
 
@@ -67,7 +67,7 @@ Namespace Jobs.PS
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("OD", Nothing)
                 OtherScreenTests.Run(part, "Examine", "UserId=U05")
-                UI007.Screens.Route(part, "Amend")
+                CYTERIAUI.Screens.Route(part, "Amend")
                 OtherScreenTests.Type(part, "Lang=VI")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Assert.Empty(host.Errors)
@@ -102,14 +102,14 @@ Namespace Jobs.PS
         Public Sub TheCurrentPeriodSetOnLDMovesOnNP()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("LD", Nothing)
-                UI007.Screens.Route(part, "Amend")
+                CYTERIAUI.Screens.Route(part, "Amend")
                 OtherScreenTests.Type(part, "CurrentPeriod=012/2026;MaxPeriod=12")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Assert.Equal("2026012", CStr(Csla.ApplicationContext.GlobalContext("CP")))
             End Using
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("NP", Nothing)
-                Assert.Equal("012/2026", CType(UI007.Screens.Member(part, "TextCP"), TextBox).Text)
+                Assert.Equal("012/2026", CType(CYTERIAUI.Screens.Member(part, "TextCP"), TextBox).Text)
                 Fill(part, "TextNP=001/2027")
                 Click(part, "btnNP")
                 Assert.Empty(host.Errors)
@@ -122,7 +122,7 @@ Namespace Jobs.PS
         Public Sub TheGeneralParametersAmendedOnGPAreFoundAgain()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("GP", Nothing)
-                UI007.Screens.Route(part, "Amend")
+                CYTERIAUI.Screens.Route(part, "Amend")
                 OtherScreenTests.Type(part, "MySchoolID=01;MyAddress=12 Lê Lợi;SchoolYear=2024")
                 part.KeyDownHandler(part, New KeyEventArgs(Keys.F7))
                 Assert.Empty(host.Errors)
@@ -141,7 +141,7 @@ Namespace Jobs.PS
                 Fill(part, "FromTextBox=20241202;ToTextBox=20241208;WeekTextBox=1")
                 Click(part, "btnSave")
                 Assert.Empty(host.Errors)
-                Dim grid As DataGridView = CType(UI007.Screens.Member(part, "KryptonDataGridView1"), DataGridView)
+                Dim grid As DataGridView = CType(CYTERIAUI.Screens.Member(part, "KryptonDataGridView1"), DataGridView)
                 Dim listed = grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).FormattedValue) & "=" & CStr(r.Cells(1).FormattedValue)).ToList
                 Assert.Contains(New SmartDate(New Date(2024, 12, 2)).Text & "=1", listed)
                 Assert.Equal(7, listed.Where(Function(s) s.EndsWith("=1")).Count())

@@ -89,7 +89,7 @@ Namespace Jobs.School
 
         ''' <summary>A click on the selector cell of the student's row, as the user checks it.</summary>
         Private Shared Sub Tick(ByVal part As UIPart, ByVal student As String)
-            Dim grid As GridEX = CType(UI007.Screens.Member(part, "GridEX1"), GridEX)
+            Dim grid As GridEX = CType(CYTERIAUI.Screens.Member(part, "GridEX1"), GridEX)
             grid.Row = Array.FindIndex(grid.GetRows(), Function(r) CStr(CallByName(r.DataRow, "Stcode", CallType.Get)).Trim = student)
             Dim e As New DataGridViewCellMouseEventArgs(CType(grid, DataGridView).Columns("Selector").Index, grid.CurrentCellAddress.Y, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
             GetType(DataGridView).GetMethod("OnCellMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, New Object() {e})
@@ -103,7 +103,7 @@ Namespace Jobs.School
         End Function
 
         Private Shared Sub ClickOK(ByVal part As UIPart)
-            UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnOK"), Control))
+            CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnOK"), Control))
         End Sub
 
         ''' <summary>Runs a step while each dialog it opens gets the next answer in turn.</summary>
@@ -145,7 +145,7 @@ Namespace Jobs.School
         Public Sub AStudentTakenInIsListedSubscribedAndTakenOut()
             Using host As New ScreenHost
                 ' The first close keeps the sheet's layout, which the next opening lays on its grid.
-                UI007.Screens.Route(host.Open("SMIN", Nothing), "Exit")
+                CYTERIAUI.Screens.Route(host.Open("SMIN", Nothing), "Exit")
                 Dim taking As UIPart = host.Open("SMIN", Nothing)
                 Tick(taking, "HS9001")
                 ClickOK(taking)
@@ -153,14 +153,14 @@ Namespace Jobs.School
                 Assert.Contains(Movements("HS9001"), Function(m) m.MvmntType = "I" AndAlso m.Qty = 1 AndAlso m.SchoolYear.Trim = Year)
 
                 Dim sheet As UIPart = Show(host, "STMQUI", New velvatixCmdArgs("STMQUI", "HS9001"))
-                Assert.Contains(CType(UI007.Screens.Member(sheet, "_List"), SMList).Cast(Of SM), Function(m) m.Stcode.Trim = "HS9001")
+                Assert.Contains(CType(CYTERIAUI.Screens.Member(sheet, "_List"), SMList).Cast(Of SM), Function(m) m.Stcode.Trim = "HS9001")
 
                 Dim subscribing As UIPart = Show(host, "SSE", Nothing)
                 Tick(subscribing, "HS9001")
-                Answering(Sub() UI007.Screens.Route(subscribing, "AddService"), Pick("HP91"), OK)
+                Answering(Sub() CYTERIAUI.Screens.Route(subscribing, "AddService"), Pick("HP91"), OK)
                 Assert.Empty(host.Errors)
                 Dim services As UIPart = Show(host, "STSSUI", New velvatixCmdArgs("STSSUI", "HS9001"))
-                Assert.Contains(CType(UI007.Screens.Member(services, "_List"), STSubInfoList).Cast(Of STSubInfo), Function(s) s.Services.Contains("HP91"))
+                Assert.Contains(CType(CYTERIAUI.Screens.Member(services, "_List"), STSubInfoList).Cast(Of STSubInfo), Function(s) s.Services.Contains("HP91"))
 
                 Dim leaving As UIPart = host.Open("SMOUT", Nothing)
                 Tick(leaving, "HS9001")
@@ -175,7 +175,7 @@ Namespace Jobs.School
             SM.StudentIn("HS9002", New SmartDate(Today), New SmartDate(Today), Year, "Nhập học", 1)
             Using host As New ScreenHost
                 Dim moving As UIPart = host.Open("SMTRN", Nothing)
-                Dim destination As TextBox = CType(UI007.Screens.Member(moving, "txtDestinationSchool"), TextBox)
+                Dim destination As TextBox = CType(CYTERIAUI.Screens.Member(moving, "txtDestinationSchool"), TextBox)
                 destination.Text = "02"
                 moving.GetType().GetMethod("txtDestinationSchool_Validated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(moving, New Object() {Nothing, Nothing})
                 Tick(moving, "HS9002")
@@ -188,13 +188,13 @@ Namespace Jobs.School
             Try
                 Using host As New ScreenHost
                     Dim approving As UIPart = Show(host, "SMAPPR", Nothing)
-                    Dim grid As GridEX = CType(UI007.Screens.Member(approving, "GridEX1"), GridEX)
+                    Dim grid As GridEX = CType(CYTERIAUI.Screens.Member(approving, "GridEX1"), GridEX)
                     Dim waiting As Integer = Array.FindIndex(grid.GetRows(), Function(r) CType(r.DataRow, SM).Stcode.Trim = "HS9002")
                     Assert.True(waiting >= 0)
                     grid.Row = waiting
-                    Answering(Sub() UI007.Screens.Route(approving, "Approval"), OK)
+                    Answering(Sub() CYTERIAUI.Screens.Route(approving, "Approval"), OK)
                     Assert.Empty(host.Errors)
-                    Assert.DoesNotContain(CType(UI007.Screens.Member(approving, "_List"), SMList).Cast(Of SM), Function(m) m.Stcode.Trim = "HS9002")
+                    Assert.DoesNotContain(CType(CYTERIAUI.Screens.Member(approving, "_List"), SMList).Cast(Of SM), Function(m) m.Stcode.Trim = "HS9002")
                     Assert.Equal(1, Movements("HS9002").Sum(Function(m) m.Qty))
                     Assert.Equal("02", ST.GetST("HS9002").CurrentSchoolId)
                 End Using
@@ -216,9 +216,9 @@ Namespace Jobs.School
             Try
                 Using host As New ScreenHost
                     Dim approving As UIPart = Show(host, "SMAPPR", Nothing)
-                    Dim grid As GridEX = CType(UI007.Screens.Member(approving, "GridEX1"), GridEX)
+                    Dim grid As GridEX = CType(CYTERIAUI.Screens.Member(approving, "GridEX1"), GridEX)
                     grid.Row = Array.FindIndex(grid.GetRows(), Function(r) CType(r.DataRow, SM).Stcode.Trim = "HS9005")
-                    Answering(Sub() UI007.Screens.Route(approving, "Approval"), OK, Sub(dlg) dlg.DialogResult = DialogResult.Cancel)
+                    Answering(Sub() CYTERIAUI.Screens.Route(approving, "Approval"), OK, Sub(dlg) dlg.DialogResult = DialogResult.Cancel)
                     Assert.Empty(host.Errors)
                     Assert.Contains(Movements("HS9005"), Function(m) m.Qty = 1 AndAlso m.Descriptn.Trim = "Nhập học")
                 End Using
@@ -233,7 +233,7 @@ Namespace Jobs.School
             Using host As New ScreenHost
                 Dim sheet As UIPart = Show(host, "SMT", Nothing)
                 Tick(sheet, "HS9006")
-                UI007.Screens.Route(sheet, "SendData")
+                CYTERIAUI.Screens.Route(sheet, "SendData")
                 Assert.Empty(host.Errors)
                 Assert.Contains("1 lưu chuyển hs của trường ,01 được gửi đi", host.Messages)
             End Using
@@ -244,8 +244,8 @@ Namespace Jobs.School
             Using host As New ScreenHost
                 Dim selector As UIPart = Show(host, "ER", Nothing)
                 Tick(selector, "HS9003")
-                Answering(Sub() UI007.Screens.Route(selector, "EnrollToClass"), Pick("1B"))
-                UI007.Screens.Route(selector, "PostRevision")
+                Answering(Sub() CYTERIAUI.Screens.Route(selector, "EnrollToClass"), Pick("1B"))
+                CYTERIAUI.Screens.Route(selector, "PostRevision")
                 Assert.Empty(host.Errors)
                 Assert.Equal("1B", ST.GetST("HS9003").CurrentClassId)
             End Using
@@ -255,18 +255,18 @@ Namespace Jobs.School
         Public Sub AFastRegistrationGivesTheStudentTheNextCodeOfItsClassAndYear()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("SFR", Nothing)
-                CType(UI007.Screens.Member(part, "ClassLevelTextBox"), TextBox).Text = "03"
+                CType(CYTERIAUI.Screens.Member(part, "ClassLevelTextBox"), TextBox).Text = "03"
                 part.GetType().GetMethod("ClassLevelTextBox_Validated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(part, New Object() {Nothing, Nothing})
-                UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnGenerate"), Control))
-                Dim code As String = CType(UI007.Screens.Member(part, "STCodeTextBox"), TextBox).Text
+                CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnGenerate"), Control))
+                Dim code As String = CType(CYTERIAUI.Screens.Member(part, "STCodeTextBox"), TextBox).Text
                 Assert.Matches("^C[0-9]{9}$", code)
-                Dim name As TextBox = CType(UI007.Screens.Member(part, "StudentNameTextBox"), TextBox)
+                Dim name As TextBox = CType(CYTERIAUI.Screens.Member(part, "StudentNameTextBox"), TextBox)
                 name.Text = "Võ Minh"
                 name.DataBindings(0).WriteValue()
-                Dim firstName As TextBox = CType(UI007.Screens.Member(part, "StudentFirstNameTextBox"), TextBox)
+                Dim firstName As TextBox = CType(CYTERIAUI.Screens.Member(part, "StudentFirstNameTextBox"), TextBox)
                 firstName.Text = "Khang"
                 firstName.DataBindings(0).WriteValue()
-                UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnSave"), Control))
+                CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnSave"), Control))
                 Assert.Empty(host.Errors)
                 Assert.Equal("Võ Minh", ST.GetST(code).StudentName)
             End Using
@@ -276,17 +276,17 @@ Namespace Jobs.School
         Public Sub AFastRegistrationWithACashJournalStartsOnTheStartingDate()
             Using host As New ScreenHost
                 Dim part As UIPart = host.Open("SFR", Nothing)
-                CType(UI007.Screens.Member(part, "ClassLevelTextBox"), TextBox).Text = "04"
+                CType(CYTERIAUI.Screens.Member(part, "ClassLevelTextBox"), TextBox).Text = "04"
                 part.GetType().GetMethod("ClassLevelTextBox_Validated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(part, New Object() {Nothing, Nothing})
-                UI007.Screens.Click(CType(UI007.Screens.Member(part, "btnGenerate"), Control))
+                CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "btnGenerate"), Control))
                 For Each box As String In {"StudentNameTextBox", "StudentFirstNameTextBox"}
-                    Dim name As TextBox = CType(UI007.Screens.Member(part, box), TextBox)
+                    Dim name As TextBox = CType(CYTERIAUI.Screens.Member(part, box), TextBox)
                     name.Text = "Lê Anh"
                     name.DataBindings(0).WriteValue()
                 Next
                 Dim starting As String = New SmartDate(Today.AddDays(7)).Text
-                CType(UI007.Screens.Member(part, "StartingDate"), TextBox).Text = starting
-                UI007.Screens.Click(CType(UI007.Screens.Member(part, "SaveAndStartCJ"), Control))
+                CType(CYTERIAUI.Screens.Member(part, "StartingDate"), TextBox).Text = starting
+                CYTERIAUI.Screens.Click(CType(CYTERIAUI.Screens.Member(part, "SaveAndStartCJ"), Control))
                 Assert.Empty(host.Errors)
                 Assert.Equal(starting, CType(host.Launched.Single(Function(a) a.ShortCut = "CED").BO, CYTERIA.UI.SM_CR_Bag)._SM.StartDate)
             End Using

@@ -5,7 +5,7 @@ Imports velvatix.Helper
 Imports velvatix.UI
 Imports CYTERIA.BO
 
-Namespace UI007.LA
+Namespace CYTERIAUI.LA
 
     <Collection("SqlServer")>
     Public Class JournalScreenTests

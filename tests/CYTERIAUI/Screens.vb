@@ -5,7 +5,7 @@ Imports velvatix.Helper
 Imports velvatix.UI
 Imports CYTERIA.UI
 
-Namespace UI007
+Namespace CYTERIAUI
 
     Friend Module Screens
 

@@ -6,7 +6,7 @@ Imports velvatix.Security
 Imports velvatix.UI
 Imports CYTERIA.BO
 
-Namespace UI007.PS
+Namespace CYTERIAUI.PS
 
     <Collection("SqlServer")>
     Public Class AccessGroupScreenTests

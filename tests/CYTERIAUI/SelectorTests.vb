@@ -3,7 +3,7 @@ Imports CYTERIA.BO
 Imports CYTERIA.UI
 Imports Janus.Windows.GridEX
 
-Namespace UI007
+Namespace CYTERIAUI
 
     ''' <summary>The selectors as a user works them: each dialog is driven once it is open.</summary>
     Public Class SelectorTests

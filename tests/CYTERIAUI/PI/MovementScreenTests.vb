@@ -7,7 +7,7 @@ Imports velvatix.Security
 Imports CYTERIA.BO
 Imports CYTERIA.BO.PI
 
-Namespace UI007.PI
+Namespace CYTERIAUI.PI
 
     <Collection("SqlServer")>
     Public Class MovementScreenTests

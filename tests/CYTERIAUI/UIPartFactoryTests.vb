@@ -1,7 +1,7 @@
 Imports Xunit
 Imports CYTERIA.UI
 
-Namespace UI007
+Namespace CYTERIAUI
 
     Public Class UIPartFactoryTests
 

@@ -3,7 +3,7 @@ Imports CYTERIA.BO
 Imports CYTERIA.UI
 Imports Janus.Windows.GridEX
 
-Namespace UI007
+Namespace CYTERIAUI
 
     Public Class GridLayoutTests
 
@@ -12,7 +12,7 @@ Namespace UI007
             Dim g As New GridEX With {.DataSource = New List(Of SimpleInfo) From {New SimpleInfo With {._Code = "A"}}}
             g.RetrieveStructure()
             Dim menu As New cmsGridEx With {.TargetGrid = g}
-            Dim view As String = "UI007.GridLayoutTests"
+            Dim view As String = "CYTERIAUI.GridLayoutTests"
             g.RootTable.Columns("Code").Width = 123
             g.RootTable.Columns("Description").Visible = False
             menu.SaveLayoutToFile(view)
@@ -82,7 +82,7 @@ Namespace UI007
                 New SimpleInfo With {._Code = "A1", ._Description = "First"},
                 New SimpleInfo With {._Code = "B2", ._Description = "Second"}}}
             g.RetrieveStructure()
-            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "UI007.GridExportTests.htm")
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "CYTERIAUI.GridExportTests.htm")
             Call New GridEXExporter("Codes & names", "", g).ExportToHTML(file, False)
 
             Dim html As String = IO.File.ReadAllText(file)

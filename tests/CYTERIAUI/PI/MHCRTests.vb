@@ -10,7 +10,7 @@ Imports CYTERIA.BO
 Imports CYTERIA.BO.PI
 Imports Janus.Windows.GridEX
 
-Namespace UI007.PI
+Namespace CYTERIAUI.PI
 
     <Collection("SqlServer")>
     Public Class MHCRTests
