@@ -3,7 +3,7 @@ Imports velvatix.Helper
 Imports velvatix.BO
 Imports velvatix.BO.SQLBuilder
 
-Namespace BO
+Namespace QueryDesigner
 
     ''' <summary>
     ''' A saved query stored and read back by the QD procedures of DBO.xml on the SQL Server

@@ -3,7 +3,7 @@ Imports velvatix.Helper
 Imports velvatix.BO
 Imports velvatix.BO.SQLBuilder
 
-Namespace BO
+Namespace QueryDesigner
 
     ''' <summary>
     ''' The query designer on the SQL Server stand-in, over an add-in table (a QDA schema row as the
