@@ -1,5 +1,5 @@
 ' The program's integrity check of its database objects, against the SQL Server
-' stand-in. Left out of the build (Tests.vbproj) until 006_CYTERIABO compiles and is referenced.
+' stand-in.
 Imports Xunit
 Imports velvatix.Helper
 Imports CYTERIA.BO

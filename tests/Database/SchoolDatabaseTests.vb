@@ -1,5 +1,4 @@
-' The school objects through the program's own classes, against the SQL Server stand-in. Left
-' out of the build (Tests.vbproj) until 006_CYTERIABO compiles and is referenced.
+' The school objects through the program's own classes, against the SQL Server stand-in.
 Imports System.Security.Principal
 Imports Xunit
 Imports velvatix.Helper
