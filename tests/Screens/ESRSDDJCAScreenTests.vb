@@ -1,5 +1,5 @@
-' The ledger screens of the first commit that nothing opened (ESR, SDD, JCA), opened by their codes
-' in a host as the main window opens them, against the SQL Server stand-in.
+' The ledger screens ESR, SDD and JCA, opened by their codes in a host as the main window opens
+' them, against the SQL Server stand-in.
 Imports Xunit
 Imports velvatix.Helper
 Imports velvatix.UI

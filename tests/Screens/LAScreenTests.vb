@@ -1,6 +1,5 @@
-' The ledger screens that UIPartFactory opens and no first-commit file held (JS, JD, JP, NC, LIL,
-' JQ, PCJQ, CJLS), opened by their codes in a host as the main window opens them, against the SQL
-' Server stand-in.
+' The ledger screens JS, JD, JP, NC, LIL, JQ, PCJQ and CJLS, opened by their codes in a host as the
+' main window opens them, against the SQL Server stand-in.
 Imports Xunit
 Imports velvatix.Helper
 Imports velvatix.Security

@@ -1,6 +1,5 @@
-' The screens that UIPartFactory opens and no first-commit file held, outside the ledger (SY, ST,
-' RD, OP, ITV, IR, ME), and the school's editors SC, CL and SQ, opened by their codes in a host as
-' the main window opens them, against the SQL Server stand-in.
+' The screens outside the ledger SY, ST, RD, OP, ITV, IR and ME, and the school's editors SC, CL and
+' SQ, opened by their codes in a host as the main window opens them, against the SQL Server stand-in.
 Imports Xunit
 Imports velvatix.Helper
 Imports velvatix.Security
