@@ -73,7 +73,7 @@ Namespace Database
 
             Dim journal As LA.J = LA.J.NewJ("PT")
             For Each side In {"111:D", "131:C"}
-                Dim line As LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), LA.JLine)
+                Dim line As LA.JLine = journal.Lines.AddNew()
                 line.AccntCode = side.Split(":"c)(0)
                 line.Period = SmartPeriod.CurrentPeriod().Text
                 line.TransDate = New SmartDate(Today).Text

@@ -56,7 +56,7 @@ Namespace QueryDesigner
         Private Shared Function PostJournal(ByVal amount As Decimal) As Integer
             Dim journal As LA.J = LA.J.NewJ("PT")
             For Each side In {"111:D", "131:C"}
-                Dim line As LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), LA.JLine)
+                Dim line As LA.JLine = journal.Lines.AddNew()
                 line.AccntCode = side.Split(":"c)(0)
                 line.Period = "003/2024"
                 line.TransDate = New SmartDate(New Date(2024, 3, 15)).Text

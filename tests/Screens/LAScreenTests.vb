@@ -188,7 +188,7 @@ Namespace Screens
             Books(type)
             Dim journal As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ(type)
             For Each side In {"111:D", "131:C"}
-                Dim line As CYTERIA.BO.LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), CYTERIA.BO.LA.JLine)
+                Dim line As CYTERIA.BO.LA.JLine = journal.Lines.AddNew()
                 line.AccntCode = side.Split(":"c)(0)
                 line.Period = SmartPeriod.CurrentPeriod().Text
                 line.TransDate = New SmartDate(Today).Text
@@ -265,7 +265,7 @@ Namespace Screens
             Books("PT")
             Dim journal As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ("PT")
             For Each side In {"111:D", "131:C"}
-                Dim line As CYTERIA.BO.LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), CYTERIA.BO.LA.JLine)
+                Dim line As CYTERIA.BO.LA.JLine = journal.Lines.AddNew()
                 line.AccntCode = side.Split(":"c)(0)
                 line.Period = SmartPeriod.CurrentPeriod().Text
                 line.TransDate = New SmartDate(Today).Text
@@ -326,7 +326,7 @@ Namespace Screens
             receipt.Stcode = "HS0201"
             receipt.Treference = "PT" & receipt.GetHashCode().ToString("00000000").Substring(0, 6)
             receipt.TransDate = New SmartDate(Today).Text
-            Dim line As CJDLine = CType(CType(receipt.Lines, System.ComponentModel.IBindingList).AddNew(), CJDLine)
+            Dim line As CJDLine = receipt.Lines.AddNew()
             line.ItemCode = "HP01"
             line.Quantity = 2D
             Return receipt.Post()

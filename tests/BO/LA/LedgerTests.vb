@@ -53,7 +53,7 @@ Namespace Ledger
         Private Shared Function NewJournal(ByVal reference As String, ByVal ParamArray accountAndAmount() As Object) As LA.J
             Dim journal As LA.J = LA.J.NewJ("PT")
             For i As Integer = 0 To accountAndAmount.Length - 1 Step 2
-                Dim line As LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), LA.JLine)
+                Dim line As LA.JLine = journal.Lines.AddNew()
                 line.AccntCode = CStr(accountAndAmount(i))
                 line.Period = "003/2024"
                 line.TransDate = New SmartDate(New Date(2024, 3, 15)).Text
@@ -162,7 +162,7 @@ Namespace Ledger
                 third.DC = "C"
                 third.Save()
             End If
-            Dim line As LA.JLine = CType(CType(NewJournal("PT7").Lines, System.ComponentModel.IBindingList).AddNew(), LA.JLine)
+            Dim line As LA.JLine = NewJournal("PT7").Lines.AddNew()
             LA.JPLInfoList.GetJPLInfo("PT", 3).ApplyPreset(line)
 
             Assert.Equal("331", line.AccntCode)
@@ -218,7 +218,7 @@ Namespace Ledger
             LA.CNInfoList.InvalidateCache()
             LA.CVInfoList.InvalidateCache()
             Dim journal As LA.J = LA.J.NewJ("PC")
-            Dim line As LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), LA.JLine)
+            Dim line As LA.JLine = journal.Lines.AddNew()
             line.AccntCode = "111"
             line.Period = "003/2024"
             line.ConvCode = "USD"

@@ -39,7 +39,7 @@ Namespace CYTERIAUI.LA
             End If
             Dim journal As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ("PT")
             For Each side In {"111:D", "131:C"}
-                Dim line As CYTERIA.BO.LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), CYTERIA.BO.LA.JLine)
+                Dim line As CYTERIA.BO.LA.JLine = journal.Lines.AddNew()
                 line.AccntCode = side.Split(":"c)(0)
                 line.Period = SmartPeriod.CurrentPeriod().Text
                 line.TransDate = New SmartDate(Today).Text
@@ -55,7 +55,7 @@ Namespace CYTERIAUI.LA
             Dim journal As CYTERIA.BO.LA.J = NewJournal()
             journal.Lines(0).Allocation = "A"
             Using host As New UI.PartHostForm
-                Dim part As UIPart = Screens.Open(host, "JED", New velvatixCmdArgs("JED", CObj(journal)))
+                Dim part As UIPart = Screens.Open(host, "JED", New velvatixCmdArgs("JED", journal))
 
                 Screens.Route(part, "Delete")
                 Screens.Route(part, "Amend")

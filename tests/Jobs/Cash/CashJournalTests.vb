@@ -141,7 +141,7 @@ Namespace Jobs.Cash
                 Assert.Empty(host.Errors)
 
                 host.Launched.Clear()
-                Dim preview As UIPart = host.Open("DGUI", New velvatixCmdArgs("DGUI", CObj(New CYTERIA.UI.RD_ParamsBag With {.RdCode = "PHIEUTHU", .Data = posted})))
+                Dim preview As UIPart = host.Open("DGUI", New velvatixCmdArgs("DGUI", New CYTERIA.UI.RD_ParamsBag With {.RdCode = "PHIEUTHU", .Data = posted}))
                 Assert.NotNull(CYTERIAUI.Screens.Member(preview, "_xls"))
                 Assert.Empty(host.Errors)
 
@@ -195,7 +195,7 @@ Namespace Jobs.Cash
             Using host As New ScreenHost
                 Enter(host, Start(host), 1D, "Post")
                 Dim number As Integer = CInt(Text.RegularExpressions.Regex.Match(Assert.Single(host.Messages), "[0-9]+").Value)
-                Dim preview As UIPart = host.Open("DGUI", New velvatixCmdArgs("DGUI", CObj(New CYTERIA.UI.RD_ParamsBag With {.RdCode = "PHIEUTHU", .Data = CJH.GetCJH(number, "00")})))
+                Dim preview As UIPart = host.Open("DGUI", New velvatixCmdArgs("DGUI", New CYTERIA.UI.RD_ParamsBag With {.RdCode = "PHIEUTHU", .Data = CJH.GetCJH(number, "00")}))
                 CYTERIAUI.Screens.Route(preview, "Complete")
                 Assert.Equal(Today, CJH.GetCJH(number, "00").PrintedTime.Date)
             End Using
@@ -272,7 +272,7 @@ Namespace Jobs.Cash
             End If
             Dim charge As CYTERIA.BO.LA.J = CYTERIA.BO.LA.J.NewJ("HP")
             For Each side In {"131:D", "511:C"}
-                Dim line As CYTERIA.BO.LA.JLine = CType(CType(charge.Lines, System.ComponentModel.IBindingList).AddNew(), CYTERIA.BO.LA.JLine)
+                Dim line As CYTERIA.BO.LA.JLine = charge.Lines.AddNew()
                 line.AccntCode = side.Split(":"c)(0)
                 line.Period = SmartPeriod.CurrentPeriod().Text
                 line.TransDate = New SmartDate(Today).Text
