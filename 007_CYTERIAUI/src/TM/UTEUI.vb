@@ -117,10 +117,10 @@ Public Class UTEUI
     Private Sub CommitCommand() Handles MyBase.onCommandCommit
         Dim cmd As Object = WP.Tag
         If _state = State.DataAccept Then
-            If SaveUTE() Then Complete(CStr(cmd))
+            If SaveUTE() Then Complete(cmd)
             Exit Sub
         End If
-        Execute(CType(cmd, String))
+        Execute(cmd)
         If cmd = "Create" OrElse cmd = "Delete" OrElse cmd = "Copy" Then UTEInfoList.InvalidateCache()
     End Sub
 
