@@ -317,8 +317,7 @@ Namespace ComponentFactory.Krypton.Navigator
         Public Sub PerformContextAction()
             Dim menu As New ContextMenuStrip()
             For Each page In Pages.Where(Function(p) p.Visible)
-                Dim p = page
-                Dim item = menu.Items.Add(page.Text, page.ImageSmall, Sub() SelectedPage = p)
+                Dim item = menu.Items.Add(page.Text, page.ImageSmall, Sub() SelectedPage = page)
                 DirectCast(item, ToolStripMenuItem).Checked = page Is _selected
             Next
             AddHandler menu.Closed, Sub() menu.BeginInvoke(New Action(AddressOf menu.Dispose))
@@ -401,9 +400,8 @@ Namespace ComponentFactory.Krypton.Navigator
                     c.Dispose()
                 Next
                 For Each page In offered.AsEnumerable().Reverse()
-                    Dim p = page
                     Dim strip As New HeaderStrip(New HeaderValues) With {.Tag = page}
-                    strip.BodyClick = Sub() PageButtonClick(p, strip)
+                    strip.BodyClick = Sub() PageButtonClick(page, strip)
                     _stack.Controls.Add(strip)
                 Next
             End If
