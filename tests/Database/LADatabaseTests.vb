@@ -43,11 +43,11 @@ Namespace Database
 
         <Fact>
         Public Sub AnAccountIsSavedFetchedAndListed()
-            SaveAccount("111", "Tiền mặt")
+            SaveAccount("113", "Tiền đang chuyển")
 
-            Assert.Equal("Tiền mặt", LA.CA.GetCA("111").AccntName)
+            Assert.Equal("Tiền đang chuyển", LA.CA.GetCA("113").AccntName)
             LA.CAInfoList.InvalidateCache()
-            Assert.Contains(LA.CAInfoList.GetCAInfoList(), Function(i As LA.CAInfo) i.AccntCode = "111")
+            Assert.Contains(LA.CAInfoList.GetCAInfoList(), Function(i As LA.CAInfo) i.AccntCode = "113")
         End Sub
 
         <Fact>
