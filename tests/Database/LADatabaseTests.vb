@@ -1,5 +1,4 @@
 ' The LA database objects through the program's own classes, against the SQL Server stand-in.
-' Left out of the build (Tests.vbproj) until 006_CYTERIABO compiles and is referenced.
 Imports Xunit
 Imports velvatix.Helper
 Imports CYTERIA.BO
@@ -44,11 +43,11 @@ Namespace Database
 
         <Fact>
         Public Sub AnAccountIsSavedFetchedAndListed()
-            SaveAccount("111", "Tiền mặt")
+            SaveAccount("113", "Tiền đang chuyển")
 
-            Assert.Equal("Tiền mặt", LA.CA.GetCA("111").AccntName)
+            Assert.Equal("Tiền đang chuyển", LA.CA.GetCA("113").AccntName)
             LA.CAInfoList.InvalidateCache()
-            Assert.Contains(LA.CAInfoList.GetCAInfoList(), Function(i As LA.CAInfo) i.AccntCode = "111")
+            Assert.Contains(LA.CAInfoList.GetCAInfoList(), Function(i As LA.CAInfo) i.AccntCode = "113")
         End Sub
 
         <Fact>
@@ -74,7 +73,7 @@ Namespace Database
 
             Dim journal As LA.J = LA.J.NewJ("PT")
             For Each side In {"111:D", "131:C"}
-                Dim line As LA.JLine = CType(CType(journal.Lines, System.ComponentModel.IBindingList).AddNew(), LA.JLine)
+                Dim line As LA.JLine = journal.Lines.AddNew()
                 line.AccntCode = side.Split(":"c)(0)
                 line.Period = SmartPeriod.CurrentPeriod().Text
                 line.TransDate = New SmartDate(Today).Text
