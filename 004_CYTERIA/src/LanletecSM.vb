@@ -350,8 +350,7 @@ Public Class LanletecSM
                         kd.Text = ResStr(Code)
                         If kd.Controls.Count > 0 AndAlso TypeOf (kd.Controls(0)) Is TreeView Then
                             Dim atv = CType(kd.Controls(0), TreeView)
-                            Dim FileContent = My.Resources.ResourceManager.GetString(Code)
-                            Tree.LoadTreeXMLText(atv, FileContent)
+                            Tree.LoadTreeXMLText(atv, My.Resources.ResourceManager.GetString(Code))
                             AuthorizeTreeNodes(atv)
                         End If
                     Else
@@ -746,8 +745,7 @@ Public Class LanletecSM
     ''' The clicked item's Name is the command routed.
     ''' </summary>
     Private Sub MenuItems_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PS.Click, MnuSkinCustom.Click, MnuSkinSparklePurple.Click, MnuSkinSparkleOrange.Click, MnuSkinSparkleBlue.Click, mnuParameters.Click, MnuSkinVistaGray.Click, MnuSkinVistaBlue.Click, MnuSkinVistaBlack.Click, MnuSkinSystem.Click, MnuSkinOffice2003.Click, SO.Click, PO.Click, mnuFlagVI.Click, mnuFlagEN.Click, mnuCP.Click, MnuImportSkin.Click, LA.Click, IC.Click, FA.Click, Exiting.Click
-        Dim cmd As String = CStr(sender.Name)
-        RouteCommand(cmd)
+        RouteCommand(CStr(sender.Name))
 
     End Sub
 

@@ -207,8 +207,7 @@ Public Class DGUI
     End Sub
     Private Function DoSetup() As Boolean
         ' Only OK returns True. Cancel skips printing.
-        Dim result As Boolean = PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK
-        Return result
+        Return PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK
     End Function
     
     Private Sub SaveAsPfd()
@@ -364,8 +363,7 @@ Public Class DGUI
                         Dim dt As DataTable = FlexelReporter.QD2Datatable(_QD)
                         dt.TableName = FlexelReporter.NormalizeTableName(_QD.QdId)
                         rptTables.Add(dt)
-                        Dim prmdt As DataTable = FlexelReporter.QD2Parameters(_QD)
-                        rptTables.Add(prmdt)
+                        rptTables.Add(FlexelReporter.QD2Parameters(_QD))
                     Else
                         rptTables = _tables
                     End If

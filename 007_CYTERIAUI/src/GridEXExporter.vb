@@ -131,8 +131,7 @@ Public Class GridEXExporter
             Catch ex As Exception
                 ' Launching with the configured program failed. The user is offered the
                 ' system's htmlfile handler instead.
-                Dim m As String = "Cannot open file {0} with program {1}. Opening with default browser ?"
-                If ConfirmDialog.Confirm(m, OutputFile, _Open_Html_With) = DialogResult.OK Then
+                If ConfirmDialog.Confirm("Cannot open file {0} with program {1}. Opening with default browser ?", OutputFile, _Open_Html_With) = DialogResult.OK Then
                     Try
                         Shell(GetLauncherPath("htmlfile") & " """ & OutputFile & """", AppWinStyle.MaximizedFocus)
                     Catch exx As Exception

@@ -448,8 +448,7 @@ Public Module GridExDecor
             Exit Sub
         End If
         Try
-            Dim col As GridEXColumn = Gridex1.RootTable.Columns("Allocation")
-            Dim fc As New GridEXFilterCondition(col, ConditionOperator.NotIn, "A,P,C")
+            Dim fc As New GridEXFilterCondition(Gridex1.RootTable.Columns("Allocation"), ConditionOperator.NotIn, "A,P,C")
             Gridex1.RootTable.ApplyFilter(fc)
         Catch ex As Exception
             Throw New Exception("Create un allocated filter problem", ex)
@@ -1450,8 +1449,7 @@ Public Module GridExDecor
             GridEx1.RootTable.FormatConditions.Add(fm1)
         End If
         If GridEx1.RootTable.Columns.Contains("Suspend") Then
-            Dim col2 As GridEXColumn = GridEx1.RootTable.Columns("Suspend")
-            Dim fm2 As New GridEXFormatCondition(col2, ConditionOperator.BeginsWith, "C")
+            Dim fm2 As New GridEXFormatCondition(GridEx1.RootTable.Columns("Suspend"), ConditionOperator.BeginsWith, "C")
             fm2.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True
             fm2.FormatStyle.ForeColor = Color.Brown
             GridEx1.RootTable.FormatConditions.Add(fm2)

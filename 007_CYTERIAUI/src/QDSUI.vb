@@ -89,8 +89,7 @@ Public Class QDSUI
                     If _QD.DAG = "SYSTM" Then
                         ' Keeps the text before the first '#', e.g. "SALES#01" gives "SALES".
                         Dim strSystemOnlyQD As String = Regex.Match(_QD.QdId, "^[^\#]*", RegexOptions.RightToLeft).Value
-                        Dim pQD As QD = _QD.CloneOldQD(strSystemOnlyQD)
-                        Report(cmd, pQD)
+                        Report(cmd, _QD.CloneOldQD(strSystemOnlyQD))
                     Else
                         MyBase.RouteCommand(cmd)
                     End If

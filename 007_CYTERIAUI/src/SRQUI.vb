@@ -349,8 +349,7 @@ Public Class SRQUI
                 _cummulator.Decummulate(e.Row.DataRow)
             End If
         End If
-        Dim msg As String = String.Format("{0}={1}, {2}={3}, {4}={5}", SatResourceProxy.ResStr("Total"), _cummulator.SumAmount, SatResourceProxy.ResStr("Debit"), _cummulator.SumDebitAmount, SatResourceProxy.ResStr("Credit"), _cummulator.SumCreditAmount)
-        SendMsg(msg)
+        SendMsg(String.Format("{0}={1}, {2}={3}, {4}={5}", SatResourceProxy.ResStr("Total"), _cummulator.SumAmount, SatResourceProxy.ResStr("Debit"), _cummulator.SumDebitAmount, SatResourceProxy.ResStr("Credit"), _cummulator.SumCreditAmount))
     End Sub
 
     Private Sub RefetchData()

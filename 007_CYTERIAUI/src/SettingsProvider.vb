@@ -18,8 +18,7 @@ Public Class SettingsProvider
 
         Try
             Dim rep As New FileRepository
-            Dim strSettings As String = rep.LoadFromRepository("StartUpSettings", True)
-            Dim elem As XElement = XElement.Parse(strSettings)
+            Dim elem As XElement = XElement.Parse(rep.LoadFromRepository("StartUpSettings", True))
             _debugMode = elem.Elements(XName.Get("DebugMode")).Value
             _isolatedStorageMode = elem.Elements(XName.Get("IsolatedStorageMode")).Value
             _Check_Integrity_On_Start = elem.Elements(XName.Get("Check_Integrity_On_Start")).Value

@@ -103,8 +103,7 @@ Partial Public Class TIDL(Of T As Csla.BusinessBase(Of T))
 
             ' This keeps the grid columns in the order of the table built from the sample object.
             For i As Integer = 0 To _dt.Columns.Count - 1
-                Dim s As String = _dt.Columns(i).ColumnName
-                GridEX1.RootTable.Columns(s).Position = i
+                GridEX1.RootTable.Columns(_dt.Columns(i).ColumnName).Position = i
             Next
             ' The column layout is taken from _dt before the grid is switched to the
             ' business-object list.

@@ -154,8 +154,7 @@ Public Class UIQueryPart
                 Case "Print", "Report"
                     With Me
                         .Cursor = Cursors.WaitCursor
-                        Dim reportQD As QD = _QD.Clone()
-                        SendCmd("DGUI", reportQD)
+                        SendCmd("DGUI", _QD.Clone())
                         .Cursor = Cursors.Arrow
                     End With
                 Case "Escape"

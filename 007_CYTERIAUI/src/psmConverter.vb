@@ -16,8 +16,7 @@ Public Class psmConverter
             ' The bytes are always PNG, whatever the source format.
             img.Save(ms, Imaging.ImageFormat.Png)
 
-            Dim data As Byte() = ms.ToArray
-            Return data
+            Return ms.ToArray
 
         End If
 
@@ -33,8 +32,7 @@ Public Class psmConverter
                 ' The stream stays open because an image from FromStream needs it for its whole
                 ' lifetime.
                 Dim ms As New MemoryStream(bytes)
-                Dim img As Image = Image.FromStream(ms)
-                Return img
+                Return Image.FromStream(ms)
             Catch ex As Exception
                 ' Bytes that can't be decoded also give the default picture.
                 Return SatResourceProxy.ResImg("DefaultPic")

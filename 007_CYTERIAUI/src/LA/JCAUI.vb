@@ -82,8 +82,7 @@ Public Class JCAUI
                 Me.Cursor = Cursors.WaitCursor
                 ' The third argument is the inverse of keepOld: OK keeps existing values, so any
                 ' other answer passes True.
-                Dim result = CYTERIA.BO.LA.JCA.ProcessRange(first, last, (Not keepOld))
-                SendMsg(result)
+                SendMsg(CYTERIA.BO.LA.JCA.ProcessRange(first, last, (Not keepOld)))
             End If
         Catch ex As Exception
             ' Reset before the message so the wait cursor does not stay up while the error is

@@ -161,8 +161,7 @@ Partial Public Class JEUI
                 Case "TransferOut"
                     Dim aFileName As String = FileName.AskSaveAsFileName("Lanletec data File", "*.xml", "Select / enter the file name to save data into", "")
                     If Not String.IsNullOrEmpty(aFileName) Then
-                        Dim NoOfLineTransferred As Integer = _journal.Export(aFileName)
-                        SendMsg(ResStr("Result_Transfer_Out"), NoOfLineTransferred, aFileName)
+                        SendMsg(ResStr("Result_Transfer_Out"), _journal.Export(aFileName), aFileName)
                     End If
                 Case "Hold"
                     If Not _journal.JrnalTypeInfo.PettyCashJournal Then LI.CheckWorkingSiteMustBeAtHO()

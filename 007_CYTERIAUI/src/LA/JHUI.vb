@@ -119,8 +119,7 @@ Public Class JHUI : Inherits UISheet
             Select Case cmd
                 Case "ClearDown"
                     ' An empty selection means the user cancelled: no unlock and no refresh.
-                    Dim userlist = CYTERIA.BO.LA.JInfoList.GetUsersWhoLockingLedger
-                    Dim strUserId = ValueSelector.SelectID(userlist, SatResourceProxy.ResStr("Select user, whose transactions are still locked"), "")
+                    Dim strUserId = ValueSelector.SelectID(CYTERIA.BO.LA.JInfoList.GetUsersWhoLockingLedger, SatResourceProxy.ResStr("Select user, whose transactions are still locked"), "")
                     If Not String.IsNullOrEmpty(strUserId) Then
                         CYTERIA.BO.LA.JInfoList.UnlockTransForUser(strUserId)
                         SendMsg(SatResourceProxy.ResStr("Locking transactions of user {0} are cleared"), strUserId)
@@ -153,8 +152,7 @@ Public Class JHUI : Inherits UISheet
                 Case "Report", "Excel"
 
                     If Not GridEX1.CurrentRow Is Nothing AndAlso Not GridEX1.CurrentRow.DataRow Is Nothing Then
-                        Dim CurrentJ As BO.LA.J = CYTERIA.BO.LA.J.GetHoldJ(GridEX1.CurrentRow.DataRow.ToString)
-                        FlexcelOuput(cmd, CurrentJ)
+                        FlexcelOuput(cmd, CYTERIA.BO.LA.J.GetHoldJ(GridEX1.CurrentRow.DataRow.ToString))
                     End If
                 ' Deleting is allowed only when LockMe succeeds. A failed delete is reported, not
                 ' rethrown. The list is refreshed whether or not the user confirmed.

@@ -90,8 +90,7 @@ Public Class LIUI
                 Case "Select"
 
                     If GridEX1.CurrentRow IsNot Nothing AndAlso GridEX1.CurrentRow.DataRow IsNot Nothing Then
-                        Dim id As String = CType(GridEX1.CurrentRow.DataRow, BO.LA.LILineInfo).ToString()
-                        SendCmd("LIL", id)
+                        SendCmd("LIL", CType(GridEX1.CurrentRow.DataRow, BO.LA.LILineInfo).ToString())
                     End If
                 Case "Refresh"
                     ' Drops both cached lists. BindBO only rebinds the current _LI and does not

@@ -198,8 +198,7 @@ Partial Public Class IQUI
                     If Not String.IsNullOrEmpty(fname) Then
                         ' Exports the whole loaded list, not just the rows left visible by the
                         ' grid filter.
-                        Dim count As Integer = CType(_List, IAList).Export(fname)
-                        SendMsg(SatResourceProxy.ResStr("ResultTransferOut"), count, fname)
+                        SendMsg(SatResourceProxy.ResStr("ResultTransferOut"), CType(_List, IAList).Export(fname), fname)
                     End If
 
                 Case Else

@@ -170,12 +170,10 @@ Partial Public Class IC2LAUI
                             frm._theList = JI_
                             frm.GridExCol_Layout = LA.JQUI.GridExCol_JQ
                             If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                                Dim JHeld As Int32 = JI_.Hold
-                                SendMsg(String.Format(SatResourceProxy.ResStr("JHeld"), JHeld))
+                                SendMsg(String.Format(SatResourceProxy.ResStr("JHeld"), JI_.Hold))
                                 ' Every selected batch is marked, not only those that produced
                                 ' journal lines.
-                                Dim Batchs As String() = orderlist.Select(Function(pi) pi.Code).ToArray
-                                BO.LA.LI.MarkICAsInterfaced(Batchs)
+                                BO.LA.LI.MarkICAsInterfaced(orderlist.Select(Function(pi) pi.Code).ToArray)
                             End If
                         End Using
                     End If
@@ -201,8 +199,7 @@ Partial Public Class IC2LAUI
                             If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                                 Dim nPosted As Int32 = JI_.PostRough(False, False)
                                 SendMsg(String.Format(SatResourceProxy.ResStr("JPOSTED"), nPosted))
-                                Dim Batchs As String() = orderlist.Select(Function(pi) pi.Code).ToArray
-                                BO.LA.LI.MarkICAsInterfaced(Batchs)
+                                BO.LA.LI.MarkICAsInterfaced(orderlist.Select(Function(pi) pi.Code).ToArray)
                             End If
                         End Using
                     End If
@@ -223,10 +220,8 @@ Partial Public Class IC2LAUI
                             frm._theList = JI_
                             frm.GridExCol_Layout = LA.JQUI.GridExCol_JQ
                             If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                                Dim nPosted As Int32 = JI_.Post(False, False)
-                                SendMsg(String.Format(SatResourceProxy.ResStr("JPOSTED"), nPosted))
-                                Dim Batchs As String() = orderlist.Select(Function(pi) pi.Code).ToArray
-                                BO.LA.LI.MarkICAsInterfaced(Batchs)
+                                SendMsg(String.Format(SatResourceProxy.ResStr("JPOSTED"), JI_.Post(False, False)))
+                                BO.LA.LI.MarkICAsInterfaced(orderlist.Select(Function(pi) pi.Code).ToArray)
                             End If
                         End Using
                     End If

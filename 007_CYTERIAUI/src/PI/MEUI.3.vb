@@ -249,8 +249,7 @@ Partial Public Class MEUI
                     If Not String.IsNullOrEmpty(fName) Then
                         ' The count returned by Export is shown to the user along with the file
                         ' name.
-                        Dim count As Integer = _m.Export(fName)
-                        SendMsg(SatResourceProxy.ResStr("ResultTransferOut"), count, fName)
+                        SendMsg(SatResourceProxy.ResStr("ResultTransferOut"), _m.Export(fName), fName)
                     End If
                 Case "Post"
                     ' If the user accepts, the movement is exploded instead of posted and must be

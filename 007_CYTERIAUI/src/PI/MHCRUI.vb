@@ -142,8 +142,7 @@ Namespace PI
                         Next
                         ' The value shown is the number returned by PostHold_Partial, not the
                         ' count of selected rows.
-                        Dim n As Integer = CYTERIA.BO.PI.MI.PostHold_Partial(myList)
-                        Me.SendMsg("Nghiệp vụ kho số {0} đã được ghi sổ", n)
+                        Me.SendMsg("Nghiệp vụ kho số {0} đã được ghi sổ", CYTERIA.BO.PI.MI.PostHold_Partial(myList))
                         Me.RefreshUIPart()
                     Case "StudentCancel"
                         Dim myList As System.Collections.Generic.List(Of CYTERIA.BO.PI.IA) = Me.GetSelectedIA()

@@ -227,9 +227,7 @@ Public Class MHUI
 
                 Case "Report", "Excel" '=========================================================
                     If GridEX1.CurrentRow IsNot Nothing AndAlso GridEX1.CurrentRow.DataRow IsNot Nothing Then
-                        Dim _BatchNo As String = DirectCast(GridEX1.CurrentRow.DataRow, BO.PI.MInfo).BatchNo
-                        Dim _dM As BO.PI.M = BO.PI.M.GetHoldMovement(_BatchNo)
-                        FlexcelOuput(command, _dM)
+                        FlexcelOuput(command, BO.PI.M.GetHoldMovement(DirectCast(GridEX1.CurrentRow.DataRow, BO.PI.MInfo).BatchNo))
                     End If
 
 

@@ -164,8 +164,7 @@ Public Class NQUI
                     If Not String.IsNullOrEmpty(_fn) Then
                         ' _List is only ever set from IAList methods, so this cast holds. Export
                         ' returns the count shown in the message.
-                        Dim crtd As Integer = CType(Me._List, CYTERIA.BO.PI.IAList).Export(_fn)
-                        Me.SendMsg(SatResourceProxy.ResStr("ResultTransferOut"), crtd, _fn)
+                        Me.SendMsg(SatResourceProxy.ResStr("ResultTransferOut"), CType(Me._List, CYTERIA.BO.PI.IAList).Export(_fn), _fn)
                     End If
                 Case Else
                     MyBase.RouteCommand(cmd)
