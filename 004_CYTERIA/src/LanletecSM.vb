@@ -721,7 +721,7 @@ Public Class LanletecSM
     ''' KeyPreview is set on the form, so F3, F9 and F4 are handled here first. Other keys go to the
     ''' current pane.
     ''' </summary>
-    Private Sub LanletecGround_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Lanletec_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
             Select Case e.KeyCode
                 Case Keys.F3

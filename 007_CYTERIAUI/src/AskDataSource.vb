@@ -13,7 +13,7 @@ Public Class AskDataSource
             DialogResult = Windows.Forms.DialogResult.Cancel
         End If
     End Sub
-    Private Sub GetUserInput_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub AskDataSource_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Skips resource and localization calls when the designer hosts the form.
         If Me.DesignMode Then
             Exit Sub

@@ -21,7 +21,7 @@ Public Class CJRUI
     Return velvatix.Security.Permission.isPermited(_CJ.GetType.ToString & ".PostReversal")
   End Function
 
-  Private Sub CJSUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+  Private Sub CJRUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
     UIGenPart.Amend(Me.Part.Panel)
     btnFirst.Visible = False
     btnLast.Visible = False

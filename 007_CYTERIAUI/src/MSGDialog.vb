@@ -16,7 +16,7 @@ Public Class MSGDialog
     ''' <summary>
     ''' KeyPreview is on, so F7 and Escape reach this handler even while a text box has focus.
     ''' </summary>
-    Private Sub GenerateJrnal_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub MSGDialog_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F7
                 RouteCommand("OK")

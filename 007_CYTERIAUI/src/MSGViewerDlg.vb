@@ -24,7 +24,7 @@ Public Class MSGViewerDlg
     ''' The form has KeyPreview set, so F7 and Escape reach this handler even while a text box has
     ''' focus. F7 goes through the same approval path as the button.
     ''' </summary>
-    Private Sub GenerateJrnal_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub MSGViewerDlg_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
 
         Select Case e.KeyCode
             Case Keys.F7

@@ -57,7 +57,7 @@ Public Class PeriodSelector
         btnOK.PerformClick()
     End Sub
 
-    Private Sub RangeSelector_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub PeriodSelector_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' GetRow is checked because the grid may have no current row, for example when a filter
         ' hides all rows; its DataRow, because a group header row has none.
         If e.KeyCode = Keys.Enter AndAlso Not Me.GridEX1.GetRow Is Nothing AndAlso Not Me.GridEX1.GetRow.DataRow Is Nothing Then

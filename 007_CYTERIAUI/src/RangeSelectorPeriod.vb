@@ -76,7 +76,7 @@ Public Class RangeSelectorPeriod
         End If
     End Sub
 
-    Private Sub RangeSelector_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub RangeSelectorPeriod_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Enter AndAlso Me.GridEX1.GetRow() IsNot Nothing Then
             Me.btnOK.PerformClick()
         End If

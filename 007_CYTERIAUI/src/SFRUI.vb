@@ -28,7 +28,7 @@ Public Class SFRUI
         _ST = ST.BlankST
     End Sub
 
-    Private Sub FSRUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SFRUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         STBindingSource.DataSource = _ST
         SchoolYearTextBox.Text = SYInfoList.Date2FirstSYCode(Today)
         StartingDate.Text = New SmartDate(Today).Text

@@ -22,7 +22,7 @@ Public Class SMAPPRDialog
         Me.Icon = velvatix.Helper.SatResourceProxy.ResIco("Approval")
     End Sub
 
-    Private Sub GenerateJrnal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SMAPPRDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If _SM IsNot Nothing AndAlso SM_FinData.Exists(_SM.LineNo, _SM.SchoolID) Then
             _SMFin = SM_FinData.GetSM_FinData(_SM.LineNo, _SM.SchoolID)
             txtMsg.Text = _SMFin.Msg
@@ -46,7 +46,7 @@ Public Class SMAPPRDialog
     ''' KeyPreview is on, so these keys reach the form before the focused control. Setting
     ''' DialogResult alone closes the dialog when shown modally.
     ''' </summary>
-    Private Sub GenerateJrnal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub SMAPPRDialog_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel

@@ -56,7 +56,7 @@ Public Partial Class SMAPPRUI: Inherits UISheet
     End Get
   End Property
 
-  Private Sub SMQUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub SMAPPRUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     If Not Me.DesignMode Then
       ActionBar1.RemoveCommand("Select")
       ActionBar1.RemoveCommand("GenerateRevenue")

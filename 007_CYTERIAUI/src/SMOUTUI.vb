@@ -46,7 +46,7 @@ Public Class SMOUTUI
         _RegStudents = New List(Of CYTERIA.BO.STInfo)
     End Sub
 
-    Private Sub SMINUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SMOUTUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.btnFirst.Visible = False
         Me.btnNext.Visible = False
         Me.btnPrevious.Visible = False

@@ -29,7 +29,7 @@ Public Class SMTRNDialog
     ''' The form sees these keys before the focused text box because KeyPreview is set, so F7
     ''' confirms exactly as the OK button does.
     ''' </summary>
-    Private Sub GenerateJrnal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub SMTRNDialog_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F7
                 RouteCommand("OK")
@@ -40,7 +40,7 @@ Public Class SMTRNDialog
         End Select
     End Sub
 
-    Private Sub GenerateJrnal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub SMTRNDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Binding here writes edits of the message text straight into Msg of the record the caller
         ' passed in. Load needs that record set, so this form must use the constructor that takes
         ' it.

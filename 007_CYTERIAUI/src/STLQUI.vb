@@ -49,7 +49,7 @@ Public Class STLQUI
         End Get
     End Property
 
-    Private Sub SRQUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub STLQUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         If Me.DesignMode = False Then
             ' Replaces the command set so Amend is the only command shown.
             ActionBar1.Cmds = {"Amend"}

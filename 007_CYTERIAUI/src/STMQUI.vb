@@ -50,7 +50,7 @@ Partial Public Class STMQUI
     End Property
 
 
-    Private Sub SMQUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub STMQUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Not DesignMode Then
             ActionBar1.RemoveCommand("Select")
             ActionBar1.RemoveCommand("GenerateRevenue")

@@ -36,7 +36,7 @@ Public Class STSSUI
        New GridExDecor.GridExCol("ClassGroup", False), _
        New GridExDecor.GridExCol("Services", False)}
 
-    Private Sub SSUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub STSSUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         btnQuery.Visible = True
         Try
             Me.ActionBar1.AddCommand("|")

@@ -188,7 +188,7 @@ Partial Public Class TreeLink
     End Sub
 #End Region ' Event Handler 
 
-    Private Sub QueryLink_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TreeLink_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.TabStop = False
         Link.TabStop = False
         ' The image is set even when no text box is attached.

@@ -3,7 +3,7 @@ Imports velvatix.Helper
 
 Public Class UserSignatureDlg
 
-    Private Sub GetUserInput_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub UserSignatureDlg_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Runtime-only setup is skipped in the designer.
         If DesignMode Then Exit Sub
         Me.Icon = velvatix.Helper.SatResourceProxy.ResIco("icoQuestion")

@@ -52,7 +52,7 @@ Public Class SDDUI
     ''' <summary>
     ''' The object must be bound before the screen is reset for use.
     ''' </summary>
-    Private Sub NAUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SDDUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Set the data context of the UI to the business object
         BindBO()
         ' Reset the UI back to a state ready for use

@@ -155,7 +155,7 @@ Public Class AVEUPDUI
         GridEX1.ShowSelectColumn()
     End Sub
 
-    Private Sub GRUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub AVEUPDUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             If Not Me.DesignMode Then
                 ActionBar1.Cmds = New String() {}

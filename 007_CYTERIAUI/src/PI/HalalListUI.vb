@@ -207,7 +207,7 @@ Public Class MQUI
 
     End Property
 
-    Private Sub MQUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MLSUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Skips the toolbar and grid setup while the control is hosted in the designer.
         If Me.DesignMode Then Exit Sub
 

@@ -71,7 +71,7 @@ Namespace PI
 
         End Sub
 
-        Private Sub MIARUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Private Sub MHCRUI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
             If Me.DesignMode Then
                 Exit Sub
             Else

@@ -37,7 +37,7 @@ Public Partial Class NQSUI
         End Try
     End Sub
 
-    Private Sub NQUIS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub NQSUI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         If Me.DesignMode Then Exit Sub
 
         Me.ActionBar1.BOFullName = "velvatix.BO.PI.NQ"
