@@ -62,14 +62,14 @@ Public Class SDDUI
 
 #Region "Command Bar Events"
     Private Sub CommitCommand() Handles Me.onCommandCommit
-        Dim Sender As Object = Me.WP.Tag
+        Dim cmd As Object = Me.WP.Tag
         ' In the accept step the edit is saved, and the command completes only if the save
         ' succeeds.
         If _state = UIGenPart.State.DataAccept Then
-            If SaveSDD() Then Complete(CType(Sender, String))
+            If SaveSDD() Then Complete(CType(cmd, String))
         Else
-            Execute(CType(Sender, String))
-            Select Case Sender
+            Execute(CType(cmd, String))
+            Select Case cmd
                 ' These commands change stored codes, so the cached code list is dropped and
                 ' re-read on next use.
                 Case "Create", "Delete", "Copy", "Amend"

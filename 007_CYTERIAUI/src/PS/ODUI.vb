@@ -58,8 +58,8 @@ Public Class ODUI
 
             ' Only Create, Delete and Copy change the set of user codes, so only they drop the
             ' cached user list.
-            Dim it As Boolean = (ButtonTag = "Create") Or (ButtonTag = "Delete") Or (ButtonTag = "Copy")
-            If it Then ODInfoList.InvalidateCache()
+            Dim bClear As Boolean = (ButtonTag = "Create") Or (ButtonTag = "Delete") Or (ButtonTag = "Copy")
+            If bClear Then ODInfoList.InvalidateCache()
         End If
     End Sub
 #End Region

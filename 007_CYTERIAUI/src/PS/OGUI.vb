@@ -34,7 +34,7 @@ Public Class OGUI
     Private Sub CommitCommand() Handles Me.onCommandCommit
         Dim result As Boolean
         Dim CmdStr As Object
-        Dim CmdzQuery As Boolean
+        Dim bClear As Boolean
         CmdStr = WP.Tag
         ' In the accept state the command completes only after a successful save; on failure
         ' Complete is not called and the state stays as it is.
@@ -45,12 +45,12 @@ Public Class OGUI
             End If
         Else
             Execute(CStr(CmdStr))
-            CmdzQuery = CmdStr = "Create" _
+            bClear = CmdStr = "Create" _
                         Or CmdStr = "Delete" _
                         Or CmdStr = "Copy"
             ' Create, Delete and Copy change which groups exist, so the cached group list is
             ' cleared to stop lookups showing old entries.
-            If CmdzQuery Then velvatix.Security.PS.OGInfoList.InvalidateCache()
+            If bClear Then velvatix.Security.PS.OGInfoList.InvalidateCache()
         End If
     End Sub
 
