@@ -262,7 +262,7 @@ Public Class UIQueryPart
         QDInfoListBindingSource.ResetBindings(False)
     End Sub
 
-    Private Sub KryptonDataGridView1_CellContentClick2(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles UserQueriesGrid.CellContentClick
+    Private Sub UserQueriesGrid_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles UserQueriesGrid.CellContentClick
         Try
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
             Select Case UserQueriesGrid.Columns(e.ColumnIndex).Name
