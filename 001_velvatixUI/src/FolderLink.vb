@@ -65,7 +65,7 @@ System.ComponentModel.Browsable(True)> _
 
     End Sub
     Private Sub _folderTextBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _folderTextBox.KeyDown
-        If (CType(e.KeyCode, System.Windows.Forms.Keys) = System.Windows.Forms.Keys.F5) Then
+        If (e.KeyCode = System.Windows.Forms.Keys.F5) Then
             ' F5 takes the same path as a click. The sender and args are not read there.
             LinkClicked(Me, Nothing)
         End If

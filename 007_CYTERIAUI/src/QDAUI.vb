@@ -93,7 +93,7 @@ Public Class QDAUI
                     ' The selector only acts while amending. A cancelled or empty choice leaves
                     ' the field and source text as they were.
                     If _uiStage = velvatix.UI.PartStages.Amend Then
-                        Dim TableName As String = CType(ValueSelector.SelectValue(DBTable.GetUsersTableInfo, "Select a table from the list", ""), String)
+                        Dim TableName As String = ValueSelector.SelectValue(DBTable.GetUsersTableInfo, "Select a table from the list", "")
                         If Not String.IsNullOrEmpty(TableName) Then
                             Dim ObjectTable As DBTable = New DBTable(TableName)
                             ' Both texts are generated for the current SchemaId, so the id must be

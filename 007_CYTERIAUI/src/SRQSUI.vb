@@ -46,7 +46,7 @@ Public Class SRQSUI
         Dim RdInfo As String = String.Empty
         ' Only templates whose layout type is "SRL" are offered.
         Dim RDInfoList = (From info In CYTERIA.BO.RDInfoList.GetRDInfoList
-                         Where CStr(info.LayoutType) = "SRL"
+                         Where info.LayoutType = "SRL"
                          ).ToList
         RdInfo = ValueSelector.SelectValue(RDInfoList, "Hãy chọn một mẫu báo cáo từ danh sách dưới đây", "")
         ' An empty selection means the user cancelled, so nothing is queried or written.

@@ -128,7 +128,7 @@ Partial Public Class MEGRUI
         If Not String.IsNullOrEmpty(ref) Then
             Mdata = BO.DataSetFactory.GetMQDataset(ref)
         Else
-            Mdata = BO.DataSetFactory.GetMQDataset(CType(_m.Clone, BO.PI.M))
+            Mdata = BO.DataSetFactory.GetMQDataset(_m.Clone)
         End If
 
         ' Bắt đầu dựng bảng biểu từ đây 

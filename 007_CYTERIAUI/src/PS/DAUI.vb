@@ -129,7 +129,7 @@ Public Class DAUI
             ' ApplyEdit closes the pending CSLA edit level first, because Save rejects an object
             ' that is still being edited.
             _DA.ApplyEdit()
-            _DA = CType(_DA.Save(), DA)
+            _DA = _DA.Save()
             bResult = True
             BindBO()
  
