@@ -122,7 +122,7 @@ Public Class QDRUI
     Protected Overrides Sub GridEX1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         ' Enter and double-click both go through the action bar, so they follow the same Extract
         ' path and error handling.
-        If e.KeyCode = 13 Then ActionBar1.RunCommand("Extract")
+        If e.KeyCode = Keys.Enter Then ActionBar1.RunCommand("Extract")
     End Sub
 
     Private Sub GridEX1_RowDoubleClick(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowActionEventArgs) Handles GridEX1.RowDoubleClick

@@ -250,7 +250,7 @@ Public Class ReportDesigner
 
         'Extras
         Dim ie As TreeNode = tvFields.Nodes.Add(FldMessages.GetString(FldMsg.strExtras))
-        ie.ImageIndex = 0
+        ie.ImageIndex = imgExtras
         ie.SelectedImageIndex = ie.ImageIndex
 
         For Each k As String In ReportTag.TagTableKeys
@@ -430,9 +430,8 @@ Public Class ReportDesigner
         iDs.ImageIndex = imgUserDefinedTable
         iDs.SelectedImageIndex = iDs.ImageIndex
         Dim vNode As TreeNode = tvFields.Nodes.Add(FldMessages.GetString(FldMsg.strReportVars))
-        ' 8 is the value of imgReportVarList, which GetClipboardObj does not handle, so this
-        ' heading node drags nothing.
-        vNode.ImageIndex = 8
+        ' GetClipboardObj does not handle imgReportVarList, so this heading node drags nothing.
+        vNode.ImageIndex = imgReportVarList
         vNode.SelectedImageIndex = vNode.ImageIndex
         Dim ExpNode As TreeNode = tvFields.Nodes.Add(FldMessages.GetString(FldMsg.strReportExpressions))
         ExpNode.ImageIndex = imgReportExpList
@@ -465,9 +464,9 @@ Public Class ReportDesigner
             ' Rows whose table cell holds config command 1 are not data tables and are left out.
             If iTable.Length > 0 AndAlso Not iTable.Equals(ReportTag.ConfigTag(CType(1, ConfigTagEnum)), StringComparison.OrdinalIgnoreCase) Then
                 Dim cNode As TreeNode = iDs.Nodes.Add(iTable)
-                ' 6 is the value of imgUserDefinedTable, so dragging this node yields the row-full
-                ' range tag for the table.
-                cNode.ImageIndex = 6
+                ' With imgUserDefinedTable, dragging this node yields the row-full range tag for the
+                ' table.
+                cNode.ImageIndex = imgUserDefinedTable
                 cNode.SelectedImageIndex = cNode.ImageIndex
 
                 Dim sTable() As String = New String() {iTable}

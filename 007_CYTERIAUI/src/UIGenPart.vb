@@ -238,10 +238,10 @@ Public Class UIGenPart
     End Sub
 
     Private Sub actTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles actTextBox.KeyPress
-        If e.KeyChar = Chr(27) Then 'Escape
+        If e.KeyChar = ChrW(Keys.Escape) Then
             Me.actTextBox.Text = String.Empty
             Me.actTextBox.Focus()
-        ElseIf e.KeyChar = Chr(13) Then
+        ElseIf e.KeyChar = ChrW(Keys.Enter) Then
             Dim textboxKey As String = actTextBox.Text.ToUpper.Trim
             ' Without a business object, every code is sent on unchanged.
             If _obj Is Nothing Then    ' -- Base partID command defaultly handled here

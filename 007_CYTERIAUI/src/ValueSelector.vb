@@ -129,7 +129,7 @@ Partial Public Class ValueSelector
             SetKryptonThemes(GridEX1)
             GridEX1.Select()
         Catch ex As Exception
-            ConfirmDialog.Confirm("There are problem when open Value Selector.{0} Details error: {0}{1}", Chr(13) & Chr(10), ex.Message)
+            ConfirmDialog.Confirm("There are problem when open Value Selector.{0} Details error: {0}{1}", vbCrLf, ex.Message)
         End Try
     End Sub
     Private Sub GridEX1_FormattingRow(ByVal sender As System.Object, ByVal e As Janus.Windows.GridEX.RowLoadEventArgs) Handles GridEX1.FormattingRow
