@@ -200,10 +200,10 @@ Namespace Start
         <Fact>
         Public Sub F3FoldsTheNavigatorAndUnfoldsItAgain()
             Dim navigator = CType(Item("Navigator"), KryptonNavigator)
-            Run("LanletecGround_KeyDown", _form, New KeyEventArgs(Keys.F3))
+            Run("Lanletec_KeyDown", _form, New KeyEventArgs(Keys.F3))
             Assert.Equal(NavigatorMode.OutlookMini, navigator.NavigatorMode)
             Assert.False(CBool(Settings("NavigatorFull")))
-            Run("LanletecGround_KeyDown", _form, New KeyEventArgs(Keys.F3))
+            Run("Lanletec_KeyDown", _form, New KeyEventArgs(Keys.F3))
             Assert.Equal(NavigatorMode.OutlookFull, navigator.NavigatorMode)
             Assert.True(CBool(Settings("NavigatorFull")))
         End Sub
@@ -218,7 +218,7 @@ Namespace Start
 
         <Fact>
         Public Sub F9OpensTheInfoDialog()
-            Answering(Function() Run("LanletecGround_KeyDown", _form, New KeyEventArgs(Keys.F9)), Close)
+            Answering(Function() Run("Lanletec_KeyDown", _form, New KeyEventArgs(Keys.F9)), Close)
             Assert.IsType(Of infoDialog)(Assert.Single(_answered))
         End Sub
 
