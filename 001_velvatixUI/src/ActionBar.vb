@@ -433,8 +433,7 @@ Partial Public Class ActionBar
         If Not String.IsNullOrEmpty(cmd) Then
           ' Any entry containing "Seperator" or "|" becomes a separator, e.g. "|" or "Seperator1".
           If cmd.Contains("Seperator") OrElse cmd.Contains("|") Then
-            Dim item As New ToolStripSeparator
-            ToolStrip1.Items.Add(item)
+            ToolStrip1.Items.Add(New ToolStripSeparator)
           ElseIf IsExecutable(cmd) Then
             AddButton(cmd)
           End If

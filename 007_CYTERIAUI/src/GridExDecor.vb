@@ -355,8 +355,7 @@ Public Module GridExDecor
             Dim col As GridEXColumn = Gridex1.RootTable.Columns("Code")
             ' Keeps rows whose Code is less than StartFormValue. A grid without a Code column
             ' is left unfiltered.
-            Dim Fc As New GridEXFilterCondition(col, ConditionOperator.LessThan, StartFormValue)
-            Gridex1.RootTable.ApplyFilter(Fc)
+            Gridex1.RootTable.ApplyFilter(New GridEXFilterCondition(col, ConditionOperator.LessThan, StartFormValue))
         Catch ex As Exception
             ' Unlike the Decor_ methods, the filter methods let failures reach the caller,
             ' with the original exception as InnerException.
@@ -448,8 +447,7 @@ Public Module GridExDecor
             Exit Sub
         End If
         Try
-            Dim fc As New GridEXFilterCondition(Gridex1.RootTable.Columns("Allocation"), ConditionOperator.NotIn, "A,P,C")
-            Gridex1.RootTable.ApplyFilter(fc)
+            Gridex1.RootTable.ApplyFilter(New GridEXFilterCondition(Gridex1.RootTable.Columns("Allocation"), ConditionOperator.NotIn, "A,P,C"))
         Catch ex As Exception
             Throw New Exception("Create un allocated filter problem", ex)
 

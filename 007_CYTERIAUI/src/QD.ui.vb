@@ -37,11 +37,9 @@ Partial Public Class QDUI
 
         ' OnPropertyChanged pushes header text into the query as soon as the browser content
         ' changes, without waiting for the control to be validated.
-        Dim binddocText1 As New Binding("DocumentText", QDBindingSource, "HeaderText", True, DataSourceUpdateMode.OnPropertyChanged)
-        HeaderHTML.DataBindings.Add(binddocText1)
+        HeaderHTML.DataBindings.Add(New Binding("DocumentText", QDBindingSource, "HeaderText", True, DataSourceUpdateMode.OnPropertyChanged))
 
-        Dim binddocText2 As New Binding("DocumentText", QDBindingSource, "FooterText", True, DataSourceUpdateMode.OnPropertyChanged)
-        FooterHTML.DataBindings.Add(binddocText2)
+        FooterHTML.DataBindings.Add(New Binding("DocumentText", QDBindingSource, "FooterText", True, DataSourceUpdateMode.OnPropertyChanged))
 
         ' Add any initialization after the InitializeComponent() call.
         Me.SecurityKey = _QD.GetType.ToString

@@ -71,8 +71,7 @@ Public Class UIGenPart
         For Each cmd As String In _obj.myCommands
             ' A "|" entry in the command list becomes a separator.
             If cmd = "|" Then
-                Dim sep As New ToolStripSeparator()
-                ToolStrip1.Items.Add(sep)
+                ToolStrip1.Items.Add(New ToolStripSeparator())
             Else
                 ' Commands the user may not run get no button at all.
                 If IsExecutable(cmd) Then
