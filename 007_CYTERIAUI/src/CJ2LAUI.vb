@@ -240,8 +240,7 @@ Partial Public Class CJ2LAUI
         Me.Cursor = Cursors.WaitCursor
 
         ' Only the receipt codes are passed on; the ledger lines are built from those codes.
-        Dim theCodes As List(Of String) = (From info As CJInfo In theCRs Select info.Code).ToList
-        theJrnal = LI.CJ2LA(theCodes)
+        theJrnal = LI.CJ2LA((From info As CJInfo In theCRs Select info.Code).ToList)
         Return theJrnal
     End Function
     ''' <summary>

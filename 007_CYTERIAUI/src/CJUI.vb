@@ -328,8 +328,7 @@ Public Class CJUI
           If String.IsNullOrEmpty(rd) Then rd = ValueSelector.SelectValue("RD", "Chọn định dạng in phiếu", "")
           If String.IsNullOrEmpty(rd) Then Exit Sub
 
-          Dim dts As List(Of DataTable) = CJ2Dataset(_CJ)
-          CYTERIA.BO.FlexelReporter.CreateReport(dts, rd)
+          CYTERIA.BO.FlexelReporter.CreateReport(CJ2Dataset(_CJ), rd)
           SendMsg("Kết quả được trích xuất ra file {0}.xls. Xem kết quả bên Excel", rd)
           Diagnostics.Process.Start(CYTERIA.BO.FlexelReporter.GetReportFileName(rd))
 

@@ -144,10 +144,9 @@ Public Class DGUI
                         found = True
                         Dim fn As String = "eBanking File (csv)"
                         Dim sextension As String = "*.txt"
-                        Dim prompt As String = SatResourceProxy.ResStr("Enter eBanking file name")
                         ' The default name is template, business entity, user and a
                         ' yyyyMMdd_HHmmss timestamp, joined by underscores.
-                        Dim sfilename As String = FileName.AskSaveAsFileName(fn, sextension, prompt, String.Format("{0}_{1}_{2}_{3:yyyyMMdd_HHmmss}", TemplateID, Context.CurrentBECode, Context.CurrentUserCode, Now))
+                        Dim sfilename As String = FileName.AskSaveAsFileName(fn, sextension, SatResourceProxy.ResStr("Enter eBanking file name"), String.Format("{0}_{1}_{2}_{3:yyyyMMdd_HHmmss}", TemplateID, Context.CurrentBECode, Context.CurrentUserCode, Now))
                         ' Cancelling leaves found True, so no file is written and no missing-sheet
                         ' message is shown.
                         If String.IsNullOrEmpty(sfilename) Then

@@ -352,10 +352,9 @@ Public Module GridExDecor
             If Not Gridex1.RootTable.Columns.Contains("Code") Then
                 Exit Sub
             End If
-            Dim col As GridEXColumn = Gridex1.RootTable.Columns("Code")
             ' Keeps rows whose Code is less than StartFormValue. A grid without a Code column
             ' is left unfiltered.
-            Gridex1.RootTable.ApplyFilter(New GridEXFilterCondition(col, ConditionOperator.LessThan, StartFormValue))
+            Gridex1.RootTable.ApplyFilter(New GridEXFilterCondition(Gridex1.RootTable.Columns("Code"), ConditionOperator.LessThan, StartFormValue))
         Catch ex As Exception
             ' Unlike the Decor_ methods, the filter methods let failures reach the caller,
             ' with the original exception as InnerException.
@@ -1439,9 +1438,8 @@ Public Module GridExDecor
     Private Sub AddRowFormatCondition_ClosedItem(ByRef GridEx1 As GridEX)
         If GridEx1.RootTable Is Nothing Then Exit Sub
         If GridEx1.RootTable.Columns.Contains("Status") Then
-            Dim col1 As GridEXColumn = GridEx1.RootTable.Columns("Status")
             ' Rows with Status 1 or Suspend starting with "C" are shown bold brown.
-            Dim fm1 As New GridEXFormatCondition(col1, ConditionOperator.Equal, 1)
+            Dim fm1 As New GridEXFormatCondition(GridEx1.RootTable.Columns("Status"), ConditionOperator.Equal, 1)
             fm1.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True
             fm1.FormatStyle.ForeColor = Color.Brown
             GridEx1.RootTable.FormatConditions.Add(fm1)

@@ -123,9 +123,8 @@ Public Class PDXUI
                     ' "PDXUI".
                     SendCmd("DGUI", New RD_ParamsBag With {.Data = datasets, .RdCode = GetIdValue})
                 Case "Excel"
-                    Dim datasets = GetPDXDataset()
                     ' The file is written first, then opened by the same id-derived name.
-                    FlexelReporter.CreateReport(datasets, GetIdValue)
+                    FlexelReporter.CreateReport(GetPDXDataset(), GetIdValue)
                     SendMsg("Đang mở file {0} bằng Excel. Xem dữ liệu báo cáo trên Excel", GetIdValue)
                     Process.Start(FlexelReporter.GetReportFileName(GetIdValue))
                 Case "Approval"

@@ -176,8 +176,7 @@ Public Class STSSUI
                     Dim svstr As String = String.Join(",", (From si As BO.STSubInfo In sts Select si.Services Distinct).ToArray)
                     svstr = svstr.Replace(" ", String.Empty)
                     Dim ds As String() = svstr.Split(","c)
-                    Dim lst As List(Of BO.PB.IRInfo) = BO.PB.IRInfoList.GetIRInfoList.Where(Function(inf) ds.Contains(inf.ItemCode)).ToList
-                    Dim item As String = ValueSelector.SelectValue(lst, "Chọn các dịch vụ bạn muốn hủy đăng ký", "")
+                    Dim item As String = ValueSelector.SelectValue(BO.PB.IRInfoList.GetIRInfoList.Where(Function(inf) ds.Contains(inf.ItemCode)).ToList, "Chọn các dịch vụ bạn muốn hủy đăng ký", "")
                     If String.IsNullOrEmpty(item) = False Then
                         Dim res As String = String.Empty
                         For Each si As BO.STSubInfo In sts

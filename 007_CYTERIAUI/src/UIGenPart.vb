@@ -909,9 +909,8 @@ child:
                 Dim tr As System.Collections.IList = myQueryList()
                 ' The list's TransferOut is called only when its type implements one; the returned
                 ' count is shown as it comes back.
-                Dim cnt As Object = velvatixMethodCaller.CallMethodIfImplemented(tr, "TransferOut", dlg._codeFrom, dlg._codeTo, dlg._filename)
 
-                SendMsg(String.Format(ResStr("ResultTransferOut"), cnt, dlg._filename))
+                SendMsg(String.Format(ResStr("ResultTransferOut"), velvatixMethodCaller.CallMethodIfImplemented(tr, "TransferOut", dlg._codeFrom, dlg._codeTo, dlg._filename), dlg._filename))
             End Using
         Catch ex As Exception
             SendMsg(ex)

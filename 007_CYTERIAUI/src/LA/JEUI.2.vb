@@ -29,8 +29,7 @@ Partial Public Class JEUI
                     LedgerPosting.ClearAllocationTemporaryTable()
                     SendMsg(ResStr("Temporary table for ledger posting is cleared"))
 
-                    Dim aList As List(Of SimpleInfo) = LQList.GetUsersWhoLockingLedger
-                    Dim aKey As String = ValueSelector.SelectID(aList, "Select user, whose transactions are still locked", "")
+                    Dim aKey As String = ValueSelector.SelectID(LQList.GetUsersWhoLockingLedger, "Select user, whose transactions are still locked", "")
                     LQList.UnlockTransForUser(aKey)
                     SendMsg(ResStr("Locking transactions of user {0} are cleared"), aKey)
                     RefreshUIPart()

@@ -197,8 +197,7 @@ Partial Public Class IC2LAUI
                             frm._theList = JI_
                             frm.GridExCol_Layout = LA.JQUI.GridExCol_JQ
                             If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                                Dim nPosted As Int32 = JI_.PostRough(False, False)
-                                SendMsg(String.Format(SatResourceProxy.ResStr("JPOSTED"), nPosted))
+                                SendMsg(String.Format(SatResourceProxy.ResStr("JPOSTED"), JI_.PostRough(False, False)))
                                 BO.LA.LI.MarkICAsInterfaced(orderlist.Select(Function(pi) pi.Code).ToArray)
                             End If
                         End Using
