@@ -211,8 +211,8 @@ Partial Public Class QDUI
             Else
                 ' For plain fields only the sub-field start, length and description change. The
                 ' field object stays in the list.
-                Dim start As Integer = CInt(f.SubFieldStart)
-                Dim ln As Integer = CInt(f.SubFieldLen)
+                Dim start As Integer = f.SubFieldStart
+                Dim ln As Integer = f.SubFieldLen
                 Dim desc As String = f.Description
 
                 Dim dlg As New SubFieldDialog(start, ln, desc)
