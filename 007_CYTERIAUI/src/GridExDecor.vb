@@ -375,7 +375,7 @@ Public Module GridExDecor
             ' If KM is Nothing, this line throws. The exception is logged and none of the
             ' colours below are applied.
             Select Case CInt(KM.GlobalPaletteMode)
-                Case 2, 3, 4, 8
+                Case PaletteModeManager.Office2007Blue, PaletteModeManager.Office2007Silver, PaletteModeManager.Office2007Black, PaletteModeManager.Custom
 
 
                     GridEx1.VisualStyle = VisualStyle.Office2007
@@ -384,7 +384,7 @@ Public Module GridExDecor
                     GridEx1.HeaderFormatStyle.BackColor = p.GetBackColor2(CType(45, PaletteBackStyle), PaletteState.Normal)
                     GridEx1.HeaderFormatStyle.ForeColor = p.GetContentShortTextColor1(CType(45, PaletteContentStyle), PaletteState.Normal)
                     GridEx1.GridLineColor = p.GetBorderColor1(CType(16, PaletteBorderStyle), PaletteState.Normal)
-                Case 5, 6, 7
+                Case PaletteModeManager.SparkleBlue, PaletteModeManager.SparkleOrange, PaletteModeManager.SparklePurple
 
 
                     GridEx1.VisualStyle = VisualStyle.Office2007
@@ -393,10 +393,10 @@ Public Module GridExDecor
                     GridEx1.HeaderFormatStyle.BackColor = Color.LightGray
                     GridEx1.HeaderFormatStyle.ForeColor = p.GetContentShortTextColor1(CType(45, PaletteContentStyle), PaletteState.Normal)
                     GridEx1.GridLineColor = p.GetBorderColor1(CType(16, PaletteBorderStyle), PaletteState.Normal)
-                Case 1
+                Case PaletteModeManager.ProfessionalOffice2003
 
                     GridEx1.VisualStyle = VisualStyle.Office2007
-                Case 0
+                Case PaletteModeManager.ProfessionalSystem
                     GridEx1.VisualStyle = VisualStyle.Office2003
                 Case Else
                     GridEx1.HeaderFormatStyle.BackColor = p.GetBackColor2(CType(45, PaletteBackStyle), PaletteState.Normal)
