@@ -352,11 +352,9 @@ Public Module GridExDecor
             If Not Gridex1.RootTable.Columns.Contains("Code") Then
                 Exit Sub
             End If
-            Dim col As GridEXColumn = Gridex1.RootTable.Columns("Code")
             ' Keeps rows whose Code is less than StartFormValue. A grid without a Code column
             ' is left unfiltered.
-            Dim Fc As New GridEXFilterCondition(col, ConditionOperator.LessThan, StartFormValue)
-            Gridex1.RootTable.ApplyFilter(Fc)
+            Gridex1.RootTable.ApplyFilter(New GridEXFilterCondition(Gridex1.RootTable.Columns("Code"), ConditionOperator.LessThan, StartFormValue))
         Catch ex As Exception
             ' Unlike the Decor_ methods, the filter methods let failures reach the caller,
             ' with the original exception as InnerException.
@@ -377,7 +375,7 @@ Public Module GridExDecor
             ' If KM is Nothing, this line throws. The exception is logged and none of the
             ' colours below are applied.
             Select Case CInt(KM.GlobalPaletteMode)
-                Case 2, 3, 4, 8
+                Case PaletteModeManager.Office2007Blue, PaletteModeManager.Office2007Silver, PaletteModeManager.Office2007Black, PaletteModeManager.Custom
 
 
                     GridEx1.VisualStyle = VisualStyle.Office2007
@@ -386,7 +384,7 @@ Public Module GridExDecor
                     GridEx1.HeaderFormatStyle.BackColor = p.GetBackColor2(CType(45, PaletteBackStyle), PaletteState.Normal)
                     GridEx1.HeaderFormatStyle.ForeColor = p.GetContentShortTextColor1(CType(45, PaletteContentStyle), PaletteState.Normal)
                     GridEx1.GridLineColor = p.GetBorderColor1(CType(16, PaletteBorderStyle), PaletteState.Normal)
-                Case 5, 6, 7
+                Case PaletteModeManager.SparkleBlue, PaletteModeManager.SparkleOrange, PaletteModeManager.SparklePurple
 
 
                     GridEx1.VisualStyle = VisualStyle.Office2007
@@ -395,10 +393,10 @@ Public Module GridExDecor
                     GridEx1.HeaderFormatStyle.BackColor = Color.LightGray
                     GridEx1.HeaderFormatStyle.ForeColor = p.GetContentShortTextColor1(CType(45, PaletteContentStyle), PaletteState.Normal)
                     GridEx1.GridLineColor = p.GetBorderColor1(CType(16, PaletteBorderStyle), PaletteState.Normal)
-                Case 1
+                Case PaletteModeManager.ProfessionalOffice2003
 
                     GridEx1.VisualStyle = VisualStyle.Office2007
-                Case 0
+                Case PaletteModeManager.ProfessionalSystem
                     GridEx1.VisualStyle = VisualStyle.Office2003
                 Case Else
                     GridEx1.HeaderFormatStyle.BackColor = p.GetBackColor2(CType(45, PaletteBackStyle), PaletteState.Normal)
@@ -448,9 +446,7 @@ Public Module GridExDecor
             Exit Sub
         End If
         Try
-            Dim col As GridEXColumn = Gridex1.RootTable.Columns("Allocation")
-            Dim fc As New GridEXFilterCondition(col, ConditionOperator.NotIn, "A,P,C")
-            Gridex1.RootTable.ApplyFilter(fc)
+            Gridex1.RootTable.ApplyFilter(New GridEXFilterCondition(Gridex1.RootTable.Columns("Allocation"), ConditionOperator.NotIn, "A,P,C"))
         Catch ex As Exception
             Throw New Exception("Create un allocated filter problem", ex)
 
@@ -1442,16 +1438,14 @@ Public Module GridExDecor
     Private Sub AddRowFormatCondition_ClosedItem(ByRef GridEx1 As GridEX)
         If GridEx1.RootTable Is Nothing Then Exit Sub
         If GridEx1.RootTable.Columns.Contains("Status") Then
-            Dim col1 As GridEXColumn = GridEx1.RootTable.Columns("Status")
             ' Rows with Status 1 or Suspend starting with "C" are shown bold brown.
-            Dim fm1 As New GridEXFormatCondition(col1, ConditionOperator.Equal, 1)
+            Dim fm1 As New GridEXFormatCondition(GridEx1.RootTable.Columns("Status"), ConditionOperator.Equal, 1)
             fm1.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True
             fm1.FormatStyle.ForeColor = Color.Brown
             GridEx1.RootTable.FormatConditions.Add(fm1)
         End If
         If GridEx1.RootTable.Columns.Contains("Suspend") Then
-            Dim col2 As GridEXColumn = GridEx1.RootTable.Columns("Suspend")
-            Dim fm2 As New GridEXFormatCondition(col2, ConditionOperator.BeginsWith, "C")
+            Dim fm2 As New GridEXFormatCondition(GridEx1.RootTable.Columns("Suspend"), ConditionOperator.BeginsWith, "C")
             fm2.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True
             fm2.FormatStyle.ForeColor = Color.Brown
             GridEx1.RootTable.FormatConditions.Add(fm2)

@@ -71,8 +71,7 @@ Public Class UIGenPart
         For Each cmd As String In _obj.myCommands
             ' A "|" entry in the command list becomes a separator.
             If cmd = "|" Then
-                Dim sep As New ToolStripSeparator()
-                ToolStrip1.Items.Add(sep)
+                ToolStrip1.Items.Add(New ToolStripSeparator())
             Else
                 ' Commands the user may not run get no button at all.
                 If IsExecutable(cmd) Then
@@ -238,10 +237,10 @@ Public Class UIGenPart
     End Sub
 
     Private Sub actTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles actTextBox.KeyPress
-        If e.KeyChar = Chr(27) Then 'Escape
+        If e.KeyChar = ChrW(Keys.Escape) Then
             Me.actTextBox.Text = String.Empty
             Me.actTextBox.Focus()
-        ElseIf e.KeyChar = Chr(13) Then
+        ElseIf e.KeyChar = ChrW(Keys.Enter) Then
             Dim textboxKey As String = actTextBox.Text.ToUpper.Trim
             ' Without a business object, every code is sent on unchanged.
             If _obj Is Nothing Then    ' -- Base partID command defaultly handled here
@@ -910,9 +909,8 @@ child:
                 Dim tr As System.Collections.IList = myQueryList()
                 ' The list's TransferOut is called only when its type implements one; the returned
                 ' count is shown as it comes back.
-                Dim cnt As Object = velvatixMethodCaller.CallMethodIfImplemented(tr, "TransferOut", dlg._codeFrom, dlg._codeTo, dlg._filename)
 
-                SendMsg(String.Format(ResStr("ResultTransferOut"), cnt, dlg._filename))
+                SendMsg(String.Format(ResStr("ResultTransferOut"), velvatixMethodCaller.CallMethodIfImplemented(tr, "TransferOut", dlg._codeFrom, dlg._codeTo, dlg._filename), dlg._filename))
             End Using
         Catch ex As Exception
             SendMsg(ex)

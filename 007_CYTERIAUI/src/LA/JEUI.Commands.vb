@@ -29,8 +29,7 @@ Partial Public Class JEUI
                     LedgerPosting.ClearAllocationTemporaryTable()
                     SendMsg(ResStr("Temporary table for ledger posting is cleared"))
 
-                    Dim aList As List(Of SimpleInfo) = LQList.GetUsersWhoLockingLedger
-                    Dim aKey As String = ValueSelector.SelectID(aList, "Select user, whose transactions are still locked", "")
+                    Dim aKey As String = ValueSelector.SelectID(LQList.GetUsersWhoLockingLedger, "Select user, whose transactions are still locked", "")
                     LQList.UnlockTransForUser(aKey)
                     SendMsg(ResStr("Locking transactions of user {0} are cleared"), aKey)
                     RefreshUIPart()
@@ -161,8 +160,7 @@ Partial Public Class JEUI
                 Case "TransferOut"
                     Dim aFileName As String = FileName.AskSaveAsFileName("Lanletec data File", "*.xml", "Select / enter the file name to save data into", "")
                     If Not String.IsNullOrEmpty(aFileName) Then
-                        Dim NoOfLineTransferred As Integer = _journal.Export(aFileName)
-                        SendMsg(ResStr("Result_Transfer_Out"), NoOfLineTransferred, aFileName)
+                        SendMsg(ResStr("Result_Transfer_Out"), _journal.Export(aFileName), aFileName)
                     End If
                 Case "Hold"
                     If Not _journal.JrnalTypeInfo.PettyCashJournal Then LI.CheckWorkingSiteMustBeAtHO()
