@@ -521,8 +521,7 @@ Public Structure SmartInt32
   Public Overloads Shared Operator -(ByVal start As SmartInt32, ByVal finish As SmartInt32) As Integer
     ' Returns a plain Integer, e.g. 10 - 3 = 7. An empty start returns its extreme, and an empty
     ' finish is subtracted as its extreme.
-    Dim y As Integer = start.Subtract(finish.Int)
-    Return y
+    Return start.Subtract(finish.Int)
   End Operator
 
 #End Region

@@ -87,8 +87,7 @@ Public Class VniConverter
         strUni.Replace(chrw(198), chrw(212))
         strUni.Replace(chrw(230), chrw(244))
 
-        str = strUni.ToString
-        Return str
+        Return strUni.ToString
 
     End Function
 

@@ -41,8 +41,7 @@ Public Module jalratoExtensions
     <Runtime.CompilerServices.Extension()> _
     Public Function Family(nodeCode As String) As String
         If String.IsNullOrEmpty(nodeCode) Then Return String.Empty
-        Dim s = Regex.Match(nodeCode.Trim, Regex_Family).ToString.Trim
-        Return s
+        Return Regex.Match(nodeCode.Trim, Regex_Family).ToString.Trim
     End Function
 
     <Runtime.CompilerServices.Extension()> _
@@ -55,8 +54,7 @@ Public Module jalratoExtensions
     Public Function Parent(nodeCode As String) As String
         If String.IsNullOrEmpty(nodeCode) Then Return String.Empty
         Dim ResultFamily = Regex.Match(nodeCode.Trim, Regex_Family).ToString.Trim
-        Dim ResultParent = Regex.Match(ResultFamily, Regex_Leaf).ToString.Trim
-        Return ResultParent
+        Return Regex.Match(ResultFamily, Regex_Leaf).ToString.Trim
     End Function
 
     <Runtime.CompilerServices.Extension()> _

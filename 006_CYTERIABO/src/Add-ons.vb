@@ -236,8 +236,7 @@ Public Class TT_XLB_EB
                 ElseIf qd.Selected.Count = 1 Then
                     ' A SUM or COUNT aggregate is returned as a single Decimal.
                     If qd.Selected(0).Agregate.MatchesRegExp("SUM|COUNT", False) Then
-                        Dim iva As Decimal = u.ExtractScalar()
-                        Return iva
+                        Return u.ExtractScalar()
                     End If
 
                     ' With no aggregate, the result is the distinct, non-empty, end-trimmed
@@ -313,8 +312,7 @@ Public Class TT_XLB_EB_Imp
             ' other count returns the message below.
             If qd.Selected.Count = 1 Then
                 If qd.Selected(0).Agregate.MatchesRegExp("SUM|COUNT", False) Then
-                    Dim iva As Decimal = u.ExtractScalar()
-                    Return iva
+                    Return u.ExtractScalar()
                 End If
 
 

@@ -1191,9 +1191,8 @@ UPDATE psmCJH")
             _treference = StrUtilities.Nz(_generatedTreference, _treference)
             _generatedTreference = Nothing
         End If
-        Dim rtn = MyBase.Save()
 
-        Return rtn
+        Return MyBase.Save()
     End Function
 
 

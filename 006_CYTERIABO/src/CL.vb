@@ -452,8 +452,7 @@ Public Class CL
     Private Shared Function KeyDuplicated(ByVal classID As String) As Boolean
 
         ' Asks the database directly instead of the cache.
-        Dim result As ExistsCommand = DataPortal.Execute(Of ExistsCommand)(New ExistsCommand(classID))
-        Return result.Exists
+        Return DataPortal.Execute(Of ExistsCommand)(New ExistsCommand(classID)).Exists
     End Function
 
 #Region " ExistsCommand "

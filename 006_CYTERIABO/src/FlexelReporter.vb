@@ -34,12 +34,10 @@ Public Class FlexelReporter
         End With
     End Function
     Private Shared Function IsExistLocal_Xls_Template(ByVal pTemplateName As String) As Boolean
-        Dim txt As String = My.Computer.FileSystem.CombinePath(GetTemplateFolder(), pTemplateName & ".template.xls")
-        Return My.Computer.FileSystem.FileExists(txt)
+        Return My.Computer.FileSystem.FileExists(My.Computer.FileSystem.CombinePath(GetTemplateFolder(), pTemplateName & ".template.xls"))
     End Function
     Private Shared Function IsExistLocal_Xlsx_Template(ByVal pTemplateName As String) As Boolean
-        Dim txt As String = My.Computer.FileSystem.CombinePath(GetTemplateFolder(), pTemplateName & ".template.xlsx")
-        Return My.Computer.FileSystem.FileExists(txt)
+        Return My.Computer.FileSystem.FileExists(My.Computer.FileSystem.CombinePath(GetTemplateFolder(), pTemplateName & ".template.xlsx"))
     End Function
     Public Shared Function GetTemplateName(ByVal pTemplateName As String) As String
         Dim r As String = String.Empty

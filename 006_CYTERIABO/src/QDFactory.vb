@@ -1465,8 +1465,7 @@ END
     Public Class GlobalParameters
 
         Public Shared Function GetPGP() As String
-            Dim result As String = "SELECT * FROM [SSINSTAL] WHERE [INS_TB] = 'PGP'"
-            Return result
+            Return "SELECT * FROM [SSINSTAL] WHERE [INS_TB] = 'PGP'"
         End Function
 
         Public Shared Function GetJS(ByVal JSCode As String) As String

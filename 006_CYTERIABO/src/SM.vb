@@ -65,8 +65,7 @@ Public Class SM
         mv.RegDate = effectiveDate.DBValue
         mv.StartDate = effectiveDate.DBValue
         mv.ApplyEdit()
-        Dim result As SM = mv.Save()
-        Return result
+        Return mv.Save()
     End Function
     Public Shared Function StudentMove(ByVal StCode As String, ByVal DestinationSchoolId As String, ByVal SY As String, ByVal effectiveDate As SmartDate, ByVal Description As String, ByVal finData As SM_FinData) As SM
         If StCode = String.Empty Then Return Nothing
@@ -448,8 +447,7 @@ Public Class SM
         If Not Me.IsSavable Then
             Throw New ValidationException(String.Format(SatResourceProxy.ResStr("INVALID"), SatResourceProxy.ResStr("SM")))
         End If
-        Dim result As SM = MyBase.Save()
-        Return result
+        Return MyBase.Save()
 
     End Function
 

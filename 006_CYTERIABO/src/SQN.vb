@@ -495,8 +495,7 @@ Public Class SQN
     End Function
 
     Private Shared Function KeyDuplicated(ByVal code As String) As Boolean
-        Dim result As SQN.ExistsCommand = DataPortal.Execute(Of ExistsCommand)(New ExistsCommand(code))
-        Return result.Exists
+        Return DataPortal.Execute(Of ExistsCommand)(New ExistsCommand(code)).Exists
     End Function
 
 #End Region

@@ -27,8 +27,7 @@ Public Class STSubInfoList
     End Sub
 
     Public Shared Function BlankSTSubInfoList() As STSubInfoList
-        Dim ret As STSubInfoList = New STSubInfoList
-        Return ret
+        Return New STSubInfoList
     End Function
 
     Public Shared Function GetSTSubInfoList(ByVal SchoolYear As String) As STSubInfoList
@@ -66,9 +65,8 @@ Public Class STSubInfoList
         crit._sqlText = strSQL
 
         ' Returns this student's rows without touching the shared cached list.
-        Dim ret As STSubInfoList = Csla.DataPortal.Fetch(Of STSubInfoList)(crit)
 
-        Return ret
+        Return Csla.DataPortal.Fetch(Of STSubInfoList)(crit)
     End Function
 
     Public Shared Sub InvalidateCache()

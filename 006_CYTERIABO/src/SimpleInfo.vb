@@ -186,8 +186,7 @@ Public Class SimpleInfo
     Friend Function ToXML() As XElement
         ' Description is written under the attribute name Desc, so readers of this XML must
         ' use that name.
-        Dim xerg As XElement = <i Code=<%= _Code %> LookUp=<%= _LookUp %> Desc=<%= _Description %>/>
-        Return xerg
+        Return <i Code=<%= _Code %> LookUp=<%= _LookUp %> Desc=<%= _Description %>/>
     End Function
 
     ''' <summary>

@@ -579,8 +579,7 @@ Namespace SQLBuilder
          If String.IsNullOrEmpty(_layout) Then Return Nothing
          Dim l As String = Compressor.Decompress(_layout)
          Dim bytes As Byte() = Text.Encoding.UTF8.GetBytes(l)
-         Dim mstream As IO.MemoryStream = New IO.MemoryStream(bytes)
-         Return mstream
+         Return New IO.MemoryStream(bytes)
       End Function
 
       Sub SaveLayout(ByRef LayoutStream As IO.Stream)

@@ -223,8 +223,7 @@ Public Class QDA
   End Function
 
   Public Function CompareTo(ByVal IDObject As Object) As Integer Implements System.IComparable.CompareTo
-    Dim aa As String = IDObject.ToString()
-    Dim Id_In As String = aa.Trim()
+    Dim Id_In As String = IDObject.ToString().Trim()
     ' The argument is trimmed but the own id is not, and the comparison is case-sensitive;
     ' ContainsCode depends on this to find a match.
     Return Me._schemaId.CompareTo(Id_In)
@@ -633,8 +632,7 @@ Public Class QDAInfo
   End Function
 
   Public Function CompareTo(ByVal IDObject As Object) As Integer Implements System.IComparable.CompareTo
-    Dim aa As String = IDObject.ToString()
-    Dim Id_In As String = aa.Trim()
+    Dim Id_In As String = IDObject.ToString().Trim()
     Return Me._schemaId.CompareTo(Id_In)
   End Function
 

@@ -1198,8 +1198,7 @@ ELSE
     End Function
 
     Private Function hasRoughFlag() As Boolean
-        Dim q = (From line As JLine In Lines Where line.isRough)
-        Return q.Count > 0
+        Return (From line As JLine In Lines Where line.isRough).Count > 0
     End Function
 
     Public Function CheckReversable() As Boolean

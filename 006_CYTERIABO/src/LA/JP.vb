@@ -962,8 +962,7 @@ Namespace LA
             Dim lineNo As String = System.Text.RegularExpressions.Regex.Match(ID, "(?<=[\:])[^\:]*|^[^\:]*").NextMatch().ToString()
             ' Answers from the cached line list, not the database. A line saved since the cache
             ' was last cleared may not show until it reloads.
-            Dim ret As Boolean = JPLInfoList.ContainsCode(jrnalType, lineNo, Nothing)
-            Return ret
+            Return JPLInfoList.ContainsCode(jrnalType, lineNo, Nothing)
         End Function
 
         ''' <summary>
@@ -974,8 +973,7 @@ Namespace LA
         ''' <returns></returns>
         Public Shared Function Exists(ByVal jrnalType As String, ByVal lineNo As String) As Boolean
             ' Same cached lookup as the ID overload, with the two key parts already separated.
-            Dim ret As Boolean = JPLInfoList.ContainsCode(jrnalType, lineNo, Nothing)
-            Return ret
+            Return JPLInfoList.ContainsCode(jrnalType, lineNo, Nothing)
         End Function
 
 #End Region

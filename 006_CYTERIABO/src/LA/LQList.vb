@@ -556,8 +556,7 @@ ELSE
         _allocPeriod.Text = "C"
 
         Me.ApplyEdit()
-        Dim ret As LQList = Me.Save()
-        Return ret
+        Return Me.Save()
     End Function
 
     Private Sub CheckSumOfAmount()

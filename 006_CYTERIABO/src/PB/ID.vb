@@ -621,8 +621,7 @@ Public Class ID
     ''' <remarks></remarks>
     Public Function myQueryList() As System.Collections.IList Implements IGenPartObject.myQueryList
         ' Returns the shared cached list, not a copy.
-        Dim list As System.Collections.IList = (IDInfoList.GetIDInfoList)
-        Return list
+        Return (IDInfoList.GetIDInfoList)
     End Function
 
 

@@ -1168,8 +1168,7 @@ Namespace PI
 
 #Region "IDocLink"
         Public Function Get_DOL_Reference() As String Implements IDocLink.Get_DOL_Reference
-            Dim myRef As String = String.Empty
-            Return myRef
+            Return String.Empty
         End Function
 
         Public Function Get_TransType() As String Implements IDocLink.Get_TransType

@@ -1114,9 +1114,8 @@ Public Class M
         ' pre-exploding line number up.
         Script.Add("' AND [MVMNT_LINE]<'5000'")
         Dim SqlCmd As String = Script.Value.Trim
-        Dim intMaxLine As Integer = SQLCommander.GetScalarInteger(SqlCmd, "")
 
-        Return intMaxLine
+        Return SQLCommander.GetScalarInteger(SqlCmd, "")
     End Function
 
     Private Function GetMyMvmntRefs() As List(Of String)
@@ -1131,8 +1130,7 @@ Public Class M
 
     Public Function GetLineCountByMvmntRef(ByVal pMvmntRef As String) As Integer
         'lines for exploding movement is beyond line# 5000
-        Dim count = (From l As MLine In _lines Where l.MvmntRef.TrimEnd = pMvmntRef.TrimEnd).Count
-        Return count
+        Return (From l As MLine In _lines Where l.MvmntRef.TrimEnd = pMvmntRef.TrimEnd).Count
     End Function
 
     Public Function GetRefs_ToBeAppendTo() As List(Of String)

@@ -551,9 +551,7 @@ Public Class MI
             Return New List(Of String)
         End If
 
-        Dim tmp = (From ml As MILine In Me Select ml.MvmntRef).Distinct
-
-        Return tmp.ToList
+        Return (From ml As MILine In Me Select ml.MvmntRef).Distinct.ToList
     End Function
 
     ''' <summary>
@@ -685,8 +683,7 @@ Public Class MI
 
     Public Function Explodable() As Boolean
         ' True when at least one line's item has ProcessComp "P".
-        Dim tmp = (From line As MILine In Me Where line.ItemInfo.ProcessComp = "P").Count
-        Return tmp > 0
+        Return (From line As MILine In Me Where line.ItemInfo.ProcessComp = "P").Count > 0
     End Function
 
 End Class

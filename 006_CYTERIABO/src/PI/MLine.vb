@@ -1943,8 +1943,7 @@ Namespace PI
     End Function
 
     Public Function Get_DOL_Reference() As String Implements IDocLink.Get_DOL_Reference
-        Dim rf As String = String.Empty
-        Return rf
+        Return String.Empty
     End Function
     Public Function Get_TransType() As String Implements IDocLink.Get_TransType
         Return "MVMNT"

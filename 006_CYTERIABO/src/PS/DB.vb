@@ -1053,8 +1053,7 @@ Namespace PS
         End Function
 
         Public Function myFullName() As String Implements velvatix.Helper.IGenPartObject.myFullName
-            Dim S As String = Me.GetType().ToString()
-            Return S
+            Return Me.GetType().ToString()
 
         End Function
         Public Function myName() As String Implements velvatix.Helper.IGenPartObject.myName

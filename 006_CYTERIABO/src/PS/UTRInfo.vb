@@ -109,8 +109,7 @@ Public Class UTRInfo
     ''' All fields keep their defaults: empty code and text, and MinValue login time.
     ''' </summary>
     Friend Shared Function EmptyUTRInfo() As UTRInfo
-        Dim Info As UTRInfo = New UTRInfo
-        Return Info
+        Return New UTRInfo
     End Function
     Private Sub New(ByVal _UTR As SSINSTAL)
         _odCode = ClassSchema(Of UTR).GetSubData("_odCode", _UTR.INS_KEY).TrimEnd

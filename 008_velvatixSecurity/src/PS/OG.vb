@@ -113,8 +113,7 @@ Namespace PS
         ''' </summary>
         Public Shared Function MinPassLen(ByVal RoleID As Object) As Integer
 
-            Dim result As OG = DataPortal.Fetch(Of OG)(New Criteria(CType(RoleID, String)))
-            Return result.PassLen
+            Return DataPortal.Fetch(Of OG)(New Criteria(CType(RoleID, String))).PassLen
         End Function
 
 #End Region

@@ -119,8 +119,7 @@ Public Class OP
     Protected Overrides Function GetIdValue() As Object
         ' Key format "roleId:dtb", for example "R1" and "DB" give "R1:DB". NewBO, GetBO and Exists
         ' take the same format.
-        Dim ID As String = String.Format("{0}:{1}", _roleId, _dtb)
-        Return ID
+        Return String.Format("{0}:{1}", _roleId, _dtb)
     End Function
 
     Private Sub Copy_OPDs_To_OPData()

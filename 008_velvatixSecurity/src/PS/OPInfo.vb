@@ -64,8 +64,7 @@ Public Class OPInfo
     End Property
 
     Protected Overrides Function GetIdValue() As Object
-        Dim xKey As String = _roleId & ":" + _dtb
-        Return xKey
+        Return _roleId & ":" + _dtb
     End Function
 
     Public Overloads Function CompareTo(ByVal ID As Object) As Integer
