@@ -1027,7 +1027,7 @@ UPDATE psmCJH")
         ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringRequired, "JrnalType")
         ValidationRules.AddRule(AddressOf JSInfoList.ContainsCode, "JrnalType")
         ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringRequired, "Stcode")
-        ValidationRules.AddRule(AddressOf STInfoList.ContainsCode, "Stcode", CInt(1))
+        ValidationRules.AddRule(AddressOf STInfoList.ContainsCode, "Stcode", 1)
 
         ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringRequired, "Treference")
 

@@ -429,7 +429,7 @@ Public Class MSG
                     _msgType = _MSG.MSG_TYPE.Trim
                     ' Status is held as an Integer here, while MSGInfo casts the same column
                     ' to MSGStatus.
-                    _status = CType(_MSG.STATUS, Integer)
+                    _status = _MSG.STATUS
                 Next
             End Using
 

@@ -137,8 +137,7 @@ Public Class STInfoList
     Public Shared Function ContainsCode(ByVal Target As Object, ByVal e As Csla.Validation.RuleArgs) As Boolean
 
         Dim Code As String = CStr(CallByName(Target, e.PropertyName, CallType.Get))
-        Dim code1 As String = Code
-        If ContainsCode(CStr(code1)) Then
+        If ContainsCode(Code) Then
             Return True
         Else
             e.Description = String.Format(velvatix.Helper.SatResourceProxy.ResStr("NOSUCHITEM"), velvatix.Helper.SatResourceProxy.ResStr("ST"), Code)

@@ -316,7 +316,7 @@ Public Class QDA
     ' Cleared before the portal call so the next list read reloads from the database. The server
     ' side clears its own copy in DataPortal_OnDataPortalInvokeComplete.
     QDAInfoList.InvalidateCache()
-    Return DirectCast(MyBase.Save, QDA)
+    Return MyBase.Save
   End Function
 
 #End Region

@@ -717,7 +717,7 @@ Namespace LA
     ''' </summary>
     Public Shared Function JTypeValidator(Of T As JILine)(ByVal Target As T, ByVal e As Csla.Validation.RuleArgs) As Boolean
       ' SYSTM is accepted without a journal-type lookup.
-      With CType(CType(Target, Object), JILine)
+      With CType(Target, JILine)
         If ._jrnalType = "SYSTM" Then Return True
       End With
       Return JDInfoList.ContainsCode(Target, e)

@@ -577,7 +577,7 @@ Namespace LA
             ' required gets StringRequired, and a field with a pattern gets RegExMatch. A rule
             ' only applies to the property whose name equals the schema's FieldName.
             Dim s As Field
-            For Each s In CType(TableSchema.GetTableSchema(RES_SchemaJP), System.Collections.ObjectModel.Collection(Of Field))
+            For Each s In TableSchema.GetTableSchema(RES_SchemaJP)
                 If s.Required.ToUpper() = "Y" Then ValidationRules.AddRule(AddressOf CommonRules.StringRequired, s.FieldName)
                 If Not String.IsNullOrEmpty(s.RegexPattern) Then ValidationRules.AddRule(AddressOf CommonRules.RegExMatch, New CommonRules.RegExRuleArgs(s.FieldName, s.RegexPattern))
             Next

@@ -40,7 +40,7 @@ GROUP BY
 	[MVMNT_REF], [MVMNT_DATE], [RI_IND], [BATCH_NO], [PERIOD], [MVMNT_TYPE], [ID_ENTERED], [ANAL_M0]
 ORDER BY [ANAL_M0],[BATCH_NO]
 </scripts>)
-        script = CStr(sq.Value)
+        script = sq.Value
 
         Dim sc As New FilterCriteria(script)
         Return DataPortal.Fetch(Of MInfoList)(sc)
@@ -61,7 +61,7 @@ WHERE [LINKED_TEXT] = ''
 GROUP BY [MVMNT_REF], [MVMNT_DATE], [RI_IND], [BATCH_NO], [PERIOD], [MVMNT_TYPE], [ID_ENTERED], [ANAL_M0]
 ORDER BY [ANAL_M0],[BATCH_NO]
 </scripts>)
-        script = CStr(sq.Value)
+        script = sq.Value
 
         Dim sc As New FilterCriteria(script)
         Return DataPortal.Fetch(Of MInfoList)(sc)

@@ -125,7 +125,7 @@ Namespace PS
         ''' keyed by the schema's field name, which must match a property name here.
         ''' </summary>
         Private Sub AddSharedCommonRules()
-            For Each temData As Field In DirectCast(TableSchema.GetTableSchema(RES_SchemaOG), System.Collections.ObjectModel.Collection(Of Field))
+            For Each temData As Field In TableSchema.GetTableSchema(RES_SchemaOG)
                 If temData.Required.ToUpper = "Y" Then
                     ValidationRules.AddRule(AddressOf CommonRules.StringRequired, temData.FieldName)
                 End If

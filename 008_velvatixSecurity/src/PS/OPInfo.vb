@@ -43,7 +43,7 @@ Public Class OPInfo
 
     Public ReadOnly Property LookUp() As String
         Get
-            Return CStr(_dtb)
+            Return _dtb
         End Get
     End Property
 
