@@ -453,12 +453,12 @@ Namespace LA
                             ' amount. If T1 evaluates to 10, "T1*2" becomes "10*2" = 20, and a
                             ' base of 500 gives 100.
                             Dim mc As MatchCollection = Regex.Matches(Amount, "T[0-9]")
-                            Dim 代码 As String = Amount
+                            Dim expression As String = Amount
                             For Each m As Match In mc
                                 Dim t = _ev.Parse(m.Value).value.ToString
-                                代码 = 代码.Replace(m.Value, t)
+                                expression = expression.Replace(m.Value, t)
                             Next
-                            Dim value As String = _ev.Parse(代码).value.ToString
+                            Dim value As String = _ev.Parse(expression).value.ToString
                             Dim pc As Decimal = CDec(Nz(value, 0))
                             ' Round before entering amount field
                             line.Amount = (pc * baseLine.SAmount / 100).RoundBA
@@ -511,12 +511,12 @@ Namespace LA
                         ' T1 * n =  +/- n% *Tx  =  +/- [({T1/Base Amount) * n % ] * Base Amount
                         Try
                             Dim mc As MatchCollection = Regex.Matches(OtherAmt, "T[0-9]")
-                            Dim 代码 As String = OtherAmt
+                            Dim expression As String = OtherAmt
                             For Each m In mc
                                 Dim t = _ev.Parse(m.ToString).value.ToString
-                                代码 = 代码.Replace(m.ToString, t)
+                                expression = expression.Replace(m.ToString, t)
                             Next
-                            Dim value As String = _ev.Parse(代码).value.ToString
+                            Dim value As String = _ev.Parse(expression).value.ToString
                             Dim pc As Decimal = CDec(Nz(value, 0))
                             line.OtherAmt = (pc * baseLine.SOtherAmt / 100).RoundOA(line.ConvCode)
                             Exit Sub
