@@ -1349,9 +1349,8 @@ UPDATE psmCJH")
 
             cm.CommandText = QDFactory.CashJournals.MaxJrnalNo(True)
 
-            Dim obj = cm.ExecuteScalar
             ' A null or DBNull maximum counts as 0, so the first journal gets number 1.
-            _jrnalNo = CInt(StrUtilities.DNz(obj, CStr(0))) + 1
+            _jrnalNo = CInt(StrUtilities.DNz(cm.ExecuteScalar, CStr(0))) + 1
         End Using
     End Sub
 
@@ -1361,8 +1360,7 @@ UPDATE psmCJH")
 
             cm.CommandText = QDFactory.CashJournals.MaxHoldJrnalNo(True)
 
-            Dim obj = cm.ExecuteScalar
-            _jrnalNo = CInt(StrUtilities.DNz(obj, CStr(0))) + 1
+            _jrnalNo = CInt(StrUtilities.DNz(cm.ExecuteScalar, CStr(0))) + 1
 
         End Using
     End Sub

@@ -416,8 +416,7 @@ GROUP BY HOLD_OP_ID
             cmdGetResult.CommandText = Sql.Trim
             cmdGetResult.Parameters.AddWithValue("@DTB", If(_DTB, String.Empty))
             cmdGetResult.Parameters.AddWithValue("@LEDGER", If(_LEDGER, String.Empty))
-            Dim ret = cmdGetResult.ExecuteScalar
-            _newJrnalNo = CInt(DNz(ret, 0)) + 1
+            _newJrnalNo = CInt(DNz(cmdGetResult.ExecuteScalar, 0)) + 1
         End Using
     End Sub
     Private Sub UpdateLastJournalNum(ByVal cn As SqlConnection)
