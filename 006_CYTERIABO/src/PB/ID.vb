@@ -621,7 +621,7 @@ Public Class ID
     ''' <remarks></remarks>
     Public Function myQueryList() As System.Collections.IList Implements IGenPartObject.myQueryList
         ' Returns the shared cached list, not a copy.
-        Return (IDInfoList.GetIDInfoList)
+        Return IDInfoList.GetIDInfoList
     End Function
 
 
