@@ -107,8 +107,7 @@ Namespace LA
         Dim je As New JI
         Dim xdoc As XDocument = XDocument.Load(IFile)
 
-        Dim ss = xdoc.Descendants(XName.Get("row"))
-        For Each sr As XElement In ss
+        For Each sr As XElement In xdoc.Descendants(XName.Get("row"))
             Dim _jl As JILine = JILine.GetJILine(sr)
             je.AddLine(_jl)
         Next
@@ -552,8 +551,7 @@ ELSE
     End Function
 
     Public Function myCommands() As String() Implements IQueryWorkSheet.myCommands
-        Dim aa() As String = {"Import", "|", "Hold", "PostRough", "Post"}
-        Return aa
+        Return New String() {"Import", "|", "Hold", "PostRough", "Post"}
     End Function
 
     Public Function myFullName() As String Implements IQueryWorkSheet.myFullName
