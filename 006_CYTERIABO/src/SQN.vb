@@ -756,10 +756,10 @@ Public Class SQNInfoList
         Dim DS As DataSet = New DataSet("DocumentElement")
 
         ' add columns and rows
-        Dim xx As SQNInfoList = GetSQInfoList()
-        Dim x As ObjectAdapter = New ObjectAdapter
-        For Each y As SQNInfo In xx
-            If y.Code >= Code_From And y.Code <= Code_To Then x.Fill(DS, GetType(SQN).ToString, SQN.GetBO(y.ToString()))
+        Dim list As SQNInfoList = GetSQInfoList()
+        Dim da As ObjectAdapter = New ObjectAdapter
+        For Each info As SQNInfo In list
+            If info.Code >= Code_From And info.Code <= Code_To Then da.Fill(DS, GetType(SQN).ToString, SQN.GetBO(info.ToString()))
         Next
 
         ' remove unwanted fields

@@ -1038,30 +1038,30 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
             Return True
         Else
             'check if T analysis values are in nc
-            Dim nn As NDInfo = Nothing
+            Dim tcinfo As NDInfo = Nothing
             Dim rt As Boolean
             ' In petty-cash journals the T category is checked as the matching C category, e.g. T3
             ' as C3, when such a definition exists.
-            If Target.GetJDInfo.PettyCashJournal AndAlso NDInfoList.ContainsCode(Category.Replace("T", "C"), nn) Then
+            If Target.GetJDInfo.PettyCashJournal AndAlso NDInfoList.ContainsCode(Category.Replace("T", "C"), tcinfo) Then
                 ' The message shows the definition's sample value.
-                If Not String.IsNullOrEmpty(nn.InputRule) AndAlso Not MatchesRegExp(Value, nn.InputRule) Then
-                    e.Description = String.Format("Bạn phải nhập giá trị giống như: {0}", nn.Sample)
+                If Not String.IsNullOrEmpty(tcinfo.InputRule) AndAlso Not MatchesRegExp(Value, tcinfo.InputRule) Then
+                    e.Description = String.Format("Bạn phải nhập giá trị giống như: {0}", tcinfo.Sample)
                     rt = False
-                ElseIf nn.NonValidated Then
+                ElseIf tcinfo.NonValidated Then
                     rt = True
                 Else
                     ' The live-code check runs for the C category under a separate rule argument,
                     ' and its description is copied back.
-                    Dim FakeRuleArg As New AnalRuleArg(e.PropertyName, nn.Category)
-                    Dim ff As Boolean = NCInfoList.ContainsLiveCode(Target, FakeRuleArg)
+                    Dim FakeRuleArg As New AnalRuleArg(e.PropertyName, tcinfo.Category)
+                    Dim ok As Boolean = NCInfoList.ContainsLiveCode(Target, FakeRuleArg)
                     e.Description = FakeRuleArg.Description
-                    rt = ff
+                    rt = ok
                 End If
             Else
                 ' A category with no definition accepts any value.
-                If Not NDInfoList.ContainsCode(Category, nn) Then Return True
-                If Not String.IsNullOrEmpty(nn.InputRule) AndAlso Not MatchesRegExp(Value, nn.InputRule) Then
-                    e.Description = String.Format("Bạn phải nhập giá trị giống như: {0}", nn.Sample)
+                If Not NDInfoList.ContainsCode(Category, tcinfo) Then Return True
+                If Not String.IsNullOrEmpty(tcinfo.InputRule) AndAlso Not MatchesRegExp(Value, tcinfo.InputRule) Then
+                    e.Description = String.Format("Bạn phải nhập giá trị giống như: {0}", tcinfo.Sample)
                     Return False
                 End If
                 ' In petty-cash journals T1 is checked against NAInfoList instead of the live code
@@ -1070,7 +1070,7 @@ UPDATE  <%= _qbstring %> SET [IN_USE_FLAG] = 'Y',  HOLD_OP_ID = '<%= Nz(CurrentU
                     Return NAInfoList.ContainsCode(Target, e)
                 End If
 
-                If nn.NonValidated Then
+                If tcinfo.NonValidated Then
                     rt = True
                 Else
                     rt = NCInfoList.ContainsLiveCode(Target, e)

@@ -88,11 +88,11 @@ Public Class OPInfoList
         _list = Nothing
     End Sub
     Shared Function ContainsCode(ByVal ID As String, Optional ByRef RetInfo As OPInfo = Nothing) As Boolean
-        Dim cc As Object = Regex.Match(ID, "(?<=[\:])[^\:]*|^[^\:]*").ToString
+        Dim RoleId As Object = Regex.Match(ID, "(?<=[\:])[^\:]*|^[^\:]*").ToString
         Dim Dtb As Object = Regex.Match(ID, "(?<=[\:])[^\:]*|^[^\:]*").NextMatch.ToString
 
         For Each iOP As OPInfo In GetOPInfoList()
-            If iOP.RoleId = cc And iOP.Dtb = Dtb Then
+            If iOP.RoleId = RoleId And iOP.Dtb = Dtb Then
                 RetInfo = iOP
                 Return True
             End If
