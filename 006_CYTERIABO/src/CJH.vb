@@ -1027,7 +1027,7 @@ UPDATE psmCJH")
         ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringRequired, "JrnalType")
         ValidationRules.AddRule(AddressOf JSInfoList.ContainsCode, "JrnalType")
         ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringRequired, "Stcode")
-        ValidationRules.AddRule(AddressOf STInfoList.ContainsCode, "Stcode", CInt(1))
+        ValidationRules.AddRule(AddressOf STInfoList.ContainsCode, "Stcode", 1)
 
         ValidationRules.AddRule(AddressOf Csla.Validation.CommonRules.StringRequired, "Treference")
 
@@ -1191,9 +1191,8 @@ UPDATE psmCJH")
             _treference = StrUtilities.Nz(_generatedTreference, _treference)
             _generatedTreference = Nothing
         End If
-        Dim rtn = MyBase.Save()
 
-        Return rtn
+        Return MyBase.Save()
     End Function
 
 
@@ -1350,9 +1349,8 @@ UPDATE psmCJH")
 
             cm.CommandText = QDFactory.CashJournals.MaxJrnalNo(True)
 
-            Dim obj = cm.ExecuteScalar
             ' A null or DBNull maximum counts as 0, so the first journal gets number 1.
-            _jrnalNo = CInt(StrUtilities.DNz(obj, CStr(0))) + 1
+            _jrnalNo = CInt(StrUtilities.DNz(cm.ExecuteScalar, CStr(0))) + 1
         End Using
     End Sub
 
@@ -1362,8 +1360,7 @@ UPDATE psmCJH")
 
             cm.CommandText = QDFactory.CashJournals.MaxHoldJrnalNo(True)
 
-            Dim obj = cm.ExecuteScalar
-            _jrnalNo = CInt(StrUtilities.DNz(obj, CStr(0))) + 1
+            _jrnalNo = CInt(StrUtilities.DNz(cm.ExecuteScalar, CStr(0))) + 1
 
         End Using
     End Sub
