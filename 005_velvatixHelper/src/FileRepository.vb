@@ -64,6 +64,7 @@ Public Class FileRepository
 
                 If Not .FileExists(sFileName) Then Return String.Empty
 
+                If Decrypt Then Return StrUtilities.DecryptBytes(.ReadAllBytes(sFileName))
                 sXmlReader = .ReadAllText(sFileName)
             End With
             Return sXmlReader
@@ -86,7 +87,11 @@ Public Class FileRepository
                     .CreateDirectory(sFolderName)
                 End If
                 Dim sFileName = .CombinePath(sFolderName, Key)
-                .WriteAllText(sFileName, value.ToString, False)
+                If Encrypt Then
+                    .WriteAllBytes(sFileName, StrUtilities.EncryptStr(value), False)
+                Else
+                    .WriteAllText(sFileName, value.ToString, False)
+                End If
             End With
         Catch ex As Exception
             TextLogger.Log(ex)

@@ -21,6 +21,18 @@ Namespace Helper
         End Sub
 
         <Fact>
+        Public Sub AFileSavedEncryptedIsNoPlainTextAndReadsBackWhenDecrypted()
+            Dim files As New FileRepository With {.ProductCode = TestProduct}
+            Try
+                files.SaveToRepository("C1PSM", "Password=x", True)
+                Assert.DoesNotContain("Password=x", IO.File.ReadAllText(files.FullFileName("C1PSM")))
+                Assert.Equal("Password=x", files.LoadFromRepository("C1PSM", True))
+            Finally
+                IO.Directory.Delete(IO.Path.GetDirectoryName(files.FullFileName("C1PSM")), True)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub AMissingKeyIsAnError()
             Assert.ThrowsAny(Of Exception)(Function() _repository.LoadFromRepository("NoSuchKey"))
         End Sub
