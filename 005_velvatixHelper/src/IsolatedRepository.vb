@@ -43,11 +43,10 @@ Public Class IsolatedRepository
         Try
             Dim isf As IsolatedStorageFile
             isf = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Assembly, Nothing, Nothing)
-            ' FileMode.Create truncates an existing entry. WriteLine adds a newline, so a later
-            ' load returns the value plus a trailing newline.
+            ' FileMode.Create truncates an existing entry.
             Dim isfs As New IsolatedStorageFileStream(Key, FileMode.Create, FileAccess.Write, isf)
             Using sw = New StreamWriter(isfs)
-                sw.WriteLine(value)
+                sw.Write(value)
             End Using
 
         Catch ex As Exception

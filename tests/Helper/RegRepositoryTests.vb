@@ -33,6 +33,13 @@ Namespace Helper
         End Sub
 
         <Fact>
+        Public Sub AnIsolatedValueReadsBackAsItWasSaved()
+            Dim isolated As New IsolatedRepository With {.ProductCode = TestProduct}
+            isolated.SaveToRepository(TestProduct, "layout")
+            Assert.Equal("layout", isolated.LoadFromRepository(TestProduct))
+        End Sub
+
+        <Fact>
         Public Sub AMissingKeyIsAnError()
             Assert.ThrowsAny(Of Exception)(Function() _repository.LoadFromRepository("NoSuchKey"))
         End Sub
