@@ -73,7 +73,12 @@ Namespace Security
             op.OPDList(0).Permission = "Y" ' CYTERIA.BO.LA
             op.OPDList(1).Permission = "N" ' CYTERIA.BO.PI
             op.Save()
-            Assert.Equal("Y", PS.OP.GetOP("R1", "T1").OPDList(0).Permission)
+            Dim fetched As PS.OP = PS.OP.GetOP("R1", "T1")
+            Dim created As PS.OP = PS.OP.NewOP("R3", "T1")
+            Assert.Equal("Y", fetched.OPDList(0).Permission)
+            created.OPDList(1).Permission = "Y"
+            PS.OP.GetOP("R1", "T1")
+            Assert.Equal("Y", created.OPDList(1).Permission)
             AddUser("T03", "R1", "pw")
             Assert.True(velvatixPrincipal.Login("T03", "pw"))
             Csla.ApplicationContext.GlobalContext("DTB") = "T1"

@@ -228,7 +228,7 @@ Public Class OP
     Public Shared Function GetOP(ByVal roleId As String, ByVal dtb As String) As OP
         GetOP = DataPortal.Fetch(Of OP)(New Criteria(roleId, dtb))
         ' FetchObject loads only the string, so the list is filled here after the fetch.
-        GetOP._opds = OPDs.PopulateOPDs(GetOP._OPDATA)
+        GetOP._opds = OPDs.PopulateOPDs(GetOP._OPDATA).Clone()
     End Function
 
     ''' <summary>
@@ -300,7 +300,7 @@ Public Class OP
         ' DefaultPermission shows as broken straight away.
         _roleId = criteria.RoleId
         _dtb = criteria.Dtb
-        _opds = OPDs.GetOPDs
+        _opds = OPDs.GetOPDs.Clone()
 
         ValidationRules.CheckRules()
 
