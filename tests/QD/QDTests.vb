@@ -48,6 +48,16 @@ Namespace QueryDesigner
             Assert.Equal(New Dictionary(Of String, Decimal) From {{"N", 3D}, {"S", 4D}}, sums)
         End Sub
 
+        ''' <summary>A spreadsheet formula builds its own query even after another formula is read.</summary>
+        <Fact>
+        Public Sub EachFormulaBuildsItsOwnQuery()
+            DboScripts.Install("velvatix_QD_SCHEMA")
+            Dim first As New XLF2QD("0,2,T1,SALE,E=1,O=SALE\AMOUNT")
+            Dim second As New XLF2QD("0,2,T1,STOCK,E=1,O=STOCK\QTY")
+            Assert.Equal("SALE", first.BuildQD().AnalQ0)
+            Assert.Equal("STOCK", second.BuildQD().AnalQ0)
+        End Sub
+
         ''' <summary>A query run again keeps the comparison typed into its criterion.</summary>
         <Fact>
         Public Sub ACriterionWithAComparisonKeepsItWhenTheQueryIsBuiltAgain()

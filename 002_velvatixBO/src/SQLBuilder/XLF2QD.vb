@@ -10,8 +10,8 @@ Public Class XLF2QD
     Friend Const STR_DISTINCTSUM As String = "DISTINCT SUM"
     Friend Const STR_DISTINCTCOUNT As String = "DISTINCT COUNT"
     Friend Const STR_DISTINCTAVERAGE As String = "DISTINCT AVG"
-    Private Shared _QD As QD
-    Private Shared _formularText As String = String.Empty
+    Private _QD As QD
+    Private _formularText As String = String.Empty
     Private _database As String = String.Empty
     Private _ledger As String = String.Empty
     Private _databaseValue As String = String.Empty
@@ -32,16 +32,16 @@ Public Class XLF2QD
 
     Private Shared Function GetDatabaseCode(ByVal pFormular As String) As String
         Dim _rgex As String = "(?<=0\,2\,)[^\,]+"
-        Return Regex.Match(_formularText, _rgex).Value.ToString()
+        Return Regex.Match(pFormular, _rgex).Value.ToString()
     End Function
 
     Private Shared Function GetLedgerCode(ByVal pFormular As String) As String
         Dim _rgex As String = "(?<=F\=)[^\,]+(?=\,K\=\/LA\/Ledger)|(?<=F\=)[^\,]+(?=\,K\=\\LA\\Ledger)"
-        Return Regex.Match(_formularText, _rgex).Value.ToString()
+        Return Regex.Match(pFormular, _rgex).Value.ToString()
     End Function
 
     'method to parse formular text into QD object
-    Private Shared Sub Parse()
+    Private Sub Parse()
         If Not _QD Is Nothing Then Return
 
         If String.IsNullOrEmpty(_formularText) Then Return
