@@ -251,7 +251,7 @@ Public Class DataSetFactory
                     NewRow("DUE_DATE") = velvatix.Helper.SmartDate.StringToDate(.DueDate).ToSunDate
                     NewRow("ALLOC_REF") = .AllocRef
                     NewRow("ALLOC_DATE") = velvatix.Helper.SmartDate.StringToDate(.AllocDate).ToSunDate
-                    NewRow("ALLOC_PERIOD") = velvatix.Helper.SmartPeriod.StringToPeriod(.EntryDate).toSunPeriod
+                    NewRow("ALLOC_PERIOD") = velvatix.Helper.SmartPeriod.StringToPeriod(.AllocPeriod).toSunPeriod
                     NewRow("ASSET_IND") = .AssetInd
                     NewRow("ASSET_CODE") = .AssetCode
                     NewRow("ASSET_SUB") = .AssetSub
@@ -695,7 +695,7 @@ Public Class DataSetFactory
                 ' type.
                 NewRow("UPDTE_PHYS") = _rm.MvmntTypeInfo()._phBalance
 
-                NewRow("UPDTE_ORDR") = _rm.MvmntTypeInfo()._phBalance
+                NewRow("UPDTE_ORDR") = _rm.MvmntTypeInfo()._orderBalance
 
                 NewRow("ALLOC_REF") = _l.AllocRef
 

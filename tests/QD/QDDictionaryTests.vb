@@ -54,6 +54,10 @@ Namespace QueryDesigner
         End Sub
 
         Private Shared Function PostJournal(ByVal amount As Decimal) As Integer
+            Return NewJournal(amount).Post()
+        End Function
+
+        Private Shared Function NewJournal(ByVal amount As Decimal) As LA.J
             Dim journal As LA.J = LA.J.NewJ("PT")
             For Each side In {"111:D", "131:C"}
                 Dim line As LA.JLine = journal.Lines.AddNew()
@@ -64,7 +68,7 @@ Namespace QueryDesigner
                 line.Descriptn = "Thu học phí"
                 If side.EndsWith("D") Then line.Debit = amount Else line.Credit = amount
             Next
-            Return journal.Post()
+            Return journal
         End Function
 
         ''' <summary>A receipt of two lines of an item, its type sending it to the interface given.</summary>
@@ -127,6 +131,19 @@ Namespace QueryDesigner
         End Sub
 
         <Fact>
+        Public Sub TheReportOfAJournalOnScreenTakesEachLinesAllocationPeriod()
+            Dim journal As LA.J = NewJournal(60D)
+            For Each line As LA.JLine In journal.Lines
+                line.AllocPeriod = "002/2024"
+            Next
+
+            Dim data As DataTable = DataSetFactory.GetJQDataset(journal)(0)
+
+            Assert.Equal(2, data.Rows.Count)
+            Assert.All(data.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(2024002, CInt(r("ALLOC_PERIOD"))))
+        End Sub
+
+        <Fact>
         Public Sub TheMovementReportListsAReceiptsLinesWithTheirItemAndType()
             PostReceipt("NK", "IT1", String.Empty)
 
@@ -136,6 +153,23 @@ Namespace QueryDesigner
             Assert.All(data.Rows.Cast(Of DataRow), Sub(r) Assert.Equal("Sách IT1", CStr(r("IR_DESCRIPTN")).Trim))
             Assert.All(data.Rows.Cast(Of DataRow), Sub(r) Assert.Equal("Nhập kho NK", CStr(r("MVMNT_TYPE_DESC")).Trim))
             Assert.Equal(10D, data.Rows.Cast(Of DataRow).Sum(Function(r) CDec(r("QUANTITY"))))
+        End Sub
+
+        <Fact>
+        Public Sub TheReportOfAMovementOnScreenTakesTheOrderFlagOfItsType()
+            PostReceipt("NK", "IT3", String.Empty)
+            Dim movement As PI.M = PI.M.NewM("NK")
+            movement.Period = "001/2024"
+            movement.MvmntDate = New SmartDate(New Date(2024, 1, 16)).Text
+            movement.MvmntRef = "NKOR"
+            movement.Location = Store
+            movement.AddSelectedItems({"IT3"})
+            movement.Mlines(0).Quantity = "3"
+
+            Dim row As DataRow = Assert.Single(DataSetFactory.GetMQDataset(movement)(0).Rows.Cast(Of DataRow))
+
+            Assert.Equal("Y", CStr(row("UPDTE_PHYS")).Trim)
+            Assert.Equal(String.Empty, CStr(row("UPDTE_ORDR")).Trim)
         End Sub
 
         <Fact>
