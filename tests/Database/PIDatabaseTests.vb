@@ -33,6 +33,17 @@ Namespace Database
             Assert.Equal("Kho chính", PB.LO.GetLO("KHO1").Descriptn)
             Assert.Contains(PB.LOInfoList.GetLOInfoList(), Function(i As PB.LOInfo) i.LocationCode = "KHO1")
         End Sub
+
+        <Fact>
+        Public Sub TheStockSettingsKeepTheirDefaultLayoutOnceSaved()
+            Dim settings As PI.BD = If(PI.BD.Exists(), PI.BD.GetBD(), PI.BD.NewBD())
+            settings.MaxPeriod = "12"
+            settings.CurrentPeriod = "001/2024"
+            settings.RDDefaultLayout = "ML01"
+            settings.Save()
+
+            Assert.Equal("ML01", PI.BD.GetBD().RDDefaultLayout)
+        End Sub
     End Class
 
 End Namespace

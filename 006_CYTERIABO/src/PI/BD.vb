@@ -569,6 +569,7 @@ Public Class BD
                 ' Unlike the other fields this one is not trimmed, which is why LedgerPost_Manual
                 ' also treats an all-blank value as manual.
                 _ledgerPostingMode = ClassSchema(Of BD).GetSubData("_ledgerPostingMode", row.SUN_DATA)
+                _rdDefaultLayout = ClassSchema(Of BD).GetSubData("_rdDefaultLayout", row.SUN_DATA).Trim
                 ' Keep the whole packed record so PopulateFields writes the known fields back into
                 ' the record as it was loaded.
                 _data = row.SUN_DATA.TrimEnd()
@@ -600,6 +601,7 @@ Public Class BD
         ClassSchema(Of BD).SetSubData("_stkTakeApproval", _StkTakeApproval, _data)
         ClassSchema(Of BD).SetSubData("_allocationType", _AllocationType, _data)
         ClassSchema(Of BD).SetSubData("_ledgerPostingMode", _ledgerPostingMode, _data)
+        ClassSchema(Of BD).SetSubData("_rdDefaultLayout", _rdDefaultLayout, _data)
     End Sub
 
     Protected Overloads Overrides Sub DataPortal_Insert()
