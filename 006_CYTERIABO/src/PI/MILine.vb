@@ -1049,6 +1049,8 @@ Namespace PI
 
             If parent.ImportDestination = MIDest.Hold Then
                 cm.CommandText = String.Format("velvatix_{0}MOH_InsertUpdate", parent._DTB)
+            Else
+                cm.CommandText = String.Format("velvatix_{0}MOV_Update", parent._DTB)
             End If
 
             AddInsertParameters(cm, parent)
