@@ -1,7 +1,7 @@
 Imports CYTERIA.BO.PI
 
 ''' <summary>
-''' Modal picker over a movement's lines; the chosen line is left in returnLine.
+''' Modal picker over a movement's lines; the chosen line is returned.
 ''' </summary>
 Public Class MEGRID
 
@@ -9,11 +9,11 @@ Public Class MEGRID
     Dim _MDInfo As MDInfo = Nothing
 
     ''' <summary>
-    ''' Does nothing when the movement or its lines are Nothing.
+    ''' Returns Nothing when the movement or its lines are Nothing, or when OK is not taken.
     ''' </summary>
-    Public Shared Sub ShowMovementGrid(ByRef _M As M)
+    Public Shared Function ShowMovementGrid(ByRef _M As M) As MLine
 
-        If _M Is Nothing OrElse _M.Mlines Is Nothing Then Exit Sub
+        If _M Is Nothing OrElse _M.Mlines Is Nothing Then Return Nothing
         Using frmM As New MEGRID
 
             With frmM
@@ -28,12 +28,13 @@ Public Class MEGRID
                 .DecorateTextBoxes()
                 .DecorateMCodes()
 
-                .ShowDialog()
+                If .ShowDialog() = Windows.Forms.DialogResult.OK Then Return .returnLine
             End With
 
         End Using
+        Return Nothing
 
-    End Sub
+    End Function
     Public returnLine As MLine = Nothing
 
     Private Sub DecorateTextBoxes()

@@ -124,6 +124,17 @@ Namespace CYTERIAUI.PI
             End Using
         End Sub
 
+        <Fact>
+        Public Sub TheMovementLinePickerGivesBackTheLineChosenWithOK()
+            Dim m As M = NewMovement("NK", "IU9", 1D, 2D, 3D, 4D)
+            Dim picked As MLine = Nothing
+            SelectorTests.WhenOpen(Of CYTERIA.UI.MEGRID)(Sub(dlg)
+                                                             CType(dlg.Controls.Find("GridEX1", True).Single(), Janus.Windows.GridEX.GridEX).Row = 1
+                                                             CType(dlg.Controls.Find("btnOK", True).Single(), Button).PerformClick()
+                                                         End Sub, Sub() picked = CYTERIA.UI.MEGRID.ShowMovementGrid(m))
+            Assert.Same(m.Mlines(1), picked)
+        End Sub
+
         ''' <summary>The movement posted under the reference, its lines carrying the same.</summary>
         Private Shared Sub PostAs(ByVal ref As String, ByVal m As M)
             m.MvmntRef = ref
