@@ -217,22 +217,24 @@ Public Class SRQUI
                     Dim lq_bag As LQList = LQList.EmptyLQList
                     For Each lq As LQ In GetSelectedLQLine()
                         ' Lines whose allocation already matches this pattern are left out. Only
-                        ' the others are set to "Y" and counted in the balance and student checks.
+                        ' the others are counted in the balance and student checks, and set to "Y"
+                        ' once both pass.
                         If lq.Allocation.MatchesRegExp("[A,P,R,Y]", False) = False Then
-                            lq.Allocation = "Y"
                             lq_bag.Add(lq)
                         End If
                     Next
                     Dim total = lq_bag.Sum(Function(_lq As LQ) _lq.Amount)
                     Dim distinctStudentCount = lq_bag.Select(Function(_lq As LQ) _lq.AnalT6).Distinct
-                    ' Lines are already set to "Y" at this point, so when a check fails they stay
-                    ' changed and dirty in the list until refresh or a later post. Example: +500
-                    ' and -500 total 0 and pass; +500 and -300 total 200 and are rejected.
+                    ' When a check fails the lines are left unchanged. Example: +500 and -500
+                    ' total 0 and pass; +500 and -300 total 200 and are rejected.
                     If total <> 0 Then
                         SendMsg("Các dòng muốn so khớp phải có tổng = 0 (balance)")
                     ElseIf distinctStudentCount.Count > 1 Then
                         SendMsg("So khớp thủ công chỉ có thể thực hiện cho từng học sinh. Đừng chọn nhiều học sinh cùng lúc")
                     Else
+                        For Each lq As LQ In lq_bag
+                            lq.Allocation = "Y"
+                        Next
                         ' PostRevision posts every dirty line in the list, not only the lines
                         ' collected here.
                         RouteCommand("PostRevision")

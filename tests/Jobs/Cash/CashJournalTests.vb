@@ -290,6 +290,9 @@ Namespace Jobs.Cash
                 Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(debts, "GridEX1"), Janus.Windows.GridEX.GridEX)
                 Dim debt As Janus.Windows.GridEX.GridEXRow = grid.GetRows().Single(Function(r) CType(r.DataRow, CYTERIA.BO.LA.LQ).JrnalNo = chargeNo)
                 debt.CheckState = Janus.Windows.GridEX.RowCheckState.Checked
+                ' A manual match of lines that do not net to zero is refused and leaves them as they were.
+                CYTERIAUI.Screens.Route(debts, "ManualMatch")
+                Assert.False(CType(debt.DataRow, CYTERIA.BO.LA.LQ).IsDirty)
                 host.Launched.Clear()
                 CYTERIAUI.Screens.Route(debts, "CashJournal")
                 Dim receipt As velvatixCmdArgs = Assert.Single(host.Launched)
