@@ -92,6 +92,8 @@ Public Class UITransPart
             Case "Exit"
                 Me.Close()
             Case "Escape"
+                ' Drops a line added by Create and undoes an unfinished amend.
+                If Not IsNothing(_bindingSourceOfList) Then _bindingSourceOfList.CancelEdit()
                 UIReset()
             Case "Next"
                 If Not IsNothing(_bindingSourceOfList) Then _bindingSourceOfList.MoveNext()
