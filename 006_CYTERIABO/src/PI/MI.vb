@@ -44,6 +44,8 @@ Public Class MI
     Friend _DTB As String = String.Empty
     Private _importDestination As MIDest = MIDest.Hold
     Public _BatchNo As Integer
+    ' The transaction of the running save, which every command of the save joins.
+    <NonSerialized()> Friend _tr As SqlClient.SqlTransaction
     Private _importFileName As String = String.Empty
     Private _holdable As Boolean = True
     Private _postable As Boolean = True
@@ -415,15 +417,21 @@ Public Class MI
         Me.RaiseListChangedEvents = False
         Using cn As New SqlClient.SqlConnection(velvatix.Helper.Database.LanletecConnection)
             cn.Open()
-            ' The batch number and batch lines are set before any line is written.
-            UpdateBatchNumber(cn)
-            For Each wl As MILine In Me
-                If wl.IsNew Then
-                    wl.Insert(cn, Me)
-                Else
-                    wl.Update(cn, Me)
-                End If
-            Next
+            ' The batch number and the lines are written in one serializable transaction, so a
+            ' line that fails leaves nothing stored and two saves cannot store one batch number.
+            _tr = cn.BeginTransaction(IsolationLevel.Serializable)
+            Using _tr
+                ' The batch number and batch lines are set before any line is written.
+                UpdateBatchNumber(cn)
+                For Each wl As MILine In Me
+                    If wl.IsNew Then
+                        wl.Insert(cn, Me)
+                    Else
+                        wl.Update(cn, Me)
+                    End If
+                Next
+                _tr.Commit()
+            End Using
         End Using
 
         Me.RaiseListChangedEvents = True
@@ -448,6 +456,7 @@ Public Class MI
     Private Sub GetMaxHoldNumber(ByVal cn As SqlClient.SqlConnection)
         Using cmd As SqlClient.SqlCommand = cn.CreateCommand
             cmd.CommandType = CommandType.Text
+            cmd.Transaction = _tr
             cmd.CommandText = <Script>SELECT MAX(BATCH_NO) FROM SMMFMOH<%= _DTB %></Script>.Value.Trim
             Dim obj As Object = cmd.ExecuteScalar
             If IsDBNull(obj) Then
@@ -462,6 +471,7 @@ Public Class MI
     Private Sub GetBatchNumber(ByVal cn As SqlClient.SqlConnection)
         Using cmd As SqlClient.SqlCommand = cn.CreateCommand
             cmd.CommandType = CommandType.Text
+            cmd.Transaction = _tr
             cmd.CommandText = <Script>SELECT MAX(HIGH_BATCH) FROM SMMFMSC WHERE ([D_BASE] = @DBASE)</Script>.Value.Trim
             cmd.Parameters.AddWithValue("@DBASE", _DTB)
             Dim obj As Object = cmd.ExecuteScalar
@@ -477,6 +487,7 @@ Public Class MI
     Private Sub UpdateLastBatchNum(ByVal cn As SqlClient.SqlConnection)
         Using cmd As SqlClient.SqlCommand = cn.CreateCommand
             cmd.CommandType = CommandType.Text
+            cmd.Transaction = _tr
             Dim temp As String = QDFactory.Movement.BuildSQL_UpdateNewBatchNumber
             temp = temp.Replace("{XXX}", _DTB)
             ' The placeholder takes the zero-padded BatchNo string.

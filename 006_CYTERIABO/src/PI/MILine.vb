@@ -947,6 +947,7 @@ Namespace PI
 
         Using cm As SqlCommand = cn.CreateCommand
             cm.CommandType = CommandType.StoredProcedure
+            cm.Transaction = parent._tr
             cm.CommandText = "velvatix_IB_Adjust"
             cm.Parameters.AddWithValue("@SUN_DB", parent._DTB)
             cm.Parameters.AddWithValue("@ITEM_CODE", ItemCode)
@@ -963,6 +964,7 @@ Namespace PI
 
         Using cm As SqlCommand = cn.CreateCommand
             cm.CommandType = CommandType.StoredProcedure
+            cm.Transaction = parent._tr
 
             If parent.ImportDestination = MIDest.Hold Then
                 ' The procedure name includes the database code, so one class serves each
@@ -1046,6 +1048,7 @@ Namespace PI
 
         Using cm As SqlCommand = cn.CreateCommand
             cm.CommandType = CommandType.StoredProcedure
+            cm.Transaction = parent._tr
 
             If parent.ImportDestination = MIDest.Hold Then
                 cm.CommandText = String.Format("velvatix_{0}MOH_InsertUpdate", parent._DTB)
