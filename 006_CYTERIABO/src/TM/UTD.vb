@@ -294,10 +294,13 @@ Namespace TM
             Dim result As UTD = MyBase.Clone
             Dim pk As String = ID
             Dim p As String = pk.Trim
+            ' A code that already exists is refused as in NewUTD: insert and update share one
+            ' call, so a clone saved under it would replace that row's data.
+            If KeyDuplicated(p) Then
+                Throw New SecurityException(String.Format(SatResourceProxy.ResStr("NOACCESS"), SatResourceProxy.ResStr("UTD")))
+            End If
             result._utdCode = p
-            ' MarkNew sends the next save to insert. There is no duplicate check here, unlike
-            ' NewUTD. Because insert and update share one call, a clone saved under an existing
-            ' code replaces that row's data.
+            ' MarkNew sends the next save to insert.
             result.MarkNew()
             result.ApplyEdit()
             Return result

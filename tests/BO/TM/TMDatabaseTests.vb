@@ -77,6 +77,17 @@ Namespace TMBO
             Assert.Equal(0, TM.UTEInfoList.GetDataTable("RATE").Rows.Count)
             Assert.Equal(1, TM.UTEInfoList.GetDataTable("RATES").Rows.Count)
         End Sub
+
+        <Fact>
+        Public Sub ADefinitionIsNotCopiedOverAnExistingCode()
+            PriceTable("COPYA")
+            PriceTable("COPYB")
+            Dim source As TM.UTD = TM.UTD.GetUTD("COPYB")
+            source.Descriptn = "Bảng sao"
+
+            Assert.ThrowsAny(Of Exception)(Sub() source.CloneUTD("COPYA").Save())
+            Assert.Equal("Bảng giá", TM.UTD.GetUTD("COPYA").Descriptn)
+        End Sub
     End Class
 
 End Namespace
