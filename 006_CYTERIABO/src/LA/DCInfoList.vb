@@ -134,13 +134,15 @@ Namespace LA
 
         ' The CN lookup happens before the loop, so an unknown code fails here.
         Dim daylimit As Integer = CNInfoList.GetCNInfo(code).DayLimit
-        For Each m As DCInfo In lst
-            ' A rate stays valid for DayLimit days after its date. With ConvDate on day 1 and
-            ' DayLimit 3, dates up to day 4 match.
-            If m.Code = code And convDate <= (m.ConvDate + New TimeSpan(daylimit, 0, 0, 0, 0)) Then
+        ' The latest rates come first, so the rate that applies is the last one dated on or
+        ' before ConvDate.
+        For Each m As DCInfo In lst.OrderByDescending(Function(r) r.ConvDate)
+            ' A rate stays valid from its date for DayLimit days after it. With ConvDate on day 1
+            ' and DayLimit 3, dates from day 1 up to day 4 match.
+            If m.Code = code And m.ConvDate <= convDate And convDate <= (m.ConvDate + New TimeSpan(daylimit, 0, 0, 0, 0)) Then
                 ' An empty FromAcct matches any account. Otherwise the match is Acct equal to
                 ' FromAcct, or above FromAcct and up to ToAcct by string order. The first match in
-                ' list order wins.
+                ' this order wins.
                 If String.IsNullOrEmpty(m.FromAcct.Trim) Then
                     Return m
                 ElseIf m.FromAcct.Trim = Acct Then

@@ -229,6 +229,27 @@ Namespace Ledger
         End Sub
 
         <Fact>
+        Public Sub ADailyRateAppliesFromItsDateAndTheLatestOneWins()
+            If Not LA.CN.Exists("EUR") Then
+                Dim currency As LA.CN = LA.CN.NewCN("EUR")
+                currency.ConvName = "Euro"
+                currency.CurrName = "EUR"
+                currency.UseDaily = True
+                currency.DayLimit = 10
+                currency.Save()
+                LA.CNInfoList.InvalidateCache()
+                For Each day As String In {"01", "05"}
+                    Dim rate As LA.DC = LA.DC.NewDC("EUR", day & "/03/2024", String.Empty, String.Empty)
+                    rate.Operator = "*"
+                    rate.Rate = 26000D + CDec(day)
+                    rate.Save()
+                Next
+            End If
+            Assert.Equal(26005D, LA.DCInfoList.GetConverter("EUR", New SmartDate("06/03/2024"), "111").Rate)
+            Assert.Throws(Of Exception)(Function() LA.DCInfoList.GetConverter("EUR", New SmartDate("29/02/2024"), "111"))
+        End Sub
+
+        <Fact>
         Public Sub TheJournalTypesForEntryAreTheNewEntitysOnceTheEntityChanges()
             Assert.Contains(LA.JDInfoList.GetJDInfoList().Cast(Of LA.JDInfo), Function(j) j.JournalType = "PT")
             Csla.ApplicationContext.GlobalContext("DTB") = "LAU"
