@@ -338,16 +338,23 @@ Partial Public Class ITV
         Using mgr As ConnectionManager = ConnectionManager.GetManager()
             Using cm As SqlCommand = mgr.Connection.CreateCommand
                 cm.CommandType = CommandType.Text
+                ' The highest id is read under an update lock and the row is written under the next
+                ' id in the same transaction, so a second insert in this DTB waits for it and takes
+                ' the id after it instead of overwriting its row.
                 cm.CommandText = New XElement("Script", _
-                                              <stmt>SELECT MAX(VALUE_ID) FROM cyteria_ITEM_VALUE WHERE DTB=@DTB</stmt>.Value).Value.Trim
-                cm.Parameters.AddWithValue("@DTB", If(_DTB, String.Empty))
+                                              <stmt>BEGIN TRAN
+SELECT @VALUE_ID = ISNULL(MAX(VALUE_ID), 0) + 1 FROM cyteria_ITEM_VALUE WITH (UPDLOCK, HOLDLOCK) WHERE DTB=@DTB
+EXEC cyteria_ITV_InsertUpdate @DTB, @VALUE_ID, @DESCRIPTN, @ITEM_CODE, @FROM_DATE, @TO_DATE, @VALUE_1, @VALUE_2, @VALUE_3, @VALUE_4, @VALUE_5, @CLOSED
+COMMIT TRAN
+SELECT @VALUE_ID</stmt>.Value).Value.Trim
+                AddInsertParameters(cm)
                 ' The new id is one above the highest id in this DTB. For example, a highest id of
                 ' 41 gives 42, and a NULL maximum falls back to 0 and gives 1.
-                _valueId = CInt(StrUtilities.DNz(cm.ExecuteScalar(), 0)) + 1
+                _valueId = CInt(cm.ExecuteScalar())
             End Using
         End Using
-        ' Insert only assigns the id. The same stored procedure then writes both new and changed
-        ' rows.
+        ' The same stored procedure, which writes both new and changed rows, then writes the new
+        ' row's values once more.
         DataPortal_Update()
     End Sub
 
