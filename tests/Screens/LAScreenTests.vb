@@ -16,6 +16,7 @@ Namespace Screens
         Public ReadOnly Launched As New List(Of velvatixCmdArgs)
         Public ReadOnly Messages As New List(Of String)
         Public ReadOnly Errors As New List(Of Exception)
+        Public ReadOnly Closed As New List(Of UIPart)
         Private ReadOnly _parts As New List(Of UIPart)
 
         Public Function Open(ByVal code As String, ByVal args As velvatixCmdArgs) As UIPart
@@ -47,6 +48,7 @@ Namespace Screens
         End Sub
 
         Public Sub PartClose(ByVal part As UIPart) Implements IPartHost.PartClose
+            Closed.Add(part)
         End Sub
 
         Public Sub PartContextMenu() Implements IPartHost.PartContextMenu

@@ -21,7 +21,7 @@ Namespace Security
         End Sub
 
         ''' <summary>Stores a user as OD does: the record's fields placed by schemaOD, the password hashed.</summary>
-        Private Shared Sub AddUser(ByVal userId As String, ByVal roleId As String, ByVal password As String)
+        Friend Shared Sub AddUser(ByVal userId As String, ByVal roleId As String, ByVal password As String)
             Dim data As String = String.Empty
             Str.Fill(data, 1, 6, "POD" & userId, " "c)
             TableSchema.SetSubData("schemaOD", "_roleId", roleId, data)

@@ -237,7 +237,8 @@ Partial Public Class MEGRUI
                         Exit Select
                     End If
                     ' Insufficient stock can be posted only when CanOverrideInsufficientStock
-                    ' allows it and the user confirms the negative-stock warning.
+                    ' allows it and the user confirms the negative-stock warning. Otherwise the
+                    ' document stays open.
                     If Not _m.IsQuantityValid(listOfAlert) Then
                         ' Tồn kho không đủ thì  hỏi khả năng cho phép lưu 
                         ' Thông báo và cho phép SAVE 
@@ -247,7 +248,11 @@ Partial Public Class MEGRUI
                                 SendMsg(SatResourceProxy.ResStr("BPOSTED"), _m.Post())
                             Else
                                 SendMsg(SatResourceProxy.ResStr("Hủy lưu sổ"))
+                                Exit Select
                             End If
+                        Else
+                            SendMsg(listOfAlert)
+                            Exit Select
                         End If
                     Else
                         SendMsg(SatResourceProxy.ResStr("BPOSTED"), _m.Post())

@@ -163,6 +163,58 @@ Namespace Jobs.PI
             End Using
         End Sub
 
+        ''' <summary>Runs the action while each message box it opens is answered Cancel.</summary>
+        Private Shared Sub Declining(ByVal action As System.Action)
+            Using answer As New Timer With {.Interval = 200}
+                AddHandler answer.Tick, Sub()
+                                            For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+                                                dialog.DialogResult = DialogResult.Cancel
+                                            Next
+                                        End Sub
+                answer.Start()
+                action()
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AMovementShortOfStockOnMEGRStaysOpenUnpostedWhenTheUserDeclinesOrMayNotOverride()
+            If Not MD.Exists("XK") Then
+                Dim type As MD = MD.NewMD("XK")
+                type.Descriptn = "Xuất"
+                type.Rit = "I"
+                type.PhBalance = True
+                type.Save()
+                MDInfoList.InvalidateCache()
+            End If
+            Security.SecurityTests.AddUser("K01", "CLERK", "pw")
+            Try
+                For Each user As String In {"VELVATIX:SUPERUSER_PASSWORD", "K01:pw"}
+                    velvatixPrincipal.Logout()
+                    Assert.True(velvatixPrincipal.Login(user.Split(":"c)(0), user.Split(":"c)(1)))
+                    Csla.ApplicationContext.GlobalContext("DTB") = Entity
+                    Permission.InvalidateCache()
+                    Using host As New Screens.ScreenHost
+                        Dim megr As UIPart = host.Open("MEGR", Nothing)
+                        Dim m As M = M.NewM("XK")
+                        m.Period = Period
+                        m.MvmntRef = "PJ5"
+                        m.MvmntDate = "20240118"
+                        m.Location = "KJ1"
+                        m.AddSelectedItems({"JT2"})
+                        m.Mlines(0).Quantity = "9999"
+                        megr.GetType().GetField("_m", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(megr, m)
+                        Declining(Sub() CYTERIAUI.Screens.Route(megr, "Post"))
+                        Assert.Empty(host.Errors)
+                        Assert.Empty(host.Closed)
+                        Assert.NotEmpty(host.Messages)
+                    End Using
+                    Assert.Equal(0, M.GetLastLineOfMvmntRef("PJ5"))
+                Next
+            Finally
+                velvatix.BO.SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] = 'K01'", "")
+            End Try
+        End Sub
+
         <Fact>
         Public Sub TheInventoryInquiryListsTheCurrentPeriodsMovements()
             Dim m As M = M.NewM("NJ")
