@@ -168,6 +168,7 @@ Partial Public Class QDUI
                     ' Each query is handled in its own Try, so one failure does not stop the
                     ' remaining imports.
                     For Each QD As SQLBuilder.QD In qdList
+                        Dim replaced As SQLBuilder.QD = Nothing
                         Try
                             Dim info As SQLBuilder.QDinfo = Nothing
                             ' There are three cases. A visible query owned by someone else is
@@ -181,7 +182,8 @@ Partial Public Class QDUI
                                     Continue For
                                 Else
                                     ' The old definition is deleted before the new one is saved.
-                                    ' If the save then fails, nothing here restores the old one.
+                                    ' If the save then fails, the copy kept here is stored back.
+                                    replaced = SQLBuilder.QD.GetQD(info.QdId)
                                     SQLBuilder.QD.DeleteQD(info.QdId)
                                 End If
                             ElseIf SQLBuilder.QD.Exists(QD.QdId) Then
@@ -197,6 +199,7 @@ Partial Public Class QDUI
                             result &= String.Format("Query {0} has been imported", QD.QdId) & Environment.NewLine
                         Catch ex As Exception
                             ex.Dump(result)
+                            If Not replaced Is Nothing Then replaced.CloneQD(replaced.QdId).Save()
                         End Try
                     Next
                     SendMsg(result)

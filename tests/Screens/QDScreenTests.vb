@@ -184,6 +184,49 @@ Namespace Screens
             End Using
         End Sub
 
+        ''' <summary>Runs the action while the file dialog it opens is answered with the file.</summary>
+        Private Shared Sub Choosing(ByVal file As String, ByVal action As System.Action)
+            Using answer As New Timer With {.Interval = 200}
+                AddHandler answer.Tick, Sub()
+                                            Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                            If dialog Is Nothing Then Return
+                                            answer.Stop()
+                                            dialog.Controls.OfType(Of ComboBox).First(Function(c) c.Text = "").Text = file
+                                            dialog.Controls.OfType(Of Button).First(Function(c) c.Text = "Open").PerformClick()
+                                        End Sub
+                answer.Start()
+                action()
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AnImportedQueryThatDoesNotSaveLeavesTheQueryItReplacesStored()
+            DescribeFees()
+            Security.SecurityTests.AddUser("Q01", "CLERK", "pw")
+            Dim file As String = Path.Combine(Path.GetTempPath(), "QX1.xml")
+            Try
+                velvatixPrincipal.Logout()
+                Assert.True(velvatixPrincipal.Login("Q01", "pw"))
+                Csla.ApplicationContext.GlobalContext("DTB") = Entity
+                If QD.Exists("QX1") Then QD.DeleteQD("QX1")
+                Dim kept As QD = QD.NewQD("QX1")
+                kept.Descriptn = "Kept"
+                kept.AnalQ0 = "FEE"
+                kept.Save()
+                ' The file's query of the same code has no description, so it does not save.
+                System.IO.File.WriteAllText(file, "<QDs><QD Code=""QX1"" Descriptn="""" AnalQ0=""FEE"" /></QDs>")
+                Using host As New ScreenHost
+                    Choosing(file, Sub() CYTERIAUI.Screens.Route(host.Open("QD", Nothing), "TransferIn"))
+                    Assert.Empty(host.Errors)
+                    Assert.DoesNotContain("has been imported", host.Messages.Last)
+                End Using
+                Assert.Equal("Kept", QD.GetQD("QX1").Descriptn)
+            Finally
+                System.IO.File.Delete(file)
+                SQLCommander.RunInsertUpdate("DELETE FROM [SSINSTAL] WHERE [INS_TB] = 'POD' AND [INS_KEY] = 'Q01'", "")
+            End Try
+        End Sub
+
         <Fact>
         Public Sub ASavedQueryRunsFromTheListOfSavedQueries()
             DescribeFees()
