@@ -251,8 +251,8 @@ Public Class UISheet
             If TypeOf e.Row.DataRow Is ILockable Then
                 Try
                     Dim lockableItem As ILockable = CType(e.Row.DataRow, ILockable)
-                    ' Only a row turning Unchecked calls LockMe; checking a row does not lock it.
-                    If e.CheckState = Janus.Windows.GridEX.RowCheckState.Unchecked Then
+                    ' Only a row turning Checked calls LockMe, as the loop below locks every checked row.
+                    If e.CheckState = Janus.Windows.GridEX.RowCheckState.Checked Then
                         lockableItem.LockMe()
                     End If
                 Catch ex As Exception

@@ -290,6 +290,8 @@ Namespace Jobs.Cash
                 Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(debts, "GridEX1"), Janus.Windows.GridEX.GridEX)
                 Dim debt As Janus.Windows.GridEX.GridEXRow = grid.GetRows().Single(Function(r) CType(r.DataRow, CYTERIA.BO.LA.LQ).JrnalNo = chargeNo)
                 debt.CheckState = Janus.Windows.GridEX.RowCheckState.Checked
+                ' Checking a line locks it for this user, as checking them all at once does.
+                Assert.Equal("VELVATIX", CType(debt.DataRow, CYTERIA.BO.LA.LQ).isLockedBy)
                 ' A manual match of lines that do not net to zero is refused and leaves them as they were.
                 CYTERIAUI.Screens.Route(debts, "ManualMatch")
                 Assert.False(CType(debt.DataRow, CYTERIA.BO.LA.LQ).IsDirty)
