@@ -325,7 +325,8 @@ Public Class SRQUI
             End Select
         Catch ex As Exception
             SendMsg(ex)
-            RefetchData()
+            ' The list is reloaded only when it holds no unsaved edits, so a stopped command loses none.
+            If Not CType(_List, LQList).IsDirty Then RefetchData()
         End Try
 
         ' Placed after the Try so the cursor is reset on both success and error.

@@ -304,6 +304,11 @@ Namespace Jobs.Cash
                 Dim posted As CJH = CJH.GetCJH(CInt(Text.RegularExpressions.Regex.Match(host.Messages.Last, "[0-9]+").Value), "00")
                 Assert.Equal({"CR", Student}, {posted.JrnalType, posted.Stcode})
                 Assert.Equal(450000D, Assert.Single(posted.Lines).Value04)
+                ' A match refused while a line holds an unsaved edit leaves the edit in the list.
+                Dim edited As CYTERIA.BO.LA.LQ = CType(CYTERIAUI.Screens.Member(debts, "_List"), CYTERIA.BO.LA.LQList).First
+                edited.Descriptn = "Sửa"
+                CYTERIAUI.Screens.Route(debts, "AutoMatch")
+                Assert.Equal("Sửa", CType(CYTERIAUI.Screens.Member(debts, "_List"), CYTERIA.BO.LA.LQList).First.Descriptn)
             End Using
         End Sub
 
