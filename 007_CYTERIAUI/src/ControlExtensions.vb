@@ -30,6 +30,7 @@ Public Module ControlExtensions
         ' removes the LightGray set by SetToReadOnly.
         With ctrl
             .TextBox.ReadOnly = False
+            .TextBox.TabStop = True
             .TabStop = True
             .StateActive.Border.Color1 = Color.OrangeRed
             .StateCommon.Back.Color1 = Nothing
