@@ -290,6 +290,8 @@ Namespace Jobs.Cash
                 Dim grid As Janus.Windows.GridEX.GridEX = CType(CYTERIAUI.Screens.Member(debts, "GridEX1"), Janus.Windows.GridEX.GridEX)
                 Dim debt As Janus.Windows.GridEX.GridEXRow = grid.GetRows().Single(Function(r) CType(r.DataRow, CYTERIA.BO.LA.LQ).JrnalNo = chargeNo)
                 debt.CheckState = Janus.Windows.GridEX.RowCheckState.Checked
+                ' Checking a line locks it for this user, as checking them all at once does.
+                Assert.Equal("VELVATIX", CType(debt.DataRow, CYTERIA.BO.LA.LQ).isLockedBy)
                 ' A manual match of lines that do not net to zero is refused and leaves them as they were.
                 CYTERIAUI.Screens.Route(debts, "ManualMatch")
                 Assert.False(CType(debt.DataRow, CYTERIA.BO.LA.LQ).IsDirty)
@@ -302,6 +304,11 @@ Namespace Jobs.Cash
                 Dim posted As CJH = CJH.GetCJH(CInt(Text.RegularExpressions.Regex.Match(host.Messages.Last, "[0-9]+").Value), "00")
                 Assert.Equal({"CR", Student}, {posted.JrnalType, posted.Stcode})
                 Assert.Equal(450000D, Assert.Single(posted.Lines).Value04)
+                ' A match refused while a line holds an unsaved edit leaves the edit in the list.
+                Dim edited As CYTERIA.BO.LA.LQ = CType(CYTERIAUI.Screens.Member(debts, "_List"), CYTERIA.BO.LA.LQList).First
+                edited.Descriptn = "Sửa"
+                CYTERIAUI.Screens.Route(debts, "AutoMatch")
+                Assert.Equal("Sửa", CType(CYTERIAUI.Screens.Member(debts, "_List"), CYTERIA.BO.LA.LQList).First.Descriptn)
             End Using
         End Sub
 
