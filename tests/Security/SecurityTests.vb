@@ -74,8 +74,11 @@ Namespace Security
             op.OPDList(1).Permission = "N" ' CYTERIA.BO.PI
             op.Save()
             Dim fetched As PS.OP = PS.OP.GetOP("R1", "T1")
+            Dim blank As PS.OP = CType(PS.OP.BlankOP(), PS.OP)
+            blank.OPDList(2).Permission = "Y"
             Dim created As PS.OP = PS.OP.NewOP("R3", "T1")
             Assert.Equal("Y", fetched.OPDList(0).Permission)
+            Assert.Equal("Y", blank.OPDList(2).Permission)
             created.OPDList(1).Permission = "Y"
             PS.OP.GetOP("R1", "T1")
             Assert.Equal("Y", created.OPDList(1).Permission)

@@ -36,10 +36,10 @@ Public Class OP
 
 
     ''' <summary>
-    ''' Starts as the list cached in OPDs. Each call to GetOPDs returns that same instance with
-    ''' every Permission reset to a blank.
+    ''' Starts as a copy of the list cached in OPDs, with every Permission a blank. Each call to
+    ''' GetOPDs resets the cached list itself, so this object keeps its own copy.
     ''' </summary>
-    Private _opds As OPDs = OPDs.GetOPDs
+    Private _opds As OPDs = OPDs.GetOPDs.Clone()
 
 
     '  <summary>
