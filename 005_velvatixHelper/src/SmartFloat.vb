@@ -407,8 +407,9 @@ Public Structure SmartFloat
     End Operator
 
     Public Overloads Shared Operator -(ByVal start As SmartFloat, ByVal finish As SmartFloat) As Decimal
-        ' The result is a plain Decimal. An empty start yields its own sentinel.
-        Return start.Subtract(finish.Float)
+        ' The result is a plain Decimal. An empty start yields its own sentinel; an empty finish
+        ' subtracts nothing.
+        Return start.Subtract(If(finish.IsEmpty, 0D, finish.Float))
     End Operator
 
     ' comparison operator overloads

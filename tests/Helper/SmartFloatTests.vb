@@ -22,6 +22,7 @@ Namespace Helper
         Public Sub AddingOrSubtractingKeepsEveryDigitOfAnAmount()
             Assert.Equal(1234567.9D, (New SmartFloat(1234567.89D) + 0.01D).Float)
             Assert.Equal(1234567.88D, (New SmartFloat(1234567.89D) - 0.01D).Float)
+            Assert.Equal(5D, New SmartFloat(5D) - New SmartFloat())
         End Sub
 
         <Fact>
