@@ -520,8 +520,8 @@ Public Structure SmartInt32
   ''' </summary>
   Public Overloads Shared Operator -(ByVal start As SmartInt32, ByVal finish As SmartInt32) As Integer
     ' Returns a plain Integer, e.g. 10 - 3 = 7. An empty start returns its extreme, and an empty
-    ' finish is subtracted as its extreme.
-    Return start.Subtract(finish.Int)
+    ' finish subtracts nothing.
+    Return start.Subtract(If(finish.IsEmpty, 0, finish.Int))
   End Operator
 
 #End Region

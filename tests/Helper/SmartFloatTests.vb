@@ -23,6 +23,7 @@ Namespace Helper
             Assert.Equal(1234567.9D, (New SmartFloat(1234567.89D) + 0.01D).Float)
             Assert.Equal(1234567.88D, (New SmartFloat(1234567.89D) - 0.01D).Float)
             Assert.Equal(5D, New SmartFloat(5D) - New SmartFloat())
+            Assert.Equal(5, New SmartInt32(5) - New SmartInt32(True))
         End Sub
 
         <Fact>
