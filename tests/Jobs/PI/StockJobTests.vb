@@ -163,19 +163,6 @@ Namespace Jobs.PI
             End Using
         End Sub
 
-        ''' <summary>Runs the action while each message box it opens is answered Cancel.</summary>
-        Private Shared Sub Declining(ByVal action As System.Action)
-            Using answer As New Timer With {.Interval = 200}
-                AddHandler answer.Tick, Sub()
-                                            For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
-                                                dialog.DialogResult = DialogResult.Cancel
-                                            Next
-                                        End Sub
-                answer.Start()
-                action()
-            End Using
-        End Sub
-
         <Fact>
         Public Sub AMovementShortOfStockOnMEGRStaysOpenUnpostedWhenTheUserDeclinesOrMayNotOverride()
             If Not MD.Exists("XK") Then
@@ -203,7 +190,9 @@ Namespace Jobs.PI
                         m.AddSelectedItems({"JT2"})
                         m.Mlines(0).Quantity = "9999"
                         megr.GetType().GetField("_m", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(megr, m)
-                        Declining(Sub() CYTERIAUI.Screens.Route(megr, "Post"))
+                        ' The super user is asked and answers Cancel; the clerk may not override and is not asked.
+                        Dim answers() As System.Action(Of Form) = If(user.StartsWith("VELVATIX"), {New System.Action(Of Form)(Sub(dlg) dlg.DialogResult = DialogResult.Cancel)}, {})
+                        School.SchoolYearTests.Answering(Sub() CYTERIAUI.Screens.Route(megr, "Post"), answers)
                         Assert.Empty(host.Errors)
                         Assert.Empty(host.Closed)
                         Assert.NotEmpty(host.Messages)
